@@ -1,0 +1,347 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.ExceptionServices;
+using System.Threading;
+
+using Basler.BESTCOMSPro.Utilities;
+
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    /// <summary>
+    /// The managed version of CAlarm
+    /// </summary>
+    public partial class Alarm : IDisposable
+    {
+        private unsafe CAlarm* pInner;
+        private IDomain _domain;
+        private List<AlarmEntry> _alarmEntryList;
+
+        internal unsafe Alarm(CAlarm* ptr, IDomain domain)
+        {
+            // Initialize managed (private) variables
+            pInner = ptr;
+            _domain = domain;
+            _alarmEntryList = null;
+
+            // Will initialize the alarm conditions for this alarm instance
+            Initialize();
+        }
+
+        /// <summary>
+        /// Has the alarm entries clearing all recent alarm status entries
+        /// </summary>
+        internal unsafe void ClearAlarmStatusHistory()
+        {
+            Basler.BESTCOMSPro.ccTool.App.Module1.dyo(this.pInner);
+        }
+        /// <summary>
+        /// The number of Bit entries in the alarm
+        /// </summary>
+        public unsafe int Count
+        {
+            // FnumBits also sizes the entry list built in Initialize, so Count matches
+            // AlarmEntryList.Count as long as the native value does not change after construction.
+            get { return this.pInner->FnumBits; }
+        }
+        /// <summary>
+        /// The security level of the alarm
+        /// </summary>
+        public unsafe int SecurityLevel
+        {
+            get { return this.pInner->FSecurityLevel; }
+        }
+        /// <summary>
+        /// The length of the description field
+        /// </summary>
+        public unsafe int DescriptionSize
+        {
+            get
+            {
+                return Module1.dzd(this.pInner);
+            }
+        }
+        /// <summary>
+        /// Gets the Description Start Address.
+        /// </summary>
+        public unsafe int DescriptionStartAddress
+        {
+            get
+            {
+                return (int)Module1.dzc(this.pInner);
+            }
+        }
+        /// <summary>
+        /// A list of all the alarm entires for this alarm
+        /// </summary>
+        public List<AlarmEntry> AlarmEntryList
+        {
+            get { return this._alarmEntryList; }
+        }
+        /// <summary>
+        /// The number of entries that are currently active
+        /// </summary>
+        public int ActiveAlarmsCount
+        {
+            get
+            {
+                // This throws a NullReferenceException if the entry list is null, but Initialize
+                // always assigns one during construction, even when there are no bits.
+                int num2 = 0;
+                List<AlarmEntry>.Enumerator enumerator = this._alarmEntryList.GetEnumerator();
+                if (enumerator.MoveNext())
+                {
+                    do
+                    {
+                        if (enumerator.Current.Status == AlarmState.Alarm)
+                        {
+                            num2++;
+                        }
+                    }
+                    while (enumerator.MoveNext());
+                }
+                return num2;
+            }
+        }
+        /// <summary>
+        /// The start address of the alarm
+        /// </summary>
+        public unsafe int StartAddress
+        {
+            // The start address is read as a 32-bit int at byte offset 80 of the native CAlarm
+            // structure. This offset must track the native layout.
+            get { return *(int*)((byte*)this.pInner + 80); }
+        }
+        /// <summary>
+        /// The previous start address of the alarm
+        /// </summary>
+        public unsafe int OldStartAddress
+        {
+            // The old start address is the int that directly follows StartAddress, at byte offset
+            // 84.
+            get { return *(int*)((byte*)this.pInner + 84); }
+        }
+        /// <summary>
+        /// Returns the alarm entry for the given bit number
+        /// </summary>
+        /// <param name="alarmBitNumber"></param>
+        /// <returns></returns>
+        public AlarmEntry GetAlarmEntry(int alarmBitNumber)
+        {
+            if (this._alarmEntryList != null)
+            {
+                // There is no range check here, so a bit number outside 0..Count-1 throws
+                // ArgumentOutOfRangeException from the list indexer.
+                return this._alarmEntryList[alarmBitNumber];
+            }
+            return null;
+        }
+
+        /// <summary>
+        /// Populates the list with all the AlarmEntry's for this alarm
+        /// </summary>
+        private unsafe void Initialize()
+        {
+            this._alarmEntryList = new List<AlarmEntry>();
+            int item = 0;
+            // The do/while loop needs this guard so that an alarm with zero or negative FnumBits
+            // gets an empty list instead of one bogus entry.
+            if (0 < this.pInner->FnumBits)
+            {
+                do
+                {
+                    // Each entry keeps the same native CAlarm pointer, so an entry is only usable
+                    // while that native object is alive.
+                    this._alarmEntryList.Add(new AlarmEntry(this.pInner, item));
+                    item++;
+                }
+                while (item < this.pInner->FnumBits);
+            }
+        }
+
+        #region IDisposable Members
+
+        /// <summary>
+        /// Release unmanaged resources
+        /// </summary>
+        public void Dispose()
+        {
+            Dispose(true);
+            GC.SuppressFinalize(this);
+        }
+
+        #endregion
+
+    }
+
+    /// <summary>
+    /// Managed version of CAlarmEntry
+    /// </summary>
+    public partial class AlarmEntry
+    {
+        private unsafe CAlarm* pAlarm;
+        private int _bitNumber;
+
+        internal unsafe AlarmEntry(CAlarm* alarm, int bitNumber)
+        {
+            this.pAlarm = alarm;
+            this._bitNumber = bitNumber;
+        }
+
+        /// <summary>
+        /// Returns the description for the current locale.
+        /// </summary>
+        public string Description
+        {
+            // The lookup is keyed by the two-letter UI language code, such as "en" or "de", so the
+            // text follows the calling thread's culture.
+            get { return this[System.Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName]; }
+        }
+        /// <summary>
+        /// The time that this alarm event was set
+        /// </summary>
+        public unsafe DateTime SetTime
+        {
+            get
+            {
+                // A null time pointer makes GetTime return DateTime.MinValue instead of throwing.
+                return this.GetTime((CTimeMSec*)Module1.dyq(this.pAlarm, this._bitNumber));
+            }
+        }
+        /// <summary>
+        /// The time that this alarm event was cleared.
+        /// </summary>
+        public unsafe DateTime ClearTime
+        {
+            get { return this.GetTime((CTimeMSec*)Module1.dys(this.pAlarm, this._bitNumber)); }
+        }
+        /// <summary>
+        /// The index of this alarm entry in the group of alarm entries.  BitNumber indexes
+        /// are from 0
+        /// </summary>
+        public int BitNumber
+        {
+            get
+            {
+                return this._bitNumber;
+            }
+        }
+
+        /// <summary>
+        /// Overrides Object.ToString().  Returns an empty string.
+        /// </summary>
+        public override string ToString()
+        {
+            return String.Empty;
+        }
+
+        /// <summary>
+        /// Gets a localized string that represents the AlarmState passed in.
+        /// </summary>
+        /// <param name="state"></param>
+        /// <returns></returns>
+        public string GetStatusDescription(AlarmState state)
+        {
+            return Alarms.GetStatusDescription(state);
+        }
+
+        /// <summary>
+        /// This converts a native millisecond timestamp into a local DateTime. Out-of-range fields
+        /// are clamped to defaults so that a wiped EEPROM cannot make the DateTime constructor
+        /// throw. If construction still fails, for example 31 February, the exception is logged and
+        /// DateTime.MinValue is returned.
+        /// </summary>
+        private unsafe DateTime GetTime(CTimeMSec* time)
+        {
+            int num = 0;
+            int num2 = 0;
+            int num3 = 0;
+            int num4 = 0;
+            int num5 = 0;
+            int num6 = 0;
+            int itemp = 0;
+            DateTime temp;
+            Exception e = null;
+
+            temp = DateTime.MinValue;
+
+            try
+            {
+                if (time != null)
+                {
+                    num = 0;
+                    num2 = 0;
+                    num3 = 0;
+                    num4 = 0;
+                    num5 = 0;
+                    num6 = 0;
+                    itemp = 0;
+
+                    num = Module1.csr((ATL.COleDateTime*)time);
+                    num2 = Module1.csp((ATL.COleDateTime*)time);
+                    num3 = Module1.cso((ATL.COleDateTime*)time);
+                    num4 = Module1.csn((ATL.COleDateTime*)time);
+                    num5 = Module1.csm((ATL.COleDateTime*)time);
+                    num6 = Module1.csl((ATL.COleDateTime*)time);
+                    var milliseconds = (uint)time->FmsecFrac;
+                    itemp = (int)milliseconds;
+
+                    // Compensate for bad user input in case of eeprom wipe.
+
+                    if (num <= 0)
+                    {
+                        // Year 2000 is the default for a blank or negative year.
+                        num = 2000;
+                    }
+
+                    if (num2 <= 0 || num2 > 12)
+                    {
+                        num2 = 1;
+                    }
+
+                    if (num3 <= 0 || num3 > 31)
+                    {
+                        // Days only go up to 31, so an invalid date such as 30 February still
+                        // reaches the constructor, which throws, and the catch block handles it.
+                        num3 = 1;
+                    }
+
+                    if (num4 < 0 || num4 > 23)
+                    {
+                        num4 = 0;
+                    }
+
+                    if (num5 < 0 || num5 > 59)
+                    {
+                        num5 = 0;
+                    }
+
+                    if (num6 < 0 || num6 > 59)
+                    {
+                        num6 = 0;
+                    }
+
+                    //There are 999 milliseconds, this is verified through testing if greater value than 999 will result in a conversion exception. 
+                    if (itemp < 0 || itemp > 999)
+                    {
+                        itemp = 0;
+                    }
+
+                    // The value is marked as local time. The clamps above guarantee every field is
+                    // in range except the day-of-month versus month combination.
+                    DateTime dateTime = new DateTime(num, num2, num3, num4, num5, num6, itemp, DateTimeKind.Local);
+                    temp = dateTime;
+                }
+            }
+            catch (Exception exc)
+            {
+                e = exc;
+                // The exception is logged, not rethrown, so callers see DateTime.MinValue as the
+                // failure value.
+                Utils.AddExceptionToEventsLog(e, true);
+            }
+
+            return temp;
+        }
+        private static Basler.TracerX.Logger log = Basler.TracerX.Logger.GetLogger("ccTool.App.AlarmEntry");
+    }
+}

@@ -1,0 +1,18 @@
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    /// <summary>
+    /// Enumeration of Alarm States
+    /// </summary>
+    public enum AlarmState : int
+    {
+        /// <summary>
+        /// The later members are implicitly 1 to 5. Reordering changes their stored values.
+        /// </summary>
+        NoAlarm = 0,
+        Cleared,
+        AckCleared,
+        Alarm,
+        AckAlarm,
+        Event
+    }
+}

@@ -1,0 +1,377 @@
+using System;
+using System.Runtime.ExceptionServices;
+using System.Runtime.InteropServices;
+using Basler.BESTCOMSPro.Utilities;
+using Basler.BESTCOMSPro.Communications;
+using System.Windows.Forms;
+using Microsoft.VisualC;
+
+
+namespace Basler.BESTCOMSPro.ccTool.App {
+    public partial class BlockList : LegacyListWrapper<IBlock> {
+        /// <summary>
+        /// All three pointers point into the native document and are never freed here. The block
+        /// list sits at byte 548 of the document.
+        /// </summary>
+        private unsafe CFCAdminDoc* _doc;
+        private unsafe CBlockList* pInner;
+        private ContextFlags _context;
+        /// <summary>
+        /// Snapshot of the count taken at construction; MoreEntries uses this value, not the live
+        /// Count, so blocks added or removed later are not seen during enumeration.
+        /// </summary>
+        private int _blockCount;
+        private ConfigType _config;
+
+        /// <summary>
+        /// The list shares the caller's context object instead of copying it, and GetEntry may
+        /// overwrite its configuration.
+        /// </summary>
+        internal unsafe BlockList(IDomain app, ContextFlags context)
+            : base(app) {
+            CFCAdminDoc* doc = app.GetDocument();
+            this._doc = doc;
+            CFCAdminDoc* pInner = doc;
+            unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
+            this._context = context;
+            bool flag = false;
+            // If reading the configuration or the count throws, the base is disposed so a
+            // half-built list does not stay registered.
+            try {
+                this._config = this._context.Configuration;
+                int num = *(int*)((byte*)this.pInner + 16);
+                this._blockCount = num;
+                flag = true;
+            } finally {
+                if (!flag) {
+                    base.Dispose(true);
+                }
+            }
+        }
+
+        internal unsafe BlockList(IDomain app, ConfigType config)
+            : base(app) {
+            CFCAdminDoc* doc = app.GetDocument();
+            this._doc = doc;
+            CFCAdminDoc* pInner = doc;
+            unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
+            this._context = null;
+            bool flag = false;
+            try {
+                if (_context == null) {
+                    _context = new ContextFlags();
+                }
+                this._context.Configuration = config;
+                this._config = config;
+                int num = *(int*)((byte*)this.pInner + 16);
+                this._blockCount = num;
+                flag = true;
+            } finally {
+                if (!flag) {
+                    base.Dispose(true);
+                }
+            }
+        }
+
+        /// <summary>
+        /// Configuration -1 makes GetEntry list every block regardless of assignment.
+        /// </summary>
+        internal unsafe BlockList(IDomain app) : base(app) {
+            CFCAdminDoc* doc = app.GetDocument();
+            this._doc = doc;
+            CFCAdminDoc* pInner = doc;
+            unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
+            this._context = null;
+            bool flag = false;
+            try {
+                if (_context == null) {
+                    _context = new ContextFlags();
+                }
+                this._context.Configuration = (ConfigType)(-1);
+                this._config = (ConfigType)(-1);
+                int num = *(int*)((byte*)this.pInner + 16);
+                this._blockCount = num;
+                flag = true;
+            } finally {
+                if (!flag) {
+                    base.Dispose(true);
+                }
+            }
+        }
+
+        internal ContextFlags Context {
+            get {
+                if (_context == null) {
+                    _context = new ContextFlags();
+                }
+                return _context;
+            }
+        }
+
+        internal void SetContext(ContextFlags context) {
+            if (_context != null) {
+                IDisposable disposable = _context as IDisposable;
+                if (disposable != null) {
+                    disposable.Dispose();
+                }
+            }
+            this._context = new ContextFlags(context);
+        }
+
+        [return: MarshalAs(UnmanagedType.U1)]
+        public override bool MoreEntries(int index) {
+            return (index < this._blockCount);
+        }
+
+        /// <summary>
+        /// With configuration -1 a null native entry returns null, which ends the enumeration
+        /// early. Otherwise only assigned blocks are returned, through GetConfiguredEntry.
+        /// </summary>
+        public unsafe override IBlock GetEntry(ref int index) {
+            if (this._config == (ConfigType)(-1)) {
+                if (_context == null) {
+                    _context = new ContextFlags();
+                }
+                this._context.Configuration = this._config;
+                IBlock block;
+                CProgramBlock* program = CBlockList_GetBlockByIndex(this.pInner, index);
+                if (program != null) {
+                    ContextFlags context;
+                    if (_context == null) {
+                        _context = new ContextFlags();
+                    }
+                    context = _context;
+                    block = ((Domain)this.App).BlockFactory.CreateBlock(program, _context.Configuration);
+                    if (block != null) {
+                        ((Block)block).SetContext(context);
+                    }
+                    return block;
+                }
+                return null;
+            }
+            return this.GetConfiguredEntry(ref index);
+        }
+
+        /// <summary>
+        /// Returns null when the version byte at 150 differs. A missing block number is not checked
+        /// before that byte is read.
+        /// </summary>
+        public unsafe IBlock FindBlock(int blockNumber, int version) {
+            CBlockList* pInner = this.pInner;
+            CProgramBlock* program = CBlockList_GetBlock(pInner, (ushort)blockNumber, 0);
+            if (*((byte*)program + 150) == version) {
+                IBlock block;
+                ContextFlags context;
+                if (_context == null) {
+                    _context = new ContextFlags();
+                }
+                context = _context;
+                block = ((Domain)this.App).BlockFactory.CreateBlock(program, _context.Configuration);
+                if (block != null) {
+                    ((Block)block).SetContext(context);
+                }
+                return block;
+            }
+            return null;
+        }
+
+
+
+        /// <summary>
+        /// The factory result is passed on unchecked, so a missing number depends on how
+        /// CreateBlock treats a null pointer.
+        /// </summary>
+        public unsafe IBlock FindBlock(int blockNumber) {
+            CBlockList* pInner = this.pInner;
+            CProgramBlock* program = CBlockList_GetBlock(pInner, (ushort)blockNumber, 0);
+            IBlock block;
+            ContextFlags context;
+            if (_context == null) {
+                _context = new ContextFlags();
+            }
+            context = _context;
+            block = ((Domain)this.App).BlockFactory.CreateBlock(program, _context.Configuration);
+            if (block != null) {
+                ((Block)block).SetContext(context);
+            }
+            return block;
+        }
+
+        private unsafe IBlock GetBlock(CProgramBlock* block, ContextFlags context) {
+            IBlock block2 = ((Domain)this.App).BlockFactory.CreateBlock(block, context.Configuration);
+            if (block2 != null) {
+                ((Block)block2).SetContext(context);
+            }
+            return block2;
+        }
+
+        private unsafe IBlock GetBlock(CProgramBlock* block) {
+            IBlock block2;
+            if (_context == null) {
+                _context = new ContextFlags();
+            }
+            ContextFlags context = _context;
+            block2 = ((Domain)this.App).BlockFactory.CreateBlock(block, _context.Configuration);
+            if (block2 != null) {
+                ((Block)block2).SetContext(context);
+            }
+            return block2;
+        }
+
+        public IBlock GetBlock(int blockNumber, int version) {
+            return this.FindBlock(blockNumber, version);
+        }
+
+        public IBlock GetBlock(string blockName, int version) {
+            return this.FindBlock(blockName, version);
+        }
+
+        public IBlock GetBlock(int blockNumber) {
+            return this.FindBlock(blockNumber);
+        }
+
+        public IBlock GetBlock(string blockName) {
+            return this.FindBlock(blockName);
+        }
+
+
+        /// <summary>
+        /// Copy a block from the block wizard into the block list
+        /// </summary>
+        /// <param name="block"></param>
+        public unsafe void AddBlock(Basler.BESTCOMSPro.ccTool.App.Block block) {
+            Basler.BESTCOMSPro.ccTool.App.Block existingBlock = (Basler.BESTCOMSPro.ccTool.App.Block)FindBlock(block.BlockNumber);
+            if (existingBlock != null) {
+                existingBlock.CopyFromWizard(block.WrappedBlock);
+            }
+        }
+
+
+
+
+
+        /// <summary>
+        /// Removes a block from the block list
+        /// </summary>
+        /// <param name="block">The block to remove</param>
+        /// <returns>false if block is not found</returns>
+        [return: MarshalAs(UnmanagedType.U1)]
+        public unsafe bool RemoveBlock(Block block) {
+            return Convert.ToBoolean(CBlockList_RemoveBlock(this.pInner, block.WrappedBlock));
+        }
+
+        /// <summary>
+        /// Deletes all blocks from the block list.
+        /// </summary>
+        public unsafe void RemoveAllBlocks() {
+            CObList_RemoveAll((CObList*)((byte*)pInner + 4));
+        }
+
+        public unsafe void DeleteAllBlocks() {
+            CBlockList_DeleteAllBlocks(pInner, 0);
+        }
+
+
+        /// <summary>
+        /// Retrieve the number of blocks.
+        /// </summary>
+        public unsafe int Count {
+            get {
+                return *(int*)((byte*)this.pInner + 16);
+            }
+        }
+
+        /// <summary>
+        /// Updates the block execution table indexes for the specified configuration.
+        /// </summary>
+        /// <param name="config">The configuration.</param>
+        public unsafe void UpdateStrategyTableIndexes(ConfigType config) {
+            CBlockList_UpdateBlockTableIndexes(this.pInner, (ConfigurationTypeLegacy)config);
+        }
+
+        /// <summary>
+        /// An unassigned entry advances the caller's index and retries through GetEntry, so the
+        /// index that comes back can be past the one passed in. This recurses once per consecutive
+        /// unassigned block, and past the end it returns null.
+        /// </summary>
+        private unsafe IBlock GetConfiguredEntry(ref int index){
+            if(_context == null){
+                _context = new ContextFlags();
+            }
+
+            // Resets the shared context to the list's configuration, since SetContext on earlier
+            // blocks or callers may have changed it.
+            _context.Configuration = _config;
+
+            IBlock block;
+            CProgramBlock* program = CBlockList_GetBlockByIndex(this.pInner, index);
+            if (program != null){
+                if(_context==null){
+                    _context = new ContextFlags();
+                }
+
+                ContextFlags context = _context;
+                if (CProgramBlock_GetAssigned(program, context.NativeConfiguration) != 0){
+                    if(_context==null){
+                        _context = new ContextFlags();
+                    }
+                    
+                    ContextFlags tContext = _context;
+                    
+                    block = ((Domain)this.App).BlockFactory.CreateBlock(program, tContext.Configuration);
+                    if ( block != null){
+                        ((Block)block).SetContext(tContext);
+                    }
+                    return block;
+                }else{
+                    index += 1;
+                    int tIndex = index;
+                    if(this.MoreEntries(tIndex)){
+                        return this.GetEntry(ref index);
+                    }
+                }
+            }
+            return null;
+        }
+
+        private unsafe void Cleanup() {
+            if ( _context != null) {
+                IDisposable disposable = _context as IDisposable;
+                if (disposable != null) {
+                    disposable.Dispose();
+                }
+                _context = null;
+            }
+            _doc = null;
+            pInner = null;
+        }
+
+        /// <summary>
+        /// Base disposal runs in finally, so it always happens even if cleanup throws.
+        /// </summary>
+        [HandleProcessCorruptedStateExceptions]
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)]bool b) {
+            if (b == true) {
+                try {
+                    this.ExplicitDispose();
+                } finally {
+                    base.Dispose(true);
+                }
+            } else {
+                try {
+                    this.FinalizerDispose();
+                } finally {
+                    base.Dispose(false);
+                }
+            }
+        }
+
+        private void ExplicitDispose() {
+            this.Cleanup();
+        }
+
+        private void FinalizerDispose() {
+            this.Cleanup();
+        }
+    }
+}

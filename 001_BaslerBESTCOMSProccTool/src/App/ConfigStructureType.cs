@@ -1,0 +1,16 @@
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    /// <summary>
+    /// Enumeration of Configuration Structure Types
+    /// </summary>
+    public enum ConfigStructureType : int
+    {
+        /// <summary>
+        /// There is no explicit start value, so CnfgAddress is 0 and the rest are 1 to 3.
+        /// </summary>
+        CnfgAddress,
+        CnfgTime,
+        CnfgComm,
+        CnfgEthernet
+    };
+}

@@ -1,0 +1,73 @@
+using System;
+using System.Collections.Generic;
+using System.Runtime.InteropServices;
+using Basler.BESTCOMSPro.Utilities;
+
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    public abstract partial class LegacyListWrapper<K> : Basler.BESTCOMSPro.ccTool.App.ILegacyList<K>, System.IDisposable
+    {
+        private partial class Enumerator : System.Collections.Generic.IEnumerator<K>
+        {
+            /// <summary>
+            /// Reads the entry at the current index; GetEntry takes the index by reference, so it
+            /// may alter it.
+            /// </summary>
+            public K Current
+            {
+                get   
+                {
+                    return _List.GetEntry(ref _index);
+                }
+            }
+            object System.Collections.IEnumerator.Current
+            {
+                get
+                {
+                    return Current;
+                }
+            }
+            /// <summary>
+            /// Reset is called here so the first MoveNext lands on index 0.
+            /// </summary>
+            public Enumerator(LegacyListWrapper<K> _list, IDomain app)
+            {
+                _app = app;
+                _List = _list;
+                Reset();
+            }
+            [return: System.Runtime.InteropServices.MarshalAs(
+            System.Runtime.InteropServices.UnmanagedType.U1)]
+            public virtual bool MoveNext()
+            {
+                // The index advances before MoreEntries is asked, so a false result still leaves
+                // it one past the last entry.
+                int b = _index + 1;
+                _index = b;
+                return _List.MoreEntries(b);
+            }
+            /// <summary>
+            /// Setting -1 puts the enumerator before the first entry, as IEnumerator requires.
+            /// </summary>
+            public void Reset()
+            {
+                _index = -1;
+            }
+            /// <summary>
+            /// Nothing to release here; the override point exists for derived enumerators.
+            /// </summary>
+            protected virtual void Dispose([System.Runtime.InteropServices.MarshalAs(
+            System.Runtime.InteropServices.UnmanagedType.U1)] bool b)
+            {
+            }
+            /// <summary>
+            /// Standard dispose pattern; suppressing finalization avoids a needless finalizer pass.
+            /// </summary>
+            public void Dispose()
+            {
+                Dispose(true);
+                System.GC.SuppressFinalize(this);
+            }
+        }
+    }
+}

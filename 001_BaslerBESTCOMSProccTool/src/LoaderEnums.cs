@@ -1,0 +1,41 @@
+namespace Basler.BESTCOMSPro.ccTool
+{
+    /// <summary>
+    /// Icons corresponding to items in the Loader, sychronized with
+    /// index of icon in array.
+    /// </summary>
+    public enum LoaderAction
+    {
+        /// <summary>
+        /// Values are not in declaration order. The numeric value, from 0 through 9 and then 20, is
+        /// what is read from the document, so renumbering breaks that mapping.
+        /// </summary>
+        UploadTableOfTables = 1,
+        Complete = 20,
+        ValidatingController = 9,
+        CreatingInitialWindows = 8,
+        ReadBlockDescriptions = 7,
+        ReadBlockDiagramInfo = 6,
+        ReadFlashConfiguration = 5,
+        ReadRAMConfiguration = 4,
+        UploadAlarmDefinitions = 3,
+        UploadBlockDefinitions = 2,
+        Connecting = 0,
+    }
+
+    /// <summary>
+    /// All load states
+    /// </summary>
+    public enum LoaderState
+    {
+        /// <summary>
+        /// Values are explicit and unordered. Code comparing by number must use the values, not the
+        /// declaration order.
+        /// </summary>
+        Boot = 1,
+        Success = 4,
+        InProgress = 0,
+        Cancelled = 3,
+        Error = 2
+    }
+}

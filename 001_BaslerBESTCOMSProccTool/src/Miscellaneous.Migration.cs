@@ -1,0 +1,1290 @@
+using System;
+using Basler.BESTCOMSPro.DataLibrary;
+
+partial class Module1
+{
+    internal static unsafe double dbh(CBodeEventDoc* b)
+    {
+        return *(double*)((IntPtr)b + 376);
+    }
+
+    internal static unsafe int dbi(CBodeEventDoc* b)
+    {
+        return *(int*)((IntPtr)b + 384);
+    }
+
+    internal static unsafe int dbj(CBodeEventDoc* b)
+    {
+        return *(int*)((IntPtr)b + 388);
+    }
+
+    internal static unsafe double dbk(CBodeEventDoc* b)
+    {
+        return *(double*)((IntPtr)b + 392);
+    }
+
+    internal static unsafe int dbn(CDWordArray* b)
+    {
+        return *(int*)((IntPtr)b + 8);
+    }
+
+    internal static unsafe ushort dbo(CProgramBlock* b)
+    {
+        return *(ushort*)((IntPtr)b + 158);
+    }
+
+    internal static unsafe int dbp(CFCAdminDoc* b, byte* cmd)
+    {
+        int num;
+
+        // Returns 1 when the byte at cmd is at or below the level stored at offset 352, and 0 when
+        // it is strictly greater. Both bytes are compared as unsigned values, so 200 against 100
+        // yields 0 and 100 against 100 yields 1.
+        if ((uint)(*cmd) > (uint)(*(byte*)((IntPtr)b + 352)))
+            num = 0;
+        else
+            num = 1;
+
+        return num;
+    }
+
+    internal static unsafe CWaitCursor* dbr(CWaitCursor* b)
+    {
+        hkz(*(int*)((IntPtr)AfxGetModuleState() + 4));
+        return b;
+    }
+
+    internal static unsafe int dbv(CProgramBlockInput* b)
+    {
+        return *(int*)((IntPtr)b + 464);
+    }
+
+    internal static unsafe int dbw(CProgramBlockInput* b)
+    {
+        return *(int*)((IntPtr)b + 468);
+    }
+
+    internal static unsafe void dbx(CDrawView* b, int ioNum)
+    {
+        *(int*)((IntPtr)b + 252) = ioNum;
+    }
+
+    internal static unsafe uint* dby(CDWordArray* b, int nIndex)
+    {
+        // The element count sits at offset 8 and the buffer pointer at offset 4. An index outside
+        // 0 to count minus 1 throws through AfxThrowInvalidArgException, and the null return after
+        // that call is never reached when the throw happens.
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            // Elements are four bytes wide, so index 3 addresses buffer plus 12. The returned
+            // pointer points into the array's own storage, so it stops being valid once the array
+            // grows or shrinks.
+            return (uint*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe uint* dbz(CDWordArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            return (uint*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe ATL.bu* dca(CStringArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            return (ATL.bu*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe ATL.bu* dcb(CStringArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            return (ATL.bu*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe byte* dcc(CByteArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            // Byte elements are one byte wide, so the index is added to the buffer address
+            // unscaled.
+            return (byte*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe byte* dcd(CByteArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            return (byte*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe CObject** dce(CObArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            return (CObject**)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe CObject** dcf(CObArray* b, int nIndex)
+    {
+        if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
+        {
+            return (CObject**)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+    }
+
+    internal static unsafe void cwa(CNumberIO* b, float* value)
+    {
+        *(float*)((IntPtr)b + 8) = *value;
+    }
+
+    internal static unsafe long dcg(CFCAdminDoc* b)
+    {
+        return *(long*)((IntPtr)b + 1208);
+    }
+
+    internal static unsafe int dch(ProductInfo* b)
+    {
+        int num;
+
+        if (dci(b) == 0)
+            num = 1;
+        else
+            num = 0;
+
+        return num;
+    }
+
+    internal static unsafe byte dcj(CProgramBlock* b)
+    {
+        return *(byte*)((IntPtr)b + 151);
+    }
+
+    internal static unsafe byte dck(CProgramBlock* b)
+    {
+        return *(byte*)((IntPtr)b + 152);
+    }
+
+    internal static unsafe byte dcl(CProgramBlock* b)
+    {
+        return *(byte*)((IntPtr)b + 153);
+    }
+
+    internal static unsafe byte dcm(CProgramBlock* b)
+    {
+        return *(byte*)((IntPtr)b + 154);
+    }
+
+    internal static unsafe byte dcn(CProgramBlock* b)
+    {
+        return *(byte*)((IntPtr)b + 155);
+    }
+
+    internal static unsafe int dco(CProgramBlock* b)
+    {
+        // Bit 1 of the flag byte at offset 155. For example, a flag byte of 0x0A gives 1.
+        return *(byte*)((IntPtr)b + 155) >> 1 & 1;
+    }
+
+    internal static unsafe int dcp(CProgramBlock* b)
+    {
+        // Bit 3 of the same flag byte. For example, a flag byte of 0x0A gives 1.
+        return *(byte*)((IntPtr)b + 155) >> 3 & 1;
+    }
+
+    internal static unsafe ushort dcq(CProgramBlock* b)
+    {
+        return *(ushort*)((IntPtr)b + 156);
+    }
+
+    internal static unsafe uint dcr(CProgramBlock* b)
+    {
+        return (uint)*(int*)((IntPtr)b + 160);
+    }
+
+    internal static unsafe uint dcs(CProgramBlock* b)
+    {
+        return (uint)*(int*)((IntPtr)b + 164);
+    }
+
+    internal static unsafe int dct(CProgramBlock* b)
+    {
+        int num;
+
+        // Turns the 16-bit value at offset 216 into a 0 or 1 flag.
+        if (*(ushort*)((IntPtr)b + 216) == 0)
+            num = 0;
+        else
+            num = 1;
+
+        return num;
+    }
+
+    internal static unsafe byte dcu(CProgramBlock* b)
+    {
+        return *(byte*)((IntPtr)b + 244);
+    }
+
+    internal static unsafe int dcv(CProgramBlock* b)
+    {
+        return *(int*)((IntPtr)b + 336);
+    }
+
+    internal static unsafe void dcw(CProgramBlock* b, int* purchase)
+    {
+        *(int*)((IntPtr)b + 336) = *purchase;
+    }
+
+    internal static unsafe int dcx(CProgramBlock* b)
+    {
+        return *(int*)((IntPtr)b + 248);
+    }
+
+    internal static unsafe CWordArray* dcy(CProgramBlock* b)
+    {
+        return (CWordArray*)((IntPtr)b + 340);
+    }
+
+    internal static unsafe void dcz(CBlockList* b)
+    {
+        hjc((CObList*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe int dda(CBlockList* b)
+    {
+        return *(int*)((IntPtr)b + 16);
+    }
+
+    internal static unsafe void ddb(CSecurity* b, ushort* blockNum)
+    {
+        // Passes the current count at offset 144+8 as the index, so blockNum is written just past
+        // the last element, which appends it to the array.
+        hkp((CWordArray*)((IntPtr)b + 144), *(int*)((IntPtr)b + 144 + 8), *blockNum);
+    }
+
+    internal static unsafe uint* ddc(CSecurity* b)
+    {
+        return (uint*)((IntPtr)b + 164);
+    }
+
+    internal static unsafe void dde(CSecurity* b, ATL.bu* name)
+    {
+        hiv((ATL.bu*)((IntPtr)b + 168), name);
+    }
+
+    internal static unsafe int ddf(CWordArray* b, ushort newElement)
+    {
+        // The count is read before the insert, so the return value is the index the new element
+        // takes.
+        int num = *(int*)((IntPtr)b + 8);
+        hkp(b, num, newElement);
+        return num;
+    }
+
+    internal static unsafe void ddh(CUserDefsEntry* b, ATL.bu* defName)
+    {
+        hiv((ATL.bu*)((IntPtr)b + 4), defName);
+    }
+
+    internal static unsafe void ddj(CUserDefsEntry* b, ATL.bu* description)
+    {
+        hiv((ATL.bu*)((IntPtr)b + 8), description);
+    }
+
+    internal static unsafe int ddk(CUserDefsEntry* b)
+    {
+        return *(int*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe void ddl(CUserDefsEntry* b, int value)
+    {
+        *(int*)((IntPtr)b + 12) = value;
+    }
+
+    internal static unsafe void ddm(CWordArray* b)
+    {
+        // Passes a count of -1 to hle, together with start index 0.
+        hle(b, 0, -1);
+    }
+
+    internal static unsafe CAttnInfo* ddn(CProgramBlock* b)
+    {
+        return (CAttnInfo*)(*(int*)((IntPtr)b + 360));
+    }
+
+    internal static unsafe ATL.CTime* ddr(ATL.CTime* b)
+    {
+        *(long*)b = 0L;
+        return b;
+    }
+
+    internal static unsafe void cwa(CNumberIO* b, uint* intValue, float floatValue)
+    {
+        *(int*)((IntPtr)b + 4) = *(int*)intValue;
+        *(float*)((IntPtr)b + 8) = floatValue;
+    }
+
+    internal static unsafe void ddu(CAttnInfo* b, EventDataType type)
+    {
+        *(int*)((IntPtr)b + 68) = (int)type;
+    }
+
+    internal static unsafe std.el* ddy(std.ek* b, std.el* c, ushort* _Keyval)
+    {
+        *(int*)c = dee(b, _Keyval);
+        return c;
+    }
+
+    internal static unsafe std.fb* ddz(std.ek* b, std.fb* c, ushort* _Keyval)
+    {
+        ded(b, c, _Keyval);
+        return c;
+    }
+
+    internal static unsafe ushort* dea(std.en._Node* _Pnode)
+    {
+        return (ushort*)((IntPtr)_Pnode + 12);
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal static unsafe bool deb(std.ei* b, ushort* _Left, ushort* _Right)
+    {
+        // An unsigned 16-bit less-than comparison. It orders the map keys.
+        return (byte)((uint)*_Left < (uint)*_Right ? 1 : 0) != 0;
+    }
+
+    internal static unsafe std.em* dec(std.em* b, ushort* _Val1, CAttnInfo** _Val2)
+    {
+        *(ushort*)b = *_Val1;
+        *(int*)((IntPtr)b + 4) = *(int*)_Val2;
+        return b;
+    }
+
+    internal static unsafe std.ev* deg(std.ev* b, ushort* _Val1, CAttnInfo** _Val2)
+    {
+        *(ushort*)b = *_Val1;
+        *(int*)((IntPtr)b + 4) = *(int*)_Val2;
+        return b;
+    }
+
+    internal static unsafe std.el* deh(std.ek* b, std.el* c, std.eg _Where, std.em* _Val)
+    {
+        dem(b, c, _Where, dew((std.eo*)b, _Val));
+        return c;
+    }
+
+    internal static unsafe ushort* dej(std.em* _Val)
+    {
+        return (ushort*)_Val;
+    }
+
+    internal static unsafe CAttnInfo** dek(CAttnInfo** _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe std.eg* cuj(std.eg* b)
+    {
+        *(int*)b = 0;
+        return b;
+    }
+
+    internal static unsafe std.eg* deo(std.eg* b)
+    {
+        der((std.et*)b);
+        return b;
+    }
+
+    internal static unsafe uint dep(std.ek* b)
+    {
+        // A fixed maximum element count. The same constant is returned by det below.
+        return 536870911u;
+    }
+
+    internal static unsafe std.el* deq(std.el* b)
+    {
+        der((std.et*)b);
+        return b;
+    }
+
+    internal static unsafe std.et* cuz(std.et* b)
+    {
+        *(int*)b = 0;
+        return b;
+    }
+
+    internal static unsafe uint det(std.ep* b)
+    {
+        return 536870911u;
+    }
+
+    internal static unsafe std.em* dev(std.em* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe std.bidirectional_iterator_tag* dex(std.bidirectional_iterator_tag* b, std.eg* c)
+    {
+        return b;
+    }
+
+    internal static unsafe std.eg* dez(std.eg* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe std.el* dfc(std.el* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe bool* dfd(bool* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe void dfe(std.ep* _Alval, std.em* _Pdest, std.em* _Src)
+    {
+        // The original pointer is kept so that the finally block can release it if the copy does
+        // not complete.
+        std.em* Pdest = _Pdest;
+        bool flag = false;
+
+        try
+        {
+            if (_Pdest != null)
+            {
+                *(ushort*)_Pdest = *(ushort*)_Src;
+                *(int*)((IntPtr)_Pdest + 4) = *(int*)((IntPtr)_Src + 4);
+            }
+
+            flag = true;
+        }
+        finally
+        {
+            // flag stays false only when the try block is left early, and only then is the storage
+            // released.
+            if (!flag)
+                delete((void*)Pdest, (void*)_Pdest);
+        }
+    }
+
+    internal static unsafe std.el* dff(std.el* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe bool* dfg(bool* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe void dfi(std.ep* b, std.em* _Ptr, std.em* _Val)
+    {
+        std.em* Ptr = _Ptr;
+        bool flag = false;
+
+        try
+        {
+            if (_Ptr != null)
+            {
+                *(ushort*)_Ptr = *(ushort*)_Val;
+                *(int*)((IntPtr)_Ptr + 4) = *(int*)((IntPtr)_Val + 4);
+            }
+
+            flag = true;
+        }
+        finally
+        {
+            if (!flag)
+                delete((void*)Ptr, (void*)_Ptr);
+        }
+    }
+
+    internal static unsafe std.em* ibw(std.em* b, std.em* _Right)
+    {
+        *(ushort*)b = *(ushort*)_Right;
+        *(int*)((IntPtr)b + 4) = *(int*)((IntPtr)_Right + 4);
+        return b;
+    }
+
+    internal static unsafe std.ev* icb(std.ev* b, ushort* _Val1, CAttnInfo** _Val2)
+    {
+        *(ushort*)b = *_Val1;
+        *(int*)((IntPtr)b + 4) = *(int*)_Val2;
+        return b;
+    }
+
+    internal static unsafe ushort* dfj(ushort* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe CAttnInfo** dfk(CAttnInfo** _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe ushort* dfl(ushort* _Arg)
+    {
+        return _Arg;
+    }
+
+    internal static unsafe double dfm(ATL.COleDateTime* b)
+    {
+        return *(double*)b;
+    }
+
+    internal static unsafe float dfn(CNumberIO* b)
+    {
+        return dfn((uint)*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe ushort dfo(CBlockInputConfiguration* b)
+    {
+        return *(ushort*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe __POSITION* dfp(CApplicationConfigurationTable* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CBlockInputConfiguration* dfq(CApplicationConfigurationTable* b, __POSITION** pos)
+    {
+        // The position value is the list node itself. The first field of the node is the next
+        // pointer and the field at offset 8 is the stored object.
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CBlockInputConfiguration*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe CBlockInputConfiguration* dfs(CApplicationConfigurationTable* b, ushort blockNum)
+    {
+        // A linear search from the head of the list. It returns the first configuration whose
+        // block number at offset 4 matches, or null when the list is empty or nothing matches.
+        __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
+
+        while (pos != null)
+        {
+            CObList.CNode* p = (CObList.CNode*)pos;
+            // The next pointer is read before the current node is used, so the loop depends only
+            // on the node being valid at the moment it is read.
+            pos = (__POSITION*)(*(int*)pos);
+            CBlockInputConfiguration* configuration = (CBlockInputConfiguration*)(*(int*)((IntPtr)p + 8));
+
+            if (blockNum == *(ushort*)((IntPtr)configuration + 4))
+                return configuration;
+        }
+
+        return null;
+    }
+
+    internal static unsafe int dfw(CBlockInputConfiguration* b, CBlockInputRecord* inputRecord)
+    {
+        // When the count at offset 20 is zero, the configuration has no records yet, and the first
+        // record added sets the block number of the configuration.
+        if (*(int*)((IntPtr)b + 20) == 0)
+            *(ushort*)((IntPtr)b + 4) = *(ushort*)((IntPtr)inputRecord + 8);
+
+        // The result is 1 when the record's block number equals the configuration's, and 0
+        // otherwise. The record is still appended even on a mismatch, so a 0 return does not undo
+        // the add.
+        int num = *(ushort*)((IntPtr)b + 4) == *(ushort*)((IntPtr)inputRecord + 8) ? 1 : 0;
+        hjb((CObList*)((IntPtr)b + 8), (CObject*)inputRecord);
+        return num;
+    }
+
+    internal static unsafe void dfx(CBlockInputConfiguration* b, __POSITION** pos, ushort* inputNum, ushort* blockNum, CNumberIO* outputNum, uint* configurationAddress, ATL.bu* initials)
+    {
+        CObList.CNode* node = (CObList.CNode*)(*(int*)pos);
+        CBlockInputRecord* record;
+
+        if (node == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)node;
+        record = (CBlockInputRecord*)(*(int*)((IntPtr)node + 8));
+        *inputNum = *(ushort*)((IntPtr)record + 10);
+        *blockNum = *(ushort*)((IntPtr)record + 12);
+        *(int*)((IntPtr)outputNum + 4) = *(int*)((IntPtr)record + 16 + 4);
+        *(float*)((IntPtr)outputNum + 8) = *(float*)((IntPtr)record + 16 + 8);
+        *(int*)configurationAddress = *(int*)((IntPtr)record + 4);
+        hiv(initials, (ATL.bu*)((IntPtr)record + 28));
+    }
+
+    internal static unsafe int dgb(CBlockInputRecord* b, CDeviceData* dataPtr)
+    {
+        int num = 0;
+
+        // Returns 1 only when all 14 bytes at indexes 0 through 13 equal 0xFF. The first byte that
+        // differs returns 0 at once.
+        do
+        {
+            if (cly(dataPtr, num) != byte.MaxValue)
+                return 0;
+
+            ++num;
+        }
+        while (num < 14);
+
+        return 1;
+    }
+
+    internal static unsafe void dge(CAddressListEntry* b)
+    {
+        hje((ATL.bu*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe uint dgg(CAddressList* b, ATL.bu* name, int getStart)
+    {
+        // The default of uint.MaxValue is returned when no entry name matches.
+        uint address = uint.MaxValue;
+        __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
+
+        while (pos != null)
+        {
+            CObList.CNode* p = (CObList.CNode*)pos;
+            pos = (__POSITION*)(*(int*)pos);
+            CAddressListEntry* entry = (CAddressListEntry*)(*(int*)((IntPtr)p + 8));
+
+            // hjq returning 0 is treated as names being equal. The loop does not break on a match,
+            // so with duplicate names the last matching entry wins.
+            if ((byte)(hjq((ATL.bu*)((IntPtr)entry + 4), hiw((ATL.ci*)name)) == 0 ? 1 : 0) != 0)
+            {
+                if (getStart != 0)
+                    address = (uint)*(int*)((IntPtr)entry + 8);
+                else
+                    address = (uint)*(int*)((IntPtr)entry + 12);
+            }
+        }
+
+        return address;
+    }
+
+    internal static unsafe int dgg(CAddressList* b, ATL.bu* name, uint* startAddress, uint* endAddress)
+    {
+        __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
+
+        while (pos != null)
+        {
+            CObList.CNode* p = (CObList.CNode*)pos;
+            pos = (__POSITION*)(*(int*)pos);
+            CAddressListEntry* entry = (CAddressListEntry*)(*(int*)((IntPtr)p + 8));
+
+            // Unlike the overload above, this one stops at the first match. When nothing matches,
+            // both outputs are set to uint.MaxValue and 0 is returned.
+            if ((byte)(hjq((ATL.bu*)((IntPtr)entry + 4), hiw((ATL.ci*)name)) == 0 ? 1 : 0) != 0)
+            {
+                *(int*)startAddress = *(int*)((IntPtr)entry + 8);
+                *(int*)endAddress = *(int*)((IntPtr)entry + 12);
+                return 1;
+            }
+        }
+
+        *startAddress = uint.MaxValue;
+        *endAddress = uint.MaxValue;
+        return 0;
+    }
+
+    internal static unsafe void dgh(CAddressList* b, ATL.bu* name, uint* address, int setStartAddress)
+    {
+        __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
+
+        while (pos != null)
+        {
+            CObList.CNode* p = (CObList.CNode*)pos;
+            pos = (__POSITION*)(*(int*)pos);
+            CAddressListEntry* entry = (CAddressListEntry*)(*(int*)((IntPtr)p + 8));
+
+            if ((byte)(hjq((ATL.bu*)((IntPtr)entry + 4), hiw((ATL.ci*)name)) == 0 ? 1 : 0) != 0)
+            {
+                // Writing the end address stops at the first matching entry. Writing the start
+                // address does not return, so every entry with a matching name gets the new start.
+                if (setStartAddress == 0)
+                {
+                    *(int*)((IntPtr)entry + 12) = *(int*)address;
+                    return;
+                }
+
+                *(int*)((IntPtr)entry + 8) = *(int*)address;
+            }
+        }
+    }
+
+    internal static unsafe CAddressListEntry* dgi(CAddressList* b, int index)
+    {
+        // hkd maps an index to a node position. A null result yields null here instead of an
+        // exception.
+        __POSITION* pos = hkd((CObList*)b, index);
+
+        if (pos != null)
+            return (CAddressListEntry*)(*(int*)((IntPtr)pos + 8));
+
+        return null;
+    }
+
+    internal static unsafe void dgj(CAddressList* b)
+    {
+        hjc((CObList*)b);
+    }
+
+    internal static unsafe int dgk(CSyncObject* b, int count, int* previousCount)
+    {
+        return 1;
+    }
+
+    internal static unsafe int dgl(CCriticalSection* b)
+    {
+        // A spin count of 0 is passed. The critical section lives at offset 8 of the object.
+        if (InitializeCriticalSectionAndSpinCount((_RTL_CRITICAL_SECTION*)((IntPtr)b + 8), 0u) == 0)
+        {
+            // GetLastError is called right after the failing call, before anything else can
+            // overwrite the error code.
+            uint num = GetLastError();
+            uint result;
+
+            // A Win32 error code above 0 is turned into an HRESULT by keeping the low 16 bits and
+            // OR-ing in the failure bit plus the Win32 facility. For example, error 8 becomes
+            // 0x80070008. A value of zero or less is passed through unchanged.
+            if ((int)num <= 0)
+                result = num;
+            else
+                result = num & 65535u | 2147942400u;
+
+            return (int)result;
+        }
+
+        // Returns 0 on success, which matches S_OK.
+        return 0;
+    }
+
+    internal static unsafe int dgp(CCriticalSection* b, uint dwTimeout)
+    {
+        // dwTimeout is ignored. The call blocks until the section is entered and always returns 1.
+        EnterCriticalSection((_RTL_CRITICAL_SECTION*)((IntPtr)b + 8));
+        return 1;
+    }
+
+    internal static unsafe int dgq(CCriticalSection* b)
+    {
+        LeaveCriticalSection((_RTL_CRITICAL_SECTION*)((IntPtr)b + 8));
+        return 1;
+    }
+
+    internal static uint GetConfigurationStringID(ConfigurationTypeLegacy type)
+    {
+        uint num = 0;
+
+        // Any type other than Normal, Error or Alarms maps to 0, which callers must treat as
+        // having no string id.
+        switch (type)
+        {
+            case ConfigurationTypeLegacy.Normal:
+                num = 156U;
+                break;
+            case ConfigurationTypeLegacy.Error:
+                num = 155U;
+                break;
+            case ConfigurationTypeLegacy.Alarms:
+                num = 157U;
+                break;
+        }
+
+        return num;
+    }
+
+    internal static unsafe int dgr(CDeviceData* dataPtr)
+    {
+        int num;
+
+        if (cly(dataPtr, 0) == 0)
+            num = 0;
+        else
+            num = 1;
+
+        return num;
+    }
+
+    internal static unsafe CAddressList* dgs(CAddressList* b)
+    {
+        hke((CObList*)b, 10);
+        return b;
+    }
+
+    internal static unsafe void dgt(CAddressList* b, CAddressListEntry* entry)
+    {
+        hjb((CObList*)b, (CObject*)entry);
+    }
+
+    internal static unsafe __POSITION* dgu(CAddressList* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CAddressListEntry* dgv(CAddressList* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CAddressListEntry*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe int dgw(CEngineerUnits* b)
+    {
+        // Returns 0 only when the text at offset 12 passes hjn, the int at 8 is 0, the scale float
+        // at 4 is exactly 1, and the flag byte at 16 is 0. Any other combination returns 1.
+        return hjn((ATL.ci*)((IntPtr)b + 12)) && *(int*)((IntPtr)b + 8) == 0 && (*(float*)((IntPtr)b + 4) == 1f && *(byte*)((IntPtr)b + 16) == 0) ? 0 : 1;
+    }
+
+    internal static unsafe void dgy(CProgramBlockIOContext* b)
+    {
+        *(int*)((IntPtr)b + 4) = 0;
+        *(int*)((IntPtr)b + 12) = 0;
+        *(float*)((IntPtr)b + 16) = 0.0f;
+        hji((ATL.ci*)((IntPtr)b + 20));
+        *(int*)((IntPtr)b + 24) = 0;
+        *(int*)((IntPtr)b + 28) = 0;
+    }
+
+    internal static unsafe void dhb(CInsertedConnectionPoint* b)
+    {
+    }
+
+    internal static unsafe void dhc(CProgramBlockInput* b, int value)
+    {
+        *(int*)((IntPtr)b + 460) = value;
+    }
+
+    internal static unsafe ATL.bu* dhe(CAssignmentInfo* b)
+    {
+        return (ATL.bu*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe int dhk(CAttnInfo* b)
+    {
+        return *(int*)((IntPtr)b + 32);
+    }
+
+    internal static unsafe int dhl(CAttnInfo* b)
+    {
+        return *(int*)((IntPtr)b + 64);
+    }
+
+    internal static unsafe void dhm(CAttnInfo* b, int visited)
+    {
+        *(int*)((IntPtr)b + 64) = visited;
+    }
+
+    internal static unsafe EventDataType dhn(CAttnInfo* b)
+    {
+        return (EventDataType)*(int*)((IntPtr)b + 68);
+    }
+
+    internal static unsafe void dho(CProgramBlock* b, int blockID)
+    {
+        *(int*)((IntPtr)b + 240) = blockID;
+    }
+
+    internal static unsafe int dhp(CProgramBlock* b)
+    {
+        // The result is 14 times the value returned by erv(b, 0). For example, an erv result of 3
+        // gives 42.
+        return erv(b, 0) * 14;
+    }
+
+    internal static unsafe void dhq(CBlockList* b, CProgramBlock* block)
+    {
+        hjb((CObList*)((IntPtr)b + 4), (CObject*)block);
+    }
+
+    internal static unsafe __POSITION* dhr(CBlockList* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 8));
+    }
+
+    internal static unsafe CProgramBlock* dhs(CBlockList* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CProgramBlock*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe int dht(CDeviceData* dataPtr)
+    {
+        int num;
+
+        // Returns 0 only when both byte 0 and byte 1 are zero.
+        if (cly(dataPtr, 0) == 0 && cly(dataPtr, 1) == 0)
+            num = 0;
+        else
+            num = 1;
+
+        return num;
+    }
+
+    internal static unsafe ushort dhu(CExecutionStrategy* b)
+    {
+        return *(ushort*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe ushort dhv(CExecutionStrategy* b)
+    {
+        return *(ushort*)((IntPtr)b + 6);
+    }
+
+    internal static unsafe ATL.bu* dhw(CExecutionStrategy* b)
+    {
+        return (ATL.bu*)((IntPtr)b + 8);
+    }
+
+    internal static unsafe CExecutionStrategyTable* dhx(CExecutionStrategyTable* b)
+    {
+        hke((CObList*)b, 10);
+        return b;
+    }
+
+    internal static unsafe void dhy(CExecutionStrategyTable* b, CExecutionStrategy* strategy)
+    {
+        hjb((CObList*)b, (CObject*)strategy);
+    }
+
+    internal static unsafe __POSITION* dhz(CExecutionStrategyTable* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CExecutionStrategy* dia(CExecutionStrategyTable* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CExecutionStrategy*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe int dib(CExecutionStrategyTable* b)
+    {
+        return *(int*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe ushort dic(CBlockPos* b)
+    {
+        return *(ushort*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe ushort did(CBlockPos* b)
+    {
+        return *(ushort*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe ushort die(CBlockPos* b)
+    {
+        return *(ushort*)((IntPtr)b + 14);
+    }
+
+    internal static unsafe int dif(CBlockPos* b)
+    {
+        return *(int*)((IntPtr)b + 8);
+    }
+
+    internal static unsafe uint dig(CBlockPos* b)
+    {
+        return (uint)*(int*)((IntPtr)b + 16);
+    }
+
+    internal static unsafe CBlockPosTable* dih(CBlockPosTable* b)
+    {
+        hke((CObList*)b, 10);
+        return b;
+    }
+
+    internal static unsafe void dii(CBlockPosTable* b, CBlockPos* blockPos)
+    {
+        hjb((CObList*)b, (CObject*)blockPos);
+    }
+
+    internal static unsafe __POSITION* dij(CBlockPosTable* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CBlockPos* dik(CBlockPosTable* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CBlockPos*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe ushort dil(CBlockInputConnection* b)
+    {
+        return *(ushort*)((IntPtr)b + 8);
+    }
+
+    internal static unsafe ushort dim(CBlockInputConnection* b)
+    {
+        return *(ushort*)((IntPtr)b + 10);
+    }
+
+    internal static unsafe int din(CBlockInputConnection* b)
+    {
+        return *(int*)((IntPtr)b + 76);
+    }
+
+    internal static unsafe uint dio(CBlockInputConnection* b)
+    {
+        return (uint)*(int*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe float diq(CBlockInputConnection* b)
+    {
+        return *(float*)((IntPtr)b + 20);
+    }
+
+    internal static unsafe uint dir(CBlockInputConnection* b)
+    {
+        return *(uint*)((IntPtr)b + 24);
+    }
+
+    internal static unsafe byte dis(CBlockInputConnection* b)
+    {
+        return *(byte*)((IntPtr)b + 28);
+    }
+
+    internal static unsafe int dit(CBlockInputConnection* b)
+    {
+        return *(int*)((IntPtr)b + 80);
+    }
+
+    internal static unsafe CWordArray* diu(CBlockInputConnection* b)
+    {
+        return (CWordArray*)((IntPtr)b + 32);
+    }
+
+    internal static unsafe CDWordArray* div(CBlockInputConnection* b)
+    {
+        return (CDWordArray*)((IntPtr)b + 52);
+    }
+
+    internal static unsafe int diw(CBlockInputConnection* b)
+    {
+        return *(int*)((IntPtr)b + 72);
+    }
+
+    internal static unsafe int dix(CBlockInputConnection* b)
+    {
+        return *(int*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe int diy(CBlockInputConnection* b)
+    {
+        return *(int*)((IntPtr)b + 84);
+    }
+
+    internal static unsafe CBlockInputConnectionTable* diz(CBlockInputConnectionTable* b)
+    {
+        hke((CObList*)b, 10);
+        return b;
+    }
+
+    internal static unsafe void dja(CBlockInputConnectionTable* b, CBlockInputConnection* connect)
+    {
+        hjb((CObList*)b, (CObject*)connect);
+    }
+
+    internal static unsafe __POSITION* djb(CBlockInputConnectionTable* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CBlockInputConnection* djc(CBlockInputConnectionTable* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CBlockInputConnection*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe int dje(CDeviceData* dataPtr)
+    {
+        int num;
+
+        if (cly(dataPtr, 0) == 0 && cly(dataPtr, 1) == 0)
+            num = 0;
+        else
+            num = 1;
+
+        return num;
+    }
+
+    internal static unsafe uint djf(CBlockIndexTableEntry* b)
+    {
+        return (uint)*(int*)((IntPtr)b + 8);
+    }
+
+    internal static unsafe ushort djg(CBlockIndexTableEntry* b)
+    {
+        return *(ushort*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe void dji(CBlockIndexTableEntry* b)
+    {
+    }
+
+    internal static unsafe CBlockIndexTable* djj(CBlockIndexTable* b)
+    {
+        hke((CObList*)b, 10);
+        return b;
+    }
+
+    internal static unsafe void djk(CBlockIndexTable* b, CBlockIndexTableEntry* entry)
+    {
+        hjb((CObList*)b, (CObject*)entry);
+    }
+
+    internal static unsafe __POSITION* djl(CBlockIndexTable* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CBlockIndexTableEntry* djm(CBlockIndexTable* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CBlockIndexTableEntry*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe int djn(CBlockIndexTable* b)
+    {
+        return *(int*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe ushort djo(CUserAreaBlockInfo* b)
+    {
+        return *(ushort*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe ATL.bu* djp(CUserAreaBlockInfo* b)
+    {
+        return (ATL.bu*)((IntPtr)b + 8);
+    }
+
+    internal static unsafe uint djq(CUserAreaBlockInfo* b)
+    {
+        return (uint)*(int*)((IntPtr)b + 12);
+    }
+
+    internal static unsafe ushort djr(CUserAreaBlockInfo* b)
+    {
+        return *(ushort*)((IntPtr)b + 16);
+    }
+
+    internal static unsafe CUserAreaBlockInfoTable* djs(CUserAreaBlockInfoTable* b)
+    {
+        hke((CObList*)b, 10);
+        return b;
+    }
+
+    internal static unsafe void djt(CUserAreaBlockInfoTable* b, CUserAreaBlockInfo* blockInfo)
+    {
+        hjb((CObList*)b, (CObject*)blockInfo);
+    }
+
+    internal static unsafe __POSITION* dju(CUserAreaBlockInfoTable* b)
+    {
+        return (__POSITION*)(*(int*)((IntPtr)b + 4));
+    }
+
+    internal static unsafe CUserAreaBlockInfo* djv(CUserAreaBlockInfoTable* b, __POSITION** pos)
+    {
+        CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
+
+        if (p == null)
+            AfxThrowInvalidArgException();
+
+        *(int*)pos = *(int*)p;
+        return (CUserAreaBlockInfo*)(*(int*)((IntPtr)p + 8));
+    }
+
+    internal static unsafe ushort djw(CUserAreaInputInfo* b)
+    {
+        return *(ushort*)((IntPtr)b + 4);
+    }
+
+    internal static unsafe byte djx(CUserAreaInputInfo* b)
+    {
+        return *(byte*)((IntPtr)b + 6);
+    }
+}

@@ -1,0 +1,1247 @@
+internal class Module1
+{
+    /// <summary>
+    /// Writes the 16-bit value at offset 0 and the pointer as 32 bits at offset 4. Offsets 2 to 3
+    /// are padding and are left as they were.
+    /// </summary>
+    internal unsafe static std.ev* dvs(std.ev* b, ushort* @_Val1, CAttnInfo** @_Val2)
+    {
+        *(ushort*)b = *@_Val1;
+        *(int*)((nint)b + 4) = (int)(nint)(*@_Val2);
+        return b;
+    }
+
+    /// <summary>
+    /// A null name throws an invalid-argument exception, and the string at offset 12 is left
+    /// unchanged.
+    /// </summary>
+    internal unsafe static void dvv(CFile* b, char* lpszNewName)
+    {
+        if (lpszNewName != null)
+        {
+            hiv((ATL.bu*)((nint)b + 12), lpszNewName);
+        }
+        else
+        {
+            AfxThrowInvalidArgException();
+        }
+    }
+
+    internal unsafe static void dvw(CDocument* b)
+    {
+    }
+
+    internal unsafe static void dvx(CDocument* b)
+    {
+    }
+
+    internal unsafe static void dvy(CDocument* b)
+    {
+    }
+
+    internal unsafe static void dvz(CDocument* b)
+    {
+    }
+
+    internal unsafe static void dwa(CDocument* b)
+    {
+    }
+
+    internal unsafe static void dwh(CDocument* b)
+    {
+    }
+
+    internal unsafe static void* dwq(CDocument.CDocumentAdapter* b)
+    {
+        return (void*)(nint)(*(int*)((nint)b + 8));
+    }
+
+    internal unsafe static int dwr(ATL.IDocument* b)
+    {
+        // Increments the count at offset 4 atomically and returns the new value.
+        return InterlockedIncrement((int*)((nint)b + 4));
+    }
+
+    internal unsafe static int dwu(CByteArray* b)
+    {
+        return *(int*)((nint)b + 8);
+    }
+
+    internal unsafe static void dwy(CWaitCursor* b)
+    {
+        // Passes the module state's field at offset 4 to hmh.
+        hmh(*(int*)((nint)AfxGetModuleState() + 4));
+    }
+
+    internal unsafe static int dwz(CObArray* b)
+    {
+        return *(int*)((nint)b + 8);
+    }
+
+    internal unsafe static void dxa(CException* b)
+    {
+    }
+
+    internal unsafe static ATL.CTimeSpan* dxc(ATL.CTimeSpan* b, long time)
+    {
+        *(long*)b = time;
+        return b;
+    }
+
+    internal unsafe static long dxd(ATL.CTimeSpan* b)
+    {
+        return *(long*)b;
+    }
+
+    internal unsafe static int dxg(CWordArray* b)
+    {
+        return *(int*)((nint)b + 8);
+    }
+
+    internal unsafe static int dxh(CStringList* b)
+    {
+        // Gives 1 when the count at offset 12 is zero and 0 otherwise, matching the BOOL form of
+        // IsEmpty.
+        return (*(int*)((nint)b + 12) == 0) ? 1 : 0;
+    }
+
+    internal unsafe static int dxi(CStringList* b)
+    {
+        return *(int*)((nint)b + 12);
+    }
+
+    internal unsafe static void dxk(CDocument* b, int bModified)
+    {
+        *(int*)((nint)b + 72) = bModified;
+    }
+
+    internal unsafe static int dxl(CDocument* b)
+    {
+        return *(int*)((nint)b + 72);
+    }
+
+    internal unsafe static ATL.bu* dxm(CDocument* b)
+    {
+        return (ATL.bu*)((nint)b + 32);
+    }
+
+    internal unsafe static ATL.CTime* ddr(ATL.CTime* b, long time)
+    {
+        *(long*)b = time;
+        return b;
+    }
+
+    internal unsafe static ATL.CTime* dxn(ATL.CTime* b)
+    {
+        *(long*)b = _time64(0);
+        return b;
+    }
+
+    /// <summary>
+    /// Appends at the current end and returns the new element's index; for example, a count of 5
+    /// places the element at index 5.
+    /// </summary>
+    internal unsafe static int dxo(CStringArray* b, ATL.bu* newElement)
+    {
+        int num = *(int*)((nint)b + 8);
+        hnj(b, num, newElement);
+        return num;
+    }
+
+    /// <summary>
+    /// Returns the address of the element at nIndex; an index outside [0, count) throws. For
+    /// example, with the data at 0x1000 and nIndex 3, the result is 0x1006.
+    /// </summary>
+    internal unsafe static ushort* dxp(CWordArray* b, int nIndex)
+    {
+        if (nIndex < 0 || nIndex >= *(int*)((nint)b + 8))
+        {
+            AfxThrowInvalidArgException();
+            // This return runs only if the throw comes back without unwinding.
+            return null;
+        }
+
+        return (ushort*)(nint)(nIndex * 2 + *(int*)((nint)b + 4));
+    }
+
+    internal unsafe static ushort* dxq(CWordArray* b, int nIndex)
+    {
+        if (nIndex < 0 || nIndex >= *(int*)((nint)b + 8))
+        {
+            AfxThrowInvalidArgException();
+            return null;
+        }
+
+        return (ushort*)(nint)(nIndex * 2 + *(int*)((nint)b + 4));
+    }
+
+    /// <summary>
+    /// Appends newElement at the end and returns its index, the same way dxo does for strings.
+    /// </summary>
+    internal unsafe static int dxr(CObArray* b, CObject* newElement)
+    {
+        int num = *(int*)((nint)b + 8);
+        hnm(b, num, newElement);
+        return num;
+    }
+
+    internal unsafe static void dxs(CDWordArray* b)
+    {
+        // Removes every element from index 0 on, which leaves the array empty.
+        hnn(b, 0, -1);
+    }
+
+    internal unsafe static int dxu(CAlarmDscTable* b)
+    {
+        return *(int*)((nint)b + 16);
+    }
+
+    internal unsafe static uint* dxv(CAlarmDscTable* b)
+    {
+        return (uint*)((nint)b + 28);
+    }
+
+    internal unsafe static void dxx(CAlarm* b, int index, ATL.bu* @override)
+    {
+        hnj((CStringArray*)((nint)b + 208), index, @override);
+    }
+
+    internal unsafe static void dxz(CAlarmList* b, CAlarm* alarm)
+    {
+        hjb((CObList*)b, (CObject*)alarm);
+    }
+
+    internal unsafe static __POSITION* dya(CAlarmList* b)
+    {
+        return *(__POSITION**)((nint)b + 32);
+    }
+
+    /// <summary>
+    /// Returns the table at *pos and moves *pos on to the next node, the same way an MFC GetNext
+    /// call does. A null position throws.
+    /// </summary>
+    internal unsafe static CAlarmDscTable* dyb(CAlarmList* b, __POSITION** pos)
+    {
+        CObList.CNode* ptr = *(CObList.CNode**)pos;
+        if (ptr == null)
+        {
+            AfxThrowInvalidArgException();
+        }
+
+        *(int*)pos = *(int*)ptr;
+        return *(CAlarmDscTable**)((nint)ptr + 8);
+    }
+
+    internal unsafe static void dyg(std.hi* b)
+    {
+        dzy((std.hm*)b);
+    }
+
+    internal unsafe static void dyh(std.hj* b)
+    {
+        eac((std.hn*)b);
+    }
+
+    internal unsafe static void dyi(std.hk* b)
+    {
+        eag((std.ho*)b);
+    }
+
+    internal unsafe static void dyj(std.hl* b)
+    {
+        eak((std.hp*)b);
+    }
+
+    /// <summary>
+    /// Stores a CTimeMSec pointer at index in the CPtrArray at offset 108. Only the pointer is
+    /// stored, so the caller must keep the object alive.
+    /// </summary>
+    internal unsafe static void dyr(CAlarm* b, int index, CTimeMSec* time)
+    {
+        hnu((CPtrArray*)((nint)b + 108), index, time);
+    }
+
+    /// <summary>
+    /// Same as dyr, but for the array at offset 128.
+    /// </summary>
+    internal unsafe static void dyt(CAlarm* b, int index, CTimeMSec* time)
+    {
+        hnu((CPtrArray*)((nint)b + 128), index, time);
+    }
+
+    /// <summary>
+    /// Returns the alarm at a zero-based position by walking the list from its head; an index at or
+    /// past the stored count gives null. A negative index also gives null, because the walk reaches
+    /// the end before num can equal it.
+    /// </summary>
+    internal unsafe static CAlarm* dzi(CAlarmList* b, int index)
+    {
+        CAlarm* result = default;
+        // The count at offset 12 is checked first, so an index past the end returns null without
+        // walking the chain.
+        if (index >= *(int*)((nint)b + 12))
+        {
+            return null;
+        }
+
+        int num = 0;
+        __POSITION* position = *(__POSITION**)((nint)b + 4);
+        while (num <= index)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            // A null link inside the counted range means the chain is shorter than its count, and
+            // that is raised as an invalid argument.
+            if (position == null)
+            {
+                AfxThrowInvalidArgException();
+                return result;
+            }
+
+            // The position moves to the next link before the payload is read, so the returned
+            // pointer comes from the node just visited.
+            position = *(__POSITION**)position;
+            result = *(CAlarm**)((nint)ptr + 8);
+            if (num == index)
+            {
+                return result;
+            }
+
+            num++;
+        }
+
+        return null;
+    }
+
+    /// <summary>
+    /// Walks the table list that starts at offset 32 and returns the first table whose start word,
+    /// at offset 28, equals *tableStart. Null is returned when nothing matches, and also when the
+    /// list is empty.
+    /// </summary>
+    internal unsafe static CAlarmDscTable* dzj(CAlarmList* b, uint* tableStart)
+    {
+        CAlarmDscTable* result = default;
+        for (__POSITION* position = *(__POSITION**)((nint)b + 32); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            result = *(CAlarmDscTable**)((nint)ptr + 8);
+            if (*(uint*)((nint)result + 28) == *tableStart)
+            {
+                return result;
+            }
+        }
+
+        return null;
+    }
+
+    /// <summary>
+    /// Returns the zero-based position of alarm in the list, or -1 when it is absent. The match
+    /// compares pointers, so only that exact object is found.
+    /// </summary>
+    internal unsafe static int dzk(CAlarmList* b, CAlarm* alarm)
+    {
+        int num = -1;
+        int num2 = 0;
+        for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            // The node payload is compared as a 32-bit value, so this relies on 32-bit pointers.
+            if (*(int*)((nint)ptr + 8) == (int)(nint)alarm)
+            {
+                num = num2;
+                break;
+            }
+
+            num2++;
+        }
+
+        return num;
+    }
+
+    internal unsafe static void dzo(CAlarmList* b)
+    {
+        for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            dyw(*(CAlarm**)((nint)ptr + 8));
+        }
+    }
+
+    internal unsafe static void dzp(CAlarmList* b)
+    {
+        for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            dyx(*(CAlarm**)((nint)ptr + 8));
+        }
+    }
+
+    /// <summary>
+    /// Adds up the per-alarm results of dyy over every alarm; an empty list gives 0.
+    /// </summary>
+    internal unsafe static int dzq(CAlarmList* b)
+    {
+        int num = 0;
+        for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            num = dyy(*(CAlarm**)((nint)ptr + 8)) + num;
+        }
+
+        return num;
+    }
+
+    internal unsafe static void dzr(CAlarmList* b)
+    {
+        for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            dyn(*(CAlarm**)((nint)ptr + 8));
+        }
+    }
+
+    internal unsafe static void dzs(CAlarmList* b)
+    {
+        for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
+        {
+            CObList.CNode* ptr = (CObList.CNode*)position;
+            dyp(*(CAlarm**)((nint)ptr + 8));
+        }
+    }
+
+    /// <summary>
+    /// Sets one entry of the CPtrArray at offset 128 in the alarm at index. An out-of-range index
+    /// does nothing, because dzi returns null for it.
+    /// </summary>
+    internal unsafe static void dzt(CAlarmList* b, int index, int bitNumber, CTimeMSec* time)
+    {
+        CAlarm* ptr = dzi(b, index);
+        if (ptr != null)
+        {
+            hnu((CPtrArray*)((nint)ptr + 128), bitNumber, time);
+        }
+    }
+
+    /// <summary>
+    /// Works like dzt but writes the CPtrArray at offset 108. These two offsets match the ones
+    /// written by dyr and dyt.
+    /// </summary>
+    internal unsafe static void dzu(CAlarmList* b, int index, int bitNumber, CTimeMSec* time)
+    {
+        CAlarm* ptr = dzi(b, index);
+        if (ptr != null)
+        {
+            hnu((CPtrArray*)((nint)ptr + 108), bitNumber, time);
+        }
+    }
+
+    internal unsafe static void ean(std.hs* b)
+    {
+        hje((ATL.bu*)b);
+    }
+
+    internal unsafe static void eao(std.ht* b)
+    {
+        hje((ATL.bu*)b);
+    }
+
+    internal unsafe static void eap(std.hu* b)
+    {
+        hje((ATL.bu*)b);
+    }
+
+    internal unsafe static void ear(std.hw* b)
+    {
+        hje((ATL.bu*)b);
+    }
+
+    internal unsafe static void eas(std.hx* b)
+    {
+        hje((ATL.bu*)b);
+    }
+
+    internal unsafe static void eat(std.hy* b)
+    {
+        hje((ATL.bu*)b);
+    }
+
+    internal unsafe static std.ic* eav(std.hm* b, std.ic* c)
+    {
+        *(int*)c = *(int*)((nint)b + 4);
+        return c;
+    }
+
+    internal unsafe static std.ic* eaw(std.hm* b, std.ic* c, ATL.bu* @_Keyval)
+    {
+        *(int*)c = ecv(b, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static std.ie* eax(std.hm* b, std.ie* c, ATL.bu* @_Keyval)
+    {
+        ecu(b, c, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static void eaz(std.ig* b)
+    {
+        delete((void*)(*(int*)((nint)b + 4)));
+    }
+
+    internal unsafe static ATL.bu* eba(std.ih._Node* @_Pnode)
+    {
+        return (ATL.bu*)((nint)@_Pnode + 12);
+    }
+
+    internal unsafe static std.hz* ebb(std.hz* b)
+    {
+        return b;
+    }
+
+    /// <summary>
+    /// Returns true when the left string sorts before the right one, which gives the map its strict
+    /// ordering. Equal strings give false.
+    /// </summary>
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool ebc(std.hh* b, ATL.bu* @_Left, ATL.bu* @_Right)
+    {
+        return hjq(@_Left, hiw((ATL.ci*)@_Right)) < 0;
+    }
+
+    internal unsafe static std.il* ebe(std.hn* b, std.il* c)
+    {
+        *(int*)c = *(int*)((nint)b + 4);
+        return c;
+    }
+
+    internal unsafe static std.il* ebf(std.hn* b, std.il* c, ATL.bu* @_Keyval)
+    {
+        *(int*)c = edc(b, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static std.im* ebg(std.hn* b, std.im* c, ATL.bu* @_Keyval)
+    {
+        edb(b, c, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static void ebi(std.ip* b)
+    {
+        delete((void*)(*(int*)((nint)b + 4)));
+    }
+
+    internal unsafe static ATL.bu* ebj(std.iq._Node* @_Pnode)
+    {
+        return (ATL.bu*)((nint)@_Pnode + 12);
+    }
+
+    internal unsafe static std.ii* ebk(std.ii* b)
+    {
+        return b;
+    }
+
+    internal unsafe static std.iv* ebm(std.ho* b, std.iv* c)
+    {
+        *(int*)c = *(int*)((nint)b + 4);
+        return c;
+    }
+
+    internal unsafe static std.iv* ebn(std.ho* b, std.iv* c, ATL.bu* @_Keyval)
+    {
+        *(int*)c = edj(b, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static std.iw* ebo(std.ho* b, std.iw* c, ATL.bu* @_Keyval)
+    {
+        edi(b, c, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static void ebq(std.ix* b)
+    {
+        delete((void*)(*(int*)((nint)b + 4)));
+    }
+
+    internal unsafe static ATL.bu* ebr(std.iy._Node* @_Pnode)
+    {
+        return (ATL.bu*)((nint)@_Pnode + 12);
+    }
+
+    internal unsafe static std.ir* ebs(std.ir* b)
+    {
+        return b;
+    }
+
+    internal unsafe static std.jc* ebu(std.hp* b, std.jc* c)
+    {
+        *(int*)c = *(int*)((nint)b + 4);
+        return c;
+    }
+
+    internal unsafe static std.jc* ebv(std.hp* b, std.jc* c, ATL.bu* @_Keyval)
+    {
+        *(int*)c = edq(b, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static std.jd* ebw(std.hp* b, std.jd* c, ATL.bu* @_Keyval)
+    {
+        edp(b, c, @_Keyval);
+        return c;
+    }
+
+    internal unsafe static void eby(std.je* b)
+    {
+        delete((void*)(*(int*)((nint)b + 4)));
+    }
+
+    internal unsafe static ATL.bu* ebz(std.jf._Node* @_Pnode)
+    {
+        return (ATL.bu*)((nint)@_Pnode + 12);
+    }
+
+    internal unsafe static std.iz* eca(std.iz* b)
+    {
+        return b;
+    }
+
+    /// <summary>
+    /// The iterator holds a node pointer, and its value begins 12 bytes into that node.
+    /// </summary>
+    internal unsafe static std.hq* ecb(std.ic* b)
+    {
+        return (std.hq*)(*(int*)b + 12);
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool ecc(std.hd* b, std.hd* @_Right)
+    {
+        return (*(int*)b == *(int*)@_Right);
+    }
+
+    internal unsafe static std.ih._Node* ecd(std.jg* b)
+    {
+        return *(std.ih._Node**)b;
+    }
+
+    internal unsafe static std.hs* ecf(std.il* b)
+    {
+        return (std.hs*)(*(int*)b + 12);
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool ecg(std.he* b, std.he* @_Right)
+    {
+        return (*(int*)b == *(int*)@_Right);
+    }
+
+    internal unsafe static std.iq._Node* ech(std.jh* b)
+    {
+        return *(std.iq._Node**)b;
+    }
+
+    internal unsafe static std.ht* ecj(std.iv* b)
+    {
+        return (std.ht*)(*(int*)b + 12);
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool eck(std.hf* b, std.hf* @_Right)
+    {
+        return (*(int*)b == *(int*)@_Right);
+    }
+
+    internal unsafe static std.iy._Node* ecl(std.ji* b)
+    {
+        return *(std.iy._Node**)b;
+    }
+
+    internal unsafe static std.hu* ecn(std.jc* b)
+    {
+        return (std.hu*)(*(int*)b + 12);
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool eco(std.hg* b, std.hg* @_Right)
+    {
+        return (*(int*)b == *(int*)@_Right);
+    }
+
+    internal unsafe static std.jf._Node* ecp(std.jj* b)
+    {
+        return *(std.jf._Node**)b;
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool ecr(ATL.bu* str1, ATL.bu* str2)
+    {
+        return hjq(str1, hiw((ATL.ci*)str2)) < 0;
+    }
+
+    internal unsafe static std.hq* ecx(std.ih._Node* @_Pnode)
+    {
+        return (std.hq*)((nint)@_Pnode + 12);
+    }
+
+    [System.Runtime.CompilerServices.SpecialName]
+    internal unsafe static std.hz* ebb(std.hz* b, std.hz* c)
+    {
+        return b;
+    }
+
+    /// <summary>
+    /// Frees a single node; the count argument is ignored.
+    /// </summary>
+    internal unsafe static void ecy(std.jk* b, std.ih._Node* @_Ptr, uint __unnamed001)
+    {
+        delete((void*)@_Ptr);
+    }
+
+    internal unsafe static std.hs* ede(std.iq._Node* @_Pnode)
+    {
+        return (std.hs*)((nint)@_Pnode + 12);
+    }
+
+    [System.Runtime.CompilerServices.SpecialName]
+    internal unsafe static std.ii* ebk(std.ii* b, std.ii* c)
+    {
+        return b;
+    }
+
+    internal unsafe static void edf(std.jl* b, std.iq._Node* @_Ptr, uint __unnamed001)
+    {
+        delete((void*)@_Ptr);
+    }
+
+    internal unsafe static std.ht* edl(std.iy._Node* @_Pnode)
+    {
+        return (std.ht*)((nint)@_Pnode + 12);
+    }
+
+    [System.Runtime.CompilerServices.SpecialName]
+    internal unsafe static std.ir* ebs(std.ir* b, std.ir* c)
+    {
+        return b;
+    }
+
+    internal unsafe static void edm(std.jm* b, std.iy._Node* @_Ptr, uint __unnamed001)
+    {
+        delete((void*)@_Ptr);
+    }
+
+    internal unsafe static std.hu* eds(std.jf._Node* @_Pnode)
+    {
+        return (std.hu*)((nint)@_Pnode + 12);
+    }
+
+    [System.Runtime.CompilerServices.SpecialName]
+    internal unsafe static std.iz* eca(std.iz* b, std.iz* c)
+    {
+        return b;
+    }
+
+    internal unsafe static void edt(std.jn* b, std.jf._Node* @_Ptr, uint __unnamed001)
+    {
+        delete((void*)@_Ptr);
+    }
+
+    internal unsafe static std.ic* edu(std.ic* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.hq* edv(std.hd* b)
+    {
+        return (std.hq*)(*(int*)b + 12);
+    }
+
+    internal unsafe static std.il* edx(std.il* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.hs* edy(std.he* b)
+    {
+        return (std.hs*)(*(int*)b + 12);
+    }
+
+    internal unsafe static std.iv* eea(std.iv* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.ht* eeb(std.hf* b)
+    {
+        return (std.ht*)(*(int*)b + 12);
+    }
+
+    internal unsafe static std.jc* eed(std.jc* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.hu* eee(std.hg* b)
+    {
+        return (std.hu*)(*(int*)b + 12);
+    }
+
+    /// <summary>
+    /// The head node sits at offset 4; its first link is the root, and +1 and +2 give the next two
+    /// links.
+    /// </summary>
+    internal unsafe static std.ih._Node** eeh(std.hm* b)
+    {
+        return *(std.ih._Node***)((nint)b + 4);
+    }
+
+    internal unsafe static std.ih._Node** eei(std.hm* b)
+    {
+        return *(std.ih._Node***)((nint)b + 4) + 1;
+    }
+
+    /// <summary>
+    /// Byte 20 of a tree node is its color flag and byte 21 is its end-marker flag. Links are at
+    /// offsets 0, 4 and 8, and the value starts at offset 12.
+    /// </summary>
+    internal unsafe static sbyte* eej(std.ih._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 20);
+    }
+
+    internal unsafe static sbyte* eek(std.ih._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 21);
+    }
+
+    internal unsafe static std.ih._Node** eel(std.ih._Node* @_Pnode)
+    {
+        return (std.ih._Node**)@_Pnode;
+    }
+
+    internal unsafe static std.ih._Node** eem(std.ih._Node* @_Pnode)
+    {
+        return (std.ih._Node**)((nint)@_Pnode + 4);
+    }
+
+    internal unsafe static std.ih._Node** een(std.ih._Node* @_Pnode)
+    {
+        return (std.ih._Node**)((nint)@_Pnode + 8);
+    }
+
+    internal unsafe static std.ih* eeo(std.ih* b, std.hh* @_Parg, std.hz* @_Al)
+    {
+        std.hh hh = *@_Parg;
+        return b;
+    }
+
+    /// <summary>
+    /// Allocates storage for _Count nodes without building any of them.
+    /// </summary>
+    internal unsafe static std.ih._Node* eep(std.jk* b, uint _Count)
+    {
+        return eim(_Count, 0u);
+    }
+
+    internal unsafe static std.iq._Node** eer(std.hn* b)
+    {
+        return *(std.iq._Node***)((nint)b + 4);
+    }
+
+    internal unsafe static std.iq._Node** ees(std.hn* b)
+    {
+        return *(std.iq._Node***)((nint)b + 4) + 1;
+    }
+
+    internal unsafe static sbyte* eet(std.iq._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 20);
+    }
+
+    internal unsafe static sbyte* eeu(std.iq._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 21);
+    }
+
+    internal unsafe static std.iq._Node** eev(std.iq._Node* @_Pnode)
+    {
+        return (std.iq._Node**)@_Pnode;
+    }
+
+    internal unsafe static std.iq._Node** eew(std.iq._Node* @_Pnode)
+    {
+        return (std.iq._Node**)((nint)@_Pnode + 4);
+    }
+
+    internal unsafe static std.iq._Node** eex(std.iq._Node* @_Pnode)
+    {
+        return (std.iq._Node**)((nint)@_Pnode + 8);
+    }
+
+    internal unsafe static std.iq* eey(std.iq* b, std.hh* @_Parg, std.ii* @_Al)
+    {
+        std.hh hh = *@_Parg;
+        return b;
+    }
+
+    internal unsafe static std.iq._Node* eez(std.jl* b, uint _Count)
+    {
+        return eiq(_Count, 0u);
+    }
+
+    internal unsafe static std.iy._Node** efb(std.ho* b)
+    {
+        return *(std.iy._Node***)((nint)b + 4);
+    }
+
+    internal unsafe static std.iy._Node** efc(std.ho* b)
+    {
+        return *(std.iy._Node***)((nint)b + 4) + 1;
+    }
+
+    internal unsafe static sbyte* efd(std.iy._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 20);
+    }
+
+    internal unsafe static sbyte* efe(std.iy._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 21);
+    }
+
+    internal unsafe static std.iy._Node** eff(std.iy._Node* @_Pnode)
+    {
+        return (std.iy._Node**)@_Pnode;
+    }
+
+    internal unsafe static std.iy._Node** efg(std.iy._Node* @_Pnode)
+    {
+        return (std.iy._Node**)((nint)@_Pnode + 4);
+    }
+
+    internal unsafe static std.iy._Node** efh(std.iy._Node* @_Pnode)
+    {
+        return (std.iy._Node**)((nint)@_Pnode + 8);
+    }
+
+    internal unsafe static std.iy* efi(std.iy* b, std.hh* @_Parg, std.ir* @_Al)
+    {
+        std.hh hh = *@_Parg;
+        return b;
+    }
+
+    internal unsafe static std.iy._Node* efj(std.jm* b, uint _Count)
+    {
+        return eiu(_Count, 0u);
+    }
+
+    internal unsafe static std.jf._Node** efl(std.hp* b)
+    {
+        return *(std.jf._Node***)((nint)b + 4);
+    }
+
+    internal unsafe static std.jf._Node** efm(std.hp* b)
+    {
+        return *(std.jf._Node***)((nint)b + 4) + 1;
+    }
+
+    internal unsafe static sbyte* efn(std.jf._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 20);
+    }
+
+    internal unsafe static sbyte* efo(std.jf._Node* @_Pnode)
+    {
+        return (sbyte*)((nint)@_Pnode + 21);
+    }
+
+    internal unsafe static std.jf._Node** efp(std.jf._Node* @_Pnode)
+    {
+        return (std.jf._Node**)@_Pnode;
+    }
+
+    internal unsafe static std.jf._Node** efq(std.jf._Node* @_Pnode)
+    {
+        return (std.jf._Node**)((nint)@_Pnode + 4);
+    }
+
+    internal unsafe static std.jf._Node** efr(std.jf._Node* @_Pnode)
+    {
+        return (std.jf._Node**)((nint)@_Pnode + 8);
+    }
+
+    internal unsafe static std.jf* efs(std.jf* b, std.hh* @_Parg, std.iz* @_Al)
+    {
+        std.hh hh = *@_Parg;
+        return b;
+    }
+
+    internal unsafe static std.jf._Node* eft(std.jn* b, uint _Count)
+    {
+        return eiy(_Count, 0u);
+    }
+
+    internal unsafe static std.hd* efu(std.hd* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool efw(std.hd* b, std.hd* @_Right)
+    {
+        return (*(int*)b != *(int*)@_Right);
+    }
+
+    internal unsafe static std.he* efx(std.he* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool efz(std.he* b, std.he* @_Right)
+    {
+        return (*(int*)b != *(int*)@_Right);
+    }
+
+    internal unsafe static std.hf* ega(std.hf* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool egc(std.hf* b, std.hf* @_Right)
+    {
+        return (*(int*)b != *(int*)@_Right);
+    }
+
+    internal unsafe static std.hg* egd(std.hg* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
+    internal unsafe static bool egf(std.hg* b, std.hg* @_Right)
+    {
+        return (*(int*)b != *(int*)@_Right);
+    }
+
+    internal unsafe static std.ih._Node** egi(std.hm* b)
+    {
+        return *(std.ih._Node***)((nint)b + 4) + 2;
+    }
+
+    internal unsafe static std.jo* egm(std.jo* b, std.hh @_Parg)
+    {
+        return b;
+    }
+
+    /// <summary>
+    /// Frees a whole subtree. It recurses on the right child, then follows the left link, so
+    /// recursion depth follows only the right links. A node whose byte at offset 21 is nonzero
+    /// marks the end and is never freed.
+    /// </summary>
+    internal unsafe static void egn(std.hn* b, std.iq._Node* @_Rootnode)
+    {
+        std.iq._Node* ptr = @_Rootnode;
+        if (*(byte*)((nint)@_Rootnode + 21) == 0)
+        {
+            do
+            {
+                egn(b, *(std.iq._Node**)((nint)ptr + 8));
+                // The left link is saved before the node is freed, because the node cannot be read
+                // once it is deleted.
+                ptr = *(std.iq._Node**)ptr;
+                // The string key at offset 12 is destroyed before its node memory is released.
+                hje((ATL.bu*)((nint)@_Rootnode + 12));
+                delete((void*)@_Rootnode);
+                @_Rootnode = ptr;
+            }
+            while (*(byte*)((nint)ptr + 21) == 0);
+        }
+    }
+
+    internal unsafe static std.iq._Node** egp(std.hn* b)
+    {
+        return *(std.iq._Node***)((nint)b + 4) + 2;
+    }
+
+    internal unsafe static std.jp* egt(std.jp* b, std.hh @_Parg)
+    {
+        return b;
+    }
+
+    /// <summary>
+    /// Works like egn for the iy tree.
+    /// </summary>
+    internal unsafe static void egu(std.ho* b, std.iy._Node* @_Rootnode)
+    {
+        std.iy._Node* ptr = @_Rootnode;
+        if (*(byte*)((nint)@_Rootnode + 21) == 0)
+        {
+            do
+            {
+                egu(b, *(std.iy._Node**)((nint)ptr + 8));
+                ptr = *(std.iy._Node**)ptr;
+                hje((ATL.bu*)((nint)@_Rootnode + 12));
+                delete((void*)@_Rootnode);
+                @_Rootnode = ptr;
+            }
+            while (*(byte*)((nint)ptr + 21) == 0);
+        }
+    }
+
+    internal unsafe static std.iy._Node** egw(std.ho* b)
+    {
+        return *(std.iy._Node***)((nint)b + 4) + 2;
+    }
+
+    internal unsafe static std.jq* eha(std.jq* b, std.hh @_Parg)
+    {
+        return b;
+    }
+
+    /// <summary>
+    /// Works like egn for the jf tree.
+    /// </summary>
+    internal unsafe static void ehb(std.hp* b, std.jf._Node* @_Rootnode)
+    {
+        std.jf._Node* ptr = @_Rootnode;
+        if (*(byte*)((nint)@_Rootnode + 21) == 0)
+        {
+            do
+            {
+                ehb(b, *(std.jf._Node**)((nint)ptr + 8));
+                ptr = *(std.jf._Node**)ptr;
+                hje((ATL.bu*)((nint)@_Rootnode + 12));
+                delete((void*)@_Rootnode);
+                @_Rootnode = ptr;
+            }
+            while (*(byte*)((nint)ptr + 21) == 0);
+        }
+    }
+
+    internal unsafe static std.jf._Node** ehd(std.hp* b)
+    {
+        return *(std.jf._Node***)((nint)b + 4) + 2;
+    }
+
+    internal unsafe static std.jr* ehh(std.jr* b, std.hh @_Parg)
+    {
+        return b;
+    }
+
+    internal unsafe static std.hd* efv(std.hd* b)
+    {
+        ehm((std.jg*)b);
+        return b;
+    }
+
+    internal unsafe static std.jg* ehi(std.jg* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.he* efy(std.he* b)
+    {
+        ehn((std.jh*)b);
+        return b;
+    }
+
+    internal unsafe static std.jh* ehj(std.jh* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.hf* egb(std.hf* b)
+    {
+        eho((std.ji*)b);
+        return b;
+    }
+
+    internal unsafe static std.ji* ehk(std.ji* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.hg* ege(std.hg* b)
+    {
+        ehp((std.jj*)b);
+        return b;
+    }
+
+    internal unsafe static std.jj* ehl(std.jj* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    {
+        *(int*)b = (int)(nint)@_Pnode;
+        return b;
+    }
+
+    internal unsafe static std.ic* ehq(std.hm* b, std.ic* c, std.hd @_Where, std.hq* @_Val)
+    {
+        eiz(b, c, @_Where, eks((std.ig*)b, @_Val));
+        return c;
+    }
+
+    internal unsafe static std.il* ehs(std.hn* b, std.il* c, std.he @_Where, std.hs* @_Val)
+    {
+        ejb(b, c, @_Where, ekw((std.ip*)b, @_Val));
+        return c;
+    }
+
+    internal unsafe static std.iv* ehu(std.ho* b, std.iv* c, std.hf @_Where, std.ht* @_Val)
+    {
+        ejd(b, c, @_Where, ela((std.ix*)b, @_Val));
+        return c;
+    }
+
+    internal unsafe static std.jc* ehw(std.hp* b, std.jc* c, std.hg @_Where, std.hu* @_Val)
+    {
+        ejf(b, c, @_Where, ele((std.je*)b, @_Val));
+        return c;
+    }
+
+    internal unsafe static ATL.bu* ehy(std.hq* @_Val)
+    {
+        return (ATL.bu*)(void*)@_Val;
+    }
+
+    internal unsafe static ATL.bu* ehz(std.hs* @_Val)
+    {
+        return (ATL.bu*)(void*)@_Val;
+    }
+
+    internal unsafe static ATL.bu* eia(std.ht* @_Val)
+    {
+        return (ATL.bu*)(void*)@_Val;
+    }
+
+    internal unsafe static ATL.bu* eib(std.hu* @_Val)
+    {
+        return (ATL.bu*)(void*)@_Val;
+    }
+
+    internal unsafe static ATL.bu* eic(ATL.bu* @_Arg)
+    {
+        return @_Arg;
+    }
+
+    internal unsafe static uint* eid(uint* @_Arg)
+    {
+        return @_Arg;
+    }
+
+    internal unsafe static CAlarmDscTable** eie(CAlarmDscTable** @_Arg)
+    {
+        return @_Arg;
+    }
+}

@@ -1,0 +1,9 @@
+Public Enum DXDataTypeEnum
+    ''' <summary>
+    ''' Implicit values 0–3 follow declaration order, so DB_Integer is the default.
+    ''' </summary>
+    DB_Integer
+    DB_Decimal
+    DB_Bool
+    DB_String
+End Enum

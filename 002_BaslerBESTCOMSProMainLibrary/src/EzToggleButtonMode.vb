@@ -1,0 +1,11 @@
+Public Enum EzToggleButtonMode
+    ''' <summary>
+    ''' Values 0–4 follow declaration order. None is the default, and inserting a member renumbers
+    ''' the ones after it.
+    ''' </summary>
+    None
+    TurningOn
+    TurningOff
+    [On]
+    Off
+End Enum

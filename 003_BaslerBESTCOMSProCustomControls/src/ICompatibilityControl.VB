@@ -1,0 +1,5 @@
+Friend Interface ICompatibilityControl
+
+    Property IsCompatible() As Boolean
+
+End Interface

@@ -1,0 +1,14 @@
+''' <summary>
+''' Interface for control testing operations.
+''' </summary>
+Public Interface IControlTesting
+
+    Enum KeyUpTestOptions
+        Unknown
+        Control_T
+        Control_Question
+    End Enum
+
+    Event KeysPressedForTesting(options As KeyUpTestOptions)
+
+End Interface

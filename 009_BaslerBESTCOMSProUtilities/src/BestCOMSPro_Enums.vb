@@ -1,0 +1,145 @@
+Imports System
+
+Public Enum PageOrientation
+    Portrait = 0
+    Landscape
+End Enum
+
+''' <summary>
+''' The scheduler runs only jobs whose State is Active; all other states are skipped.
+''' </summary>
+Public Enum JobState
+    InActive = 0
+    Active
+    Paused
+    Finished
+    Canceled
+    Running
+End Enum
+
+Public Enum DependencyType
+    StopWorker2WhenComplete
+    StartWorker2WhenComplete_Async
+    StartWhenAllJobsComplete_Async
+End Enum
+
+Public Enum DeviceTypes
+    UnknownDevice = 0
+    ECS2100
+    DECS2100
+    SFC
+    CTS
+End Enum
+
+Public Enum ConfigType
+    ''' <summary>
+    ''' NA is -1, so it never collides with the real configurations that start at 0.
+    ''' </summary>
+    NA = -1
+    FileConfiguration = 0
+    RAMConfiguration
+    FlashConfiguration
+    ROMConfiguration
+End Enum
+
+Public Enum LoggerType
+    NA = -1
+    DataLogger = 0
+    EventRecorder
+    ''' <summary>
+    ''' SSE is fixed at 99, apart from the sequential 0 and 1, so later additions here would
+    ''' continue from 100.
+    ''' </summary>
+    SSE = 99
+End Enum
+
+Public Enum DebugLevel
+    Minimal = 0
+    Detailed
+End Enum
+
+Public Enum PortType As Short
+    Input = 0
+    Output
+    Parameter
+End Enum
+
+Public Enum NumberBaseType As Short
+    SignedDecimal = 0
+    [Decimal]
+    Hexadecimal
+    Binary
+    [Boolean]
+    [EngUnits]
+    UndefinedBase
+End Enum
+
+''' <summary>
+''' Aliases share values with their partners, so turning a value back into a name yields only
+''' one name of each pair.
+''' </summary>
+Public Enum IODataType As Short
+    Logic_16 = 0
+    Logic_32 = 1
+
+    [Short] = 2
+    ''' <summary>
+    ''' Int_16 and Short both equal 2, so Select Case treats the two names as one case.
+    ''' </summary>
+    [Int_16] = [Short]
+
+    [Word] = 3
+    UInt_16 = [Word]
+
+    [Long] = 4
+    Int_32 = [Long]
+
+    [Dword] = 5
+    UInt_32 = [Dword]
+
+    [Float] = 6
+
+    NoType = 7
+End Enum
+
+Public Enum ScalingOption
+    Automatic = 0
+    Manual
+End Enum
+
+#Region " Socket Error Enums "
+
+' Summary:
+'     Error Codes
+Public Enum WinSockErrorCodes
+    ' Summary:
+    '     No Error
+    ERROR_SUCCESS = 0
+    [WSAEINTR] = 10004     ' Summary:
+    '     Interrupted system call.
+    [WSAEWOULDBLOCK] = 10035     ' Summary:
+    '     Resource temporarily unavailable
+
+    [WSAETIMEDOUT] = 10060 ' Summary:
+    '     A connection attempt failed because the connected party did not properly respond after a period of time, or
+    '     established connection failed because connected host has failed to respond.
+End Enum
+
+#End Region
+
+#Region " Zedgraph Options Enums "
+
+Public Enum ZGphOptionsEnum
+    None = 0
+    ''' <summary>
+    ''' XAxisMaxSize is 1000, so the members after it take 1001 through 1005.
+    ''' </summary>
+    XAxisMaxSize = 1000
+    BackgroundColor
+    ShowGridLines
+    ShowDataPoints
+    ConnectingLineType
+    ShowDataPointsOnMouseOver
+End Enum
+
+#End Region

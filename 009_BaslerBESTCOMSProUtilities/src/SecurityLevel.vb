@@ -1,0 +1,11 @@
+''' <summary>
+''' Levels rise in order, from None = 0 up to Admin = 5.
+''' </summary>
+Public Enum SecurityLevel
+    None = 0
+    ViewOnly
+    Tune
+    Change
+    COE
+    Admin
+End Enum

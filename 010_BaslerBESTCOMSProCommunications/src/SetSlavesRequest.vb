@@ -1,0 +1,123 @@
+Imports Modbus.Data
+Imports Modbus.Message
+Imports Modbus.Utility
+Imports System.Linq
+Imports Basler.TracerX
+
+''' <summary>
+''' Implement the tables "Set Slaves" Modbus command.
+''' </summary>
+''' <remarks></remarks>
+Friend Class SetSlavesRequest
+    Implements IModbusMessage
+    Implements ICustomModbusMessage
+
+    Private Const _functionCode As Byte = 65
+    ' Tables and Files "Set Slaves" command.
+    Private Const _command As Byte = 83
+    Private Const BASE_MESSAGE_SIZE As Integer = 6
+
+    ''' <summary>
+    ''' The setter ignores its value, so the frame always carries 65.
+    ''' </summary>
+    Public Property FunctionCode As Byte Implements IModbusMessage.FunctionCode
+        Get
+            Return _functionCode
+        End Get
+        Set(value As Byte)
+            'Do nothing... NEM function code has been set already (see functionCode constant).
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Not Allowed.
+    ''' </summary>
+    ''' <param name="frame"></param>
+    ''' <remarks></remarks>
+    Public Sub Initialize(ByVal frame As Byte()) Implements Modbus.Message.IModbusMessage.Initialize
+        ' This message is only sent, never parsed, so Initialize throws.
+        Throw New NotImplementedException(MLString.ml_string(68, "method Initialize not implemented"))
+    End Sub
+
+    Private ReadOnly log As Logger = Logger.Current
+    Public ReadOnly Property MessageFrame As Byte() Implements IModbusMessage.MessageFrame
+        Get
+            Dim bytes As New List(Of Byte) From {SlaveAddress}
+
+            bytes.AddRange(ProtocolDataUnit())
+            Return bytes.ToArray()
+        End Get
+    End Property
+
+    Public ReadOnly Property ProtocolDataUnit As Byte() Implements IModbusMessage.ProtocolDataUnit
+        Get
+            ' Frame: slave, 65, 83, 0, the command code, the data length, then the data, for 6
+            ' + n bytes in all. Three data bytes give a nine-byte frame. Convert.ToByte throws
+            ' OverflowException for more than 255 data bytes.
+            Dim bytes As New List(Of Byte) From {FunctionCode, _
+                                             _command, _
+                                             &H0, _
+                                             _cmd, _
+                                             Convert.ToByte(_byteList.Count)}
+            bytes.AddRange(_byteList)
+            Return bytes.ToArray()
+        End Get
+    End Property
+
+
+    ''' <summary>
+    ''' Gets ot sets the slave address (a.k.a., the modbus address)
+    ''' </summary>
+    ''' <value>The slave address.</value>
+    ''' <remarks></remarks>
+    Public Property SlaveAddress As Byte Implements IModbusMessage.SlaveAddress
+        Get
+            Return _slaveAddress
+        End Get
+        Set(ByVal value As Byte)
+            _slaveAddress = value
+        End Set
+    End Property
+
+    Private _transactionID As UInt16
+
+    ''' <summary>
+    ''' Gets or sets the transaction ID.
+    ''' </summary>
+    ''' <value>The transaction ID.</value>
+    ''' <remarks>Not used in our implementation</remarks>
+    Public Property TransactionId As UInt16 Implements IModbusMessage.TransactionId
+        Get
+            Return _transactionID
+        End Get
+
+        Set(ByVal value As UInt16)
+            _transactionID = value
+        End Set
+    End Property
+
+    Private _slaveAddress As Byte
+    Private _cmd As Byte
+    Private _byteList As List(Of Byte)
+
+    Public Sub New(ByVal ModbusAddress As Byte, ByVal commandCode As Byte, ByVal byteList As List(Of Byte))
+        _slaveAddress = ModbusAddress
+        _cmd = commandCode
+        ' The list is kept, not copied, so changes made to it before the frame is built appear
+        ' in the frame. It must not be Nothing, since ProtocolDataUnit reads its Count.
+        _byteList = byteList
+    End Sub
+
+    Public Function BaseMessageSize() As Integer Implements Modbus.Message.ICustomModbusMessage.BaseMessageSize
+        Return BASE_MESSAGE_SIZE
+    End Function
+
+    Public Function PayloadSize(frame() As Byte) As Integer Implements Modbus.Message.ICustomModbusMessage.PayloadSize
+        Dim nBytes As Integer = 0
+        ' The length byte sits at offset 5. 0 is returned until the six header bytes are
+        ' present.
+        If frame.Length >= BASE_MESSAGE_SIZE Then nBytes = frame(5)
+
+        Return nBytes
+    End Function
+End Class

@@ -1,0 +1,7 @@
+#Region " Imports "
+
+#End Region
+
+Partial Class PssFiltersControl
+
+End Class

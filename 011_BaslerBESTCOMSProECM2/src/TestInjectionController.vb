@@ -1,0 +1,7 @@
+''' <summary>
+''' Adds nothing; all behaviour comes from BaseTestInjectionController.
+''' </summary>
+Public Class TestInjectionController
+    Inherits BaseTestInjectionController
+
+End Class

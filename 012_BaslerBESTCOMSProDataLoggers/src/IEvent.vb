@@ -1,0 +1,30 @@
+Imports Basler.BESTCOMSPro.Utilities.ArchiveSerialization
+
+''' <summary>
+''' A recorded event that is also archive-serializable.
+''' </summary>
+Public Interface IEvent
+   Inherits IArchiveSerialization
+
+   ''' <summary>
+   ''' Exposed as IEnumerable, so callers cannot add or remove channels through it.
+   ''' </summary>
+   ReadOnly Property Channels() As IEnumerable(Of IEventChannel)
+   ReadOnly Property EventProperties() As String
+   Property BlockName() As String
+   Property ControllerID() As UInt32
+   Property ControllerName() As String
+   Property FileName() As String
+   Property StartTime() As Date
+   Property EndTime() As Date
+   Property TotalSamples() As Integer
+   Property PreTriggerSamples() As Integer
+
+End Interface
+
+''' <summary>
+''' Channels expose only a settable Color here.
+''' </summary>
+Public Interface IEventChannel
+   Property Color() As Color
+End Interface

@@ -1,0 +1,49 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class DetailReportView
+    Inherits Basler.BESTCOMSPro.MainLibrary.BaseSettingsView
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(DetailReportView))
+        Me.uiPropertiesControl = New Basler.BESTCOMSPro.ScreenLibrary.PropertiesControl()
+        Me.SuspendLayout()
+        '
+        'uiPropertiesControl
+        '
+        resources.ApplyResources(Me.uiPropertiesControl, "uiPropertiesControl")
+        Me.uiPropertiesControl.Name = "uiPropertiesControl"
+        '
+        'DetailReportView
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.uiPropertiesControl)
+        Me.DockAreas = CType(((((WeifenLuo.WinFormsUI.Docking.DockAreas.Float Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockRight) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockTop) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockBottom) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.Document), WeifenLuo.WinFormsUI.Docking.DockAreas)
+        Me.Name = "DetailReportView"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents uiPropertiesControl As Basler.BESTCOMSPro.ScreenLibrary.PropertiesControl
+
+End Class

@@ -1,0 +1,60 @@
+Partial Class DiagramView
+    Inherits Basler.BESTCOMSPro.MainLibrary.BaseSettingsView
+
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents uiDrawToolbar As DevExpress.XtraBars.Bar
+    Friend WithEvents uiZoomIn As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents MenuImageList As System.Windows.Forms.ImageList
+    Friend WithEvents uiZoomOut As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiZoomToFit As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BlockPropertiesDock As DevExpress.XtraBars.Docking.DockPanel
+    Private WithEvents DockManager1 As DevExpress.XtraBars.Docking.DockManager
+    Friend WithEvents uiViewMenu As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents uiViewZoomFit As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiViewZoomBox As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiViewZoomToBase As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiViewZoomIn As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiViewZoomOut As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiViewRedraw As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiRefreshRamValues As DevExpress.XtraBars.BarButtonItem
+    Private WithEvents uiMainMenu As DevExpress.XtraBars.Bar
+    Friend WithEvents uiEditMenu As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents uiDrawArea As System.Windows.Forms.Panel
+    Friend WithEvents SplitContainerControl1 As DevExpress.XtraEditors.SplitContainerControl
+    Friend WithEvents uiStatusCoordinates As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents uiStatusBlockDescription As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents uiBlockList As System.Windows.Forms.DataGridView
+    Friend WithEvents BlockName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Status As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents uiViewPageBreaks As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiViewShowEngUnits As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiViewDisplayRamValues As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiToolsAllowDynamicEdit As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiDynamicEdit As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiPanMode As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiSelectRectangleMode As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiDisplayRAMValues As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiZoomInMode As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiZoomToBox As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents uiZoomToBase As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents RepositoryItemImageComboBox2 As DevExpress.XtraEditors.Repository.RepositoryItemImageComboBox
+    Friend WithEvents RepositoryItemImageComboBox1 As DevExpress.XtraEditors.Repository.RepositoryItemImageComboBox
+    Friend WithEvents RepositoryItemImageComboBox3 As DevExpress.XtraEditors.Repository.RepositoryItemImageComboBox
+    Friend WithEvents RepositoryItemImageComboBox4 As DevExpress.XtraEditors.Repository.RepositoryItemImageComboBox
+    Friend WithEvents RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents RepositoryItemComboBox1 As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
+    Friend WithEvents uiConfigurationAddBlock As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiConfigurationRemoveBlock As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem1 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiToolsFind As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents InputContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsInputHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsInputEngUnits As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsInputProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsInputMenuAssign As System.Windows.Forms.ToolStripMenuItem
+
+End Class

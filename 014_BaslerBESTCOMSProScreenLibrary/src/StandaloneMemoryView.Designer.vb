@@ -1,0 +1,47 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class StandaloneMemoryView
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(StandaloneMemoryView))
+        Me.uiMemoryControl = New MemoryViewControl()
+        Me.SuspendLayout()
+        '
+        'uiMemoryControl
+        '
+        resources.ApplyResources(Me.uiMemoryControl, "uiMemoryControl")
+        Me.uiMemoryControl.Name = "uiMemoryControl"
+        '
+        'StandaloneMemoryView
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.uiMemoryControl)
+        Me.Name = "StandaloneMemoryView"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents uiMemoryControl As MemoryViewControl
+
+End Class

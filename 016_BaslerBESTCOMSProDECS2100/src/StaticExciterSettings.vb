@@ -1,0 +1,10 @@
+Friend Class StaticExciterSettings
+
+    ''' <summary>
+    ''' InitializeComponent must run first; every control field stays Nothing until then.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+End Class
