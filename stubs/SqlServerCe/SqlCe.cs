@@ -27,6 +27,9 @@ namespace System.Data.SqlServerCe
                 var b = new DbConnectionStringBuilder { ConnectionString = value };
                 object file;
                 b.TryGetValue("Data Source", out file);
+                // a Windows path (as the parts write it) names the file at the same place under Mono
+                string unix = Convert.ToString(file).Replace('\\', '/');
+                if (IO.Path.DirectorySeparatorChar == '/' && IO.File.Exists(unix)) file = unix;
                 Inner?.Dispose();
                 Inner = new SqliteConnection(string.Format("Data Source={0};Version=3;FailIfMissing=True", file));
             }
