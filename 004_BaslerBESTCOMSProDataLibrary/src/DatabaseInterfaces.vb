@@ -17,9 +17,10 @@ End Interface
 ''' in code, so changing a Description changes which stored setting the member points at.
 ''' </summary>
 Public Enum SystemSettingEnum
-    <Description("ActivationEmail")> ACTIVATION_EMAIL
-    <Description("HideActivationRequiredMessage")> HIDE_ACTIVATION_REQUIRED_MESSAGE     ' Controls if we display a dialog advising the user that activation is required.
-    <Description("DatabaseVersion")> DB_VERSION
+    <Description("ActivationEmail")> ActivationEmail
+    <Description("HideActivationRequiredMessage")> uiActivationMessageVisibility     ' Controls if we display a dialog advising the user that activation is required.
+    <Description("DatabaseVersion")> DatabaseVersion
+    PromptRelaySettingsCheck
 End Enum
 
 
@@ -33,56 +34,56 @@ Public Enum AppSettingsEnum
     ''' Member names and stored names often differ. This one is stored as "AlarmRefreshLog", not
     ''' under its own name.
     ''' </summary>
-    <Description("AlarmRefreshLog")> ALARM_SAVE_HISTORY
+    <Description("AlarmRefreshLog")> SaveAlarmsHistory
     <Description("ChannelColorsInList")> CHANNEL_COLORS_IN_LIST
-    <Description("ConfigFileSearchList")> CONFIG_FILES_DIRECTORY
-    <Description("DefaultAddrBridgeTot")> DEFAULT_ADDR_BRIDGE_TOT
-    <Description("CurrentLocationID")> DIALING_PROP_CURRENT_LOCATION_ID
-    <Description("DiagramUserDscMode")> DRAWVIEW_USER_DSC_MODE
-    <Description("DynamicDataSize")> DYNAMIC_DATA_SIZE
-    <Description("EventBackgroundColor")> EVENT_BACKGROUND_COLOR
-    <Description("EventHighlight")> EVENT_HIGHLIGHT
-    <Description("EventShowDates")> EVENT_SHOW_DATES
-    <Description("EventChnlColors")> EVENT_CHNL_COLORS
-    <Description("EventDisplayPts")> EVENT_DISPLAY_PTS
-    <Description("EventDisplayName")> EVENT_DISPLAYNAMES
-    <Description("EventHideGrid")> EVENT_HIDE_GRID
-    <Description("EventSnapToPoint")> EVENT_SNAPTOPOINT
+    <Description("ConfigFileSearchList")> ConfigFilePaths
+    <Description("DefaultAddrBridgeTot")> CommDefaultAddressBridgeTOT
+    <Description("CurrentLocationID")> SelectedLocationID
+    <Description("DiagramUserDscMode")> ViewUserDscMode
+    <Description("DynamicDataSize")> DynamicDataDownloadSize_Graph
+    <Description("EventBackgroundColor")> EventBackgroundColor
+    <Description("EventHighlight")> EventHighlightSelected
+    <Description("EventShowDates")> EventShowDates
+    <Description("EventChnlColors")> EventChannelListColors
+    <Description("EventDisplayPts")> EventDisplayDataPts
+    <Description("EventDisplayName")> EventDisplayChnlNames
+    <Description("EventHideGrid")> EventHideGrid
+    <Description("EventSnapToPoint")> EventSnapToPoint
     <Description("EventColorSelectedTrackbar")> EVENT_COLORSELECTEDTB
     <Description("EventColorCursorTrackbar")> EVENT_COLORCURSORTB
     <Description("EventMouseOverShowPoints")> EVENT_MOUSEOVERSHOWPTS
     <Description("EventViewTimePane")> EVENT_VIEWTIMEPANE
-    <Description("EventDisplayLines")> EVENT_DISPLAY_LINES
+    <Description("EventDisplayLines")> EventDisplayLines
     <Description("EventXHorzScale")> EVENT_XHORZSCALE
     <Description("EventXAxisSize")> EVENT_XSIZE
-    <Description("EventDefaultHeight")> EVENT_DEFAULT_VHEIGHT
-    <Description("EventSaveSettings")> EVENT_SAVE_SETTINGS
+    <Description("EventDefaultHeight")> EventDefaultVHeight
+    <Description("EventSaveSettings")> EventSaveSettings
     <Description("EventZoomAllChannels")> EVENT_ZOOM_ALL_CHANNELS
     <Description("EventXAxisFormat")> EVENT_XFORMAT
     <Description("EventScaleLinesIndependently")> EVENT_SCALELINESINDEPENDENTLY
     <Description("EventShowTriggerPosition")> EVENT_SHOW_TRIGGER_POSITION
-    <Description("EventDefaultVScale")> EVENT_DEFAULT_VSCALE
-    <Description("EventDynamicTimeGapPts")> EVENT_DYNAMIC_TIME_GAP_PTS
-    <Description("DefaultEventFolder")> EVNT_RCDR_FILES_DIRECTORY
-    <Description("DefaultWorkspaceFolder")> WORKSPACE_FILES_DIRECTORY
+    <Description("EventDefaultVScale")> EventDefaultVScaleType
+    <Description("EventDynamicTimeGapPts")> EventNumPtsForTimeGap
+    <Description("DefaultEventFolder")> DefaultEventPath
+    <Description("DefaultWorkspaceFolder")> WorkspaceFilePath
     <Description("DefaultBlockHelpFile")> HELP_FILES_DIRECTORY
-    <Description("LastBaudRate")> LAST_BAUD_RATE
-    <Description("LastConnectionType")> LAST_CONNECTION_TYPE
-    <Description("LastDataBits")> LAST_DATA_BITS
-    <Description("LastEthernetHost")> LAST_ETHERNET_HOST
-    <Description("LastParity")> LAST_PARITY
-    <Description("LastPort")> LAST_PORT
-    <Description("LastRemoteHost")> LAST_REMOTE_HOST
+    <Description("LastBaudRate")> BaudRate
+    <Description("LastConnectionType")> LastConnectionMethod
+    <Description("LastDataBits")> DataBits
+    <Description("LastEthernetHost")> LastEthernetHostName
+    <Description("LastParity")> Parity
+    <Description("LastPort")> LastUsedComPort
+    <Description("LastRemoteHost")> LastRemoteHostName
     ''' <summary>
     ''' Keep Description text exactly as written, including the lowercase first letter here, because
     ''' it is the name the setting is stored under.
     ''' </summary>
-    <Description("lastSerialModbusEntry")> LAST_SERIAL_MODBUS_ENTRY
-    <Description("LastStopBits")> LAST_STOP_BITS
+    <Description("lastSerialModbusEntry")> LastSelectedModBusAddress
+    <Description("LastStopBits")> StopBits
     <Description("LastUSBModbusEntry")> LAST_USB_MODBUS_ENTRY
     <Description("MemoryViewRefreshEnabled")> MEMORY_VIEW_REFRESH_ENABLED
     <Description("MemoryViewRefreshInterval")> MEMORY_VIEW_REFRESH_INTERVAL
-    <Description("DefaultMonitorFolder")> MONITOR_WINDOWS_DIRECTORY
+    <Description("DefaultMonitorFolder")> MonitorsDefaultPath
     <Description("OnlyUpdateActiveRam")> ONLY_UPDATE_ACTIVE_RAM
     <Description("RAMSelectedValueRefreshEnabled")> RAM_SELECTED_VALUE_REFRESH_ENABLED
     <Description("RAMSelectedValueRefreshInterval")> RAM_SELECTED_VALUE_REFRESH_INTERVAL
@@ -90,51 +91,104 @@ Public Enum AppSettingsEnum
     ''' <summary>
     ''' Stored as "DefaultGrid", and the member name does not match that text.
     ''' </summary>
-    <Description("DefaultGrid")> REG_PC_REGID
-    <Description("LastRemoteBaudRate")> REMOTE_CONN_LAST_BAUD_RATE
-    <Description("LastRemoteComPort")> REMOTE_CONN_LAST_COMPORT
-    <Description("LastRemoteDataBits")> REMOTE_CONN_LAST_DATA_BITS
-    <Description("LastRemoteParity")> REMOTE_CONN_LAST_PARITY
-    <Description("LastRemoteStopBits")> REMOTE_CONN_LAST_STOP_BITS
+    <Description("DefaultGrid")> PCRegistrationID
+    <Description("LastRemoteBaudRate")> ModemBaudRate
+    <Description("LastRemoteComPort")> ModemComPort
+    <Description("LastRemoteDataBits")> ModemDataBits
+    <Description("LastRemoteParity")> ModemParity
+    <Description("LastRemoteStopBits")> ModemStopBits
     <Description("DefaultRHXFolder")> S_RECORD_FILES_DIRECTORY
     <Description("ShowTitleBar")> SHOW_TITLE_BAR
     <Description("ShowTitleBarPrintOnly")> SHOW_TITLE_BAR_PRINT_ONLY
-    <Description("TablesVerify")> TABLES_VERIFY
+    <Description("TablesVerify")> TablesVerification
     <Description("UserInitials")> USER_INITIALS
-    <Description("UsrDescInActSearch")> USR_DESC_IN_ACT_SEARCH
-    <Description("UsrDescStatusBar")> USR_DESC_STATUS_BAR
-    <Description("ValidateOnConnect")> VALIDATE_ON_CONNECT
+    <Description("UsrDescInActSearch")> UserDescriptors_InActSearch
+    <Description("UsrDescStatusBar")> UserDescriptors_StatusBar
+    <Description("ValidateOnConnect")> ValidateSettingsOnConnect
     ''' <summary>
     ''' Stored as "ValidateOnConnectMode", which sits next to the separate "ValidateOnConnect"
     ''' setting.
     ''' </summary>
-    <Description("ValidateOnConnectMode")> VALIDATION_STYLE
+    <Description("ValidateOnConnectMode")> ValidateSettingsOnConnect_AllResult
     <Description("VerticleScale")> VERTICLE_SCALE
     <Description("WaveHeight")> WAVE_HEIGHT
-    <Description("LastSearchStartRange")> LAST_SEARCH_START_RANGE
-    <Description("LastSearchEndRange")> LAST_SEARCH_END_RANGE
-    <Description("LastSearchTimeOut")> LAST_SEARCH_TIMEOUT
+    <Description("LastSearchStartRange")> Search_startRange
+    <Description("LastSearchEndRange")> Search_endRange
+    <Description("LastSearchTimeOut")> Search_Timeout
     <Description("InstallDate")> INSTALL_DATE
     <Description("RegisteredOrganization")> REGISTERED_ORGANIZATION
-    <Description("ControllerUpdateEnabled")> CONTROLLER_UPDATE_ENABLED
-    <Description("ControllerUpdateInterval")> CONTROLLER_UPDATE_INTERVAL
+    <Description("ControllerUpdateEnabled")> UploadControllerStateTaskEnabled
+    <Description("ControllerUpdateInterval")> UploadControllerStateTaskUpdateInterval
     <Description("PackageFilesMRU")> PACKAGE_FILES_MRU
-    <Description("AutoTunePollInterval")> AUTO_TUNE_POLL_INTERVAL
-    <Description("ReadTimeout")> READ_TIMEOUT
-    <Description("DefaultPort")> DEFAULT_PORT
+    <Description("AutoTunePollInterval")> AutoTuneCheckTimerInterval
+    <Description("ReadTimeout")> CommReadTimeout
+    <Description("DefaultPort")> Port
     ''' <summary>
     ''' The Description spelling is the stored key, so it must stay as written even though the
     ''' member name is spelled differently.
     ''' </summary>
     <Description("FirmewareUploadPacketSize")> FIRMWARE_UPLOAD_PKT_SIZE
-    <Description("RamExecutionLimit")> RAM_EXECUTION_LIMIT
-    <Description("RamExecutionLimitPercent")> RAM_EXECUTION_LIMIT_PERCENT
-    <Description("SseHeaderRefreshMS")> SSE_HEADER_REFRESH
-    <Description("SseDataUpdateMS")> SSE_DATA_UPDATE
-    <Description("AlarmRefreshInterval")> ALARM_REFRESH_INTERVAL
-    <Description("AlarmHistoryInterval")> ALARM_HISTORY_INTERVAL
-    <Description("RangeCheckDefaults")> RANGE_CHECK_REPORT_DEFAULT_SETTINGS
-    <Description("ConfigDiffReportFilters")> CONFIG_DIFF_REPORT_SETTINGS
+    <Description("RamExecutionLimit")> DevelopmentExeBlockMaxSlice
+    <Description("RamExecutionLimitPercent")> DevelopmentExeBlockPercentage
+    <Description("SseHeaderRefreshMS")> SseHeaderRefresh
+    <Description("SseDataUpdateMS")> SseDataRefresh
+    <Description("AlarmRefreshInterval")> AlarmRefreshInterval
+    <Description("AlarmHistoryInterval")> AlarmsHistoryInterval
+    <Description("RangeCheckDefaults")> RangeCheckSelection
+    <Description("ConfigDiffReportFilters")> ConfigDifferencesFilters
+    ' Settings stored under their own names; the members above keep their stored names and the
+    ' aliases carry the same stored name as the member they stand for.
+    AlarmHistoryRefreshInterval
+    AlarmLogEnabled
+    AlarmsHistoryEnable
+    AlarmsTaskInterval
+    AutoTuneTimer
+    ChangesMadeInGraph
+    ComPort
+    ComTimeout
+    CompanyName
+    ComtradeTimeout
+    ConfigFilePath
+    ConfigsSharedPath
+    ConfigurationFilePath
+    ConnectingLines
+    ConnectionTimeout
+    CursorSnapsToDataPoint
+    DefaultAdminPath
+    DeviceConnectionTimeout
+    DisplayChannelNameInGraph
+    DisplayUserDsc
+    EventFilePath
+    FirmwareDownloadPath
+    FirmwareFilePath
+    HideGridLines
+    HighlightSelectedChnl
+    IncludeUserDscInDiffSearch
+    LastFirmwareVersionCheck
+    LastLoggedDirectory
+    LastPath
+    LastSaveDirectory
+    MaxDataSize
+    ModbusReceiveWaitSeconds
+    MonitorFilePath
+    Monitor_PollingInterval
+    PackageTransferPacketTimeout
+    ReadTablesAfterWrite
+    RecentFirmwarePackage
+    ScreenProp_FileExportPath
+    SelectedDeviceName
+    ShowDataPoints
+    ShowDemoDevice
+    ShowHideDescriptionToolTip
+    UDPbaud
+    UDPdataBits
+    UDPparity
+    UDPstop
+    XferXmodemMsgTimeout
+    <Description("UserInitials")> AppSettingUserInitials = USER_INITIALS
+    <Description("SseDataUpdateMS")> KEY_SSE_DATAINTERVAL = SseDataRefresh
+    <Description("SseHeaderRefreshMS")> KEY_SSE_HEADERINTERVAL = SseHeaderRefresh
+    <Description("UserInitials")> UserInitials = USER_INITIALS
 End Enum
 
 ' Interface to handle strings from the database.
