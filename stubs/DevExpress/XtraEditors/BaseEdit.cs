@@ -158,7 +158,7 @@ namespace DevExpress.XtraEditors
             Properties.Mask.UseMaskAsDisplayFormat && Properties.Mask.MaskType == MaskType.Numeric && value is IFormattable f ? f.ToString(Properties.Mask.EditMask, Properties.Mask.Culture) :
             Properties.DisplayFormat.FormatType != FormatType.None ? Properties.DisplayFormat.GetDisplayText(value) : Convert.ToString(value);
 
-        public override string Text { get => inner.Text; set => inner.Text = value ?? ""; }
+        public override string Text { get => inner?.Text ?? ""; set { if (inner != null) inner.Text = value ?? ""; } }
         public void SelectAll() => TextBox?.SelectAll();
 
         protected override void ApplyProperties()
@@ -236,7 +236,7 @@ namespace DevExpress.XtraEditors
         public override object EditValue
         {
             get => base.EditValue;
-            set => base.EditValue = value == null || value == DBNull.Value || value is decimal ? value : Limit(Convert.ToDecimal(value));
+            set => base.EditValue = value == null || value == DBNull.Value ? value : Limit(Convert.ToDecimal(value));
         }
         decimal Limit(decimal v)
         {
@@ -251,8 +251,8 @@ namespace DevExpress.XtraEditors
         }
         public override string Text
         {
-            get => Spin.Text;
-            set { if (decimal.TryParse(value, System.Globalization.NumberStyles.Number | System.Globalization.NumberStyles.AllowExponent, null, out decimal v)) EditValue = v; else Spin.Text = value; }
+            get => Spin?.Text ?? "";
+            set { if (Spin == null) return; if (decimal.TryParse(value, System.Globalization.NumberStyles.Number | System.Globalization.NumberStyles.AllowExponent, null, out decimal v)) EditValue = v; else Spin.Text = value; }
         }
         protected override void DisplayValue(object value)
         {
@@ -301,7 +301,7 @@ namespace DevExpress.XtraEditors
 
         public object SelectedItem { get => Combo.SelectedItem; set => EditValue = value; }
         public int SelectedIndex { get => Combo.SelectedIndex; set => EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; }
-        public override string Text { get => Combo.Text; set => EditValue = value; }
+        public override string Text { get => Combo?.Text ?? ""; set { if (Combo != null) EditValue = value; } }
 
         protected override void DisplayValue(object value)
         {
@@ -357,7 +357,7 @@ namespace DevExpress.XtraEditors
         public event EventHandler BeforePopup;
         protected virtual void OnBeforePopup() { BeforePopup?.Invoke(this, EventArgs.Empty); Properties.RaiseBeforePopup(this, EventArgs.Empty); }
         protected override bool ShowsButton(EditorButton b) => b.Visible && b.Kind != ButtonPredefines.Combo && b.Kind != ButtonPredefines.DropDown;
-        public override string Text { get => Combo.Text; set { } }
+        public override string Text { get => Combo?.Text ?? ""; set { } }
         protected override void DisplayValue(object value)
         {
             updating = true;
@@ -426,7 +426,7 @@ namespace DevExpress.XtraEditors
         public event EventHandler CheckedChanged;
         public bool Checked { get => EditValue is bool b && b; set => EditValue = value; }
         public CheckState CheckState { get => Box.CheckState; set => Checked = value == CheckState.Checked; }
-        public override string Text { get => Properties.Caption; set => Properties.Caption = value; }
+        public override string Text { get => base.Properties == null ? "" : Properties.Caption; set { if (base.Properties != null) Properties.Caption = value; } }
         protected override void OnEditValueChanged(EventArgs e)
         {
             base.OnEditValueChanged(e);

@@ -26,14 +26,18 @@ namespace DevExpress.XtraEditors
         public AppearanceObject Appearance { get; } = new AppearanceObject();
     }
 
-    public class GroupControl : GroupBox
+    public class GroupControl : GroupBox, ISupportInitialize
     {
+        public new void BeginInit() { }
+        public new void EndInit() { }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
     }
 
-    public class PanelControl : Panel
+    public class PanelControl : Panel, ISupportInitialize
     {
+        public new void BeginInit() { }
+        public new void EndInit() { }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
     }
 
@@ -44,8 +48,10 @@ namespace DevExpress.XtraEditors
     }
 
     /// <summary>A panel shown under an editor as its drop-down.</summary>
-    public class PopupContainerControl : Panel
+    public class PopupContainerControl : Panel, ISupportInitialize
     {
+        public new void BeginInit() { }
+        public new void EndInit() { }
         public PopupContainerControl() { Visible = false; }
     }
 
@@ -54,8 +60,10 @@ namespace DevExpress.XtraEditors
     public class HScrollBar : System.Windows.Forms.HScrollBar { }
 
     /// <summary>Two panels with a movable splitter; SplitterPosition is the size of the fixed panel.</summary>
-    public class SplitContainerControl : SplitContainer
+    public class SplitContainerControl : SplitContainer, ISupportInitialize
     {
+        public new void BeginInit() { }
+        public new void EndInit() { }
         int position = -1; SplitFixedPanel fixedPanel = SplitFixedPanel.Panel1; bool applying;
         public SplitContainerControl() { SplitterMoved += (s, e) => { if (!applying) position = FixedSize(); }; }
         public bool Horizontal { get => Orientation == Orientation.Vertical; set { Orientation = value ? Orientation.Vertical : Orientation.Horizontal; ApplyPosition(); } }
@@ -87,8 +95,10 @@ namespace DevExpress.XtraEditors
     }
 
     /// <summary>A list with check boxes; ItemCheck tells the item's new state.</summary>
-    public class CheckedListBoxControl : CheckedListBox
+    public class CheckedListBoxControl : CheckedListBox, ISupportInitialize
     {
+        public new void BeginInit() { }
+        public new void EndInit() { }
         public CheckedListBoxControl() { base.ItemCheck += (s, e) => ItemCheck?.Invoke(this, new Controls.ItemCheckEventArgs(e.Index, e.NewValue)); }
         public new event Controls.ItemCheckEventHandler ItemCheck;
         public AppearanceObject Appearance { get; } = new AppearanceObject();
@@ -98,8 +108,10 @@ namespace DevExpress.XtraEditors
         public object GetItem(int index) => index >= 0 && index < Items.Count ? Items[index] : null;
     }
 
-    public class ListBoxControl : ListBox
+    public class ListBoxControl : ListBox, ISupportInitialize
     {
+        public new void BeginInit() { }
+        public new void EndInit() { }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
     }
 }

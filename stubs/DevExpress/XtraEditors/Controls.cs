@@ -14,8 +14,8 @@ namespace DevExpress.Stub
     /// <summary>A List with the AddRange/change notification the designers and editors use.</summary>
     public class ItemCollection<T> : System.Collections.ObjectModel.Collection<T>
     {
-        public void AddRange(T[] items) { foreach (var i in items) Items.Add(i); OnChanged(); }
-        public void AddRange(IEnumerable items) { foreach (T i in items) Items.Add(i); OnChanged(); }
+        public void AddRange(T[] items) { foreach (var i in items) Add(i); }
+        public void AddRange(IEnumerable items) { foreach (T i in items) Add(i); }
         protected virtual void OnChanged() { }
         protected override void InsertItem(int index, T item) { base.InsertItem(index, item); OnChanged(); }
         protected override void RemoveItem(int index) { base.RemoveItem(index); OnChanged(); }
