@@ -198,8 +198,16 @@ namespace DevExpress.XtraBars
 
         internal bool CanRefresh => built && updating == 0 && initializing == 0;
 
-        /// <summary>Rebuilds every bar's strip from its links.</summary>
-        internal void RefreshBars() { if (CanRefresh) foreach (var b in Bars) b.Rebuild(); }
+        bool refreshPending;
+        /// <summary>Rebuilds every bar's strip from its links; once the form runs, after the current event (a menu may be open).</summary>
+        internal void RefreshBars()
+        {
+            if (!CanRefresh) return;
+            if (form == null || !form.IsHandleCreated) { foreach (var b in Bars) b.Rebuild(); return; }
+            if (refreshPending) return;
+            refreshPending = true;
+            form.BeginInvoke((Action)(() => { refreshPending = false; if (CanRefresh) foreach (var b in Bars) b.Rebuild(); }));
+        }
 
         internal void AttachBar(Bar bar) { if (built) { CreateStrip(bar); bar.Rebuild(); } }
 
@@ -207,7 +215,7 @@ namespace DevExpress.XtraBars
         {
             if (form == null || initializing > 0) return;
             if (!built) { built = true; foreach (var b in Bars) CreateStrip(b); }
-            RefreshBars();
+            if (CanRefresh) foreach (var b in Bars) b.Rebuild();
         }
 
         void CreateStrip(Bar bar)

@@ -216,7 +216,7 @@ namespace DevExpress.XtraEditors
         protected virtual void OnButtonClick(ButtonPressedEventArgs e) { ButtonClick?.Invoke(this, e); Properties.RaiseButtonClick(this, e); }
     }
 
-    /// <summary>A number editor (a NumericUpDown); MinValue = MaxValue = 0 means no limits.</summary>
+    /// <summary>A number editor (a NumericUpDown); values are kept within MinValue..MaxValue when MaxValue is the greater.</summary>
     public class SpinEdit : ButtonEdit
     {
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemSpinEdit();
@@ -241,7 +241,7 @@ namespace DevExpress.XtraEditors
         decimal Limit(decimal v)
         {
             var p = Properties;
-            if (p.MinValue != 0 || p.MaxValue != 0) v = Math.Max(p.MinValue, Math.Min(p.MaxValue, v));
+            if (p.MaxValue > p.MinValue) v = Math.Max(p.MinValue, Math.Min(p.MaxValue, v));
             return p.IsFloatValue ? v : Math.Round(v);
         }
         protected override object ParseText(string text)
