@@ -36,7 +36,7 @@ namespace DevExpress.Utils
     }
 
     /// <summary>Colours, font and text layout of a painted element; kept as values, the owner reads them where it paints.</summary>
-    public class AppearanceObject : IDisposable
+    public partial class AppearanceObject : IDisposable
     {
         Font font;
         public AppearanceObject() { }
