@@ -1,4 +1,5 @@
 Imports System.Windows.Forms
+Imports ComponentModel = System.ComponentModel
 
 Imports Basler.BESTCOMSPro.Utilities.ApplicationTestingManagement
 Imports Basler.BESTCOMSPro.Utilities.ApplicationTestingManagement.Testing

@@ -46,7 +46,7 @@ Partial Class BaslerComboBoxAndLabel
         '
         Me.Controls.Add(Me.uiComboBox)
         Me.Controls.Add(Me.uiLabel)
-        Me.Name = "BaslerComboBoxAndLabel"
+        MyBase.Name = "BaslerComboBoxAndLabel"
         resources.ApplyResources(Me, "$this")
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -139,7 +139,7 @@ Public Class BaslerRadioControl
             RaiseEvent EnterKeyPressed(sender, e)
         End If
 
-        Dim result As IControlTesting.KeyUpTestOptions = Utilities.ControlHelpers.CheckTestKeyPresses(e)
+        Dim result As IControlTesting.KeyUpTestOptions = ControlHelpers.CheckTestKeyPresses(e)
         If result <> IControlTesting.KeyUpTestOptions.None Then
             RaiseEvent KeysPressedForTesting(result)
         End If

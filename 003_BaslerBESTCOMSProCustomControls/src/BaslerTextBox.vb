@@ -74,7 +74,7 @@ Public Class BaslerTextBox
             RaiseEvent EnterKeyPressed(sender, e)
         End If
 
-        Dim result As IControlTesting.KeyUpTestOptions = Utilities.ControlHelpers.CheckTestKeyPresses(e)
+        Dim result As IControlTesting.KeyUpTestOptions = ControlHelpers.CheckTestKeyPresses(e)
         If result <> IControlTesting.KeyUpTestOptions.None Then
             RaiseEvent KeysPressedForTesting(result)
         End If

@@ -62,6 +62,8 @@ Public Class ControlLayoutUC
         Tile2
         Tile3
         Mix
+        OnePerRow = Stack
+        Display2Cols = Tile2
     End Enum
 
     Public Sub Render()

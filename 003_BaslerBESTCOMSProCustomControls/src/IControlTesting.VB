@@ -7,6 +7,7 @@ Public Interface IControlTesting
         Unknown
         Control_T
         Control_Question
+        None = Unknown
     End Enum
 
     Event KeysPressedForTesting(options As KeyUpTestOptions)

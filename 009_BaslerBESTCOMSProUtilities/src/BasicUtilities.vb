@@ -791,7 +791,7 @@ Public Class EngineerUnits
   ''' <param name="value"></param>
   ''' <returns>The scaled value.</returns>
   ''' <remarks></remarks>
-  Friend Function ApplyScaleFactor(ByVal value As NumericValue) As Single
+  Friend Function ApplyScaleFactor(ByVal value As NumericValue) As Single Implements IEngineerUnits.ApplyScaleFactor
     ' FloatValue is kept only for the Float type. Every other data type uses IntegerValue
     ' converted to Single. Integers above 2^24 can lose precision in that conversion, for
     ' example 16777217 becomes 16777216.

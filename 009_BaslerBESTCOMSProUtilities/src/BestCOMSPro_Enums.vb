@@ -19,6 +19,7 @@ End Enum
 
 Public Enum DependencyType
     StopWorker2WhenComplete
+    KillWorker2WhenComplete_Async = StopWorker2WhenComplete
     StartWorker2WhenComplete_Async
     StartWhenAllJobsComplete_Async
 End Enum

@@ -15,4 +15,5 @@ Public Interface IEngineerUnits
     Property Precision() As Byte
     Sub Clear()
     Function IsValid() As Boolean
+    Function ApplyScaleFactor(ByVal value As NumericValue) As Single
 End Interface

@@ -33,9 +33,9 @@ Public Interface IStatusView
     ''' Every argument is optional: the defaults give no progress bar, a range of 100 in steps
     ''' of 1, and a top-most view.
     ''' </summary>
-    Sub InitializeStatus(ByVal Optional title As String = Nothing, _
-                         ByVal Optional messageLine1 As String = Nothing, _
-                         ByVal Optional messageLine2 As String = Nothing, _
+    Sub InitializeStatus(ByVal Optional title As String = WaitView.EMPTY, _
+                         ByVal Optional messageLine1 As String = WaitView.EMPTY, _
+                         ByVal Optional messageLine2 As String = WaitView.EMPTY, _
                          ByVal Optional showProgressBar As Boolean = False, _
                          ByVal Optional progressBarMax As Integer = 100, _
                          ByVal Optional progressBarStep As Integer = 1, _

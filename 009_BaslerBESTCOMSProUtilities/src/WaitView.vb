@@ -10,7 +10,7 @@ Partial Public Class WaitView
     ''' the value of a string argument should be left unchanged.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Const EMPTY As String = "*EMPTY*"
+    Friend Const EMPTY As String = "*EMPTY*"
 
 #End Region
 

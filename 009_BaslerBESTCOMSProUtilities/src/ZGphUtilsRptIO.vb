@@ -195,14 +195,14 @@ Public NotInheritable Class ZGphUtilsRptIO
     ''' Поиск всех элементов типа ZedGraphControl в контейнере ctrl
     ''' </summary>
     ''' <returns>Найдены ли элементы типа "ZedGraphControl"</returns>
-    Private Shared Function FindZedGraphControls(ByVal ctrl As Control, ByVal ctrlList As List(Of Control)) As Boolean
+    Private Shared Function FindZedGraphControls(ByVal ctrl As System.Windows.Forms.Control, ByVal ctrlList As List(Of System.Windows.Forms.Control)) As Boolean
         If TypeOf (ctrl) Is ZedGraphControl Then
-            ctrlList.Add(CType(ctrl, Control))
+            ctrlList.Add(CType(ctrl, System.Windows.Forms.Control))
 
             Return True
 
         End If
-        For Each innerCtrl As Control In ctrl.Controls
+        For Each innerCtrl As System.Windows.Forms.Control In ctrl.Controls
             FindZedGraphControls(innerCtrl, ctrlList)
         Next
 
@@ -212,7 +212,7 @@ Public NotInheritable Class ZGphUtilsRptIO
     ''' <summary>
     ''' Полное имя контроллера на форме, вплоть до формы
     ''' </summary>
-    Private Shared Sub GetControllFullName(ByVal ctrl As Control, ByRef name As String)
+    Private Shared Sub GetControllFullName(ByVal ctrl As System.Windows.Forms.Control, ByRef name As String)
         If ctrl IsNot Nothing Then
             If Not String.IsNullOrEmpty(name) Then
                 name = name + "."
@@ -228,10 +228,10 @@ Public NotInheritable Class ZGphUtilsRptIO
     ''' Преобразование списка Control'ов в список ZedGraphControl'ов
     ''' </summary>
     ''' <returns>Список найденных теоретически ZedGraphControl'ов</returns>
-    Private Shared Function ConvertToZedGraphControls(ByVal ctrlList As List(Of Control)) As List(Of ZedGraphControl)
+    Private Shared Function ConvertToZedGraphControls(ByVal ctrlList As List(Of System.Windows.Forms.Control)) As List(Of ZedGraphControl)
         Dim gphCtrls As List(Of ZedGraphControl) = New List(Of ZedGraphControl)
 
-        For Each ctrl As Control In ctrlList
+        For Each ctrl As System.Windows.Forms.Control In ctrlList
             gphCtrls.Add(CType(ctrl, ZedGraphControl))
         Next
 
