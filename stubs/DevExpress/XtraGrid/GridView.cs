@@ -1,0 +1,964 @@
+// Stand-in for DevExpress.XtraGrid views (BaseView, ColumnView, GridView) written for this project from its callers.
+// A view shows the rows of its data source in a DataGridView (its Surface) with its visible columns; editing goes through the
+// repository item editors placed over the cell; master rows open their detail views in the space under the row.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Data;
+using System.Drawing;
+using System.Globalization;
+using System.Linq;
+using System.Windows.Forms;
+using DevExpress.Data;
+using DevExpress.Data.Filtering;
+using DevExpress.Utils;
+using DevExpress.Utils.Drawing;
+using DevExpress.XtraEditors;
+using DevExpress.XtraEditors.Repository;
+using DevExpress.XtraGrid.Columns;
+using DevExpress.XtraGrid.Views.Grid;
+using DevExpress.XtraGrid.Views.Grid.ViewInfo;
+using DevExpress.XtraPrinting;
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    internal class GridSurface : DataGridView
+    {
+        public GridSurface()
+        {
+            DoubleBuffered = true; AutoGenerateColumns = false; ReadOnly = true; AllowUserToAddRows = false; AllowUserToDeleteRows = false;
+            AllowUserToResizeRows = false; RowHeadersWidth = 24; BackgroundColor = SystemColors.Window; BorderStyle = BorderStyle.None;
+            EditMode = DataGridViewEditMode.EditProgrammatically;
+        }
+    }
+
+    public abstract class BaseView : Component, ISupportInitialize
+    {
+        GridControl grid;
+        internal readonly DataGridView Surface = new GridSurface();
+        public GridControl GridControl { get => grid; set { grid = value; value?.Register(this); } }
+        public string Name { get; set; } = "";
+        public object Tag { get; set; }
+        public BaseView ParentView { get; internal set; }
+        public bool IsDetailView => ParentView != null;
+        public int SourceRowHandle { get; internal set; } = GridControl.InvalidRowHandle;
+        public event MouseEventHandler MouseDown, MouseUp, MouseMove;
+        public event EventHandler Click, DoubleClick;
+        internal abstract void SetDataSource(object source, string member);
+        public virtual void BeginUpdate() { }
+        public virtual void EndUpdate() { }
+        public void BeginDataUpdate() => BeginUpdate();
+        public void EndDataUpdate() => EndUpdate();
+        public void BeginInit() { }
+        public virtual void EndInit() { }
+        public bool Focus() => Surface.Focus();
+        public void Invalidate() => Surface.Invalidate();
+        public virtual void LayoutChanged() => Surface.Invalidate();
+        public virtual void RefreshData() => Surface.Refresh();
+        internal void RaiseMouse(int kind, MouseEventArgs e)
+        {
+            switch (kind)
+            {
+                case 0: MouseDown?.Invoke(this, e); break;
+                case 1: MouseUp?.Invoke(this, e); break;
+                case 2: MouseMove?.Invoke(this, e); break;
+                case 3: Click?.Invoke(this, e); break;
+                case 4: DoubleClick?.Invoke(this, e); break;
+            }
+            if (!IsDetailView && kind < 3) GridControl?.RaiseMouse(e, kind == 2 ? 3 : kind);
+        }
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) { GridControl?.Unregister(this); Surface.Dispose(); }
+            base.Dispose(disposing);
+        }
+    }
+
+    public abstract class ColumnView : BaseView
+    {
+        protected ColumnView() { Columns = new GridColumnCollection(this); SortInfo = new GridColumnSortInfoCollection(this); }
+        public GridColumnCollection Columns { get; }
+        public GridColumnSortInfoCollection SortInfo { get; }
+        public FormatInfo DefaultFormat { get; } = new FormatInfo();
+        internal abstract void OnColumnsChanged();
+        internal abstract void OnSortChanged();
+        internal abstract void BestFitColumn(GridColumn column);
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Grid
+{
+    using DevExpress.XtraGrid.Views.Base;
+
+    public class GridOptionsView
+    {
+        public bool ShowGroupPanel { get; set; } = true;
+        public bool ShowIndicator { get; set; } = true;
+        public bool ColumnAutoWidth { get; set; } = true;
+        public bool ShowColumnHeaders { get; set; } = true;
+        public bool ShowBands { get; set; } = true;
+        public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
+        public bool EnableAppearanceEvenRow { get; set; }
+        public bool EnableAppearanceOddRow { get; set; }
+        public GroupFooterShowMode GroupFooterShowMode { get; set; }
+        public bool RowAutoHeight { get; set; }
+        public bool ShowGroupExpandCollapseButtons { get; set; } = true;
+        public GridAnimationType AnimationType { get; set; }
+        public bool ShowCardExpandButton { get; set; }
+        public bool ShowQuickCustomizeButton { get; set; }
+        public bool ShowHorizontalLines { get; set; } = true;
+        public bool ShowVerticalLines { get; set; } = true;
+        public bool ShowFooter { get; set; }
+    }
+    public class GridOptionsCustomization
+    {
+        public bool AllowColumnMoving { get; set; } = true;
+        public bool AllowFilter { get; set; } = true;
+        public bool AllowQuickHideColumns { get; set; } = true;
+        public bool AllowGroup { get; set; } = true;
+        public bool AllowSort { get; set; } = true;
+        public bool AllowRowSizing { get; set; }
+        public bool AllowColumnResizing { get; set; } = true;
+        public bool AllowBandMoving { get; set; } = true;
+        public bool ShowBandsInCustomizationForm { get; set; } = true;
+    }
+    public class GridOptionsMenu
+    {
+        public bool EnableColumnMenu { get; set; } = true;
+        public bool EnableFooterMenu { get; set; } = true;
+        public bool EnableGroupPanelMenu { get; set; } = true;
+        public bool ShowDateTimeGroupIntervalItems { get; set; } = true;
+        public bool ShowGroupSortSummaryItems { get; set; } = true;
+        public bool ShowAutoFilterRowItem { get; set; } = true;
+    }
+    public class GridOptionsBehavior
+    {
+        public DefaultBoolean AllowAddRows { get; set; } = DefaultBoolean.Default;
+        public DefaultBoolean AllowDeleteRows { get; set; } = DefaultBoolean.Default;
+        public bool Editable { get; set; } = true;
+        public bool ReadOnly { get; set; }
+        public EditorShowMode EditorShowMode { get; set; }
+        public bool AutoExpandAllGroups { get; set; }
+        public bool AllowExpandCollapse { get; set; } = true;
+    }
+    public class GridOptionsSelection
+    {
+        public GridMultiSelectMode MultiSelectMode { get; set; }
+        public bool MultiSelect { get; set; }
+        public bool EnableAppearanceFocusedCell { get; set; } = true;
+        public bool EnableAppearanceFocusedRow { get; set; } = true;
+        public bool UseIndicatorForSelection { get; set; } = true;
+        public bool InvertSelection { get; set; }
+    }
+    public class GridOptionsPrint
+    {
+        public bool AutoWidth { get; set; } = true;
+        public bool PrintDetails { get; set; }
+        public bool ExpandAllDetails { get; set; }
+        public bool PrintPreview { get; set; }
+        public bool PrintHeader { get; set; } = true;
+    }
+    public class GridOptionsFilter
+    {
+        public bool AllowFilterEditor { get; set; } = true;
+        public bool AllowColumnMRUFilterList { get; set; } = true;
+        public bool AllowMRUFilterList { get; set; } = true;
+    }
+    public class GridOptionsClipboard { public DefaultBoolean CopyColumnHeaders { get; set; } }
+    public class GridViewAppearances
+    {
+        public AppearanceObject HeaderPanel { get; } = new AppearanceObject();
+        public AppearanceObject SelectedRow { get; } = new AppearanceObject();
+        public AppearanceObject EvenRow { get; } = new AppearanceObject();
+        public AppearanceObject OddRow { get; } = new AppearanceObject();
+        public AppearanceObject FocusedRow { get; } = new AppearanceObject();
+        public AppearanceObject FocusedCell { get; } = new AppearanceObject();
+        public AppearanceObject HideSelectionRow { get; } = new AppearanceObject();
+        public AppearanceObject Row { get; } = new AppearanceObject();
+        public AppearanceObject Empty { get; } = new AppearanceObject();
+        public AppearanceObject BandPanel { get; } = new AppearanceObject();
+    }
+
+    /// <summary>Rows and columns of a data source in a DataGridView, with the DevExpress row handles (row index in the shown order).</summary>
+    public class GridView : ColumnView
+    {
+        const string ExpanderName = "\u0001expand";
+        object source; string member; IList list; DataView dataView; string baseFilter = "", filter = "";
+        PropertyDescriptorCollection props;
+        bool filterEnabled = true, columnsDirty;
+        int updates;
+        BaseEdit editor; int editRow; GridColumn editColumn; bool editReadOnly; object editStart;
+        readonly Dictionary<object, DetailHost> details = new Dictionary<object, DetailHost>();
+        internal GridView Pattern;
+
+        public GridView()
+        {
+            var s = Surface;
+            s.CellFormatting += OnCellFormatting;
+            s.CellPainting += OnCellPainting;
+            s.CellMouseClick += OnCellMouseClick;
+            s.CurrentCellChanged += (o, e) => { var h = FocusedRowHandle; V.FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(lastFocused, h)); lastFocused = h; };
+            s.SelectionChanged += (o, e) => V.SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, FocusedRowHandle));
+            s.MouseDown += (o, e) => RaiseMouse(0, e);
+            s.MouseUp += (o, e) => RaiseMouse(1, e);
+            s.MouseMove += (o, e) => RaiseMouse(2, e);
+            s.MouseClick += (o, e) => { RaiseMouse(3, e); if (!IsDetailView) GridControl?.RaiseMouse(e, 2); };
+            s.MouseDoubleClick += (o, e) => RaiseMouse(4, e);
+            s.Enter += (o, e) => { if (GridControl != null) GridControl.FocusedView = this; };
+            s.ColumnDisplayIndexChanged += (o, e) => V.ColumnPositionChanged?.Invoke(this, EventArgs.Empty);
+            s.ColumnWidthChanged += (o, e) => { if (e.Column.Tag is GridColumn c) c.WidthNoLayout(e.Column.Width); };
+            s.KeyDown += (o, e) => { if (e.KeyCode == Keys.F2 || e.KeyCode == Keys.Enter) { ShowEditor(); e.Handled = true; } };
+            s.Scroll += (o, e) => { CloseEditor(); foreach (var d in details.Values) d.Visible = false; s.Invalidate(); };
+            s.RowPostPaint += OnRowPostPaint;
+            s.ColumnHeaderMouseClick += OnColumnHeaderMouseClick;
+            s.DataBindingComplete += (o, e) => ApplyRowLayout();
+        }
+        int lastFocused = GridControl.InvalidRowHandle;
+        internal GridView V => Pattern ?? this;
+
+        public GridOptionsView OptionsView { get; } = new GridOptionsView();
+        public GridOptionsCustomization OptionsCustomization { get; } = new GridOptionsCustomization();
+        public GridOptionsMenu OptionsMenu { get; } = new GridOptionsMenu();
+        public GridOptionsBehavior OptionsBehavior { get; } = new GridOptionsBehavior();
+        public GridOptionsSelection OptionsSelection { get; } = new GridOptionsSelection();
+        public GridOptionsPrint OptionsPrint { get; } = new GridOptionsPrint();
+        public GridOptionsFilter OptionsFilter { get; } = new GridOptionsFilter();
+        public GridOptionsClipboard OptionsClipboard { get; } = new GridOptionsClipboard();
+        public GridViewAppearances Appearance { get; } = new GridViewAppearances();
+        public int GroupCount { get; set; }
+        public bool SynchronizeClones { get; set; } = true;
+        public Rectangle CustomizationFormBounds { get; set; }
+        public int ColumnPanelRowHeight { get => Surface.ColumnHeadersHeight; set { if (value > 0) Surface.ColumnHeadersHeight = value; } }
+
+        public event RowCellStyleEventHandler RowCellStyle;
+        public event CellValueChangedEventHandler CellValueChanged, CellValueChanging;
+        public event FocusedRowChangedEventHandler FocusedRowChanged;
+        public event EventHandler HiddenEditor, ShownEditor, ColumnPositionChanged;
+        public event CancelEventHandler ShowingEditor;
+        public event ColumnHeaderCustomDrawEventHandler CustomDrawColumnHeader;
+        public event RowCellCustomDrawEventHandler CustomDrawCell;
+        public event CustomRowCellEditEventHandler CustomRowCellEdit;
+        public event RowCellClickEventHandler RowCellClick;
+        public event SelectionChangedEventHandler SelectionChanged;
+        public event PopupMenuShowingEventHandler PopupMenuShowing;
+        public event RowCellAlignmentEventHandler RowCellDefaultAlignment;
+        public event CustomColumnSortEventHandler CustomColumnSort;
+        public event CustomMasterRowEventHandler MasterRowExpanded, MasterRowCollapsed;
+        public event MasterRowCanExpandEventHandler MasterRowCollapsing, MasterRowExpanding;
+        public event MasterRowEmptyEventHandler MasterRowEmpty;
+        public event MasterRowGetChildListEventHandler MasterRowGetChildList;
+        public event MasterRowGetLevelDefaultViewEventHandler MasterRowGetLevelDefaultView;
+        public event MasterRowGetRelationCountEventHandler MasterRowGetRelationCount;
+        public event MasterRowGetRelationNameEventHandler MasterRowGetRelationName, MasterRowGetRelationDisplayCaption;
+
+        #region data
+        internal override void SetDataSource(object source, string member)
+        {
+            this.source = source; this.member = member;
+            CloseEditor(); CollapseAllDetails();
+            IList l = null;
+            if (source != null) try { l = ListBindingHelper.GetList(source, member ?? "") as IList; } catch (ArgumentException) { }
+            dataView = null; baseFilter = "";
+            if (l is DataView dv)
+            {
+                if (dv.GetType() == typeof(DataView)) { dataView = new DataView(dv.Table, dv.RowFilter, dv.Sort, dv.RowStateFilter); baseFilter = dv.RowFilter ?? ""; }
+                else dataView = dv;
+            }
+            list = (IList)dataView ?? l;
+            props = list == null ? null : ListBindingHelper.GetListItemProperties(list);
+            if (Columns.Count == 0 && props != null) foreach (PropertyDescriptor p in props) if (!typeof(IList).IsAssignableFrom(p.PropertyType)) Columns.AddVisible(p.Name);
+            ApplyFilter(false); ApplySort();
+            BuildColumns();
+            Surface.DataSource = list;
+            ApplyOptions();
+        }
+
+        internal IList List => list;
+        internal virtual IEnumerable<GridColumn> VisibleColumnsOrdered => Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
+        public GridColumnReadOnlyCollection VisibleColumns => new GridColumnReadOnlyCollection(VisibleColumnsOrdered);
+        public GridColumn GetVisibleColumn(int index) => VisibleColumnsOrdered.ElementAtOrDefault(index);
+
+        internal override void OnColumnsChanged()
+        {
+            if (list == null) return;
+            if (updates > 0) { columnsDirty = true; return; }
+            BuildColumns();
+        }
+
+        void BuildColumns()
+        {
+            columnsDirty = false;
+            var s = Surface;
+            s.Columns.Clear();
+            if (HasDetailLevels)
+                s.Columns.Add(new DataGridViewTextBoxColumn { Name = ExpanderName, Width = 20, Resizable = DataGridViewTriState.False, SortMode = DataGridViewColumnSortMode.NotSortable, ReadOnly = true, AutoSizeMode = DataGridViewAutoSizeColumnMode.None });
+            foreach (var c in VisibleColumnsOrdered)
+            {
+                var p = props?.Find(c.FieldName, true);
+                bool check = c.ColumnEdit is RepositoryItemCheckEdit || c.ColumnEdit == null && p != null && (p.PropertyType == typeof(bool) || p.PropertyType == typeof(bool?));
+                DataGridViewColumn dc = check ? (DataGridViewColumn)new DataGridViewCheckBoxColumn() : new DataGridViewTextBoxColumn();
+                dc.Tag = c; dc.Name = c.Name; dc.HeaderText = c.OptionsColumn.ShowCaption ? c.Caption : "";
+                dc.DataPropertyName = p != null && string.IsNullOrEmpty(c.UnboundExpression) ? p.Name : "";
+                dc.MinimumWidth = Math.Max(2, c.MinWidth); dc.Width = Math.Max(dc.MinimumWidth, c.Width); dc.FillWeight = Math.Max(1, c.Width);
+                dc.SortMode = c.OptionsColumn.AllowSort && OptionsCustomization.AllowSort && dc.DataPropertyName != "" && dataView != null ? DataGridViewColumnSortMode.Automatic : DataGridViewColumnSortMode.NotSortable;
+                if (c.OptionsColumn.FixedWidth || !c.OptionsColumn.AllowSize) dc.Resizable = DataGridViewTriState.False;
+                dc.ToolTipText = c.ToolTip ?? "";
+                s.Columns.Add(dc);
+            }
+            ApplyOptions();
+        }
+
+        void ApplyOptions()
+        {
+            var s = Surface;
+            s.RowHeadersVisible = OptionsView.ShowIndicator;
+            s.ColumnHeadersVisible = OptionsView.ShowColumnHeaders;
+            s.AllowUserToOrderColumns = OptionsCustomization.AllowColumnMoving;
+            s.AllowUserToResizeColumns = OptionsCustomization.AllowColumnResizing;
+            s.MultiSelect = OptionsSelection.MultiSelect;
+            s.SelectionMode = OptionsSelection.MultiSelectMode == GridMultiSelectMode.CellSelect ? DataGridViewSelectionMode.CellSelect : DataGridViewSelectionMode.FullRowSelect;
+            s.AutoSizeColumnsMode = OptionsView.ColumnAutoWidth ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
+            s.AutoSizeRowsMode = OptionsView.RowAutoHeight ? DataGridViewAutoSizeRowsMode.AllCells : DataGridViewAutoSizeRowsMode.None;
+            s.DefaultCellStyle.WrapMode = OptionsView.RowAutoHeight ? DataGridViewTriState.True : DataGridViewTriState.False;
+            if (OptionsView.EnableAppearanceEvenRow && !Appearance.EvenRow.BackColor.IsEmpty) s.AlternatingRowsDefaultCellStyle.BackColor = Appearance.EvenRow.BackColor;
+            if (!Appearance.FocusedRow.ForeColor.IsEmpty) s.DefaultCellStyle.SelectionForeColor = Appearance.FocusedRow.ForeColor;
+            s.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
+            int header = Math.Max(Surface.Font.Height + 9, 22);
+            s.ColumnHeadersHeight = BandHeight(header) + header;
+        }
+        internal virtual int BandHeight(int headerHeight) => 0;
+        public void PopulateColumns() { Columns.Clear(); SetDataSource(source, member); }
+
+        public int RowCount => list == null ? 0 : Surface.Rows.Count;
+        public int DataRowCount => RowCount;
+        public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < RowCount;
+        public int GetVisibleRowHandle(int rowVisibleIndex) => IsValidRowHandle(rowVisibleIndex) ? rowVisibleIndex : GridControl.InvalidRowHandle;
+        public int GetVisibleIndex(int rowHandle) => rowHandle;
+        /// <summary>The handle of the row at a position of the data source (for a table: of its Rows).</summary>
+        public int GetRowHandle(int dataSourceIndex)
+        {
+            if (dataView != null)
+            {
+                if (dataSourceIndex < 0 || dataSourceIndex >= dataView.Table.Rows.Count) return GridControl.InvalidRowHandle;
+                var row = dataView.Table.Rows[dataSourceIndex];
+                for (int i = 0; i < RowCount; i++) if ((GetRow(i) as DataRowView)?.Row == row) return i;
+                return GridControl.InvalidRowHandle;
+            }
+            return GetVisibleRowHandle(dataSourceIndex);
+        }
+        public int GetDataSourceRowIndex(int rowHandle) => dataView != null && GetRow(rowHandle) is DataRowView drv ? dataView.Table.Rows.IndexOf(drv.Row) : rowHandle;
+        public int GetDataRowHandleByGroupRowHandle(int groupRowHandle) => groupRowHandle;
+        public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? Surface.Rows[rowHandle].DataBoundItem : null;
+        public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
+        public object GetFocusedRow() => GetRow(FocusedRowHandle);
+        public DataRow GetFocusedDataRow() => GetDataRow(FocusedRowHandle);
+
+        public object GetRowCellValue(int rowHandle, string fieldName)
+        {
+            var c = Columns[fieldName];
+            return c != null ? GetRowCellValue(rowHandle, c) : FieldValue(GetRow(rowHandle), fieldName);
+        }
+        public object GetRowCellValue(int rowHandle, GridColumn column)
+        {
+            var row = GetRow(rowHandle);
+            if (row == null || column == null) return null;
+            return string.IsNullOrEmpty(column.UnboundExpression) ? FieldValue(row, column.FieldName) : Evaluate(column.UnboundExpression, row);
+        }
+        object FieldValue(object row, string field)
+        {
+            if (row is DataRowView drv) return drv.Row.Table.Columns.Contains(field) ? drv.Row[field, drv.Row.RowState == DataRowState.Deleted ? DataRowVersion.Original : DataRowVersion.Default] : null;
+            return row == null ? null : props?.Find(field, true)?.GetValue(row);
+        }
+        /// <summary>Unbound column expression: terms joined by +, each [Field], 'text' or a field name.</summary>
+        object Evaluate(string expression, object row)
+        {
+            var parts = new List<string>(); bool quoted = false; int start = 0;
+            for (int i = 0; i < expression.Length; i++)
+            {
+                if (expression[i] == '\'') quoted = !quoted;
+                else if (expression[i] == '+' && !quoted) { parts.Add(expression.Substring(start, i - start)); start = i + 1; }
+            }
+            parts.Add(expression.Substring(start));
+            var values = parts.Select(p => p.Trim()).Select(p => p.StartsWith("'") ? (object)p.Trim('\'').Replace("''", "'") : FieldValue(row, p.Trim('[', ']'))).ToList();
+            return values.Count == 1 ? values[0] : string.Concat(values.Select(v => Convert.ToString(v, CultureInfo.CurrentCulture)));
+        }
+
+        public void SetRowCellValue(int rowHandle, string fieldName, object value) => SetRowCellValue(rowHandle, Columns[fieldName] ?? new GridColumn { FieldName = fieldName }, value);
+        public void SetRowCellValue(int rowHandle, GridColumn column, object value)
+        {
+            var row = GetRow(rowHandle);
+            if (row == null || column == null) return;
+            if (row is DataRowView drv)
+            {
+                if (!drv.Row.Table.Columns.Contains(column.FieldName)) return;
+                drv.Row[column.FieldName] = value ?? DBNull.Value;
+            }
+            else
+            {
+                var p = props?.Find(column.FieldName, true);
+                if (p == null || p.IsReadOnly) return;
+                if (value != null && !p.PropertyType.IsInstanceOfType(value)) value = TypeDescriptor.GetConverter(p.PropertyType).ConvertFrom(null, CultureInfo.CurrentCulture, value.ToString());
+                p.SetValue(row, value);
+            }
+            if (rowHandle < Surface.Rows.Count) Surface.InvalidateRow(rowHandle);
+            V.CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(rowHandle, column, value));
+        }
+        public void SetFocusedRowCellValue(string fieldName, object value) => SetRowCellValue(FocusedRowHandle, fieldName, value);
+        public void SetFocusedRowCellValue(GridColumn column, object value) => SetRowCellValue(FocusedRowHandle, column, value);
+        public object GetFocusedRowCellValue(string fieldName) => GetRowCellValue(FocusedRowHandle, fieldName);
+        public object GetFocusedRowCellValue(GridColumn column) => GetRowCellValue(FocusedRowHandle, column);
+        public string GetRowCellDisplayText(int rowHandle, string fieldName) => GetRowCellDisplayText(rowHandle, Columns[fieldName] ?? new GridColumn { FieldName = fieldName });
+        public string GetRowCellDisplayText(int rowHandle, GridColumn column)
+        {
+            object v = GetRowCellValue(rowHandle, column);
+            var item = GetCellEdit(rowHandle, column);
+            if (item != null) return item.GetDisplayText(v);
+            if (v == null || v is DBNull) return "";
+            return column.DisplayFormat.FormatType != FormatType.None ? column.DisplayFormat.GetDisplayText(v) : Convert.ToString(v, CultureInfo.CurrentCulture);
+        }
+        public string GetFocusedDisplayText() => GetRowCellDisplayText(FocusedRowHandle, FocusedColumn);
+
+        RepositoryItem GetCellEdit(int rowHandle, GridColumn column)
+        {
+            if (column == null) return null;
+            var handler = V.CustomRowCellEdit;
+            if (handler == null) return column.ColumnEdit;
+            var e = new CustomRowCellEditEventArgs(rowHandle, column, column.ColumnEdit);
+            handler(this, e);
+            return e.RepositoryItem;
+        }
+        #endregion
+
+        #region filter, sort
+        public string ActiveFilterString { get => filter; set { filter = value ?? ""; ApplyFilter(true); } }
+        public CriteriaOperator ActiveFilterCriteria { get => CriteriaOperator.Parse(filter); set { filter = value?.ToString() ?? ""; ApplyFilter(true); } }
+        public bool ActiveFilterEnabled { get => filterEnabled; set { filterEnabled = value; ApplyFilter(true); } }
+        public void ClearColumnsFilter() => ActiveFilterString = "";
+        void ApplyFilter(bool rebuildDetails)
+        {
+            if (dataView == null) return;
+            string f = filterEnabled && !string.IsNullOrWhiteSpace(filter) ? filter : "";
+            string all = baseFilter != "" && f != "" ? "(" + baseFilter + ") AND (" + f + ")" : baseFilter + f;
+            if (all == (dataView.RowFilter ?? "")) return;
+            CloseEditor();
+            if (rebuildDetails) CollapseAllDetails();
+            try { dataView.RowFilter = all; }
+            catch (Exception ex) when (ex is EvaluateException || ex is SyntaxErrorException || ex is InvalidCastException) { dataView.RowFilter = baseFilter; }
+        }
+        internal override void OnSortChanged() => ApplySort();
+        void ApplySort()
+        {
+            if (dataView == null) return;
+            var table = dataView.Table;
+            var cols = Columns.Where(c => c.SortOrder != ColumnSortOrder.None && table.Columns.Contains(c.FieldName)).OrderBy(c => c.SortIndex < 0 ? int.MaxValue : c.SortIndex);
+            string sort = string.Join(", ", cols.Select(c => "[" + c.FieldName + "]" + (c.SortOrder == ColumnSortOrder.Descending ? " DESC" : "")));
+            if (sort != (dataView.Sort ?? "")) { CollapseAllDetails(); dataView.Sort = sort; }
+        }
+        public void ClearSorting() { foreach (var c in Columns) c.SortOrderNoLayout(ColumnSortOrder.None); ApplySort(); }
+        #endregion
+
+        #region focus, selection, layout
+        public int FocusedRowHandle
+        {
+            get => Surface.CurrentCell?.RowIndex ?? (RowCount > 0 ? 0 : GridControl.InvalidRowHandle);
+            set
+            {
+                if (!IsValidRowHandle(value)) return;
+                int col = Surface.CurrentCell?.ColumnIndex ?? FirstDataColumn();
+                if (col < 0) return;
+                try { Surface.CurrentCell = Surface[col, value]; } catch (InvalidOperationException) { }
+            }
+        }
+        int FirstDataColumn() { foreach (DataGridViewColumn c in Surface.Columns) if (c.Visible && c.Tag is GridColumn) return c.Index; return -1; }
+        internal DataGridViewColumn SurfaceColumn(GridColumn c) { foreach (DataGridViewColumn dc in Surface.Columns) if (dc.Tag == c) return dc; return null; }
+        public GridColumn FocusedColumn
+        {
+            get => Surface.CurrentCell == null ? VisibleColumnsOrdered.FirstOrDefault() : Surface.Columns[Surface.CurrentCell.ColumnIndex].Tag as GridColumn;
+            set
+            {
+                var dc = value == null ? null : SurfaceColumn(value);
+                if (dc == null || RowCount == 0) return;
+                try { Surface.CurrentCell = Surface[dc.Index, Math.Max(0, Surface.CurrentCell?.RowIndex ?? 0)]; } catch (InvalidOperationException) { }
+            }
+        }
+        public int TopRowIndex
+        {
+            get => Math.Max(0, Surface.FirstDisplayedScrollingRowIndex);
+            set { if (IsValidRowHandle(value)) try { Surface.FirstDisplayedScrollingRowIndex = value; } catch (InvalidOperationException) { } }
+        }
+        public int LeftCoord
+        {
+            get => Surface.HorizontalScrollingOffset;
+            set { try { Surface.HorizontalScrollingOffset = Math.Max(0, value); } catch (ArgumentOutOfRangeException) { } }
+        }
+        public int[] GetSelectedRows() => Surface.SelectedCells.Cast<DataGridViewCell>().Select(c => c.RowIndex).Concat(Surface.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index)).Distinct().OrderBy(i => i).ToArray();
+        public int SelectedRowsCount => GetSelectedRows().Length;
+        public void ClearSelection() => Surface.ClearSelection();
+        public void SelectRow(int rowHandle) { if (IsValidRowHandle(rowHandle)) Surface.Rows[rowHandle].Selected = true; }
+        public void MakeRowVisible(int rowHandle) { if (IsValidRowHandle(rowHandle) && !Surface.Rows[rowHandle].Displayed) TopRowIndex = rowHandle; }
+        public void ExpandAllGroups() { }
+        public void CollapseAllGroups() { }
+        public void ExpandGroupRow(int rowHandle) { }
+
+        public override void BeginUpdate() { updates++; Surface.SuspendLayout(); }
+        public override void EndUpdate()
+        {
+            if (updates > 0 && --updates == 0) { if (columnsDirty) BuildColumns(); Surface.ResumeLayout(); Surface.Invalidate(); }
+        }
+        public override void EndInit() { if (list != null) BuildColumns(); }
+        public override void RefreshData()
+        {
+            CloseEditor();
+            if (source != null && list == null) { SetDataSource(source, member); return; }
+            (list as IBindingList)?.GetType();
+            if (Surface.DataSource != null) { var cm = Surface.BindingContext?[Surface.DataSource] as CurrencyManager; cm?.Refresh(); }
+            Surface.Invalidate();
+        }
+        public override void LayoutChanged() { ApplyOptions(); base.LayoutChanged(); }
+        public void RefreshRow(int rowHandle) { if (IsValidRowHandle(rowHandle)) Surface.InvalidateRow(rowHandle); }
+
+        public void BestFitColumns()
+        {
+            if (OptionsView.ColumnAutoWidth) return;
+            Surface.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells);
+            foreach (DataGridViewColumn dc in Surface.Columns) if (dc.Tag is GridColumn c) c.WidthNoLayout(dc.Width);
+        }
+        internal override void BestFitColumn(GridColumn column)
+        {
+            var dc = SurfaceColumn(column);
+            if (dc == null || OptionsView.ColumnAutoWidth) return;
+            Surface.AutoResizeColumn(dc.Index, DataGridViewAutoSizeColumnMode.AllCells);
+            column.WidthNoLayout(dc.Width);
+        }
+        #endregion
+
+        #region painting
+        void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
+        {
+            if (e.RowIndex < 0 || e.ColumnIndex < 0) return;
+            var dc = Surface.Columns[e.ColumnIndex];
+            if (dc.Name == ExpanderName) { e.Value = details.ContainsKey(RowKey(e.RowIndex)) ? "\u2212" : "+"; e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter; e.FormattingApplied = true; return; }
+            if (!(dc.Tag is GridColumn c)) return;
+            object value = GetRowCellValue(e.RowIndex, c);
+            if (dc is DataGridViewCheckBoxColumn) e.Value = value is bool b ? b : value != null && !(value is DBNull) && Convert.ToString(value).Equals("true", StringComparison.OrdinalIgnoreCase);
+            else { e.Value = GetRowCellDisplayText(e.RowIndex, c); e.FormattingApplied = true; }
+            var align = c.AppearanceCell.TextOptions.HAlignment;
+            if (V.RowCellDefaultAlignment != null) { var a = new RowCellAlignmentEventArgs(e.RowIndex, c, align); V.RowCellDefaultAlignment(this, a); align = a.HorzAlignment; }
+            if (align != HorzAlignment.Default) e.CellStyle.Alignment = align == HorzAlignment.Center ? DataGridViewContentAlignment.MiddleCenter : align == HorzAlignment.Far ? DataGridViewContentAlignment.MiddleRight : DataGridViewContentAlignment.MiddleLeft;
+            else if (value is IConvertible && !(value is string) && !(value is bool) && !(value is DateTime)) e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleRight;
+            var app = CellAppearance(e.RowIndex, c, value);
+            if (!app.BackColor.IsEmpty) e.CellStyle.BackColor = app.BackColor;
+            if (!app.ForeColor.IsEmpty) e.CellStyle.ForeColor = app.ForeColor;
+            if (!ReferenceEquals(app.Font, Control.DefaultFont)) e.CellStyle.Font = app.Font;
+        }
+        AppearanceObject CellAppearance(int row, GridColumn c, object value)
+        {
+            var app = new AppearanceObject();
+            app.Assign(c.AppearanceCell);
+            if (!app.BackColor.IsEmpty && !c.AppearanceCell.Options.UseBackColor && c.AppearanceCell.BackColor == Color.Empty) app.BackColor = Color.Empty;
+            V.RowCellStyle?.Invoke(this, new RowCellStyleEventArgs(row, c, value, app));
+            return app;
+        }
+
+        void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
+        {
+            if (e.RowIndex == -1 && e.ColumnIndex >= 0 && Surface.Columns[e.ColumnIndex].Tag is GridColumn hc) { PaintHeader(e, hc); return; }
+            if (e.RowIndex < 0 || e.ColumnIndex < 0 || V.CustomDrawCell == null || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+            bool selected = (e.State & DataGridViewElementStates.Selected) != 0;
+            var app = new AppearanceObject { BackColor = selected ? e.CellStyle.SelectionBackColor : e.CellStyle.BackColor, ForeColor = selected ? e.CellStyle.SelectionForeColor : e.CellStyle.ForeColor, Font = e.CellStyle.Font };
+            app.TextOptions.HAlignment = e.CellStyle.Alignment == DataGridViewContentAlignment.MiddleRight ? HorzAlignment.Far : e.CellStyle.Alignment == DataGridViewContentAlignment.MiddleCenter ? HorzAlignment.Center : HorzAlignment.Near;
+            var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, app, e.RowIndex, c, GetRowCellValue(e.RowIndex, c), Convert.ToString(e.FormattedValue));
+            using (var b = new SolidBrush(app.BackColor)) e.Graphics.FillRectangle(b, e.CellBounds);
+            V.CustomDrawCell(this, args);
+            if (!args.Handled)
+            {
+                if (e.FormattedValue is bool) e.Paint(e.ClipBounds, DataGridViewPaintParts.ContentForeground);
+                else DrawText(e.Graphics, args.DisplayText, app, e.CellBounds);
+            }
+            e.Paint(e.ClipBounds, DataGridViewPaintParts.Border | DataGridViewPaintParts.Focus);
+            e.Handled = true;
+        }
+        internal static void DrawText(Graphics g, string text, AppearanceObject app, Rectangle r)
+        {
+            var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.NoPrefix
+                | (app.TextOptions.HAlignment == HorzAlignment.Far ? TextFormatFlags.Right : app.TextOptions.HAlignment == HorzAlignment.Center ? TextFormatFlags.HorizontalCenter : 0);
+            TextRenderer.DrawText(g, text ?? "", app.Font, Rectangle.Inflate(r, -2, 0), app.ForeColor.IsEmpty ? SystemColors.ControlText : app.ForeColor, flags);
+        }
+
+        internal HeaderObjectInfoArgs ColumnHeaderInfo(GridColumn c, Rectangle bounds, Graphics g)
+        {
+            var info = new HeaderObjectInfoArgs { Bounds = bounds, Caption = c.OptionsColumn.ShowCaption ? c.Caption : "", Cache = g == null ? null : new GraphicsCache(g) };
+            info.Appearance.Assign(Appearance.HeaderPanel);
+            if (!c.AppearanceHeader.ForeColor.IsEmpty) info.Appearance.ForeColor = c.AppearanceHeader.ForeColor;
+            if (!c.AppearanceHeader.BackColor.IsEmpty) info.Appearance.BackColor = c.AppearanceHeader.BackColor;
+            info.Appearance.TextOptions.WordWrap = c.AppearanceHeader.TextOptions.WordWrap != WordWrap.Default ? c.AppearanceHeader.TextOptions.WordWrap : Appearance.HeaderPanel.TextOptions.WordWrap;
+            info.Appearance.TextOptions.HAlignment = c.AppearanceHeader.TextOptions.HAlignment;
+            var dc = SurfaceColumn(c);
+            var order = dc != null && Surface.SortedColumn == dc ? (Surface.SortOrder == SortOrder.Descending ? ColumnSortOrder.Descending : ColumnSortOrder.Ascending) : c.SortOrder;
+            var caption = Rectangle.Inflate(bounds, -4, -1);
+            if (order != ColumnSortOrder.None)
+            {
+                info.InnerElements.Add(new DrawElementInfo(new SortedShapeObjectPainter(), new SortedShapeObjectInfoArgs { Ascending = order == ColumnSortOrder.Ascending, Bounds = new Rectangle(bounds.Right - 16, bounds.Y, 12, bounds.Height) }));
+                caption.Width -= 16;
+            }
+            info.CaptionRect = caption;
+            return info;
+        }
+        internal HeaderObjectInfoArgs ColumnHeaderInfo(GridColumn c)
+        {
+            var dc = SurfaceColumn(c);
+            var r = dc == null ? Rectangle.Empty : Surface.GetCellDisplayRectangle(dc.Index, -1, false);
+            int band = BandHeight(r.Height / 2);
+            return ColumnHeaderInfo(c, new Rectangle(r.X, r.Y + band, r.Width, r.Height - band), null);
+        }
+        protected virtual void PaintHeader(DataGridViewCellPaintingEventArgs e, GridColumn c)
+        {
+            var r = e.CellBounds; int band = BandHeight(r.Height / 2);
+            var info = ColumnHeaderInfo(c, new Rectangle(r.X, r.Y + band, r.Width, r.Height - band), e.Graphics);
+            var args = new ColumnHeaderCustomDrawEventArgs(info.Cache, info, c);
+            V.CustomDrawColumnHeader?.Invoke(this, args);
+            if (!args.Handled) args.Painter.DrawObject(info);
+            if (band > 0) PaintBandSlice(e.Graphics, c, new Rectangle(r.X, r.Y, r.Width, band));
+            e.Handled = true;
+        }
+        internal virtual void PaintBandSlice(Graphics g, GridColumn c, Rectangle clip) { }
+
+        void OnCellMouseClick(object sender, DataGridViewCellMouseEventArgs e)
+        {
+            if (e.RowIndex < 0 || e.ColumnIndex < 0) return;
+            var dc = Surface.Columns[e.ColumnIndex];
+            if (dc.Name == ExpanderName) { if (e.Button == MouseButtons.Left) SetMasterRowExpanded(e.RowIndex, !GetMasterRowExpanded(e.RowIndex)); return; }
+            if (!(dc.Tag is GridColumn c)) return;
+            var r = Surface.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
+            var args = new RowCellClickEventArgs(new MouseEventArgs(e.Button, e.Clicks, r.X + e.X, r.Y + e.Y, 0), e.RowIndex, c) { CellValue = GetRowCellValue(e.RowIndex, c) };
+            V.RowCellClick?.Invoke(this, args);
+            if (e.Button != MouseButtons.Left) return;
+            if (dc is DataGridViewCheckBoxColumn) ToggleCheck(e.RowIndex, c);
+            else ShowEditor(e.RowIndex, c);
+        }
+        void OnColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
+        {
+            if (e.Button != MouseButtons.Right || !OptionsMenu.EnableColumnMenu || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+            var menu = new DevExpress.Utils.Menu.DXPopupMenu();
+            Action<Localization.GridStringId, Action> add = (id, act) => menu.Items.Add(new DevExpress.Utils.Menu.DXMenuItem(Localization.GridLocalizer.Active.GetLocalizedString(id), (s, a) => act()));
+            add(Localization.GridStringId.MenuColumnSortAscending, () => { ClearSorting(); c.SortOrder = ColumnSortOrder.Ascending; });
+            add(Localization.GridStringId.MenuColumnSortDescending, () => { ClearSorting(); c.SortOrder = ColumnSortOrder.Descending; });
+            add(Localization.GridStringId.MenuColumnClearSorting, ClearSorting);
+            add(Localization.GridStringId.MenuColumnBestFit, c.BestFit);
+            add(Localization.GridStringId.MenuColumnBestFitAllColumns, BestFitColumns);
+            var hit = new GridHitInfo { Column = c, HitTest = GridHitTest.Column, View = this };
+            var args = new PopupMenuShowingEventArgs(GridMenuType.Column, menu, hit);
+            V.PopupMenuShowing?.Invoke(this, args);
+            if (args.Allow && args.Menu != null) args.Menu.ShowPopup(Surface, Surface.PointToClient(Cursor.Position));
+        }
+
+        public GridHitInfo CalcHitInfo(Point pt) => HitInfo(pt, new GridHitInfo());
+        public GridHitInfo CalcHitInfo(int x, int y) => CalcHitInfo(new Point(x, y));
+        internal T HitInfo<T>(Point pt, T hi) where T : GridHitInfo
+        {
+            hi.HitPoint = pt; hi.View = this;
+            var h = Surface.HitTest(pt.X, pt.Y);
+            var col = h.ColumnIndex >= 0 ? Surface.Columns[h.ColumnIndex].Tag as GridColumn : null;
+            switch (h.Type)
+            {
+                case DataGridViewHitTestType.Cell: hi.RowHandle = h.RowIndex; hi.Column = col; hi.HitTest = col == null ? GridHitTest.Row : GridHitTest.RowCell; break;
+                case DataGridViewHitTestType.RowHeader: hi.RowHandle = h.RowIndex; hi.HitTest = GridHitTest.RowIndicator; break;
+                case DataGridViewHitTestType.ColumnHeader: hi.Column = col; hi.HitTest = GridHitTest.Column; break;
+                default: hi.HitTest = RowCount > 0 && pt.Y > 0 ? GridHitTest.EmptyRow : GridHitTest.None; break;
+            }
+            return hi;
+        }
+        #endregion
+
+        #region editing
+        bool CanEdit(GridColumn c) => OptionsBehavior.Editable && !OptionsBehavior.ReadOnly && c.OptionsColumn.AllowEdit && !c.OptionsColumn.ReadOnly;
+        public BaseEdit ActiveEditor => editor;
+        public bool IsEditing => editor != null;
+        public void ShowEditor() => ShowEditor(FocusedRowHandle, FocusedColumn);
+        void ShowEditor(int row, GridColumn c)
+        {
+            CloseEditor();
+            if (c == null || !IsValidRowHandle(row) || !c.OptionsColumn.AllowFocus) return;
+            var dc = SurfaceColumn(c);
+            if (dc == null || dc is DataGridViewCheckBoxColumn) return;
+            var item = GetCellEdit(row, c);
+            bool editable = CanEdit(c);
+            if (!editable && !(item is RepositoryItemButtonEdit)) return;
+            var cancel = new CancelEventArgs();
+            V.ShowingEditor?.Invoke(this, cancel);
+            if (cancel.Cancel) return;
+            item = item ?? new RepositoryItemTextEdit();
+            var ed = item.CreateEditor();
+            ed.SetProperties(item);
+            editStart = GetRowCellValue(row, c);
+            ed.EditValue = editStart is DBNull ? null : editStart;
+            ed.Bounds = Surface.GetCellDisplayRectangle(dc.Index, row, false);
+            editor = ed; editRow = row; editColumn = c; editReadOnly = !editable;
+            ed.EditValueChanged += (s, e) => { if (editor == ed) V.CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(editRow, editColumn, ed.EditValue)); };
+            ed.Leave += (s, e) => { if (editor == ed) CloseEditor(); };
+            ed.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter) CloseEditor(); else if (e.KeyCode == Keys.Escape) HideEditor(); };
+            Surface.Controls.Add(ed);
+            ed.Focus();
+            V.ShownEditor?.Invoke(this, EventArgs.Empty);
+        }
+        /// <summary>Ends editing and writes the edited value to the row.</summary>
+        public void CloseEditor() => EndEdit(true);
+        public void HideEditor() => EndEdit(false);
+        public bool PostEditor() { if (editor != null && !editReadOnly) Commit(editor.EditValue); return true; }
+        void EndEdit(bool commit)
+        {
+            var ed = editor;
+            if (ed == null) return;
+            editor = null;
+            if (commit && !editReadOnly) Commit(ed.EditValue);
+            Surface.Controls.Remove(ed);
+            ed.Dispose();
+            V.HiddenEditor?.Invoke(this, EventArgs.Empty);
+        }
+        void Commit(object value)
+        {
+            object old = editStart is DBNull ? null : editStart;
+            if (Equals(old, value) || old == null && value as string == "" || Convert.ToString(old, CultureInfo.CurrentCulture) == Convert.ToString(value, CultureInfo.CurrentCulture) && (old is string || value is string)) return;
+            editStart = value;
+            SetRowCellValue(editRow, editColumn, value);
+        }
+        void ToggleCheck(int row, GridColumn c)
+        {
+            if (!CanEdit(c)) return;
+            var cancel = new CancelEventArgs();
+            V.ShowingEditor?.Invoke(this, cancel);
+            if (cancel.Cancel) return;
+            var v = GetRowCellValue(row, c);
+            bool value = !(v is bool b ? b : Convert.ToString(v).Equals("true", StringComparison.OrdinalIgnoreCase));
+            V.CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(row, c, value));
+            SetRowCellValue(row, c, value);
+        }
+        #endregion
+
+        #region master-detail
+        /// <summary>The detail views shown under one master row (one per relation; tabs when there are several).</summary>
+        class DetailHost : Panel
+        {
+            public readonly Dictionary<int, GridView> Views = new Dictionary<int, GridView>();
+            public TabControl Tabs;
+            public int Height0 = 180;
+        }
+
+        GridLevelNode FindLevel(IEnumerable<GridLevelNode> nodes, string relation)
+        {
+            foreach (var n in nodes)
+            {
+                if (n.RelationName == relation) return n;
+                var d = FindLevel(n.Nodes, relation);
+                if (d != null) return d;
+            }
+            return null;
+        }
+        bool HasDetailLevels => V.MasterRowGetRelationCount != null || V.MasterRowGetChildList != null
+            || (GridControl != null && GridControl.LevelTree.Nodes.Count > 0 && (!IsDetailView || Relations.Any(r => FindLevel(GridControl.LevelTree.Nodes, r.RelationName) != null)))
+            || Relations.Count > 0 && !IsDetailView && GridControl != null && GridControl.LevelTree.Nodes.Count == 0;
+        List<DataRelation> Relations => dataView?.Table.ChildRelations.Cast<DataRelation>().ToList() ?? new List<DataRelation>();
+        object RowKey(int rowHandle) { var r = GetRow(rowHandle); return (r as DataRowView)?.Row ?? r ?? (object)rowHandle; }
+
+        public int GetRelationCount(int rowHandle)
+        {
+            var e = new MasterRowGetRelationCountEventArgs(rowHandle, Relations.Count);
+            V.MasterRowGetRelationCount?.Invoke(this, e);
+            return e.RelationCount;
+        }
+        public string GetRelationName(int rowHandle, int relationIndex)
+        {
+            var rel = Relations.ElementAtOrDefault(relationIndex);
+            var e = new MasterRowGetRelationNameEventArgs(rowHandle, relationIndex, rel?.RelationName ?? "Level" + (relationIndex + 1));
+            V.MasterRowGetRelationName?.Invoke(this, e);
+            return e.RelationName;
+        }
+        public string GetRelationDisplayName(int rowHandle, int relationIndex)
+        {
+            var e = new MasterRowGetRelationNameEventArgs(rowHandle, relationIndex, GetRelationName(rowHandle, relationIndex));
+            V.MasterRowGetRelationDisplayCaption?.Invoke(this, e);
+            return e.RelationName;
+        }
+        IList ChildList(int rowHandle, int relationIndex)
+        {
+            var e = new MasterRowGetChildListEventArgs(rowHandle, relationIndex);
+            V.MasterRowGetChildList?.Invoke(this, e);
+            if (e.ChildList != null) return e.ChildList;
+            var rel = Relations.ElementAtOrDefault(relationIndex);
+            return rel != null && GetRow(rowHandle) is DataRowView drv ? drv.CreateChildView(rel) : null;
+        }
+        bool IsEmptyRelation(int rowHandle, int relationIndex, IList childList)
+        {
+            var e = new MasterRowEmptyEventArgs(rowHandle, relationIndex, childList == null || childList.Count == 0);
+            V.MasterRowEmpty?.Invoke(this, e);
+            return e.IsEmpty;
+        }
+
+        /// <summary>A detail view for the rows of a relation of a master row: a copy of the level's pattern view bound to the child rows.</summary>
+        GridView CreateDetailView(int rowHandle, int relationIndex, IList childList)
+        {
+            var level = GridControl == null ? null : FindLevel(GridControl.LevelTree.Nodes, GetRelationName(rowHandle, relationIndex));
+            var e = new MasterRowGetLevelDefaultViewEventArgs(rowHandle, relationIndex, level?.LevelTemplate);
+            V.MasterRowGetLevelDefaultView?.Invoke(this, e);
+            var pattern = e.DefaultView as GridView;
+            GridView view = pattern == null ? new GridView() : pattern.CreateClone();
+            view.ParentView = this; view.SourceRowHandle = rowHandle; view.Name = pattern?.Name ?? "";
+            if (GridControl != null) GridControl.Register(view);
+            view.SetDataSource(childList, "");
+            return view;
+        }
+        protected virtual GridView CreateInstance() => (GridView)Activator.CreateInstance(GetType());
+        internal GridView CreateClone()
+        {
+            var v = CreateInstance();
+            v.Pattern = Pattern ?? this;
+            foreach (var c in Columns) { var n = c is Views.BandedGrid.BandedGridColumn ? new Views.BandedGrid.BandedGridColumn() : new GridColumn(); c.CopyTo(n); n.View = v; v.Columns.AddNoLayout(n); }
+            foreach (var o in new object[][] { new object[] { OptionsView, v.OptionsView }, new object[] { OptionsBehavior, v.OptionsBehavior }, new object[] { OptionsCustomization, v.OptionsCustomization },
+                new object[] { OptionsSelection, v.OptionsSelection }, new object[] { OptionsMenu, v.OptionsMenu }, new object[] { OptionsPrint, v.OptionsPrint } })
+                foreach (var p in o[0].GetType().GetProperties().Where(p => p.CanWrite)) p.SetValue(o[1], p.GetValue(o[0]));
+            foreach (var p in typeof(GridViewAppearances).GetProperties()) ((AppearanceObject)p.GetValue(v.Appearance)).Assign((AppearanceObject)p.GetValue(Appearance));
+            v.filter = filter; v.filterEnabled = filterEnabled; v.Tag = Tag;
+            CopyTo(v);
+            return v;
+        }
+        internal virtual void CopyTo(GridView clone) { }
+
+        public bool GetMasterRowExpanded(int rowHandle) => IsValidRowHandle(rowHandle) && details.ContainsKey(RowKey(rowHandle));
+        public BaseView GetDetailView(int rowHandle, int relationIndex)
+            => IsValidRowHandle(rowHandle) && details.TryGetValue(RowKey(rowHandle), out var h) && h.Views.TryGetValue(relationIndex, out var v) ? v : null;
+        public int GetVisibleDetailRelationIndex(int rowHandle)
+            => IsValidRowHandle(rowHandle) && details.TryGetValue(RowKey(rowHandle), out var h) ? (h.Tabs != null ? h.Tabs.SelectedIndex : h.Views.Keys.FirstOrDefault()) : -1;
+        public void ExpandMasterRow(int rowHandle) => SetMasterRowExpandedEx(rowHandle, 0, true);
+        public void ExpandMasterRow(int rowHandle, int relationIndex) => SetMasterRowExpandedEx(rowHandle, relationIndex, true);
+        public void CollapseMasterRow(int rowHandle) => SetMasterRowExpanded(rowHandle, false);
+        public void SetMasterRowExpanded(int rowHandle, bool expand) => SetMasterRowExpandedEx(rowHandle, -1, expand);
+
+        /// <summary>Opens (or closes) the details of a master row; relationIndex picks the relation shown (-1: the first one with rows).</summary>
+        public void SetMasterRowExpandedEx(int rowHandle, int relationIndex, bool expand)
+        {
+            if (!IsValidRowHandle(rowHandle)) return;
+            var key = RowKey(rowHandle);
+            if (!expand)
+            {
+                if (!details.TryGetValue(key, out var old)) return;
+                var c = new MasterRowCanExpandEventArgs(rowHandle, GetVisibleDetailRelationIndex(rowHandle));
+                V.MasterRowCollapsing?.Invoke(this, c);
+                if (!c.Allow) return;
+                RemoveHost(key, old);
+                Surface.Rows[rowHandle].DividerHeight = 0;
+                V.MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, c.RelationIndex));
+                return;
+            }
+            int count = GetRelationCount(rowHandle);
+            if (count <= 0) return;
+            if (details.TryGetValue(key, out var host))
+            {
+                if (relationIndex >= 0 && !host.Views.ContainsKey(relationIndex) && relationIndex < count) AddDetail(host, rowHandle, relationIndex, ChildList(rowHandle, relationIndex));
+                if (relationIndex >= 0 && host.Tabs != null && relationIndex < host.Tabs.TabCount) host.Tabs.SelectedIndex = relationIndex;
+                return;
+            }
+            var e = new MasterRowCanExpandEventArgs(rowHandle, Math.Max(0, relationIndex));
+            V.MasterRowExpanding?.Invoke(this, e);
+            if (!e.Allow) return;
+            host = new DetailHost { BorderStyle = BorderStyle.FixedSingle, Visible = false };
+            var lists = new Dictionary<int, IList>();
+            var shown = new List<int>();
+            for (int i = 0; i < count; i++) { var l = ChildList(rowHandle, i); if (!IsEmptyRelation(rowHandle, i, l)) { lists[i] = l; shown.Add(i); } }
+            if (shown.Count == 0) return;
+            if (shown.Count > 1)
+            {
+                host.Tabs = new TabControl { Dock = DockStyle.Fill };
+                foreach (int i in shown) host.Tabs.TabPages.Add(new TabPage(GetRelationDisplayName(rowHandle, i)) { Tag = i });
+                host.Tabs.SelectedIndexChanged += (s, a) =>
+                {
+                    int rel = (int)host.Tabs.SelectedTab.Tag;
+                    if (!host.Views.ContainsKey(rel)) { int h = RowHandleOf(host); if (h >= 0) AddDetail(host, h, rel, ChildList(h, rel)); }
+                };
+                host.Controls.Add(host.Tabs);
+            }
+            details[key] = host;
+            Surface.Controls.Add(host);
+            int first = relationIndex >= 0 && shown.Contains(relationIndex) ? relationIndex : shown[0];
+            AddDetail(host, rowHandle, first, lists[first]);
+            if (host.Tabs != null) host.Tabs.SelectedIndex = shown.IndexOf(first);
+            Surface.Rows[rowHandle].DividerHeight = host.Height0;
+            Surface.InvalidateCell(0, rowHandle);
+            V.MasterRowExpanded?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, first));
+        }
+        void AddDetail(DetailHost host, int rowHandle, int relationIndex, IList childList)
+        {
+            var view = CreateDetailView(rowHandle, relationIndex, childList);
+            host.Views[relationIndex] = view;
+            view.Surface.Dock = DockStyle.Fill;
+            var page = host.Tabs?.TabPages.Cast<TabPage>().FirstOrDefault(p => (int)p.Tag == relationIndex);
+            if (page != null) page.Controls.Add(view.Surface); else if (host.Tabs == null) host.Controls.Add(view.Surface);
+            int rows = Math.Min(12, Math.Max(2, view.RowCount));
+            host.Height0 = Math.Max(host.Height0 == 180 ? 0 : host.Height0, view.Surface.ColumnHeadersHeight + rows * view.Surface.RowTemplate.Height + (host.Tabs != null ? 30 : 6) + 18);
+            if (IsValidRowHandle(rowHandle)) Surface.Rows[rowHandle].DividerHeight = host.Height0;
+        }
+        int RowHandleOf(DetailHost host) { foreach (var kv in details) if (kv.Value == host) for (int i = 0; i < RowCount; i++) if (Equals(RowKey(i), kv.Key)) return i; return -1; }
+        void RemoveHost(object key, DetailHost host)
+        {
+            details.Remove(key);
+            foreach (var v in host.Views.Values) { v.CollapseAllDetails(); v.Dispose(); }
+            Surface.Controls.Remove(host);
+            host.Dispose();
+        }
+        public void CollapseAllDetails()
+        {
+            foreach (var kv in details.ToList()) RemoveHost(kv.Key, kv.Value);
+            foreach (DataGridViewRow r in Surface.Rows) if (r.DividerHeight != 0) r.DividerHeight = 0;
+        }
+        void ApplyRowLayout()
+        {
+            if (details.Count == 0) return;
+            for (int i = 0; i < RowCount; i++) { var want = details.TryGetValue(RowKey(i), out var h) ? h.Height0 : 0; if (Surface.Rows[i].DividerHeight != want) Surface.Rows[i].DividerHeight = want; }
+        }
+        void OnRowPostPaint(object sender, DataGridViewRowPostPaintEventArgs e)
+        {
+            if (details.Count == 0 || !details.TryGetValue(RowKey(e.RowIndex), out var host)) return;
+            var r = e.RowBounds;
+            int left = Surface.RowHeadersVisible ? Surface.RowHeadersWidth : 0;
+            var b = new Rectangle(left + 20, r.Bottom - host.Height0, Math.Max(50, Surface.DisplayRectangle.Width - left - 22), host.Height0 - 1);
+            if (host.Bounds != b) host.Bounds = b;
+            if (!host.Visible) host.Visible = true;
+        }
+        #endregion
+
+        #region printing
+        /// <summary>Lays the rows out as a table of bricks (and the detail rows of expanded or, with ExpandAllDetails, all master rows); returns the y below.</summary>
+        internal float CreateBricks(BrickGraphics graph, float x, float y)
+        {
+            var cols = VisibleColumnsOrdered.ToList();
+            if (cols.Count == 0) return y;
+            var widths = cols.Select(c => (float)(SurfaceColumn(c)?.Width ?? c.Width)).ToList();
+            if (OptionsPrint.AutoWidth && widths.Sum() > 0) { float k = Math.Max(200f, 700f - x) / widths.Sum(); widths = widths.Select(w => w * k).ToList(); }
+            var aligns = cols.Select(c => c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Far ? StringAlignment.Far : c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Center ? StringAlignment.Center : StringAlignment.Near).ToList();
+            y = graph.DrawTable(x, y, OptionsPrint.PrintHeader ? cols.Select(c => c.Caption).ToList() : null, widths, new string[0][]);
+            for (int r = 0; r < RowCount; r++)
+            {
+                int row = r;
+                y = graph.DrawTable(x, y, null, widths, new[] { cols.Select(c => GetRowCellDisplayText(row, c)).ToArray() }, null, aligns);
+                if (!OptionsPrint.PrintDetails || !(OptionsPrint.ExpandAllDetails || GetMasterRowExpanded(r)) || !HasDetailLevels) continue;
+                int count = GetRelationCount(r);
+                for (int rel = 0; rel < count; rel++)
+                {
+                    var shown = GetDetailView(r, rel) as GridView;
+                    var list = shown == null ? ChildList(r, rel) : null;
+                    if (shown == null && IsEmptyRelation(r, rel, list)) continue;
+                    var view = shown ?? CreateDetailView(r, rel, list);
+                    y = view.CreateBricks(graph, x + 20, y + 2) + 4;
+                    if (shown == null) view.Dispose();
+                }
+            }
+            return y;
+        }
+        #endregion
+    }
+
+    public class GridColumnReadOnlyCollection : List<GridColumn>
+    {
+        internal GridColumnReadOnlyCollection(IEnumerable<GridColumn> columns) : base(columns) { }
+    }
+}
