@@ -50,6 +50,13 @@ namespace DevExpress.Utils
         public AppearanceOptions Options { get; } = new AppearanceOptions();
         public TextOptions TextOptions { get; } = new TextOptions();
         public Font GetFont() => Font;
+        /// <summary>Draws <paramref name="text"/> in <paramref name="bounds"/> with this font, fore colour and text alignment.</summary>
+        public void DrawString(Drawing.GraphicsCache cache, string text, Rectangle bounds)
+        {
+            var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | (TextOptions.WordWrap == WordWrap.Wrap ? TextFormatFlags.WordBreak : TextFormatFlags.SingleLine)
+                | (TextOptions.HAlignment == HorzAlignment.Far ? TextFormatFlags.Right : TextOptions.HAlignment == HorzAlignment.Center ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            TextRenderer.DrawText(cache.Graphics, text, Font, bounds, ForeColor.IsEmpty ? SystemColors.ControlText : ForeColor, flags);
+        }
         public void Assign(AppearanceObject source)
         {
             BackColor = source.BackColor; BackColor2 = source.BackColor2; ForeColor = source.ForeColor; font = source.font; Image = source.Image;
