@@ -30,6 +30,10 @@ Public Enum DeviceTypes
     DECS2100
     SFC
     CTS
+    ' Used by Device (005): ECM2 family controllers, legacy (ECM/FCIM/BCM) and MxD controllers.
+    ECM2 = 5
+    Legacy = 6
+    MxD = 7
 End Enum
 
 Public Enum ConfigType
@@ -41,6 +45,28 @@ Public Enum ConfigType
     RAMConfiguration
     FlashConfiguration
     ROMConfiguration
+    File = FileConfiguration
+    FileConfig = FileConfiguration
+    FileCfg = FileConfiguration
+    RAM = RAMConfiguration
+    RamConfig = RAMConfiguration
+    RamCfg = RAMConfiguration
+    FLASH = FlashConfiguration
+    FlashConfig = FlashConfiguration
+    FlashCfg = FlashConfiguration
+    ' Names used by Device (005) for its three configurations: File, RAM and Flash. None means
+    ' no configuration filter.
+    Source = FileConfiguration
+    Raw = FileConfiguration
+    Target = FileConfiguration
+    SCL = FileConfiguration
+    NotSet = FileConfiguration
+    SourceUnconfigured = RAMConfiguration
+    PRB1 = RAMConfiguration
+    Logic = RAMConfiguration
+    SourceSelected = FlashConfiguration
+    Communication = FlashConfiguration
+    None = NA
 End Enum
 
 Public Enum LoggerType
@@ -52,6 +78,10 @@ Public Enum LoggerType
     ''' continue from 100.
     ''' </summary>
     SSE = 99
+    DLOG = DataLogger
+    DataLogging = DataLogger
+    ERECORD = EventRecorder
+    EventRecord = EventRecorder
 End Enum
 
 Public Enum DebugLevel
@@ -63,6 +93,17 @@ Public Enum PortType As Short
     Input = 0
     Output
     Parameter
+    PORT_INPUT = Input
+    PORT_OUTPUT = Output
+    PORT_PARAMETER = Parameter
+    Param = Parameter
+    ' Used by Device (005). Any and AllInputs select a block's inputs; OutputEnabled is an input
+    ' that is a parameter.
+    UNDEFINED = -1
+    OutputEnabled = 3
+    AllInputs = 4
+    Any = AllInputs
+    PACKAGED_PARAMETER = Parameter
 End Enum
 
 Public Enum NumberBaseType As Short
@@ -73,6 +114,15 @@ Public Enum NumberBaseType As Short
     [Boolean]
     [EngUnits]
     UndefinedBase
+    UnsignedDecimal = [Decimal]
+    Hex = Hexadecimal
+    Bool = [Boolean]
+    EngineeringUnits = EngUnits
+    EngineeringUnit = EngUnits
+    Engineering_Units = EngUnits
+    ' Used by Device (005).
+    FloatingPoint = [Decimal]
+    Units = EngUnits
 End Enum
 
 ''' <summary>
@@ -99,8 +149,21 @@ Public Enum IODataType As Short
     UInt_32 = [Dword]
 
     [Float] = 6
+    Float32 = [Float]
+    SingleFloat = [Float]
+    Floating = [Float]
+    FloatingPoint = [Float]
+    Int16 = [Short]
+    Int32 = [Long]
+    UInt32 = [Dword]
 
     NoType = 7
+    ' Used by Device (005), which takes the data type from the low nibble of a port's type byte.
+    SignedWord = [Short]
+    UnSignedWord = [Word]
+    Setting = NoType
+    [String] = 8
+    ArrayBool = 9
 End Enum
 
 Public Enum ScalingOption

@@ -330,6 +330,7 @@ Public Class Scheduler
     Public Enum JobPriorityLevels
         Normal = 0
         High
+        AboveNormal = High
     End Enum
 
 

@@ -8,4 +8,5 @@ Public Enum SecurityLevel
     Change
     COE
     Admin
+    Administrator = Admin
 End Enum

@@ -1,0 +1,67 @@
+Imports Basler.BESTCOMSPro.Utilities
+Imports Basler.BESTCOMSPro.Utilities.ArchiveSerialization
+Imports Basler.ConfigSettings
+Imports System.Drawing
+Imports ZedGraph
+
+''' <summary>
+''' What the utilities keep: print settings in the user settings, dates and texts in archive
+''' (settings) files, graph points in text files.
+''' </summary>
+Public Class SettingsAndFilesTests
+
+    <Fact>
+    Public Sub PrintScaleSetThroughPageSetupSurvivesAReload()
+        Dim before As Integer = PageSetupDialog.ScalePercent
+        Try
+            PageSetupDialog.ScalePercent = before Mod 97 + 3
+            UserSettings.Reload()
+            Assert.Equal(before Mod 97 + 3, PageSetupDialog.ScalePercent)
+        Finally
+            PageSetupDialog.ScalePercent = before
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ArchiveReadsBackTheDateAndTextItWrote()
+        Dim written As New DateTime(2020, 2, 29, 13, 45, 10, DateTimeKind.Local)
+        Dim stream As New MemoryStream()
+        Dim store As New Archive(stream, ArchiveOp.store)
+        store.Write(written)
+        store.Write("Ünïcode text")
+        stream.Position = 0
+        Dim load As New Archive(stream, ArchiveOp.load)
+        Dim readDate As Date, readText As String = Nothing
+        load.Read(readDate)
+        load.Read(readText)
+        Assert.Equal(written, readDate)
+        Assert.Equal("Ünïcode text", readText)
+    End Sub
+
+    <Fact>
+    Public Sub ExportedPointsImportIntoTheDefaultCurve()
+        Dim source As New ZedGraphControl(), target As New ZedGraphControl()
+        ZGphUtils.Line.Show(source, New List(Of ZGphPoint) From {New ZGphPoint(0.5, 1.25), New ZGphPoint(1.5, -2.0)}, Color.Black, "curve", "")
+        Dim file As String = Path.GetTempFileName()
+        Try
+            ZGphUtils.ExportPoints(source, file, "0.000", "0.000", "curve")
+            ZGphUtils.ImportPoints(target, file, "", "")
+        Finally
+            IO.File.Delete(file)
+        End Try
+        Dim pts = ZGphUtils.GetPoints(target, ZGphUtils.Line.GetDefaultCurveName(), 0)
+        Assert.Equal({0.5F, 1.5F}, pts.Select(Function(p) p.X))
+        Assert.Equal({1.25F, -2.0F}, pts.Select(Function(p) p.Y))
+    End Sub
+
+    <Fact>
+    Public Sub PortValuesShowInHexAndBinaryOverTheirWidth()
+        Dim value As New NumericValue(&HFFFEUI, IODataType.UInt_16)
+        value.Context.DisplayBase = NumberBaseType.Hexadecimal
+        Assert.Equal("FFFE", value.StringValue(Globalization.CultureInfo.InvariantCulture))
+        value = New NumericValue(5UI, IODataType.Int_32)
+        value.Context.DisplayBase = NumberBaseType.Binary
+        Assert.Equal(New String("0"c, 29) & "101", value.StringValue(Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
+End Class

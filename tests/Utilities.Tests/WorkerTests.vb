@@ -1,0 +1,95 @@
+Imports System.Threading
+Imports Basler.BESTCOMSPro.Utilities
+Imports Basler.BESTCOMSPro.Utilities.Events
+Imports Basler.BESTCOMSPro.Utilities.Worker
+
+''' <summary>
+''' Background work run through AsyncManager: progress and the end are reported as events.
+''' </summary>
+Public Class WorkerTests
+
+    ''' <summary>Counts up to its argument, reporting each step; stops early when asked.</summary>
+    Private Class CountWorker
+        Inherits WorkerBase(Of Integer, Integer, Integer)
+
+        Public Sub New(count As Integer)
+            MyBase.New(count)
+        End Sub
+
+        Protected Overrides Function DoWork(count As Integer) As Integer
+            If count < 0 Then Throw New ArgumentOutOfRangeException(NameOf(count))
+            Dim i As Integer
+            For i = 1 To count
+                If InterruptionRequested Then Return i
+                WorkerProgressSignal(i)
+                Thread.Sleep(1)
+            Next
+            Return count
+        End Function
+    End Class
+
+    Private Shared Function Run(count As Integer, Optional stopAfter As Integer = -1) As Tuple(Of List(Of Integer), WorkerDoneEventArgs(Of Integer))
+        Dim progress As New List(Of Integer)
+        Dim done As WorkerDoneEventArgs(Of Integer) = Nothing
+        Dim finished As New ManualResetEventSlim()
+        Using manager As New AsyncManager(Of Integer, Integer)("counter", New CountWorker(count))
+            AddHandler manager.WorkerProgress, Sub(s, e)
+                                                   progress.Add(e.ProgressData)
+                                                   If e.ProgressData = stopAfter Then manager.StopWorker()
+                                               End Sub
+            AddHandler manager.WorkerDone, Sub(s, e)
+                                               done = e
+                                               finished.Set()
+                                           End Sub
+            manager.StartWorker(True)
+            Assert.True(finished.Wait(10000))
+            Assert.False(manager.IsWorkerBusy)
+        End Using
+        Return Tuple.Create(progress, done)
+    End Function
+
+    <Fact>
+    Public Sub WorkerRunsInTheBackgroundReportingProgressAndResult()
+        Dim r = Run(5)
+        Assert.Equal({1, 2, 3, 4, 5}, r.Item1)
+        Assert.Equal("counter", r.Item2.Identity)
+        Assert.Equal(5, r.Item2.Result)
+        Assert.False(r.Item2.Interrupted)
+        Assert.Null(r.Item2.Exception)
+    End Sub
+
+    <Fact>
+    Public Sub StoppedWorkerEndsEarlyAndSaysSo()
+        Dim r = Run(1000, stopAfter:=3)
+        Assert.True(r.Item2.Interrupted)
+        Assert.True(r.Item2.Result < 1000)
+    End Sub
+
+    <Fact>
+    Public Sub FailureOfTheWorkIsReportedNotThrown()
+        Dim r = Run(-1)
+        Assert.IsType(Of ArgumentOutOfRangeException)(r.Item2.Exception)
+    End Sub
+
+    <Fact>
+    Public Sub PoolStartsTheDependentWorkerWhenTheFirstCompletes()
+        Dim results As New Dictionary(Of String, Integer)
+        Dim allDone As New ManualResetEventSlim()
+        Using pool As New AsyncManagerPool()
+            pool.AddWorker("first", New CountWorker(2))
+            pool.AddWorker("second", New CountWorker(3))
+            pool.AddDependency("first", "second", DependencyType.StartWorker2WhenComplete_Async)
+            AddHandler pool.WorkIsDone, Sub(s, e)
+                                            SyncLock results
+                                                results(e.Identity) = e.Result
+                                            End SyncLock
+                                        End Sub
+            AddHandler pool.AllWorkIsDone, Sub() allDone.Set()
+            pool.StartWork("first")
+            Assert.True(allDone.Wait(10000))
+        End Using
+        Assert.Equal(2, results("first"))
+        Assert.Equal(3, results("second"))
+    End Sub
+
+End Class
