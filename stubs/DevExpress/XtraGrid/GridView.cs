@@ -634,8 +634,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             var args = new RowCellClickEventArgs(new MouseEventArgs(e.Button, e.Clicks, r.X + e.X, r.Y + e.Y, 0), e.RowIndex, c) { CellValue = GetRowCellValue(e.RowIndex, c) };
             V.RowCellClick?.Invoke(this, args);
             if (e.Button != MouseButtons.Left) return;
-            if (dc is DataGridViewCheckBoxColumn) ToggleCheck(e.RowIndex, c);
-            else ShowEditor(e.RowIndex, c);
+            ShowEditor(e.RowIndex, c);
+            if (editor is CheckEdit ce && !editReadOnly) ce.Checked = !ce.Checked;
         }
         void OnColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
         {
@@ -681,18 +681,18 @@ namespace DevExpress.XtraGrid.Views.Grid
             CloseEditor();
             if (c == null || !IsValidRowHandle(row) || !c.OptionsColumn.AllowFocus) return;
             var dc = SurfaceColumn(c);
-            if (dc == null || dc is DataGridViewCheckBoxColumn) return;
+            if (dc == null) return;
             var item = GetCellEdit(row, c);
             bool editable = CanEdit(c);
             if (!editable && !(item is RepositoryItemButtonEdit)) return;
             var cancel = new CancelEventArgs();
             V.ShowingEditor?.Invoke(this, cancel);
             if (cancel.Cancel) return;
-            item = item ?? new RepositoryItemTextEdit();
+            item = item ?? (dc is DataGridViewCheckBoxColumn ? new RepositoryItemCheckEdit() : (RepositoryItem)new RepositoryItemTextEdit());
             var ed = item.CreateEditor();
-            ed.SetProperties(item);
             editStart = GetRowCellValue(row, c);
             ed.EditValue = editStart is DBNull ? null : editStart;
+            ed.SetProperties(item);
             ed.Bounds = Surface.GetCellDisplayRectangle(dc.Index, row, false);
             editor = ed; editRow = row; editColumn = c; editReadOnly = !editable;
             ed.EditValueChanged += (s, e) => { if (editor == ed) V.CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(editRow, editColumn, ed.EditValue)); };
@@ -722,17 +722,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (Equals(old, value) || old == null && value as string == "" || Convert.ToString(old, CultureInfo.CurrentCulture) == Convert.ToString(value, CultureInfo.CurrentCulture) && (old is string || value is string)) return;
             editStart = value;
             SetRowCellValue(editRow, editColumn, value);
-        }
-        void ToggleCheck(int row, GridColumn c)
-        {
-            if (!CanEdit(c)) return;
-            var cancel = new CancelEventArgs();
-            V.ShowingEditor?.Invoke(this, cancel);
-            if (cancel.Cancel) return;
-            var v = GetRowCellValue(row, c);
-            bool value = !(v is bool b ? b : Convert.ToString(v).Equals("true", StringComparison.OrdinalIgnoreCase));
-            V.CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(row, c, value));
-            SetRowCellValue(row, c, value);
         }
         #endregion
 
