@@ -455,6 +455,8 @@ namespace DevExpress.XtraEditors
         int selectedIndex = -1;
         public event EventHandler SelectedIndexChanged;
 
+        int pendingIndex = -2;
+        /// <summary>The chosen item; items may share a value (e.g. all Nothing), so the index is kept apart from EditValue.</summary>
         public int SelectedIndex
         {
             get => selectedIndex;
@@ -462,12 +464,16 @@ namespace DevExpress.XtraEditors
             {
                 if (value < -1 || value >= Properties.Items.Count) value = -1;
                 if (value == selectedIndex) return;
-                if (!SetEditValue(value < 0 ? null : Properties.Items[value].Value, false)) return;
+                object v = value < 0 ? null : Properties.Items[value].Value;
+                if (Equals(v, EditValue)) { selectedIndex = value; ShowSelection(); SelectedIndexChanged?.Invoke(this, EventArgs.Empty); return; }
+                pendingIndex = value;
+                try { SetEditValue(v, false); } finally { pendingIndex = -2; }
             }
         }
         protected override void OnEditValueChanged(EventArgs e)
         {
-            int i = Properties.Items.GetItemIndexByValue(EditValue);
+            var items = Properties.Items;
+            int i = pendingIndex >= 0 && Equals(items[pendingIndex].Value, EditValue) ? pendingIndex : items.GetItemIndexByValue(EditValue);
             bool changed = i != selectedIndex;
             selectedIndex = i;
             ShowSelection();
