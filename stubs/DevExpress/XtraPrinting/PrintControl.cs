@@ -17,6 +17,7 @@ namespace DevExpress.XtraPrinting.Control
             SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
         }
 
+        public Form ParentForm => FindForm();
         public PrintingSystemBase PrintingSystem
         {
             get => ps;
