@@ -81,6 +81,19 @@ namespace DevExpress.XtraBars.Docking
             for (int i = 0; i < panels.Count; i++) if (TabBounds(i, panels.Count).Contains(e.Location)) panels[i].ToggleSlide();
         }
         protected override void OnResize(EventArgs eventargs) { base.OnResize(eventargs); Invalidate(); }
+        bool autoDock;
+        /// <summary>Without a side of its own (none came from the resources) the strip takes the side of its first panel.</summary>
+        protected override void OnLayout(LayoutEventArgs levent)
+        {
+            var first = Panels.FirstOrDefault();
+            if ((Dock == DockStyle.None || autoDock) && first != null && first.Dock != DockingStyle.Fill && first.Dock != DockingStyle.Float)
+            {
+                Dock = first.Dock == DockingStyle.Top ? DockStyle.Top : first.Dock == DockingStyle.Bottom ? DockStyle.Bottom : first.Dock == DockingStyle.Right ? DockStyle.Right : DockStyle.Left;
+                autoDock = true;
+                if (Vertical) Width = 22; else Height = 22;
+            }
+            base.OnLayout(levent);
+        }
     }
 
     /// <summary>A captioned panel docked to a side of the form; Visibility shows, hides or auto-hides it.</summary>
@@ -124,6 +137,7 @@ namespace DevExpress.XtraBars.Docking
                 dock = value;
                 base.Dock = value == DockingStyle.Top ? DockStyle.Top : value == DockingStyle.Bottom ? DockStyle.Bottom : value == DockingStyle.Right ? DockStyle.Right
                     : value == DockingStyle.Fill ? DockStyle.Fill : value == DockingStyle.Float ? DockStyle.None : DockStyle.Left;
+                Home?.PerformLayout();
             }
         }
 
