@@ -317,6 +317,7 @@ namespace DevExpress.XtraBars
                 BarManager.FillMenu(dd.DropDownItems, VisibleLinks(link));
             };
             BarManager.FillMenu(dd.DropDownItems, VisibleLinks(link));
+            dd.Click += (s, e) => OnClick(link);
             yield return Register(dd, link);
         }
     }
