@@ -295,7 +295,8 @@ namespace DevExpress.XtraEditors
             return c;
         }
         protected virtual void OnPopup() { Properties.RaiseBeforePopup(this, EventArgs.Empty); }
-        protected override bool ShowsButton(EditorButton b) => b.Visible && b.Kind != ButtonPredefines.Combo && b.Kind != ButtonPredefines.DropDown;
+        /// <summary>The inner ComboBox draws the drop-down arrow; only custom (Glyph) buttons are added beside it.</summary>
+        protected override bool ShowsButton(EditorButton b) => b.Visible && b.Kind == ButtonPredefines.Glyph;
         public event EventHandler SelectedIndexChanged;
         protected virtual void OnSelectedIndexChanged(EventArgs e) { SelectedIndexChanged?.Invoke(this, e); Properties.RaiseSelectedIndexChanged(this, e); }
 
@@ -356,7 +357,8 @@ namespace DevExpress.XtraEditors
         }
         public event EventHandler BeforePopup;
         protected virtual void OnBeforePopup() { BeforePopup?.Invoke(this, EventArgs.Empty); Properties.RaiseBeforePopup(this, EventArgs.Empty); }
-        protected override bool ShowsButton(EditorButton b) => b.Visible && b.Kind != ButtonPredefines.Combo && b.Kind != ButtonPredefines.DropDown;
+        /// <summary>The inner ComboBox draws the drop-down arrow; only custom (Glyph) buttons are added beside it.</summary>
+        protected override bool ShowsButton(EditorButton b) => b.Visible && b.Kind == ButtonPredefines.Glyph;
         public override string Text { get => Combo?.Text ?? ""; set { } }
         protected override void DisplayValue(object value)
         {
@@ -531,5 +533,36 @@ namespace DevExpress.XtraEditors
         public void Increment(int step) => Position = Math.Min(Bar.Maximum, Math.Max(Bar.Minimum, Position + step));
         protected override void DisplayValue(object value) { int v = value == null ? 0 : Convert.ToInt32(value); Bar.Value = Math.Min(Bar.Maximum, Math.Max(Bar.Minimum, v)); }
         protected override void ApplyProperties() { if (Bar != null) { Bar.Minimum = Properties.Minimum; Bar.Maximum = Math.Max(Properties.Minimum, Properties.Maximum); } }
+    }
+
+    /// <summary>Shows the value as text (the editor of a plain RepositoryItem).</summary>
+    public class DisplayEdit : BaseEdit
+    {
+        protected override Control CreateInner() => new Label { TextAlign = ContentAlignment.MiddleLeft, AutoEllipsis = true };
+        protected override void DisplayValue(object value) => inner.Text = Properties.GetDisplayText(value);
+    }
+
+    /// <summary>A progress bar that runs continuously.</summary>
+    public class MarqueeProgressBarControl : BaseEdit
+    {
+        protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemMarqueeProgressBar();
+        protected override Control CreateInner() => new ProgressBar { Style = ProgressBarStyle.Marquee };
+    }
+
+    /// <summary>A track bar; EditValue is its position (an Integer).</summary>
+    public class ZoomTrackBarControl : BaseEdit
+    {
+        protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemZoomTrackBar();
+        public new RepositoryItemZoomTrackBar Properties => (RepositoryItemZoomTrackBar)base.Properties;
+        TrackBar Bar => inner as TrackBar;
+        protected override Control CreateInner()
+        {
+            var t = new TrackBar { TickStyle = TickStyle.None, AutoSize = false };
+            t.ValueChanged += (s, e) => { if (!updating) SetEditValue(t.Value, true); };
+            return t;
+        }
+        public int Value { get => Bar.Value; set => EditValue = value; }
+        protected override void DisplayValue(object value) { int v = value == null || value == DBNull.Value ? Bar.Minimum : Convert.ToInt32(value); Bar.Value = Math.Min(Bar.Maximum, Math.Max(Bar.Minimum, v)); }
+        protected override void ApplyProperties() { if (Bar != null) { Bar.Maximum = Math.Max(Properties.Minimum, Properties.Maximum); Bar.Minimum = Properties.Minimum; } }
     }
 }

@@ -52,7 +52,7 @@ namespace DevExpress.XtraEditors.Repository
         public virtual string GetDisplayText(object value) => value == null || value == DBNull.Value ? NullText : DisplayFormat.GetDisplayText(value);
 
         /// <summary>A new editor control that edits with these settings (used by grids and bar items for in-place editing).</summary>
-        public virtual BaseEdit CreateEditor() => new TextEdit();
+        public virtual BaseEdit CreateEditor() => new DisplayEdit();
 
 
         public void BeginInit() { }
@@ -218,6 +218,7 @@ namespace DevExpress.XtraEditors.Repository
     {
         public ProgressAnimationMode ProgressAnimationMode { get; set; }
         public bool ShowTitle { get; set; }
+        public override BaseEdit CreateEditor() => new MarqueeProgressBarControl();
     }
 
     public class RepositoryItemZoomTrackBar : RepositoryItem
@@ -226,5 +227,7 @@ namespace DevExpress.XtraEditors.Repository
         public int Maximum { get; set; } = 10;
         public int Middle { get; set; } = 5;
         public ScrollThumbStyle ScrollThumbStyle { get; set; }
+        public int Minimum { get; set; }
+        public override BaseEdit CreateEditor() => new ZoomTrackBarControl();
     }
 }
