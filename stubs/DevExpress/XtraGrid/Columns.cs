@@ -60,25 +60,26 @@ namespace DevExpress.XtraGrid.Columns
         public string Caption { get => caption ?? FieldName; set => caption = value; }
         public string ToolTip { get; set; }
         public object Tag { get; set; }
-        public ColumnView View { get; internal set; }
-        public int AbsoluteIndex => View?.Columns.IndexOf(this) ?? -1;
+        internal ColumnView Owner;
+        public GridView View => Owner as GridView;
+        public int AbsoluteIndex => Owner?.Columns.IndexOf(this) ?? -1;
         public int ColumnHandle => AbsoluteIndex;
         public bool Visible
         {
             get => visible;
-            set { if (visible == value) return; visible = value; visibleIndex = value ? (View?.Columns.Count(c => c.Visible && c != this) ?? 0) : -1; View?.OnColumnsChanged(); }
+            set { if (visible == value) return; visible = value; visibleIndex = value ? (Owner?.Columns.Count(c => c.Visible && c != this) ?? 0) : -1; Owner?.OnColumnsChanged(); }
         }
         public int VisibleIndex
         {
             get => visibleIndex;
-            set { visibleIndex = value; visible = value >= 0; View?.OnColumnsChanged(); }
+            set { visibleIndex = value; visible = value >= 0; Owner?.OnColumnsChanged(); }
         }
-        public int Width { get => width; set { width = value; View?.OnColumnsChanged(); } }
+        public int Width { get => width; set { width = value; Owner?.OnColumnsChanged(); } }
         public int MinWidth { get; set; } = 20;
         public RepositoryItem ColumnEdit { get; set; }
         public ShowButtonModeEnum ShowButtonMode { get; set; }
         public ColumnSortMode SortMode { get; set; }
-        public ColumnSortOrder SortOrder { get => sortOrder; set { sortOrder = value; View?.OnSortChanged(); } }
+        public ColumnSortOrder SortOrder { get => sortOrder; set { sortOrder = value; Owner?.OnSortChanged(); } }
         public int SortIndex { get; set; } = -1;
         public int GroupIndex { get; set; } = -1;
         public string UnboundExpression { get; set; } = "";
@@ -87,7 +88,7 @@ namespace DevExpress.XtraGrid.Columns
         public OptionsColumn OptionsColumn { get; } = new OptionsColumn();
         public AppearanceObject AppearanceCell { get; } = new AppearanceObject();
         public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
-        public void BestFit() => View?.BestFitColumn(this);
+        public void BestFit() => Owner?.BestFitColumn(this);
         internal void WidthNoLayout(int value) => width = value;
         internal void SortOrderNoLayout(ColumnSortOrder value) => sortOrder = value;
         public override string ToString() => Caption;
@@ -111,8 +112,8 @@ namespace DevExpress.XtraGrid.Columns
         public GridColumn this[string fieldName] => this.FirstOrDefault(c => string.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase));
         public GridColumn ColumnByFieldName(string fieldName) => this[fieldName];
         public GridColumn ColumnByName(string name) => this.FirstOrDefault(c => c.Name == name);
-        public new void Add(GridColumn column) { column.View = view; base.Add(column); view?.OnColumnsChanged(); }
-        public void AddRange(GridColumn[] columns) { foreach (var c in columns) { c.View = view; base.Add(c); } view?.OnColumnsChanged(); }
+        public new void Add(GridColumn column) { column.Owner = view; base.Add(column); view?.OnColumnsChanged(); }
+        public void AddRange(GridColumn[] columns) { foreach (var c in columns) { c.Owner = view; base.Add(c); } view?.OnColumnsChanged(); }
         public GridColumn AddField(string fieldName) { var c = new GridColumn { FieldName = fieldName, Name = "col" + fieldName }; Add(c); return c; }
         public GridColumn AddVisible(string fieldName) { var c = AddField(fieldName); c.Visible = true; return c; }
         public new void Clear() { base.Clear(); view?.OnColumnsChanged(); }

@@ -802,7 +802,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             var v = CreateInstance();
             v.Pattern = Pattern ?? this;
-            foreach (var c in Columns) { var n = c is Views.BandedGrid.BandedGridColumn ? new Views.BandedGrid.BandedGridColumn() : new GridColumn(); c.CopyTo(n); n.View = v; v.Columns.AddNoLayout(n); }
+            foreach (var c in Columns) { var n = c is Views.BandedGrid.BandedGridColumn ? new Views.BandedGrid.BandedGridColumn() : new GridColumn(); c.CopyTo(n); n.Owner = v; v.Columns.AddNoLayout(n); }
             foreach (var o in new object[][] { new object[] { OptionsView, v.OptionsView }, new object[] { OptionsBehavior, v.OptionsBehavior }, new object[] { OptionsCustomization, v.OptionsCustomization },
                 new object[] { OptionsSelection, v.OptionsSelection }, new object[] { OptionsMenu, v.OptionsMenu }, new object[] { OptionsPrint, v.OptionsPrint } })
                 foreach (var p in o[0].GetType().GetProperties().Where(p => p.CanWrite)) p.SetValue(o[1], p.GetValue(o[0]));
