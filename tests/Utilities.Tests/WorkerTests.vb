@@ -32,6 +32,8 @@ Public Class WorkerTests
         Dim progress As New List(Of Integer)
         Dim done As WorkerDoneEventArgs(Of Integer) = Nothing
         Dim finished As New ManualResetEventSlim()
+        ' Without a UI synchronization context the events are raised on the worker's thread, in order.
+        SynchronizationContext.SetSynchronizationContext(Nothing)
         Using manager As New AsyncManager(Of Integer, Integer)("counter", New CountWorker(count))
             AddHandler manager.WorkerProgress, Sub(s, e)
                                                    progress.Add(e.ProgressData)
@@ -75,6 +77,7 @@ Public Class WorkerTests
     Public Sub PoolStartsTheDependentWorkerWhenTheFirstCompletes()
         Dim results As New Dictionary(Of String, Integer)
         Dim allDone As New ManualResetEventSlim()
+        SynchronizationContext.SetSynchronizationContext(Nothing)
         Using pool As New AsyncManagerPool()
             pool.AddWorker("first", New CountWorker(2))
             pool.AddWorker("second", New CountWorker(3))
