@@ -204,6 +204,9 @@ Public Enum ZGphOptionsEnum
     ShowDataPoints
     ConnectingLineType
     ShowDataPointsOnMouseOver
+    LineShowSymbols = ShowDataPoints
+    LineType = ConnectingLineType
+    LineMouseOverShowData = ShowDataPointsOnMouseOver
 End Enum
 
 #End Region
