@@ -195,6 +195,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public GridView()
         {
             var s = Surface;
+            s.BindingContext = new BindingContext();
             s.CellFormatting += OnCellFormatting;
             s.CellPainting += OnCellPainting;
             s.CellMouseClick += OnCellMouseClick;
@@ -292,7 +293,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var s = Surface;
             s.Columns.Clear();
             if (HasDetailLevels)
-                s.Columns.Add(new DataGridViewTextBoxColumn { Name = ExpanderName, Width = 20, Resizable = DataGridViewTriState.False, SortMode = DataGridViewColumnSortMode.NotSortable, ReadOnly = true, AutoSizeMode = DataGridViewAutoSizeColumnMode.None });
+                s.Columns.Add(new DataGridViewTextBoxColumn { Name = ExpanderName, HeaderText = " ", Width = 20, Resizable = DataGridViewTriState.False, SortMode = DataGridViewColumnSortMode.NotSortable, ReadOnly = true, AutoSizeMode = DataGridViewAutoSizeColumnMode.None });
             foreach (var c in VisibleColumnsOrdered)
             {
                 var p = props?.Find(c.FieldName, true);
@@ -330,7 +331,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         internal virtual int BandHeight(int headerHeight) => 0;
         public void PopulateColumns() { Columns.Clear(); SetDataSource(source, member); }
 
-        public int RowCount => list == null ? 0 : Surface.Rows.Count;
+        public int RowCount => list?.Count ?? 0;
         public int DataRowCount => RowCount;
         public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < RowCount;
         public int GetVisibleRowHandle(int rowVisibleIndex) => IsValidRowHandle(rowVisibleIndex) ? rowVisibleIndex : GridControl.InvalidRowHandle;
@@ -349,7 +350,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         }
         public int GetDataSourceRowIndex(int rowHandle) => dataView != null && GetRow(rowHandle) is DataRowView drv ? dataView.Table.Rows.IndexOf(drv.Row) : rowHandle;
         public int GetDataRowHandleByGroupRowHandle(int groupRowHandle) => groupRowHandle;
-        public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? Surface.Rows[rowHandle].DataBoundItem : null;
+        public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? list[rowHandle] : null;
         public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
         public object GetFocusedRow() => GetRow(FocusedRowHandle);
         public DataRow GetFocusedDataRow() => GetDataRow(FocusedRowHandle);
@@ -574,7 +575,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (!args.Handled)
             {
                 if (e.FormattedValue is bool) e.Paint(e.ClipBounds, DataGridViewPaintParts.ContentForeground);
-                else DrawText(e.Graphics, args.DisplayText, app, e.CellBounds);
+                else DrawText(e.Graphics, args.DisplayText, app, new Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width, e.CellBounds.Height - e.CellStyle.Padding.Bottom));
             }
             e.Paint(e.ClipBounds, DataGridViewPaintParts.Border | DataGridViewPaintParts.Focus);
             e.Handled = true;
@@ -835,7 +836,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 V.MasterRowCollapsing?.Invoke(this, c);
                 if (!c.Allow) return;
                 RemoveHost(key, old);
-                Surface.Rows[rowHandle].DividerHeight = 0;
+                SetDetailSpace(rowHandle, 0);
                 V.MasterRowCollapsed?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, c.RelationIndex));
                 return;
             }
@@ -871,7 +872,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             int first = relationIndex >= 0 && shown.Contains(relationIndex) ? relationIndex : shown[0];
             AddDetail(host, rowHandle, first, lists[first]);
             if (host.Tabs != null) host.Tabs.SelectedIndex = shown.IndexOf(first);
-            Surface.Rows[rowHandle].DividerHeight = host.Height0;
+            SetDetailSpace(rowHandle, host.Height0);
             Surface.InvalidateCell(0, rowHandle);
             V.MasterRowExpanded?.Invoke(this, new CustomMasterRowEventArgs(rowHandle, first));
         }
@@ -884,7 +885,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (page != null) page.Controls.Add(view.Surface); else if (host.Tabs == null) host.Controls.Add(view.Surface);
             int rows = Math.Min(12, Math.Max(2, view.RowCount));
             host.Height0 = Math.Max(host.Height0 == 180 ? 0 : host.Height0, view.Surface.ColumnHeadersHeight + rows * view.Surface.RowTemplate.Height + (host.Tabs != null ? 30 : 6) + 18);
-            if (IsValidRowHandle(rowHandle)) Surface.Rows[rowHandle].DividerHeight = host.Height0;
+            SetDetailSpace(rowHandle, host.Height0);
         }
         int RowHandleOf(DetailHost host) { foreach (var kv in details) if (kv.Value == host) for (int i = 0; i < RowCount; i++) if (Equals(RowKey(i), kv.Key)) return i; return -1; }
         void RemoveHost(object key, DetailHost host)
@@ -897,12 +898,22 @@ namespace DevExpress.XtraGrid.Views.Grid
         public void CollapseAllDetails()
         {
             foreach (var kv in details.ToList()) RemoveHost(kv.Key, kv.Value);
-            foreach (DataGridViewRow r in Surface.Rows) if (r.DividerHeight != 0) r.DividerHeight = 0;
+            for (int i = 0; i < Surface.Rows.Count; i++) SetDetailSpace(i, 0);
         }
         void ApplyRowLayout()
         {
             if (details.Count == 0) return;
-            for (int i = 0; i < RowCount; i++) { var want = details.TryGetValue(RowKey(i), out var h) ? h.Height0 : 0; if (Surface.Rows[i].DividerHeight != want) Surface.Rows[i].DividerHeight = want; }
+            for (int i = 0; i < Surface.Rows.Count; i++) SetDetailSpace(i, details.TryGetValue(RowKey(i), out var h) ? h.Height0 : 0);
+        }
+        /// <summary>Makes a row taller by the detail's height, its cells' text kept in the top part (the detail panel covers the rest).</summary>
+        void SetDetailSpace(int rowIndex, int height)
+        {
+            if (rowIndex < 0 || rowIndex >= Surface.Rows.Count) return;
+            var row = Surface.Rows[rowIndex];
+            int want = Surface.RowTemplate.Height + height;
+            if (row.Height == want && row.DefaultCellStyle.Padding.Bottom == height) return;
+            row.DefaultCellStyle = new DataGridViewCellStyle(row.DefaultCellStyle) { Padding = new Padding(0, 0, 0, height) };
+            row.Height = want;
         }
         void OnRowPostPaint(object sender, DataGridViewRowPostPaintEventArgs e)
         {
@@ -922,7 +933,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var cols = VisibleColumnsOrdered.ToList();
             if (cols.Count == 0) return y;
             var widths = cols.Select(c => (float)(SurfaceColumn(c)?.Width ?? c.Width)).ToList();
-            if (OptionsPrint.AutoWidth && widths.Sum() > 0) { float k = Math.Max(200f, 700f - x) / widths.Sum(); widths = widths.Select(w => w * k).ToList(); }
+            if (OptionsPrint.AutoWidth && widths.Sum() > 0) { float k = Math.Max(200f, graph.PageWidth - x) / widths.Sum(); widths = widths.Select(w => w * k).ToList(); }
             var aligns = cols.Select(c => c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Far ? StringAlignment.Far : c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Center ? StringAlignment.Center : StringAlignment.Near).ToList();
             y = graph.DrawTable(x, y, OptionsPrint.PrintHeader ? cols.Select(c => c.Caption).ToList() : null, widths, new string[0][]);
             for (int r = 0; r < RowCount; r++)

@@ -612,7 +612,7 @@ namespace DevExpress.XtraTreeList
         {
             var cols = Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
             if (cols.Count == 0) return;
-            float total = cols.Sum(c => (float)c.Width), k = total > 0 ? 700f / total : 1;
+            float total = cols.Sum(c => (float)c.Width), k = total > 0 ? graph.PageWidth / total : 1;
             var nodes = OptionsPrint.PrintAllNodes ? All(Nodes).ToList() : shown.ToList();
             graph.DrawTable(0, 0, cols.Select(c => c.Caption).ToList(), cols.Select(c => c.Width * k).ToList(),
                 nodes.Select(n => cols.Select((c, i) => (i == 0 && OptionsPrint.PrintTree ? new string(' ', n.Level * 4) : "") + n.GetDisplayText(c)).ToArray()));
