@@ -52,7 +52,7 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
             info.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center;
             return info;
         }
-        internal HeaderObjectInfoArgs BandHeaderInfo(GridBand band) => BandHeaderInfo(band, BandRect(band), null);
+        internal HeaderObjectInfoArgs BandHeaderInfo(GridBand band) { var r = BandRect(band); r.Location = ToGrid(r.Location); return BandHeaderInfo(band, r, null); }
 
         internal override void PaintBandSlice(Graphics g, GridColumn c, Rectangle clip)
         {
@@ -76,7 +76,7 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
             var basic = ((GridHitInfo)hi).HitTest;
             hi.HitTest = basic == GridHitTest.RowCell ? BandedGridHitTest.RowCell : basic == GridHitTest.Row ? BandedGridHitTest.Row : basic == GridHitTest.RowIndicator ? BandedGridHitTest.RowIndicator
                 : basic == GridHitTest.Column ? BandedGridHitTest.Column : BandedGridHitTest.None;
-            if (hi.HitTest == BandedGridHitTest.Column && hi.Column != null && pt.Y < BandHeight(Surface.ColumnHeadersHeight / 2))
+            if (hi.HitTest == BandedGridHitTest.Column && hi.Column != null && FromGrid(pt).Y < BandHeight(Surface.ColumnHeadersHeight / 2))
             {
                 hi.Band = hi.Column.OwnerBand; hi.Column = null;
                 hi.HitTest = hi.Band == null ? BandedGridHitTest.None : BandedGridHitTest.Band;

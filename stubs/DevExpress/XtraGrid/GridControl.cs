@@ -31,6 +31,7 @@ namespace DevExpress.XtraGrid
         public GridControl()
         {
             ViewCollection = new ViewRepositoryCollection(this);
+            LookAndFeel = new DevExpress.LookAndFeel.UserLookAndFeel(this);
             Size = new Size(400, 200);
         }
 
@@ -40,8 +41,9 @@ namespace DevExpress.XtraGrid
         public GridLevelTree LevelTree { get; } = new GridLevelTree();
         public RepositoryItemCollection RepositoryItems { get; } = new RepositoryItemCollection();
         public object MenuManager { get; set; }
-        public DevExpress.Utils.ToolTipController ToolTipController { get; set; }
-        public object LookAndFeel { get; } = new object();
+        DevExpress.Utils.ToolTipController toolTips;
+        public DevExpress.Utils.ToolTipController ToolTipController { get => toolTips; set { toolTips = value; value?.Watch(this); } }
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; }
         public bool UseEmbeddedNavigator { get; set; }
         public string DataMember { get; set; } = "";
         public event ViewOperationEventHandler ViewRegistered;

@@ -56,8 +56,13 @@ namespace DevExpress.XtraGrid.Views.Base
         public void Invalidate() => Surface.Invalidate();
         public virtual void LayoutChanged() => Surface.Invalidate();
         public virtual void RefreshData() => Surface.Refresh();
+        /// <summary>Points of views are in the grid control's coordinates (as for the main view, whose surface fills it).</summary>
+        internal Point ToGrid(Point p) => GridControl == null || !IsDetailView || !Surface.IsHandleCreated ? p : GridControl.PointToClient(Surface.PointToScreen(p));
+        internal Point FromGrid(Point p) => GridControl == null || !IsDetailView || !Surface.IsHandleCreated ? p : Surface.PointToClient(GridControl.PointToScreen(p));
         internal void RaiseMouse(int kind, MouseEventArgs e)
         {
+            var g = ToGrid(e.Location);
+            e = new MouseEventArgs(e.Button, e.Clicks, g.X, g.Y, e.Delta);
             switch (kind)
             {
                 case 0: MouseDown?.Invoke(this, e); break;
@@ -66,7 +71,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 case 3: Click?.Invoke(this, e); break;
                 case 4: DoubleClick?.Invoke(this, e); break;
             }
-            if (!IsDetailView && kind < 3) GridControl?.RaiseMouse(e, kind == 2 ? 3 : kind);
+            if (kind < 3) GridControl?.RaiseMouse(e, kind == 2 ? 3 : kind);
         }
         protected override void Dispose(bool disposing)
         {
@@ -204,7 +209,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             s.MouseDown += (o, e) => RaiseMouse(0, e);
             s.MouseUp += (o, e) => RaiseMouse(1, e);
             s.MouseMove += (o, e) => RaiseMouse(2, e);
-            s.MouseClick += (o, e) => { RaiseMouse(3, e); if (!IsDetailView) GridControl?.RaiseMouse(e, 2); };
+            s.MouseClick += (o, e) => { RaiseMouse(3, e); var g = ToGrid(e.Location); GridControl?.RaiseMouse(new MouseEventArgs(e.Button, e.Clicks, g.X, g.Y, e.Delta), 2); };
             s.MouseDoubleClick += (o, e) => RaiseMouse(4, e);
             s.Enter += (o, e) => { if (GridControl != null) GridControl.FocusedView = this; };
             s.ColumnDisplayIndexChanged += (o, e) => V.ColumnPositionChanged?.Invoke(this, EventArgs.Empty);
@@ -610,6 +615,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             var dc = SurfaceColumn(c);
             var r = dc == null ? Rectangle.Empty : Surface.GetCellDisplayRectangle(dc.Index, -1, false);
+            r.Location = ToGrid(r.Location);
             int band = BandHeight(r.Height / 2);
             return ColumnHeaderInfo(c, new Rectangle(r.X, r.Y + band, r.Width, r.Height - band), null);
         }
@@ -632,7 +638,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (dc.Name == ExpanderName) { if (e.Button == MouseButtons.Left) SetMasterRowExpanded(e.RowIndex, !GetMasterRowExpanded(e.RowIndex)); return; }
             if (!(dc.Tag is GridColumn c)) return;
             var r = Surface.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
-            var args = new RowCellClickEventArgs(new MouseEventArgs(e.Button, e.Clicks, r.X + e.X, r.Y + e.Y, 0), e.RowIndex, c) { CellValue = GetRowCellValue(e.RowIndex, c) };
+            var at = ToGrid(new Point(r.X + e.X, r.Y + e.Y));
+            var args = new RowCellClickEventArgs(new MouseEventArgs(e.Button, e.Clicks, at.X, at.Y, 0), e.RowIndex, c) { CellValue = GetRowCellValue(e.RowIndex, c) };
             V.RowCellClick?.Invoke(this, args);
             if (e.Button != MouseButtons.Left) return;
             ShowEditor(e.RowIndex, c);
@@ -659,14 +666,15 @@ namespace DevExpress.XtraGrid.Views.Grid
         internal T HitInfo<T>(Point pt, T hi) where T : GridHitInfo
         {
             hi.HitPoint = pt; hi.View = this;
-            var h = Surface.HitTest(pt.X, pt.Y);
+            var sp = FromGrid(pt);
+            var h = Surface.HitTest(sp.X, sp.Y);
             var col = h.ColumnIndex >= 0 ? Surface.Columns[h.ColumnIndex].Tag as GridColumn : null;
             switch (h.Type)
             {
                 case DataGridViewHitTestType.Cell: hi.RowHandle = h.RowIndex; hi.Column = col; hi.HitTest = col == null ? GridHitTest.Row : GridHitTest.RowCell; break;
                 case DataGridViewHitTestType.RowHeader: hi.RowHandle = h.RowIndex; hi.HitTest = GridHitTest.RowIndicator; break;
                 case DataGridViewHitTestType.ColumnHeader: hi.Column = col; hi.HitTest = GridHitTest.Column; break;
-                default: hi.HitTest = RowCount > 0 && pt.Y > 0 ? GridHitTest.EmptyRow : GridHitTest.None; break;
+                default: hi.HitTest = RowCount > 0 && sp.Y > 0 ? GridHitTest.EmptyRow : GridHitTest.None; break;
             }
             return hi;
         }
