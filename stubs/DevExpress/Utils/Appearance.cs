@@ -118,6 +118,7 @@ namespace DevExpress.Utils
     {
         readonly ToolTip tip = new ToolTip();
         readonly HashSet<Control> watched = new HashSet<Control>();
+        Control lastTarget;
         public ToolTipController() { }
         public ToolTipController(IContainer container) { container?.Add(this); }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
@@ -137,7 +138,12 @@ namespace DevExpress.Utils
                 var args = new ToolTipControllerGetActiveObjectInfoEventArgs(control, e.Location);
                 GetActiveObjectInfo(this, args);
                 string text = args.Info?.Text;
-                if (text != tip.GetToolTip(control)) tip.SetToolTip(control, text);
+                // The tip goes on the control actually under the mouse (a child may cover the watched control).
+                Control target = control; var p = e.Location;
+                for (var child = target.GetChildAtPoint(p); child != null; child = target.GetChildAtPoint(p)) { p = child.PointToClient(target.PointToScreen(p)); target = child; }
+                if (lastTarget != null && lastTarget != target) tip.SetToolTip(lastTarget, null);
+                lastTarget = target;
+                if (text != tip.GetToolTip(target)) tip.SetToolTip(target, text);
             };
         }
         protected override void Dispose(bool disposing) { if (disposing) tip.Dispose(); base.Dispose(disposing); }
