@@ -50,8 +50,9 @@ namespace DevExpress.XtraGrid.Views.Base
         public virtual void EndUpdate() { }
         public void BeginDataUpdate() => BeginUpdate();
         public void EndDataUpdate() => EndUpdate();
-        public void BeginInit() { }
-        public virtual void EndInit() { }
+        internal int Initializing;
+        public void BeginInit() => Initializing++;
+        public virtual void EndInit() { if (Initializing > 0) Initializing--; }
         public bool Focus() => Surface.Focus();
         public void Invalidate() => Surface.Invalidate();
         public virtual void LayoutChanged() => Surface.Invalidate();
@@ -189,7 +190,7 @@ namespace DevExpress.XtraGrid.Views.Grid
     public class GridView : ColumnView
     {
         const string ExpanderName = "\u0001expand";
-        object source; string member; IList list; DataView dataView; string baseFilter = "", filter = "";
+        object source; string member; IList list, baseList; DataView dataView; string baseFilter = "", filter = "";
         PropertyDescriptorCollection props;
         bool filterEnabled = true, columnsDirty;
         int updates;
@@ -264,16 +265,17 @@ namespace DevExpress.XtraGrid.Views.Grid
             this.source = source; this.member = member;
             CloseEditor(); CollapseAllDetails();
             IList l = null;
-            if (source != null) try { l = ListBindingHelper.GetList(source, member ?? "") as IList; } catch (ArgumentException) { }
+            var src = source is DataSet ds && string.IsNullOrEmpty(member) && ds.Tables.Count > 0 ? ds.Tables[0] : source;
+            if (src != null) try { l = ListBindingHelper.GetList(src, member ?? "") as IList; } catch (ArgumentException) { }
             dataView = null; baseFilter = "";
             if (l is DataView dv)
             {
                 if (dv.GetType() == typeof(DataView)) { dataView = new DataView(dv.Table, dv.RowFilter, dv.Sort, dv.RowStateFilter); baseFilter = dv.RowFilter ?? ""; }
                 else dataView = dv;
             }
-            list = (IList)dataView ?? l;
+            list = baseList = (IList)dataView ?? l;
             props = list == null ? null : ListBindingHelper.GetListItemProperties(list);
-            if (Columns.Count == 0 && props != null) foreach (PropertyDescriptor p in props) if (!typeof(IList).IsAssignableFrom(p.PropertyType)) Columns.AddVisible(p.Name);
+            if (Initializing == 0) PopulateIfEmpty();
             ApplyFilter(false); ApplySort();
             BuildColumns();
             Surface.DataSource = list;
@@ -288,7 +290,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         internal override void OnColumnsChanged()
         {
             if (list == null) return;
-            if (updates > 0) { columnsDirty = true; return; }
+            if (updates > 0 || Initializing > 0) { columnsDirty = true; return; }
             BuildColumns();
         }
 
@@ -307,7 +309,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 dc.Tag = c; dc.Name = c.Name; dc.HeaderText = c.OptionsColumn.ShowCaption ? c.Caption : "";
                 dc.DataPropertyName = p != null && string.IsNullOrEmpty(c.UnboundExpression) ? p.Name : "";
                 dc.MinimumWidth = Math.Max(2, c.MinWidth); dc.Width = Math.Max(dc.MinimumWidth, c.Width); dc.FillWeight = Math.Max(1, c.Width);
-                dc.SortMode = c.OptionsColumn.AllowSort && OptionsCustomization.AllowSort && dc.DataPropertyName != "" && dataView != null ? DataGridViewColumnSortMode.Automatic : DataGridViewColumnSortMode.NotSortable;
+                dc.SortMode = c.OptionsColumn.AllowSort && OptionsCustomization.AllowSort ? DataGridViewColumnSortMode.Programmatic : DataGridViewColumnSortMode.NotSortable;
                 if (c.OptionsColumn.FixedWidth || !c.OptionsColumn.AllowSize) dc.Resizable = DataGridViewTriState.False;
                 dc.ToolTipText = c.ToolTip ?? "";
                 s.Columns.Add(dc);
@@ -451,15 +453,70 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (rebuildDetails) CollapseAllDetails();
             try { dataView.RowFilter = all; }
             catch (Exception ex) when (ex is EvaluateException || ex is SyntaxErrorException || ex is InvalidCastException) { dataView.RowFilter = baseFilter; }
+            if (list is RowList) ApplySort();
         }
         internal override void OnSortChanged() => ApplySort();
+
+        /// <summary>Rows in an order of their own (custom or unbound sorting, lists that can't sort), with the columns of the source.</summary>
+        class RowList : List<object>, ITypedList
+        {
+            readonly PropertyDescriptorCollection props;
+            public RowList(PropertyDescriptorCollection props, IEnumerable<object> rows) : base(rows) { this.props = props; }
+            public PropertyDescriptorCollection GetItemProperties(PropertyDescriptor[] accessors) => props;
+            public string GetListName(PropertyDescriptor[] accessors) => "";
+        }
+
+        /// <summary>Sorts by the columns' SortOrder (SortIndex first): a table by its view's Sort, else (or with custom sorting) into a list of its own.</summary>
         void ApplySort()
         {
-            if (dataView == null) return;
-            var table = dataView.Table;
-            var cols = Columns.Where(c => c.SortOrder != ColumnSortOrder.None && table.Columns.Contains(c.FieldName)).OrderBy(c => c.SortIndex < 0 ? int.MaxValue : c.SortIndex);
-            string sort = string.Join(", ", cols.Select(c => "[" + c.FieldName + "]" + (c.SortOrder == ColumnSortOrder.Descending ? " DESC" : "")));
-            if (sort != (dataView.Sort ?? "")) { CollapseAllDetails(); dataView.Sort = sort; }
+            if (baseList == null) return;
+            var cols = Columns.Where(c => c.SortOrder != ColumnSortOrder.None && (props?.Find(c.FieldName, true) != null || c.UnboundExpression != "")).OrderBy(c => c.SortIndex < 0 ? int.MaxValue : c.SortIndex).ToList();
+            bool own = cols.Count > 0 && (dataView == null || cols.Any(c => c.UnboundExpression != "" || c.SortMode == ColumnSortMode.Custom && V.CustomColumnSort != null));
+            IList next = baseList;
+            if (dataView != null)
+            {
+                string sort = own ? "" : string.Join(", ", cols.Select(c => "[" + c.FieldName + "]" + (c.SortOrder == ColumnSortOrder.Descending ? " DESC" : "")));
+                if (sort != (dataView.Sort ?? "")) { CollapseAllDetails(); dataView.Sort = sort; }
+            }
+            if (own)
+            {
+                Func<object, GridColumn, object> value = (row, c) => c.UnboundExpression != "" ? Evaluate(c.UnboundExpression, row) : FieldValue(row, c.FieldName);
+                Comparison<object> compare = (a, b) =>
+                {
+                    foreach (var c in cols)
+                    {
+                        object v1 = value(a, c), v2 = value(b, c);
+                        int r;
+                        var e = new Views.Base.CustomColumnSortEventArgs(c, v1, v2, a, b);
+                        if (c.SortMode == ColumnSortMode.Custom) V.CustomColumnSort?.Invoke(this, e);
+                        r = e.Handled ? e.Result : CompareValues(v1, v2);
+                        if (r != 0) return c.SortOrder == ColumnSortOrder.Descending ? -r : r;
+                    }
+                    return 0;
+                };
+                next = new RowList(props, baseList.Cast<object>().OrderBy(x => x, Comparer<object>.Create(compare)));
+            }
+            if (ReferenceEquals(next, list)) return;
+            CloseEditor(); CollapseAllDetails();
+            list = next;
+            if (Surface.DataSource != null) Surface.DataSource = list;
+        }
+        static int CompareValues(object a, object b)
+        {
+            bool na = a == null || a is DBNull, nb = b == null || b is DBNull;
+            if (na || nb) return na == nb ? 0 : na ? -1 : 1;
+            if (a.GetType() == b.GetType() && a is IComparable ca) return ca.CompareTo(b);
+            return string.Compare(Convert.ToString(a, CultureInfo.CurrentCulture), Convert.ToString(b, CultureInfo.CurrentCulture), StringComparison.CurrentCulture);
+        }
+        void SortByHeader(GridColumn c)
+        {
+            if (!c.OptionsColumn.AllowSort || !OptionsCustomization.AllowSort) return;
+            var order = c.SortOrder == ColumnSortOrder.Ascending ? ColumnSortOrder.Descending : ColumnSortOrder.Ascending;
+            if ((Control.ModifierKeys & Keys.Control) == 0) foreach (var o in Columns) { o.SortOrderNoLayout(ColumnSortOrder.None); o.SortIndex = -1; }
+            c.SortOrderNoLayout(order);
+            if (c.SortIndex < 0) c.SortIndex = Columns.Count(o => o.SortIndex >= 0);
+            ApplySort();
+            Surface.Invalidate();
         }
         public void ClearSorting() { foreach (var c in Columns) c.SortOrderNoLayout(ColumnSortOrder.None); ApplySort(); }
         #endregion
@@ -512,7 +569,19 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             if (updates > 0 && --updates == 0) { if (columnsDirty) BuildColumns(); Surface.ResumeLayout(); Surface.Invalidate(); }
         }
-        public override void EndInit() { if (list != null) BuildColumns(); }
+        public override void EndInit()
+        {
+            base.EndInit();
+            if (Initializing > 0 || list == null) return;
+            PopulateIfEmpty();
+            BuildColumns();
+            if (Surface.DataSource != list) Surface.DataSource = list;
+        }
+        /// <summary>A view given data without columns shows every field of the rows.</summary>
+        void PopulateIfEmpty()
+        {
+            if (Columns.Count == 0 && props != null) foreach (PropertyDescriptor p in props) if (!typeof(IList).IsAssignableFrom(p.PropertyType)) Columns.AddVisible(p.Name);
+        }
         public override void RefreshData()
         {
             CloseEditor();
@@ -601,7 +670,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             info.Appearance.TextOptions.WordWrap = c.AppearanceHeader.TextOptions.WordWrap != WordWrap.Default ? c.AppearanceHeader.TextOptions.WordWrap : Appearance.HeaderPanel.TextOptions.WordWrap;
             info.Appearance.TextOptions.HAlignment = c.AppearanceHeader.TextOptions.HAlignment;
             var dc = SurfaceColumn(c);
-            var order = dc != null && Surface.SortedColumn == dc ? (Surface.SortOrder == SortOrder.Descending ? ColumnSortOrder.Descending : ColumnSortOrder.Ascending) : c.SortOrder;
+            var order = c.SortOrder;
             var caption = Rectangle.Inflate(bounds, -4, -1);
             if (order != ColumnSortOrder.None)
             {
@@ -647,7 +716,9 @@ namespace DevExpress.XtraGrid.Views.Grid
         }
         void OnColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
         {
-            if (e.Button != MouseButtons.Right || !OptionsMenu.EnableColumnMenu || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+            if (e.ColumnIndex < 0 || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+            if (e.Button == MouseButtons.Left) { SortByHeader(c); return; }
+            if (e.Button != MouseButtons.Right || !OptionsMenu.EnableColumnMenu) return;
             var menu = new DevExpress.Utils.Menu.DXPopupMenu();
             Action<Localization.GridStringId, Action> add = (id, act) => menu.Items.Add(new DevExpress.Utils.Menu.DXMenuItem(Localization.GridLocalizer.Active.GetLocalizedString(id), (s, a) => act()));
             add(Localization.GridStringId.MenuColumnSortAscending, () => { ClearSorting(); c.SortOrder = ColumnSortOrder.Ascending; });

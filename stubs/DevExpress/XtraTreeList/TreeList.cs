@@ -288,9 +288,16 @@ namespace DevExpress.XtraTreeList
         public event EventHandler CellValueChanged;
 
         #region data
-        public object DataSource { get => dataSource; set { dataSource = value; LoadData(); } }
+        public object DataSource { get => dataSource; set { dataSource = value; if (initializing == 0) LoadData(); } }
         public void RefreshDataSource() => LoadData();
-        internal IList DataList => dataSource == null ? null : ListBindingHelper.GetList(dataSource, DataMember ?? "") as IList;
+        internal IList DataList
+        {
+            get
+            {
+                var src = dataSource is DataSet ds && string.IsNullOrEmpty(DataMember) && ds.Tables.Count > 0 ? ds.Tables[0] : dataSource;
+                return src == null ? null : ListBindingHelper.GetList(src, DataMember ?? "") as IList;
+            }
+        }
 
         void LoadData()
         {
@@ -374,8 +381,9 @@ namespace DevExpress.XtraTreeList
         public void EndUpdate() { if (updates > 0 && --updates == 0 && dirty) Rebuild(); else grid.Invalidate(); }
         public void BeginSort() => BeginUpdate();
         public void EndSort() { SortNodes(Nodes); dirty = true; EndUpdate(); }
-        public void BeginInit() { }
-        public void EndInit() { BuildColumns(); }
+        int initializing;
+        public void BeginInit() => initializing++;
+        public void EndInit() { if (initializing > 0 && --initializing > 0) return; if (dataSource != null) LoadData(); else BuildColumns(); }
         public void ForceInitialize() { }
         internal void OnNodeChanged(TreeListNode node) { int i = shown.IndexOf(node); if (i >= 0 && i < grid.RowCount) grid.InvalidateRow(i); }
 
@@ -390,7 +398,7 @@ namespace DevExpress.XtraTreeList
         #endregion
 
         #region layout
-        internal void OnColumnsChanged() { if (IsHandleCreated || grid.ColumnCount > 0) BuildColumns(); }
+        internal void OnColumnsChanged() { if (initializing == 0 && (IsHandleCreated || grid.ColumnCount > 0)) BuildColumns(); }
         void BuildColumns()
         {
             CloseEditor();
