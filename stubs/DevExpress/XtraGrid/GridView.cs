@@ -267,6 +267,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             IList l = null;
             var src = source is DataSet ds && string.IsNullOrEmpty(member) && ds.Tables.Count > 0 ? ds.Tables[0] : source;
             if (src != null) try { l = ListBindingHelper.GetList(src, member ?? "") as IList; } catch (ArgumentException) { }
+            if (l is BindingSource bs) l = bs.List;
             dataView = null; baseFilter = "";
             if (l is DataView dv)
             {
