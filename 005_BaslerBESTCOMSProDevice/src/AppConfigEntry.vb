@@ -97,7 +97,7 @@ Friend NotInheritable Class AppConfigEntry
         If _sourceBlockNumber > 0 Then
             returnValue = blocks.Exists(_sourceBlockNumber)
             If returnValue Then
-                Dim blockIo = blocks.GetPort(_sourceBlockNumber, _sourceValue.IntegerValue, PortType.Input)
+                Dim blockIo = blocks.GetPort(_sourceBlockNumber, _sourceValue.IntegerValue, PortType.Output)
                 returnValue = returnValue AndAlso blockIo IsNot Nothing
             End If
         Else

@@ -586,7 +586,7 @@ Friend Class Block
         End Set
     End Property
 
-    Public Property ExecutionOrder(config As ConfigType) As Integer Implements IBlock.ExecutionOrder
+    Public Property ExecutionOrder(config As ConfigType) As Integer Implements IBlock.ExecutionOrder, IBlock.Item
         Get
             Return GetConfigData(config).ExecutionOrder
         End Get

@@ -418,8 +418,8 @@ Friend MustInherit Class BlockIO
 
 	Friend Overridable Sub UpdateAssignment(configType As ConfigType, info As AppConfigEntry)
 		' IsAssigned must be set before SetAssignment because its value is passed along with
-		' the assignment. An eNone assignment never clears a flag set earlier.
-		If info.Assignment.Type <> FunctionType.eNone Then
+		' the assignment. A NotAssigned assignment never clears a flag set earlier.
+		If info.Assignment.Type <> AssignmentType.NotAssigned Then
 			GetConfigData(configType).IsAssigned = True
 		End If
 		GetConfigData(configType).SetAssignment(info.Assignment)

@@ -50,7 +50,7 @@ Friend Class BlockInput
 
                 If inputAssignment IsNot Nothing Then
 
-                    If inputAssignment.Type <> AssignmentType.None Then
+                    If inputAssignment.Type <> AssignmentType.NotAssigned Then
                         If Me.IsAssigned(config) Then
                             sb.AppendFormat("{0}{0}Assignment: {1}", vbTab, inputAssignment.StringValue)
                             sb.AppendLine()
@@ -106,7 +106,7 @@ Friend Class BlockInput
         End Get
     End Property
 
-    Public ReadOnly Property Assignment(ByVal config As ConfigType) As IAssignment
+    Public ReadOnly Property Assignment(ByVal config As ConfigType) As IAssignment Implements IBlockInput.Assignment
         Get
 
             Return GetConfigData(config).GetAssignment(Device, Me.DataType, Me.DisplayBase(config))
@@ -387,12 +387,12 @@ Friend Class BlockInput
     End Sub
 
     ''' <summary>
-    ''' A None assignment leaves IsAssigned as it was rather than clearing it. A Nothing
+    ''' A NotAssigned assignment leaves IsAssigned as it was rather than clearing it. A Nothing
     ''' assignment throws.
     ''' </summary>
     Public Sub SetAssignment(ByVal config As ConfigType, ByVal assignment As IAssignment) Implements IBlockInput.SetAssignment
 
-        If assignment.Type <> AssignmentType.None Then
+        If assignment.Type <> AssignmentType.NotAssigned Then
             GetConfigData(config).IsAssigned = True
         End If
         GetConfigData(config).SetAssignment(assignment)

@@ -322,7 +322,7 @@ Friend NotInheritable Class BlockList
 
         For Each startingBlock In Me
             If startingBlock.IsAssigned(config) Then
-                For Each input In startingBlock.BlockInputs
+                For Each input As IBlockInput In startingBlock.BlockInputs
                     Dim assignment = input(config)
                     ' Inputs with no source block number (0 or less) are left untouched.
                     If assignment.BlockNumber > 0 Then

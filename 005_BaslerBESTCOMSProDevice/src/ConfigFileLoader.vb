@@ -62,7 +62,7 @@ Friend Class ConfigFileLoader
                               ' The read fills the device info as it goes. If it throws, for
                               ' example with VersionException, the device may be left partly
                               ' loaded and the exception reaches the caller.
-                              cfile.Serialize(New Archive(fs, ArchiveOp.Read))
+                              cfile.Serialize(New Archive(fs, ArchiveOp.load))
                               fs.Close()
                               retVal = True
                               ' This leaves only the extension loop. The check below stops the

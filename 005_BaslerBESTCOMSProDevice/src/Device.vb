@@ -277,7 +277,7 @@ Friend Class DeviceInfo
     ''' <summary>
     ''' Reading this property resets the shared list's context to ConfigType.None.
     ''' </summary>
-    Public ReadOnly Property BlockList As BlockList
+    Public ReadOnly Property BlockList As BlockList Implements IDeviceInfo.BlockList
         Get
             Return Me.BlockList(ConfigType.None)
         End Get

@@ -75,7 +75,7 @@ Friend NotInheritable Class HardwareSymbols
                 result = MLString.ml_string(52, "Digital Input")
             Case DisplaySymbolType.DigitalOutput
                 result = MLString.ml_string(53, "Digital Output")
-            Case DisplaySymbolType.Contact
+            Case DisplaySymbolType.HorzContactBlack
                 result = MLString.ml_string(54, "Contact")
         End Select
 

@@ -9,6 +9,33 @@ Imports System.Drawing
 ''' Provides read-only access to block data plus assignment methods
 ''' </summary>
 Public Interface IBlock
+    Property Origin As Point
+    Property Visible As Boolean
+    Property UserDescription As String
+    ReadOnly Property BlockDate As DateTime
+    ReadOnly Property BlockGroup As Byte
+    ReadOnly Property BlockName As String
+    ReadOnly Property BlockNumber As Short
+    ReadOnly Property BlockInputs As IBlockInputCollection
+    ReadOnly Property BlockOutputs As IBlockOutputCollection
+    ReadOnly Property BlockType As BlockType
+    ReadOnly Property BlockTypeString As String
+    ReadOnly Property BlockVersion As Byte
+    ReadOnly Property BlockRevision As Byte
+    ReadOnly Property Context As IContext
+    ReadOnly Property ExecutionStrategy As UInt16
+    ReadOnly Property ExecutionTime As Short
+    ReadOnly Property IsAssigned As Boolean
+    ReadOnly Property MaxExecutions As Short
+    ReadOnly Property SpecialFunction As Short
+    ReadOnly Property UserDefinitions As String
+    Property ExecutionOrder As Integer
+    Property ExecutionOrder(ByVal config As ConfigType) As Integer
+    ''' <summary>
+    ''' The execution order in a configuration, so block(config) reads it.
+    ''' </summary>
+    Default Property Item(ByVal config As ConfigType) As Integer
+
     ''' <summary>
     ''' Gets/sets the block location on the screen.
     ''' </summary>

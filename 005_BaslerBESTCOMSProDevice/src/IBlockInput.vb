@@ -21,4 +21,8 @@ Public Interface IBlockInput
     ''' <param name="config">Configuration</param>
     ''' <param name="assignment">assignment object</param>
     Sub SetAssignment(config As ConfigType, assignment As IAssignment)
+    ''' <summary>
+    ''' Gets the assignment of the input in a configuration, so input(config) reads it.
+    ''' </summary>
+    Default ReadOnly Property Assignment(ByVal config As ConfigType) As IAssignment
 End Interface

@@ -47,6 +47,26 @@ Public Interface IDevice
     ReadOnly Property UserDefinitions As IUserDefinitionCollection
 
     ''' <summary>
+    ''' Gets the product information read from the device or the file.
+    ''' </summary>
+    ReadOnly Property ProductInfo As ProductInfo
+
+    ''' <summary>
+    ''' Gets the blocks of the device.
+    ''' </summary>
+    ReadOnly Property BlockList As IBlockCollection
+
+    ''' <summary>
+    ''' Gets the comment blocks of a configuration.
+    ''' </summary>
+    ReadOnly Property CommentBlockList(ByVal config As ConfigType) As ICommentBlockCollection
+
+    ''' <summary>
+    ''' Gets the table of tables of the device.
+    ''' </summary>
+    ReadOnly Property TablesList As ITableofTablesCollection
+
+    ''' <summary>
     ''' Gets block info by name.
     ''' </summary>
     ''' <param name="blockName">Valid block name</param>

@@ -10,6 +10,8 @@ Friend Interface IDeviceInfo
 
     ReadOnly Property BlockIndexTable As BlockIndexTable
 
+    ReadOnly Property BlockList As BlockList
+
     ''' <summary>
     ''' Gets or Sets configuration names for BESTCOMS connected to this device.
     ''' If the device is connected to BESTCOMS, this is the name of the configuration in BESTCOMS.

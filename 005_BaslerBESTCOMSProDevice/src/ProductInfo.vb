@@ -8,7 +8,7 @@ Imports Basler.TracerX
 
 #End Region 'Imports
 
-Friend Class ProductInfo
+Public Class ProductInfo
     Implements IArchiveSerialization
     Implements IProductInfo
 
@@ -157,7 +157,7 @@ Friend Class ProductInfo
         End Get
     End Property
 
-    Friend ReadOnly Property ControllerType() As String
+    Public ReadOnly Property ControllerType() As String
         Get
             Return _controllerType.Trim()
         End Get
