@@ -273,10 +273,13 @@ Partial Public Class BaslerComboBox
     End Property
 
     <System.ComponentModel.Browsable(False)>
-    Public ReadOnly Property Name() As String Implements IComboBox.Name
+    Public Property Name() As String Implements IComboBox.Name
         Get
             Return MyBase.Name
         End Get
+        Set(ByVal value As String)
+            MyBase.Name = value
+        End Set
     End Property
 
     <System.ComponentModel.Browsable(False)>

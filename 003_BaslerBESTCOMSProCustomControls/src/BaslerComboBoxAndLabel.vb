@@ -235,10 +235,13 @@ Public Class BaslerComboBoxAndLabel
         End Get
     End Property
     <Browsable(False)> _
-    Public Shadows ReadOnly Property Name() As String Implements IComboBox.Name
+    Public Shadows Property Name() As String Implements IComboBox.Name
         Get
             Return MyBase.Name
         End Get
+        Set(ByVal value As String)
+            MyBase.Name = value
+        End Set
     End Property
     ''' <summary>
     ''' Tag is shadowed only to satisfy IComboBox, and it stores the value on the control itself.

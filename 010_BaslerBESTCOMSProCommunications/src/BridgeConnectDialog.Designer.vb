@@ -50,7 +50,7 @@ Partial Class BridgeConnectDialog
         Me.uiBridge.FormattingEnabled = True
         Me.uiBridge.Name = "uiBridge"
         Me.uiBridge.OldState = 0
-        Me.uiBridge.Tag1 = Nothing
+        Me.uiBridge.Tag = Nothing
         '
         'BaslerLabel2
         '

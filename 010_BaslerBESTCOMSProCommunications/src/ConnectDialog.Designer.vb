@@ -206,14 +206,14 @@ Partial Class ConnectDialog
         '
         'uiEthernetHostName
         '
-        Me.uiEthernetHostName.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiEthernetHostName.ComboBoxSize = New System.Drawing.Size(135, 21)
+        Me.uiEthernetHostName.BackColor = System.Drawing.SystemColors.Window
+        Me.uiEthernetHostName.ControlSize = New System.Drawing.Size(135, 21)
         resources.ApplyResources(Me.uiEthernetHostName, "uiEthernetHostName")
         Me.uiEthernetHostName.Name = "uiEthernetHostName"
         Me.uiEthernetHostName.OldState = CType(0, Short)
         Me.uiEthernetHostName.SelectedIndex = -1
         Me.uiEthernetHostName.SelectedItem = Nothing
-        Me.uiEthernetHostName.Tag1 = Nothing
+        Me.uiEthernetHostName.Tag = Nothing
         '
         'uiComTab
         '
@@ -235,58 +235,58 @@ Partial Class ConnectDialog
         '
         'uiComPort
         '
-        Me.uiComPort.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiComPort.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiComPort.BackColor = System.Drawing.SystemColors.Window
+        Me.uiComPort.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiComPort, "uiComPort")
         Me.uiComPort.Name = "uiComPort"
         Me.uiComPort.OldState = CType(0, Short)
         Me.uiComPort.SelectedIndex = -1
         Me.uiComPort.SelectedItem = Nothing
-        Me.uiComPort.Tag1 = Nothing
+        Me.uiComPort.Tag = Nothing
         '
         'uiStopBits
         '
-        Me.uiStopBits.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiStopBits.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiStopBits.BackColor = System.Drawing.SystemColors.Window
+        Me.uiStopBits.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiStopBits, "uiStopBits")
         Me.uiStopBits.Name = "uiStopBits"
         Me.uiStopBits.OldState = CType(0, Short)
         Me.uiStopBits.SelectedIndex = -1
         Me.uiStopBits.SelectedItem = Nothing
-        Me.uiStopBits.Tag1 = Nothing
+        Me.uiStopBits.Tag = Nothing
         '
         'uiParity
         '
-        Me.uiParity.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiParity.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiParity.BackColor = System.Drawing.SystemColors.Window
+        Me.uiParity.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiParity, "uiParity")
         Me.uiParity.Name = "uiParity"
         Me.uiParity.OldState = CType(0, Short)
         Me.uiParity.SelectedIndex = -1
         Me.uiParity.SelectedItem = Nothing
-        Me.uiParity.Tag1 = Nothing
+        Me.uiParity.Tag = Nothing
         '
         'uiBaudRate
         '
-        Me.uiBaudRate.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiBaudRate.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiBaudRate.BackColor = System.Drawing.SystemColors.Window
+        Me.uiBaudRate.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiBaudRate, "uiBaudRate")
         Me.uiBaudRate.Name = "uiBaudRate"
         Me.uiBaudRate.OldState = CType(0, Short)
         Me.uiBaudRate.SelectedIndex = -1
         Me.uiBaudRate.SelectedItem = Nothing
-        Me.uiBaudRate.Tag1 = Nothing
+        Me.uiBaudRate.Tag = Nothing
         '
         'uiDataBits
         '
-        Me.uiDataBits.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiDataBits.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiDataBits.BackColor = System.Drawing.SystemColors.Window
+        Me.uiDataBits.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiDataBits, "uiDataBits")
         Me.uiDataBits.Name = "uiDataBits"
         Me.uiDataBits.OldState = CType(0, Short)
         Me.uiDataBits.SelectedIndex = -1
         Me.uiDataBits.SelectedItem = Nothing
-        Me.uiDataBits.Tag1 = Nothing
+        Me.uiDataBits.Tag = Nothing
         '
         'uiRemoteTab
         '
@@ -372,7 +372,7 @@ Partial Class ConnectDialog
         Me.uiRemoteName.FormattingEnabled = True
         Me.uiRemoteName.Name = "uiRemoteName"
         Me.uiRemoteName.OldState = CType(0, Short)
-        Me.uiRemoteName.Tag1 = Nothing
+        Me.uiRemoteName.Tag = Nothing
         '
         'BaslerLabel2
         '

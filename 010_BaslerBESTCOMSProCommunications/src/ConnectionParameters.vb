@@ -258,14 +258,14 @@ Public Class ConnectionParameters
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Property ConnectionHost As IHost
+    Friend Property ConnectionHost As IHost Implements IConnectionParms.ConnectionHost
 
     ''' <summary>
     ''' Ethernet connection parameters
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend ReadOnly Property EthernetConnection As IEthernetConnection
+    Friend ReadOnly Property EthernetConnection As IEthernetConnection Implements IConnectionParms.EthernetConnection
         Get
             ' Reading this property never returns Nothing and always returns the same instance
             ' for this object; the serial, remote and USB getters follow the same rule.
@@ -281,7 +281,7 @@ Public Class ConnectionParameters
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend ReadOnly Property SerialConnection As ISerialConnection
+    Friend ReadOnly Property SerialConnection As ISerialConnection Implements IConnectionParms.SerialConnection
         Get
             If _serialConnection Is Nothing Then
                 _serialConnection = New SerialConnection()
@@ -295,7 +295,7 @@ Public Class ConnectionParameters
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend ReadOnly Property RemoteConnection As IRemoteConnection
+    Friend ReadOnly Property RemoteConnection As IRemoteConnection Implements IConnectionParms.RemoteConnection
         Get
             If _remoteConnection Is Nothing Then
                 _remoteConnection = New RemoteConnection()

@@ -147,8 +147,8 @@ Partial Class DialingProperties
         resources.ApplyResources(Me.uiLocation, "uiLocation")
         Me.uiLocation.FormattingEnabled = True
         Me.uiLocation.Name = "uiLocation"
-        Me.uiLocation.OldState = TVSPrefix.BimodalStatus.No_State
-        Me.uiLocation.Tag1 = Nothing
+        Me.uiLocation.OldState = 0
+        Me.uiLocation.Tag = Nothing
         '
         'uiNew
         '

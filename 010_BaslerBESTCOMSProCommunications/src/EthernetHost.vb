@@ -99,7 +99,7 @@ Friend Class EthernetHost
     ''' <returns>Returns the instance of the connected ModBus master.</returns>
     ''' <exception cref="Exception" >Thrown if the connection failed.</exception>
     Friend Overrides Function CreateConnection(receiveTimeout As Integer) As ModbusMaster
-        AddEventForTesting(String.Format("Creating {0} connection to {1}, port {2}", _protocol, IPAddressText, Port))
+        EventUtils.AddEventForTesting(String.Format("Creating {0} connection to {1}, port {2}", _protocol, IPAddressText, Port))
 
         Try
             ' Only dotted IPv4 text gives an address. A host name gives Nothing, so the
@@ -153,7 +153,7 @@ Friend Class EthernetHost
         Catch ex As Exception
             ' Every failure, including the time-out, is logged and then passed on to the
             ' caller.
-            AddExceptionToEventLog(ex, True)
+            EventUtils.AddExceptionToEventLog(ex, True)
             Throw
 
         End Try
@@ -177,7 +177,7 @@ Friend Class EthernetHost
                 mainDatabase.ExecuteQuery(SqlQuery)
             End Using
         Catch ex As Exception
-            AddExceptionToEventLog(ex, True)
+            EventUtils.AddExceptionToEventLog(ex, True)
         End Try
         Return True
     End Function

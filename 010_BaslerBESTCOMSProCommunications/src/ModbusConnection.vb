@@ -187,7 +187,7 @@ Public Class ModbusConnection
     Private _connState As ConnectionState = ConnectionState.NotConnected
     Private _retries As Integer = 0
     Private _newMasters As Integer = 0
-    Public ReadOnly Property ConnectionState() As ConnectionState
+    Public ReadOnly Property ConnectionState() As ConnectionState Implements IConnection.ConnectionState
         Get
             Return _connState
         End Get
@@ -3144,7 +3144,7 @@ Public Class ModbusConnection
         End Set
     End Property
 
-    Public ReadOnly Property ControllerType() As String
+    Public ReadOnly Property ControllerType() As String Implements IConnection.ControllerType
         Get
             Dim retval As String = "ECM"
 
@@ -3160,14 +3160,14 @@ Public Class ModbusConnection
         End Get
     End Property
 
-    Public ReadOnly Property GetMaxDataSize() As Integer
+    Public ReadOnly Property GetMaxDataSize() As Integer Implements IConnection.GetMaxDataSize
         Get
             Return MAX_READ_SIZE
         End Get
     End Property
 
 
-    Public Property Valid() As Boolean
+    Public Property Valid() As Boolean Implements IConnection.Valid
 
     Friend ReadOnly Property ProductInfoTable() As ProductInfoTable
         Get
@@ -3218,7 +3218,7 @@ Public Class ModbusConnection
         End Get
     End Property
 
-    Public ReadOnly Property TableOfTables() As TableOfTables
+    Public ReadOnly Property TableOfTables() As TableOfTables Implements IConnection.TableOfTables
         Get
             ' On bridge connections this returns the bridged device's table.
             If IsBridgeConnect() Then
@@ -3247,7 +3247,7 @@ Public Class ModbusConnection
         End Get
     End Property
 
-    Public ReadOnly Property TableOfTableSize() As Integer
+    Public ReadOnly Property TableOfTableSize() As Integer Implements IConnection.TableOfTableSize
         Get
             ' Sends a new request to the device on every access.
             Dim response As TableOfTablesResponse = ReadTableOfTablesRequest(GetMaster)
@@ -3266,7 +3266,7 @@ Public Class ModbusConnection
     ''' Reads the host's product-info table on every access (readHostMemory True), so each use
     ''' costs a device round trip. Returns 0 when the host has no product-info table.
     ''' </summary>
-    Public ReadOnly Property BridgeTableAddress() As UInt32
+    Public ReadOnly Property BridgeTableAddress() As UInt32 Implements IConnection.BridgeTableAddress
         Get
             Dim retVal As UInt32
             Dim productInfo As ProductInfoTable = TryCast(DeviceTableFactory.GetConcreteTable(HostTableOfTables, PRODUCT_INFO), ProductInfoTable)
@@ -3278,19 +3278,19 @@ Public Class ModbusConnection
         End Get
     End Property
 
-    Public ReadOnly Property ConnectionParms() As IConnectionParms
+    Public ReadOnly Property ConnectionParms() As IConnectionParms Implements IConnection.ConnectionParms
         Get
             Return Me._connParms
         End Get
     End Property
 
-    Public ReadOnly Property Metrics() As CommMetrics
+    Public ReadOnly Property Metrics() As CommMetrics Implements IConnection.Metrics
         Get
             Return _metrics
         End Get
     End Property
 
-    Public Property Owner() As Form
+    Public Property Owner() As Form Implements IConnection.Owner
 
     Friend ReadOnly Property RamPasswordTable() As PasswordsTable
         Get

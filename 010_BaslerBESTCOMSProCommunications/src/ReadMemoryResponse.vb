@@ -78,9 +78,9 @@ Friend Class ReadMemoryResponse
 
     Public ReadOnly Property MessageFrame As Byte() Implements Modbus.Message.IModbusMessage.MessageFrame
         Get
-            ' Valid only after Initialize. The upper bound is 8 + (count - 1), so the copy is
+            ' Valid only after Initialize. The upper bound is 8 + count, so the copy is
             ' 9 + count bytes: the header plus the data.
-            Dim bytes As Byte() = New Byte(8 + (_byteCount - 1)) {}
+            Dim bytes As Byte() = New Byte(8 + _byteCount) {}
             Array.Copy(_frame, bytes, 9 + _byteCount)
 
             Return bytes

@@ -57,58 +57,58 @@ Partial Class RemoteComSettings
         '
         'uiStopBits
         '
-        Me.uiStopBits.ComboBackColor = System.Drawing.SystemColors.Control
-        Me.uiStopBits.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiStopBits.BackColor = System.Drawing.SystemColors.Control
+        Me.uiStopBits.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiStopBits, "uiStopBits")
         Me.uiStopBits.Name = "uiStopBits"
         Me.uiStopBits.OldState = 0
         Me.uiStopBits.SelectedIndex = -1
         Me.uiStopBits.SelectedItem = Nothing
-        Me.uiStopBits.Tag1 = Nothing
+        Me.uiStopBits.Tag = Nothing
         '
         'uiParity
         '
-        Me.uiParity.ComboBackColor = System.Drawing.SystemColors.Control
-        Me.uiParity.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiParity.BackColor = System.Drawing.SystemColors.Control
+        Me.uiParity.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiParity, "uiParity")
         Me.uiParity.Name = "uiParity"
         Me.uiParity.OldState = 0
         Me.uiParity.SelectedIndex = -1
         Me.uiParity.SelectedItem = Nothing
-        Me.uiParity.Tag1 = Nothing
+        Me.uiParity.Tag = Nothing
         '
         'uiDataBits
         '
-        Me.uiDataBits.ComboBackColor = System.Drawing.SystemColors.Control
-        Me.uiDataBits.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiDataBits.BackColor = System.Drawing.SystemColors.Control
+        Me.uiDataBits.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiDataBits, "uiDataBits")
         Me.uiDataBits.Name = "uiDataBits"
         Me.uiDataBits.OldState = 0
         Me.uiDataBits.SelectedIndex = -1
         Me.uiDataBits.SelectedItem = Nothing
-        Me.uiDataBits.Tag1 = Nothing
+        Me.uiDataBits.Tag = Nothing
         '
         'uiBaudRate
         '
-        Me.uiBaudRate.ComboBackColor = System.Drawing.SystemColors.Control
-        Me.uiBaudRate.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiBaudRate.BackColor = System.Drawing.SystemColors.Control
+        Me.uiBaudRate.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiBaudRate, "uiBaudRate")
         Me.uiBaudRate.Name = "uiBaudRate"
         Me.uiBaudRate.OldState = 0
         Me.uiBaudRate.SelectedIndex = -1
         Me.uiBaudRate.SelectedItem = Nothing
-        Me.uiBaudRate.Tag1 = Nothing
+        Me.uiBaudRate.Tag = Nothing
         '
         'uiComPort
         '
-        Me.uiComPort.ComboBackColor = System.Drawing.SystemColors.Control
-        Me.uiComPort.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiComPort.BackColor = System.Drawing.SystemColors.Control
+        Me.uiComPort.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiComPort, "uiComPort")
         Me.uiComPort.Name = "uiComPort"
         Me.uiComPort.OldState = 0
         Me.uiComPort.SelectedIndex = -1
         Me.uiComPort.SelectedItem = Nothing
-        Me.uiComPort.Tag1 = Nothing
+        Me.uiComPort.Tag = Nothing
         '
         'GroupBox1
         '

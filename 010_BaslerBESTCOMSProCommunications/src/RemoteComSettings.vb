@@ -188,8 +188,8 @@ Friend Class RemoteComSettings
     Private Sub SaveData()
         Using db As New AppDatabase
             db.UpdateOrInsertAppSetting(AppSettingsEnum.ComPort, uiComPort.SelectedItem.ToString)
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPbaud, uiBaudRate.Text1.ToString)
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPdataBits, uiDataBits.Text1.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPbaud, uiBaudRate.Text.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPdataBits, uiDataBits.Text.ToString)
             db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPstop, uiStopBits.SelectedItem.ToString)
             db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPparity, uiParity.SelectedItem.ToString)
         End Using

@@ -80,7 +80,7 @@ Public Class UsbConnectionControl
                 'The main window is displayed and active, so we're free to create modal dialogs
                 Using waitFrm = New Basler.BESTCOMSPro.Utilities.WaitView(ParentForm)
                     Dim title As String = ml_string(177, "Searching for USB devices")
-                    waitFrm.Initialize(title, title, "*EMPTY*", False, 100, 1, True, _
+                    waitFrm.InitializeStatus(title, title, "*EMPTY*", False, 100, 1, True, _
                                                         New WaitView.WaitViewDelegate(AddressOf PerformDiscovery), Nothing)
                     ' ShowDialog returns only after PerformDiscovery invokes closeDelegate, so the
                     ' refresh below sees the finished list.

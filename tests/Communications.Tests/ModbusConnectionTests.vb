@@ -1,0 +1,61 @@
+Imports Basler.BESTCOMSPro.Communications
+
+''' <summary>
+''' ModbusConnection against FakeDevice on 127.0.0.1: the table of tables and product info read
+''' through function 65, memory writes verified by read-back, and the error paths of a read.
+''' </summary>
+Public Class ModbusConnectionTests
+
+    Private Shared Function Connect(device As FakeDevice, protocol As EthernetProtocol) As ModbusConnection
+        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet,
+                                                    .ModBusAddress = 1,
+                                                    .ModbusRetries = 0,
+                                                    .ReceiveTimeout = TimeSpan.FromMilliseconds(300)}
+        DirectCast(parms, IConnectionParms).ConnectionHost = New EthernetHost With {.Description = "fake",
+                                                                                    .IPAddressText = "127.0.0.1",
+                                                                                    .Port = device.Port,
+                                                                                    .Protocol = protocol}
+        Return New ModbusConnection(parms)
+    End Function
+
+    <Theory>
+    <InlineData(EthernetProtocol.TCP)>
+    <InlineData(EthernetProtocol.UDP)>
+    Public Sub ConnectReadsTableOfTablesAndProductInfo(protocol As EthernetProtocol)
+        Using device As New FakeDevice(protocol = EthernetProtocol.UDP), connection As ModbusConnection = Connect(device, protocol)
+            Assert.True(connection.Connect())
+            Assert.Equal(New String() {"PRODUCT INFO", "MAIN STATES"}, connection.TableOfTables.TableList.Select(Function(t) t.TableName))
+            Assert.Equal(CUInt(&H300), connection.TableOfTables.GetEntry("MAIN STATES").StartAddress)
+            Assert.Equal("ECM2", connection.ControllerType)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(FakeDevice.Behaviour.Normal, True)>
+    <InlineData(FakeDevice.Behaviour.IgnoreWrites, False)>
+    Public Sub WriteMemoryIsVerifiedByReadBack(mode As FakeDevice.Behaviour, expected As Boolean)
+        Using device As New FakeDevice(False), connection As ModbusConnection = Connect(device, EthernetProtocol.TCP)
+            device.Mode = mode
+            Dim data As New DeviceWriteData()
+            data.AddByteArray(Enumerable.Range(0, 300).Select(Function(i) CByte(i Mod 251)))
+
+            Assert.Equal(expected, connection.WriteMemory(&H1000, data))
+            Assert.Equal(expected, device.Memory.Skip(&H1000).Take(300).SequenceEqual(data.GetBytes(False)))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(FakeDevice.Behaviour.ExceptionReply, ConnectStatus.CONNECT_STATUS_ERROR)>
+    <InlineData(FakeDevice.Behaviour.Silent, ConnectStatus.CONNECT_STATUS_TIMEOUT)>
+    <InlineData(FakeDevice.Behaviour.WrongTransactionId, ConnectStatus.CONNECT_STATUS_ERROR)>
+    Public Sub FailedReadReportsItsStatus(mode As FakeDevice.Behaviour, expected As ConnectStatus)
+        Using device As New FakeDevice(False), connection As ModbusConnection = Connect(device, EthernetProtocol.TCP)
+            device.Mode = mode
+            Dim result As DeviceReadData = connection.ReadDevice(FakeDevice.TOT_ADDRESS, 20)
+
+            Assert.Equal(expected, result.Status)
+            Assert.Equal(0, result.Count)
+        End Using
+    End Sub
+
+End Class
