@@ -67,6 +67,11 @@ Public Enum ConfigType
     SourceSelected = FlashConfiguration
     Communication = FlashConfiguration
     None = NA
+    ' File, running and default configurations as 014 and ccTool name them.
+    Settings = FileConfiguration
+    Running = RAMConfiguration
+    RunningConfig = RAMConfiguration
+    [Default] = FlashConfiguration
 End Enum
 
 Public Enum LoggerType
@@ -120,6 +125,9 @@ Public Enum NumberBaseType As Short
     EngineeringUnits = EngUnits
     EngineeringUnit = EngUnits
     Engineering_Units = EngUnits
+    HexBase = Hexadecimal
+    DecimalBase = [Decimal]
+    LogicConstant = [Boolean]
     ' Used by Device (005).
     FloatingPoint = [Decimal]
     Units = EngUnits
@@ -156,6 +164,8 @@ Public Enum IODataType As Short
     Int16 = [Short]
     Int32 = [Long]
     UInt32 = [Dword]
+    SignedLong = [Long]
+    UnsignedLong = [Dword]
 
     NoType = 7
     ' Used by Device (005), which takes the data type from the low nibble of a port's type byte.
