@@ -109,7 +109,7 @@ Public MustInherit Class BaseBaslerDevice
                 For Each config As ConfigType In {ConfigType.File, ConfigType.RAM, ConfigType.Flash}
                     Dim source As IAssignment = input(config)
                     If source.BlockNumber > 0 AndAlso GetPort(source.BlockNumber, source.PortNumber, PortType.Output) Is Nothing Then
-                        report.AppendFormat("{0}: {1} is assigned to output {2} of block {3}, which does not exist.", config, input.PortName, source.PortNumber, source.BlockNumber)
+                        report.AppendFormat("{0}: {1} is assigned to output {2} of block {3}, which does not exist.", {"File", "RAM", "Flash"}(config), input.PortName, source.PortNumber, source.BlockNumber)
                         report.AppendLine()
                     End If
                 Next
