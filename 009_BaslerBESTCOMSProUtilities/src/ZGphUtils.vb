@@ -385,9 +385,9 @@ Public NotInheritable Class ZGphUtils
 
     ''' <summary>
     ''' Fills the pane and chart with the background color, draws axes, grid and text in its
-    ''' inverse so they stay readable, then lets style adjust the graph.
+    ''' inverse so they stay readable, then lets style adjust the pane.
     ''' </summary>
-    Public Shared Sub FormatGraph(ByVal gph As ZedGraphControl, ByVal background As Color, Optional ByVal style As Action(Of ZedGraphControl) = Nothing)
+    Public Shared Sub FormatGraph(ByVal gph As ZedGraphControl, ByVal background As Color, Optional ByVal style As Func(Of GraphPane, GraphPane) = Nothing)
         Dim fore As Color = InvertColor(background)
         With gph.GraphPane
             .Fill = New Fill(background)
@@ -402,7 +402,7 @@ Public NotInheritable Class ZGphUtils
                 ax.MajorGrid.Color = fore
             Next
         End With
-        If style IsNot Nothing Then style(gph)
+        If style IsNot Nothing Then gph.GraphPane = style(gph.GraphPane)
         Refresh(gph)
     End Sub
 
