@@ -20,6 +20,15 @@ Public Interface IStatusView
         StyleUpgradeFailed = 13
         SerialNumberError = 14
         StyleNumberError = 15
+        NoTestsRun = 16
+        ' Other names the callers give the statuses above.
+        None = Unknown
+        Success = OperationSuccess
+        Failure = UploadFailed
+        OperationFailed = ApplicationError
+        UserCanceled = ApplicationAbortRequest
+        Cancelled = ApplicationAbortRequest
+        FileError = FileNotCompatible
     End Enum
 
     Property Status() As StatusMessages
