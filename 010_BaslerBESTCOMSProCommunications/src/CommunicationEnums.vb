@@ -1,11 +1,10 @@
 Imports System.ComponentModel
 
 ''' <summary>
-''' How a device is reached. Flag values, so a caller can pass a set of methods to
+''' How a device is reached. Bit values, so a caller can pass a set of methods (Or) to
 ''' ConnectDialog.ShowDialog; each ConnectDialog tab's Tag holds one value ("2", "4", "8", "16").
 ''' The second names are the ones other parts use for the same methods.
 ''' </summary>
-<Flags()>
 Public Enum ConnectionMethod
     None = 0
     OpenFile = 1
