@@ -12,9 +12,29 @@ namespace DevExpress.XtraPrinting.Preview
     internal interface ICommandItem { PrintingSystemCommand Command { get; } }
 
     public class PreviewBar : Bar { }
-    public class PrintPreviewBarItem : BarButtonItem, ICommandItem { public PrintingSystemCommand Command { get; set; } }
-    public class PrintPreviewBarCheckItem : BarCheckItem, ICommandItem { public PrintingSystemCommand Command { get; set; } }
-    public class PrintPreviewSubItem : BarSubItem, ICommandItem { public PrintingSystemCommand Command { get; set; } }
+    internal static class CommandText
+    {
+        /// <summary>The caption an item shows for its command when none is given: "ShowNextPage" gives "Show Next Page".</summary>
+        internal static void Apply(BarItem item, PrintingSystemCommand command)
+        {
+            if (string.IsNullOrEmpty(item.Caption)) item.Caption = System.Text.RegularExpressions.Regex.Replace(command.ToString(), "(?<=[a-z])(?=[A-Z])", " ");
+        }
+    }
+    public class PrintPreviewBarItem : BarButtonItem, ICommandItem
+    {
+        PrintingSystemCommand command;
+        public PrintingSystemCommand Command { get => command; set { command = value; CommandText.Apply(this, value); } }
+    }
+    public class PrintPreviewBarCheckItem : BarCheckItem, ICommandItem
+    {
+        PrintingSystemCommand command;
+        public PrintingSystemCommand Command { get => command; set { command = value; CommandText.Apply(this, value); } }
+    }
+    public class PrintPreviewSubItem : BarSubItem, ICommandItem
+    {
+        PrintingSystemCommand command;
+        public PrintingSystemCommand Command { get => command; set { command = value; CommandText.Apply(this, value); } }
+    }
     /// <summary>Status text: Type "PageOfPages" or "ZoomFactor".</summary>
     public class PrintPreviewStaticItem : BarStaticItem { public string Type { get; set; } }
     public class ZoomBarEditItem : BarEditItem { }
