@@ -825,9 +825,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             }
             return null;
         }
-        bool HasDetailLevels => V.MasterRowGetRelationCount != null || V.MasterRowGetChildList != null
-            || (GridControl != null && GridControl.LevelTree.Nodes.Count > 0 && (!IsDetailView || Relations.Any(r => FindLevel(GridControl.LevelTree.Nodes, r.RelationName) != null)))
-            || Relations.Count > 0 && !IsDetailView && GridControl != null && GridControl.LevelTree.Nodes.Count == 0;
+        bool HasDetailLevels => V.MasterRowGetRelationCount != null || V.MasterRowGetChildList != null || Relations.Count > 0;
         List<DataRelation> Relations => dataView?.Table.ChildRelations.Cast<DataRelation>().ToList() ?? new List<DataRelation>();
         object RowKey(int rowHandle) { var r = GetRow(rowHandle); return (r as DataRowView)?.Row ?? r ?? (object)rowHandle; }
 
