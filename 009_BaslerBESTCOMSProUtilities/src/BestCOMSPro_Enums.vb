@@ -128,6 +128,8 @@ Public Enum NumberBaseType As Short
     HexBase = Hexadecimal
     DecimalBase = [Decimal]
     LogicConstant = [Boolean]
+    Unit = EngUnits
+    cnEngineeringUnits = EngUnits
     ' Used by Device (005).
     FloatingPoint = [Decimal]
     Units = EngUnits
