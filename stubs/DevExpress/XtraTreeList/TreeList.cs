@@ -247,7 +247,7 @@ namespace DevExpress.XtraTreeList
             grid.CellFormatting += OnCellFormatting;
             grid.CellMouseClick += OnCellMouseClick;
             grid.CellMouseDoubleClick += (s, e) => { if (e.RowIndex >= 0 && OptionsBehavior.AllowExpandOnDblClick && e.RowIndex < shown.Count && shown[e.RowIndex].HasChildren) shown[e.RowIndex].Expanded = !shown[e.RowIndex].Expanded; };
-            grid.CurrentCellChanged += (s, e) => { if (!rebuilding) FocusNode(grid.CurrentCell == null || grid.CurrentCell.RowIndex >= shown.Count ? null : shown[grid.CurrentCell.RowIndex]); };
+            grid.CurrentCellChanged += (s, e) => { if (!rebuilding && grid.CurrentCell != null && grid.CurrentCell.RowIndex < shown.Count) FocusNode(shown[grid.CurrentCell.RowIndex]); };
             grid.KeyDown += OnGridKeyDown;
             grid.Scroll += (s, e) => CloseEditor();
             grid.MouseDown += (s, e) => OnMouseDown(e);
