@@ -15,6 +15,17 @@ Public Enum JobState
     Finished
     Canceled
     Running
+    ' The states the ccTool jobs (001) go through: ready to run, running, paused, stopped, ended.
+    Run = Active
+    Idle = Active
+    Modified = Active
+    Executing = Running
+    Processing = Running
+    Pause = Paused
+    Halt = Canceled
+    Halted = Canceled
+    Stopping = Canceled
+    Dead = Finished
 End Enum
 
 Public Enum DependencyType
@@ -34,6 +45,8 @@ Public Enum DeviceTypes
     ECM2 = 5
     Legacy = 6
     MxD = 7
+    ' The function generator of ccTool's alarm log (001).
+    PF_FGEN = 8
 End Enum
 
 Public Enum ConfigType
@@ -72,6 +85,24 @@ Public Enum ConfigType
     Running = RAMConfiguration
     RunningConfig = RAMConfiguration
     [Default] = FlashConfiguration
+    ' ccTool (001): the file (setup) configuration, the running (online) one, the Flash one, and
+    ' every block whatever its configuration.
+    SetupCfg0 = FileConfiguration
+    Normal_Configuration = FileConfiguration
+    Active = FileConfiguration
+    Base = FileConfiguration
+    PROTECT = FileConfiguration
+    Temporary = FileConfiguration
+    OnlineCfg1 = RAMConfiguration
+    Inactive = RAMConfiguration
+    Online = RAMConfiguration
+    Read = RAMConfiguration
+    Actual = RAMConfiguration
+    Current = RAMConfiguration
+    Test = RAMConfiguration
+    Config2 = FlashConfiguration
+    LoadFromFile = NA
+    Any = NA
 End Enum
 
 Public Enum LoggerType
@@ -109,6 +140,14 @@ Public Enum PortType As Short
     AllInputs = 4
     Any = AllInputs
     PACKAGED_PARAMETER = Parameter
+    ' ccTool (001): a settable input is a parameter; the real-time monitor's analog and digital
+    ' inputs, site inputs and plain ports are kinds of their own.
+    Settable = Parameter
+    Setpoint = Parameter
+    AnalogInput = 5
+    DigitalInput = 6
+    SiteInputPort = 7
+    Port = 8
 End Enum
 
 Public Enum NumberBaseType As Short
@@ -176,6 +215,19 @@ Public Enum IODataType As Short
     Setting = NoType
     [String] = 8
     ArrayBool = 9
+    ' ccTool (001): 16-bit logic, status and unsigned values, 32-bit discrete, action and analog
+    ' status values, and the INT16 register kinds.
+    [Boolean] = Logic_16
+    Discrete = Logic_32
+    Status = [Short]
+    Unsigned = [Word]
+    ActionStatus = [Long]
+    AnalogStatus = [Dword]
+    Int = [Long]
+    UnsignedInteger = [Dword]
+    INT16X = Logic_16
+    INT16I = [Short]
+    INT16O = [Word]
 End Enum
 
 Public Enum ScalingOption
