@@ -151,6 +151,8 @@ End Interface
 
 ''' <summary>A device table located through the table of tables.</summary>
 Public Interface IDeviceTable
+    Inherits IDisposable
+
     Property StartAddress As UInteger
     Property EndAddress As UInteger
     Property TableName As String
