@@ -173,11 +173,19 @@ namespace DevExpress.XtraBars
 
         internal void UpdateViews() { foreach (var v in Views.ToArray()) UpdateView(v); }
 
+        /// <summary>An item whose caption the resources left empty shows its name ("uiFileSave" as "File Save"), as a new designer item shows its name.</summary>
+        static string NameAsCaption(string name)
+        {
+            if (string.IsNullOrEmpty(name)) return "";
+            if (name.StartsWith("ui") && name.Length > 2 && char.IsUpper(name[2])) name = name.Substring(2);
+            return System.Text.RegularExpressions.Regex.Replace(name, "(?<=[a-z0-9])(?=[A-Z])", " ");
+        }
+
         /// <summary>Brings one view in line with the item's state.</summary>
         protected virtual void UpdateView(ToolStripItem v)
         {
             var link = v.Tag as BarItemLink;
-            v.Text = caption;
+            v.Text = caption.Length > 0 ? caption : NameAsCaption(Name);
             v.ToolTipText = hint ?? SuperTip?.ToString();
             v.Enabled = enabled;
             v.Available = IsVisible && (link == null || link.Visible);
