@@ -21,7 +21,7 @@ namespace DevExpress.XtraGrid
         public void AddRange(BaseView[] views) { foreach (var v in views) owner.Register(v); }
     }
 
-    public class GridControl : Control, ISupportInitialize, IBrickSource
+    public class GridControl : Control, ISupportInitialize, IPrintable
     {
         public const int InvalidRowHandle = int.MinValue, NewItemRowHandle = int.MinValue + 1, AutoFilterRowHandle = int.MinValue + 2;
         BaseView mainView, focusedView;
@@ -120,7 +120,18 @@ namespace DevExpress.XtraGrid
             File.WriteAllLines(path, lines);
         }
 
-        void IBrickSource.CreateBricks(BrickGraphics graph) => (mainView as GridView)?.CreateBricks(graph, 0, 0);
+        #region IPrintable: the main view's rows are the Detail area
+        void IPrintable.CreateArea(string areaName, IBrickGraphics graph) { if (areaName == "Detail" && graph is BrickGraphics g) (mainView as GridView)?.CreateBricks(g, 0, g.Bottom); }
+        void IPrintable.Initialize(IPrintingSystem ps, ILink link) { }
+        void IPrintable.Finalize(IPrintingSystem ps, ILink link) { }
+        void IPrintable.AcceptChanges() { }
+        void IPrintable.RejectChanges() { }
+        void IPrintable.ShowHelp() { }
+        bool IPrintable.SupportsHelp() => false;
+        bool IPrintable.HasPropertyEditor() => false;
+        UserControl IPrintable.PropertyEditorControl => null;
+        bool IPrintable.CreatesIntersectedBricks => false;
+        #endregion
 
         protected override void Dispose(bool disposing)
         {

@@ -221,7 +221,7 @@ namespace DevExpress.XtraTreeList
 
     public class TreeListMultiSelection : List<TreeListNode> { }
 
-    public class TreeList : Control, ISupportInitialize, IBrickSource
+    public class TreeList : Control, ISupportInitialize, IPrintable
     {
         const int Indent = 16;
         readonly DataGridView grid = new DataGridView
@@ -616,13 +616,25 @@ namespace DevExpress.XtraTreeList
         }
         #endregion
 
-        void IBrickSource.CreateBricks(BrickGraphics graph)
+        void IPrintable.Initialize(IPrintingSystem ps, ILink link) { }
+        void IPrintable.Finalize(IPrintingSystem ps, ILink link) { }
+        void IPrintable.AcceptChanges() { }
+        void IPrintable.RejectChanges() { }
+        void IPrintable.ShowHelp() { }
+        bool IPrintable.SupportsHelp() => false;
+        bool IPrintable.HasPropertyEditor() => false;
+        UserControl IPrintable.PropertyEditorControl => null;
+        bool IPrintable.CreatesIntersectedBricks => false;
+        /// <summary>The Detail area: the columns and the nodes (all, or the expanded ones), indented by level.</summary>
+        void IPrintable.CreateArea(string areaName, IBrickGraphics g)
         {
+            var graph = g as BrickGraphics;
+            if (areaName != "Detail" || graph == null) return;
             var cols = Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
             if (cols.Count == 0) return;
             float total = cols.Sum(c => (float)c.Width), k = total > 0 ? graph.PageWidth / total : 1;
             var nodes = OptionsPrint.PrintAllNodes ? All(Nodes).ToList() : shown.ToList();
-            graph.DrawTable(0, 0, cols.Select(c => c.Caption).ToList(), cols.Select(c => c.Width * k).ToList(),
+            graph.DrawTable(0, graph.Bottom, cols.Select(c => c.Caption).ToList(), cols.Select(c => c.Width * k).ToList(),
                 nodes.Select(n => cols.Select((c, i) => (i == 0 && OptionsPrint.PrintTree ? new string(' ', n.Level * 4) : "") + n.GetDisplayText(c)).ToArray()));
         }
     }
