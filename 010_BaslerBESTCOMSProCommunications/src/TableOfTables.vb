@@ -33,11 +33,13 @@ Public Class TableOfTables : Inherits BaseDeviceTable
     End Property
 
     ''' <summary>
-    ''' Byte order of the device, found from the table's first record on first use.
+    ''' Byte order of the device, found from the table's first record on first use. This table
+    ''' is read from the directly attached device's memory (BridgeTableOfTables reads the
+    ''' bridged device's).
     ''' </summary>
     Public Overridable Function IsLittleEndian() As Boolean
         If Not _isLittleEndian.HasValue Then
-            _isLittleEndian = CheckEndianess(Comm.ReadDevice(StartAddress, RECORD_SIZE))
+            _isLittleEndian = CheckEndianess(Comm.ReadDevice(StartAddress, RECORD_SIZE, True))
         End If
         Return _isLittleEndian.Value
     End Function
@@ -58,7 +60,7 @@ Public Class TableOfTables : Inherits BaseDeviceTable
     End Function
 
     Public Overrides Sub Load()
-        Dim buffer As DeviceReadData = Comm.ReadDevice(StartAddress, ByteCount)
+        Dim buffer As DeviceReadData = Comm.ReadDevice(StartAddress, ByteCount, True)
         buffer.SetLittleEndian(IsLittleEndian())
         Parse(buffer)
     End Sub
