@@ -58,7 +58,8 @@ namespace DevExpress.XtraGrid.Columns
         public string FieldName { get; set; } = "";
         string caption;
         public string Caption { get => caption ?? FieldName; set => caption = value; }
-        public string ToolTip { get; set; }
+        string toolTip;
+        public string ToolTip { get => toolTip; set { toolTip = value; var dc = View?.SurfaceColumn(this); if (dc != null) dc.ToolTipText = value ?? ""; } }
         public object Tag { get; set; }
         internal ColumnView Owner;
         public GridView View => Owner as GridView;

@@ -68,6 +68,7 @@ namespace DevExpress.XtraGrid
                 if (mainView == null) return;
                 Register(mainView);
                 mainView.Surface.Dock = DockStyle.Fill;
+                mainView.Surface.ContextMenuStrip = ContextMenuStrip;
                 Controls.Add(mainView.Surface);
                 mainView.SetDataSource(dataSource, DataMember);
             }
