@@ -71,6 +71,10 @@ Public Enum ConnectStatus
     CONNECT_DPM_ERROR_6
     CONNECT_DPM_TIMEOUT
     Success = CONNECT_STATUS_SUCCESS
+    ' ccTool (001): a read that succeeded, one that failed, and no connection yet.
+    Connected = CONNECT_STATUS_SUCCESS
+    Failed = CONNECT_STATUS_ERROR
+    NO_CONNECTION = CONNECT_STATUS_ERROR
 End Enum
 
 Public Enum ConnectionState
