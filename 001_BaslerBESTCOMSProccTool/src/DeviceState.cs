@@ -15,6 +15,15 @@ namespace Basler.BESTCOMSPro.ccTool
         Resolved = 3,
         Unresolved = 2,
         Unknown = 1,
-        NotConnected = 0
+        NotConnected = 0,
+        // The same states under the names the jobs use: offline is not connected, and the online
+        // and running ranges are the two executing states.
+        Offline = NotConnected,
+        Online = ExecutingBlocks,
+        LowLevelAccess = ExecutingApplication,
+        OnlinePassword = ExecutingBlocks,
+        OnlineNoPassword = ExecutingApplication,
+        Run = ExecutingBlocks,
+        TestMode = ExecutingApplication
     };
 }

@@ -1,4 +1,4 @@
-internal class Module1
+internal partial class Module1
 {
     /// <summary>
     /// Writes the 16-bit value at offset 0 and the pointer as 32 bits at offset 4. Offsets 2 to 3

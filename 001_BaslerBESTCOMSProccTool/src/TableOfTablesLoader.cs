@@ -65,6 +65,24 @@ namespace Basler.BESTCOMSPro.ccTool
             }
         }
 
+        /// <summary>
+        /// Reads the configuration of the connected device into the domain's settings document,
+        /// signalling each loader step.
+        /// </summary>
+        protected override unsafe LoaderProgress DoWork(IDomain domain)
+        {
+            _doc = domain.GetDocument();
+            _progress = new LoaderProgress();
+            bool loaded = Engine.NativeDoc.Of(_doc).LoadFromDevice(domain.Connection, action =>
+            {
+                _progress.Action = action;
+                UpdateProgress();
+                return !InterruptionRequested;
+            });
+            _progress.State = InterruptionRequested ? LoaderState.Cancelled : (loaded ? LoaderState.Success : LoaderState.Error);
+            return _progress;
+        }
+
         #region IObserver Members
 
         /// <summary>

@@ -11,7 +11,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Summary description for ACTViewUtils
     /// </summary>
-    public class ACTViewUtils : IObserver, IDisposable
+    public class ACTViewUtils : Utilities.IObserver, IDisposable
     {
         #region Private Data
 
@@ -95,7 +95,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // GetBlock and GetPort results are not null-checked. An unknown block name or port
             // fails here with a null reference rather than a clear error.
-            GetBlock(blockName).GetPort(portNumber, portType).UserDescription[config] = value;
+            GetBlock(blockName).GetPort(portNumber, portType).set_UserDescription(config, value);
         }
 
         /// <summary>
@@ -106,7 +106,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <param name="value"></param>
         public virtual void SetUserDescription(ConfigType config, string blockName, string value)
         {
-            GetBlock(blockName).UserDescription[config] = value;
+            GetBlock(blockName).set_UserDescription(config, value);
         }
 
         /// <summary>
@@ -115,12 +115,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal void SetUserDescription(ConfigType config, IBlock block, IBlockIO port, string value)
         {
-            port.UserDescription[config] = value;
+            port.set_UserDescription(config, value);
         }
 
         internal void SetUserDescription(ConfigType config, IBlock block, string value)
         {
-            block.UserDescription[config] = value;
+            block.set_UserDescription(config, value);
         }
 
         /// <summary>
@@ -697,8 +697,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private bool CopyAssignment(string blockName, int portNumber, ConfigType source, ConfigType destination)
         {
             IBlock block = GetBlock(blockName);
-            BlockInput input = GetInput(blockName, portNumber);
-            Assignment assignment = input.Assignment[source];
+            BlockInput input = (BlockInput)GetInput(blockName, portNumber);
+            Assignment assignment = input.get_Assignment(source);
             bool flag = true;
 
             unsafe

@@ -131,7 +131,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // This replays every alarm entry in log order, so for a given alarm and bit the last
             // entry decides whether it ends up set or cleared.
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
 
             try
             {
@@ -156,7 +156,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
             finally
             {
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
         }
 
@@ -172,7 +172,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         internal bool ParseBuffer(DeviceReadData buffer, [MarshalAs(UnmanagedType.U1)] bool parseDeviceLog)
         {
             log.Verbose("Enter ParseBuffer");
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
 
             try
             {
@@ -205,7 +205,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 // The lock is released before InitializeAlarmTimes is called. That method takes
                 // the lock again itself, and Monitor is re-entrant anyway.
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
 
             InitializeAlarmTimes();
@@ -224,7 +224,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // Null or empty input returns without taking the lock.
             if (alarmEntries != null && alarmEntries.Count > 0)
             {
-                Monitor.Enter(this);
+                System.Threading.Monitor.Enter(this);
                 try
                 {
                     _alarmLog.AddRange(alarmEntries);
@@ -249,7 +249,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 }
                 finally
                 {
-                    Monitor.Exit(this);
+                    System.Threading.Monitor.Exit(this);
                 }
             }
         }
@@ -265,7 +265,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // lock here.
             if (log != null && log.HasData())
             {
-                Monitor.Enter(this);
+                System.Threading.Monitor.Enter(this);
                 try
                 {
                     _alarmLog.AddRange(log.Log);
@@ -290,7 +290,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 }
                 finally
                 {
-                    Monitor.Exit(this);
+                    System.Threading.Monitor.Exit(this);
                 }
             }
         }
@@ -302,7 +302,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         internal bool HasData()
         {
             var retVal = false;
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
             try
             {
                 if (_alarmLog.Count > 0)
@@ -312,7 +312,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
             finally
             {
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
 
             return retVal;
@@ -323,14 +323,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal void Clear()
         {
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
             try
             {
                 _alarmLog.Clear();
             }
             finally
             {
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
         }
 
@@ -339,14 +339,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 int count;
-                Monitor.Enter(this);
+                System.Threading.Monitor.Enter(this);
                 try
                 {
                     count = _alarmLog.Count;
                 }
                 finally
                 {
-                    Monitor.Exit(this);
+                    System.Threading.Monitor.Exit(this);
                 }
                 return count;
             }
@@ -423,14 +423,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // A snapshot copy is returned, so callers can enumerate it without holding the
                 // lock, but the entries themselves are shared.
                 List<LogEntry> log = new List<LogEntry>();
-                Monitor.Enter(this);
+                System.Threading.Monitor.Enter(this);
                 try
                 {
                     log.AddRange(_alarmLog);
                 }
                 finally
                 {
-                    Monitor.Exit(this);
+                    System.Threading.Monitor.Exit(this);
                 }
 
                 return log;
@@ -1297,6 +1297,24 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             pChannel = null;
             this._domain = null;
+        }
+
+        /// <summary>The channel's name.</summary>
+        public unsafe string Name
+        {
+            get { return new string(pChannel->m_name); }
+        }
+
+        /// <summary>The block whose output the channel records.</summary>
+        public unsafe string AssignedBlockName
+        {
+            get { return new string(pChannel->m_blockName); }
+        }
+
+        /// <summary>The output the channel records.</summary>
+        public unsafe string AssignedOutputName
+        {
+            get { return new string(pChannel->m_outputName); }
         }
 
         /// <summary>

@@ -31,6 +31,23 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         #region methods
 
+        internal Alarms(IDomain domain)
+        {
+            _domain = domain;
+        }
+
+        /// <summary>The text shown for an alarm state.</summary>
+        internal static string GetStatusDescription(AlarmState state)
+        {
+            switch (state)
+            {
+                case AlarmState.NoAlarm: return "No Alarm";
+                case AlarmState.AckCleared: return "Acknowledged, Cleared";
+                case AlarmState.AckAlarm: return "Acknowledged, Alarm";
+                default: return state.ToString();
+            }
+        }
+
         /// <summary>
         /// Releases the alarm task, the log and the alarm list.
         /// </summary>

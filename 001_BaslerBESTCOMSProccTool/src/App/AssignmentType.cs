@@ -10,6 +10,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         NotAssigned = 0,
         Port,
-        Constant
+        Constant,
+        Unassigned = NotAssigned,
+        Zero = NotAssigned
     };
 }

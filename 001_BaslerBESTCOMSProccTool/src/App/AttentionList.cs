@@ -11,6 +11,24 @@ namespace Basler.BESTCOMSPro.ccTool.App
     {
 		unsafe private CFCAdminDoc* _doc;
 		private List<AttentionInfo> _list;
+
+        /// <summary>
+        /// The attentions of the blocks that keep one (event recorders, data loggers): a block's
+        /// attention information hangs from its CProgramBlock.
+        /// </summary>
+        unsafe internal AttentionList(IDomain domain) : base(domain)
+        {
+            _doc = domain.GetDocument();
+            _list = new List<AttentionInfo>();
+            foreach (IBlock block in ((Domain)domain).BlockList)
+            {
+                CAttnInfo* info = ((Block)block).WrappedBlock->pAttnBlk;
+                if (info != null)
+                {
+                    _list.Add(new AttentionInfo(domain, info));
+                }
+            }
+        }
 		
         #region IDisposable members
 

@@ -78,7 +78,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Block block;
             IEventsDocument doc = null;
 
-            block = ((Domain)_domain).BlockList.GetBlock(blockName);
+            block = (Block)((Domain)_domain).BlockList.GetBlock(blockName);
             if (block != null)
             {
                 // The native attention type is cast straight to EventType, so the two sets of

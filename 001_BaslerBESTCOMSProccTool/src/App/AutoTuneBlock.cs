@@ -82,7 +82,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
       [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
       get {
         _enabled = false;
-        if (this.IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.Settings) == true) {
           if (_enableInput != null) {
             int value = _enableInput.GetCurrentValue(ConfigType.Settings).IntegerValue;
             _enabled = Convert.ToBoolean(value);
@@ -151,7 +151,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
     internal bool IsActive() {
       bool b = false;
-      if (this.IsAssigned(ConfigType.Settings) == true) {
+      if (this.get_IsAssigned(ConfigType.Settings) == true) {
         if (_activeOutput != null) {
           b = Convert.ToBoolean(_activeOutput.GetCurrentValue(ConfigType.Settings).IntegerValue);
         }
@@ -169,7 +169,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     public AutoTuneMode Mode {
       // Without an assignment or a mode input the last mode read is returned.
       get {
-        if (this.IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.Settings) == true) {
           if (_modeInput != null) {
             _mode = (AutoTuneMode)_modeInput.GetCurrentValue(ConfigType.Settings).IntegerValue;
           }
@@ -186,7 +186,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
       // rate is zero.
       get {
         ValueType value = TimeSpan.FromSeconds(0);
-        if (this.IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.Settings) == true) {
           if (_rateInput != null) {
             value = TimeSpan.FromMilliseconds(_rateInput.GetCurrentValue(ConfigType.Settings).IntegerValue);
           }
@@ -201,7 +201,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     public int Status {
       get {
         int value = 0;
-        if (this.IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.Settings) == true) {
           if (_statusOutput != null) { 
             value = _statusOutput.GetCurrentValue(ConfigType.Settings).IntegerValue;
           }
@@ -259,8 +259,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     /// The inputs and outputs are found by name suffix, ignoring case; a name with none of the
     /// suffixes leaves that field null.
     /// </summary>
-    private void Initialize() {
-      foreach (BlockInput input in GetInputList(true)) {
+    private unsafe void Initialize() {
+      foreach (BlockInput input in get_InputList(true)) {
         if (input == null) {
           continue;
         }
@@ -287,7 +287,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
       }
 
       // Verify the state and assignment
-      _isAssigned = this.IsAssigned(ConfigType.Settings);
+      _isAssigned = this.get_IsAssigned(ConfigType.Settings);
       _currentState = ((Domain)_domain).CurrentControllerState.State;
 
       // Create the task for the supported connection methods.
@@ -325,7 +325,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     private void SetMode(AutoTuneMode mode) {
       if (_isAssigned == true && _modeInput != null) {
         try {
-          Assignment assignment = _modeInput.GetAssignment(ConfigType.Settings);
+          Assignment assignment = _modeInput.get_Assignment(ConfigType.Settings);
           // The assignment is updated only if the mode differs, which avoids a needless write to
           // the device configuration.
           if (assignment != null && assignment.Value.IntegerValue != Convert.ToInt32(mode)) {

@@ -66,6 +66,26 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
         }
         /// <include file='XmlComments.xml' path='//item[@name="BaseLoggerBlockConstructor2"]/*' />
+        /// <summary>A logger block over the engine's block; it takes no colour of its own.</summary>
+        internal unsafe BaseLoggerBlock(CProgramBlock* block, IDomain domain, ConfigType config, LoggerType type)
+            : base(block, domain, config)
+        {
+            _type = type;
+
+            bool objectCreated = false;
+            try
+            {
+                Initialize();
+
+                objectCreated = true;
+            }
+            finally
+            {
+                if (!objectCreated)
+                    base.Dispose(true);
+            }
+        }
+
         protected BaseLoggerBlock(
             IDomain domain,
             Block block,
@@ -328,7 +348,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
         public override IBlockIO GetPort(int portNumber, PortType portType)
         {
-            if (portType == PortType.INPUT)
+            if (portType == PortType.Input)
             {
                 return GetInput(portNumber);
             }
@@ -337,7 +357,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
         public override IBlockIO GetPort(string portName, PortType portType)
         {
-            if (portType == PortType.INPUT)
+            if (portType == PortType.Input)
             {
                 return GetInput(portName);
             }
@@ -395,7 +415,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (paramIO != null)
             {
                 // Update the general type based on a numeric assignment.
-                InputValue paramValue = paramIO.get_Value(Context.Configuration);
+                NumericValue paramValue = paramIO.get_Value(Context.Configuration);
                 numValue = paramValue as NumericValue;
             }
             return numValue;

@@ -96,8 +96,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
       internal unsafe IBlock CreateBlock( CProgramBlock* block )
       {
-         // With no configuration given, the block is created with ConfigType.NONE.
-         return CreateBlock( block, Basler.BESTCOMSPro.Utilities.ConfigType.NONE );
+         // With no configuration given, the block is created with ConfigType.None.
+         return CreateBlock( block, Basler.BESTCOMSPro.Utilities.ConfigType.None );
       }
 
       #endregion Block Creation

@@ -18,6 +18,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return index < _eventDoc->m_iNumberOfChannels;
         }
 
+        public override BodeChannelData GetEntry(ref int index)
+        {
+            return new BodeChannelData(App, &_eventDoc->m_pChannels[index]);
+        }
+
         public int Count()
         {
             return _eventDoc->m_iNumberOfChannels;

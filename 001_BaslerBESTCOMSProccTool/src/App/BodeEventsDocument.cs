@@ -58,7 +58,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // The stored event type is cast across to the native enum, so the two enums must
                 // keep matching values.
                 EventDataType eventType = (EventDataType)_eventType;
-                _doc = (CBodeEventDoc*)new CBodeEventDoc(AfxGetModuleState()->m_pCurrentWinApp, eventType);
+                _doc = Engine.NativeHeap.New<CBodeEventDoc>(eventType);
                 _doc->EventType = (int)eventType;
 
                 float tintRate;

@@ -6,5 +6,5 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Raised when real-time monitoring assignments change.
     /// </summary>
-    internal delegate void RTMAssignmentChangedHandler();
+    public delegate void RTMAssignmentChangedHandler();
 }

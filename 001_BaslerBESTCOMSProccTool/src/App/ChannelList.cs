@@ -18,6 +18,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return index < _eventDoc->m_iNumberOfChannels;
         }
 
+        public override ChannelData GetEntry(ref int index)
+        {
+            return new ChannelData(App, &_eventDoc->m_pChannels[index]);
+        }
+
         public int Count()
         {
             return _eventDoc->m_iNumberOfChannels;

@@ -109,6 +109,11 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// Gets the number of connection points (pixel coordinates for connections) that will
         /// be between the balloons that this instance is used for.
         /// </summary>
+        /// <summary>The points are kept as x, y pairs of ints in the array's data.</summary>
+        public unsafe override ConnectionPoint GetEntry(ref int index) {
+            return new ConnectionPoint(_connectionPoints->pData[2 * index], _connectionPoints->pData[2 * index + 1]);
+        }
+
         public unsafe int Count() {
             if (_connectionPoints != null) {
                 return _connectionPoints->nUpperBound;

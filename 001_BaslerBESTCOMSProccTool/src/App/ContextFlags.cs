@@ -6,7 +6,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     /// context in a GOOSE Output or Logic Function.
     /// </summary>
     [System.Diagnostics.DebuggerDisplay("{Configuration}")]
-    public class ContextFlags {
+    public class ContextFlags : System.IDisposable {
         private bool _showEngUnits;
         private bool _propagateOutputDescriptions;
         private bool _disableAssignmentChangeNotification;
@@ -67,6 +67,10 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 _config = value;
                 _nativeConfig = (ConfigurationTypeLegacy)value;
             }
+        }
+
+        /// <summary>The flags hold nothing to release; the wrappers dispose them like their other parts.</summary>
+        public void Dispose() {
         }
     }
 }

@@ -16,6 +16,17 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// There is no bounds check, so index must stay below the channel's sample count.
         /// </summary>
+        /// <summary>The number of samples.</summary>
+        public int Count()
+        {
+            return _channelData->m_iNumberOfSamples;
+        }
+
+        public override bool MoreEntries(int index)
+        {
+            return index < _channelData->m_iNumberOfSamples;
+        }
+
         public override float GetEntry(ref int index)
         {
             return _channelData->m_fData[index];

@@ -224,7 +224,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // Notifications are held off during the bulk reassignment and sent once at the end.
             Context.DisableAssignmentChangeNotification = true;
-            foreach (IBlockIO port in GetInputList(true))
+            foreach (IBlockIO port in get_InputList(true))
             {
                 Assignment assignment = port.Assignment;
                 if (assignment != null &&

@@ -1065,7 +1065,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // Removal is looked up only in the LoadFromFile block list. The assignment-changed
             // notification still fires when the block is not found.
-            Block block = this.get_BlockList(ConfigType.LoadFromFile).GetBlock(blockName);
+            Block block = (Block)this.get_BlockList(ConfigType.LoadFromFile).GetBlock(blockName);
             if (block != null)
             {
                 Module1.dsk(_doc, block.WrappedBlock);
@@ -1093,7 +1093,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // CurrentControllerState, together with the requested state. The native call returns
             // the state that actually resulted, which may differ from the one requested. _doc is
             // dereferenced without a null check, so calling this after Cleanup faults.
-            int controllerState = Module1.drv(doc, (global::ControllerState)(*(int*)((byte*)doc + 648)), (int)state);
+            int controllerState = Module1.drv(doc, *(int*)((byte*)doc + 648), (int)state);
             return (DeviceState)controllerState;
         }
 

@@ -347,7 +347,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Context.DisableAssignmentChangeNotification = true;
             // Follows the same single-notification pattern as the data logger, with an extra reset
             // default for each setting port.
-            foreach (IBlockIO port in GetInputList(true))
+            foreach (IBlockIO port in get_InputList(true))
             {
                 Assignment assignment = port.Assignment;
                 if (assignment != null &&

@@ -23,6 +23,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 
         #region Fields =====================================================================
 
+        /// <summary>The strategy of a block chosen for execution whose slots are not yet set.</summary>
+        public const short Execute = 0;
+
         private unsafe CProgramBlock* _block;
         private short _executionStrategy;
         private ContextFlags _context;

@@ -47,6 +47,15 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </param>
         /// <returns></returns>
         DeviceReadData ReadMemory(int startAddress, int byteCount);
+
+        /// <summary>
+        /// Blocks of the loaded configuration, the device state and its change events, as the
+        /// tasks use them
+        /// </summary>
+        BlockList BlockList { get; }
+        ControllerState CurrentControllerState { get; }
+        event Events.StateChangeHandler OnStateChange;
+        event Events.AssignmentChangedHandler OnAssignmentChanged;
         #endregion
     }
 }

@@ -204,13 +204,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 {
                     if (this._includeParameters)
                     {
-                        return this._block.GetInput(cProgramBlockInputPtr);
+                        return (BlockInput)this._block.GetInput(cProgramBlockInputPtr);
                     }
                     // Hidden ports are skipped unless parameters are included: the index moves
                     // past them, and ref passes the new index back to the caller.
                     if (cProgramBlockInputPtr->HiddenPort == 0)
                     {
-                        return this._block.GetInput(cProgramBlockInputPtr);
+                        return (BlockInput)this._block.GetInput(cProgramBlockInputPtr);
                     }
                     index++;
                     int num = index;

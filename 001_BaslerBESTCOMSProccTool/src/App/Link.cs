@@ -194,11 +194,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
             if (_startPoint.IOPoint.Type == Basler.BESTCOMSPro.Utilities.PortType.Input)
             {
-                input = _startPoint.IOPoint;
+                input = (BlockInput)_startPoint.IOPoint;
             }
             else if (_startPoint.IOPoint.Type == Basler.BESTCOMSPro.Utilities.PortType.Output)
             {
-                input = _endPoint.IOPoint;
+                input = (BlockInput)_endPoint.IOPoint;
             }
 
             if (input != null)

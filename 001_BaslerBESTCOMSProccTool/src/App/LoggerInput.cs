@@ -43,7 +43,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 ConfigType Config = block.Context.Configuration;
                 // Seeds the dictionary with the assignment for the block's current configuration,
                 // so a later RestoreState for that configuration finds an entry.
-                _assignmentList.Add(Config, GetAssignment(Config));
+                _assignmentList.Add(Config, get_Assignment(Config));
             }
             catch
             {
@@ -65,7 +65,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 _assignmentList = new Dictionary<ConfigType, Assignment>();
                 ConfigType Config = block.Context.Configuration;
-                _assignmentList.Add(Config, GetAssignment(Config));
+                _assignmentList.Add(Config, get_Assignment(Config));
             }
             catch
             {
@@ -82,7 +82,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // The indexer adds or replaces, so saving the same configuration twice keeps only the
             // latest assignment.
-            _assignmentList[config] = GetAssignment(config);
+            _assignmentList[config] = get_Assignment(config);
         }
 
         /// <summary>
@@ -137,7 +137,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     try
                     {
                         bool showEngUnits = Context.ShowEngineeringUnits;
-                        assignment = GetAssignment(ConfigType.RAM, showEngUnits);
+                        assignment = get_Assignment(ConfigType.RAM, showEngUnits);
                         // Only a port assignment supplies the source data type and display bases;
                         // any other kind of assignment falls back to the plain RAM value.
                         if (assignment.Type == AssignmentType.Port)
@@ -147,8 +147,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                             {
                                 // The source port is switched to the RAM configuration so its
                                 // display base and data type are read for RAM.
-                                portIO.Context.Configuration = ConfigType.RAM;
-                                engUnits = GetEngineerUnits(ConfigType.RAM);
+                                ((BlockIO)portIO).Context.Configuration = ConfigType.RAM;
+                                engUnits = get_EngineerUnits(ConfigType.RAM);
                                 numberContext = new NumericContext(Context);
                                 numberContext.Configuration = ConfigType.RAM;
                                 numberContext.DefaultBase = portIO.DefaultDisplayBase;
@@ -162,7 +162,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                             }
                         }
                         else
-                            return GetValue(ConfigType.RAM);
+                            return get_Value(ConfigType.RAM);
                     }
                     finally
                     {
@@ -182,7 +182,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     return numValue;
                 }
                 else
-                    return GetValue(ConfigType.RAM);
+                    return get_Value(ConfigType.RAM);
             }
         }
     }

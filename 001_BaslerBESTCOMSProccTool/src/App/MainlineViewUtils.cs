@@ -46,6 +46,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
          }
       }
 
+      /// <summary>Turns the block's mainline execution flag (bit 8 of its strategy) on or off.</summary>
+      public virtual void ToggleExecutionStrategy(Basler.BESTCOMSPro.Utilities.ConfigType config, string blockName)
+      {
+         Block block = BlockList.GetBlock(blockName) as Block;
+         if (block != null)
+         {
+            block.ToggleMainline(config);
+         }
+      }
+
       public virtual IBlock GetBlock(int blockNumber)
       {
          return BlockList.GetBlock(blockNumber);

@@ -279,6 +279,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return (index < this.pMonitor->m_usNumEntries);
         }
 
+        /// <summary>The entries of a layout are kept with its memory by the engine.</summary>
+        unsafe public override MonitorEntry GetEntry(ref int index)
+        {
+            return Engine.NativeHeap.Get<System.Collections.Generic.List<MonitorEntry>>(this.pMonitor)[index];
+        }
+
         #endregion ILegacyList Members
     }
 

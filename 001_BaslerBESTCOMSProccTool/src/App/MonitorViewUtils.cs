@@ -580,7 +580,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
           {
             case MonitorEntryType.Input:
             case MonitorEntryType.Output:
-              Block block = ((Domain)_domain).BlockList.GetBlock(entry.BlockNumber);
+              Block block = (Block)((Domain)_domain).BlockList.GetBlock(entry.BlockNumber);
 
               if (null != block)
               {

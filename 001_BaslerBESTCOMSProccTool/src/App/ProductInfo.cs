@@ -10,7 +10,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// Holds a pointer into the document's last-flash-save data. It is valid only while that
     /// document lives, and Dispose frees nothing.
     /// </summary>
-    public class FlashInfo : IDisposable
+    public partial class FlashInfo : IDisposable
     {
         #region Constructors
         internal unsafe FlashInfo(IDomain domain)

@@ -258,7 +258,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Assignment asn;
             IODataType dt = IODataType.UnsignedInteger;
 
-            asn = Assignment(config);
+            asn = get_Assignment(config);
 
             if (asn != null)
             {

@@ -11,7 +11,6 @@ using Basler.BESTCOMSPro.ccTool.Commands;
 
 namespace Basler.BESTCOMSPro.ccTool.App
 {
-    public delegate void RTMAssignmentChangedHandler();
 
     /// <summary>
     /// Block input that follows another port in the running configuration and reads that port's
@@ -100,11 +99,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
                 try
                 {
-                    rtAssignment = Assignment(ConfigType.RunningConfig, showEUs);
+                    rtAssignment = get_Assignment(ConfigType.RunningConfig, showEUs);
 
                     if (rtAssignment.Type != AssignmentType.Port)
                     {
-                        return Value(ConfigType.RunningConfig);
+                        return get_Value(ConfigType.RunningConfig);
                     }
 
                     // get the port being observed and get the data from the running buffer
@@ -118,9 +117,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
                     // The observed port is switched to the running configuration so its display
                     // base and type match the running data.
-                    o.Context.Configuration = ConfigType.RunningConfig;
+                    ((BlockIO)o).Context.Configuration = ConfigType.RunningConfig;
 
-                    eu = EngineerUnits(ConfigType.RunningConfig);
+                    eu = get_EngineerUnits(ConfigType.RunningConfig);
                     context = new NumericContext(Context)
                     {
                         Configuration = ConfigType.RunningConfig,

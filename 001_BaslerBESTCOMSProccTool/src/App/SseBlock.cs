@@ -91,9 +91,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // task-state updates made on other threads.
                 lock (this)
                 {
-                    if (IsAssigned(ConfigType.RAM) == true)
+                    if (get_IsAssigned(ConfigType.RAM) == true)
                     {
-                        BlockIO input = GetInput(SseBlock.SSE_TRIGGER_PORT);          //case sensitive
+                        BlockIO input = (BlockIO)GetInput(SseBlock.SSE_TRIGGER_PORT);          //case sensitive
                         if (input != null)
                         {
                             isTriggered = Convert.ToBoolean(input.GetCurrentValue(ConfigType.RAM).IntegerValue);
@@ -243,9 +243,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             bool done = false;
             lock (this)
             {
-               if (IsAssigned(ConfigType.RAM) == true)
+               if (get_IsAssigned(ConfigType.RAM) == true)
                {
-                    BlockIO input = GetOutput(SseBlock.SSE_DONE_PORT);      //Case sensitive
+                    BlockIO input = (BlockIO)GetOutput(SseBlock.SSE_DONE_PORT);      //Case sensitive
                     if (input != null)
                     {
                         done = Convert.ToBoolean(input.GetCurrentValue(ConfigType.RAM).IntegerValue);

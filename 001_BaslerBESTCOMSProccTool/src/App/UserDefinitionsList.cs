@@ -37,6 +37,14 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// Gets/Sets a value indicationg whether this User Defintion is selected
         /// for use in a given Logic Scheme.
         /// </summary>
+        public unsafe string Name {
+            get { return new string(pInner->name); }
+        }
+
+        public unsafe string Description {
+            get { return new string(pInner->description); }
+        }
+
         public unsafe bool IsSelected {
             get { return System.Convert.ToBoolean(pInner->nSelectedFlag); }
             set { pInner->nSelectedFlag = (value ? 1 : 0); }

@@ -135,7 +135,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
         {
             // Subscribers receive a fresh ControllerState built from the device state rather than
             // the instance passed in.
-            ControllerState arg = new ControllerState((DeviceState)newState);
+            ControllerState arg = new ControllerState(newState.State);
             StateChangeHandler handler = (StateChangeHandler)OnStateChange;
             if (handler != null)
             {

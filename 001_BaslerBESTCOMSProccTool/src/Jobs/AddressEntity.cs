@@ -26,7 +26,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 case Basler.BESTCOMSPro.Utilities.IODataType.INT16O:
                     _byteCount = 2;
                     break;
-                case Basler.BESTCOMSPro.Utilities.IODataType.STRING:
+                case Basler.BESTCOMSPro.Utilities.IODataType.String:
                 default:
                     _byteCount = 4;
                     break;
@@ -49,7 +49,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 case Basler.BESTCOMSPro.Utilities.IODataType.INT16O:
                     _byteCount = 2;
                     break;
-                case Basler.BESTCOMSPro.Utilities.IODataType.STRING:
+                case Basler.BESTCOMSPro.Utilities.IODataType.String:
                 default:
                     _byteCount = 4;
                     break;

@@ -119,7 +119,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                     {
                         case PortType.Input:
                         case PortType.SiteInputPort:
-                            BlockInput input = block.FindInput(p.PortNumber);
+                            BlockInput input = (BlockInput)block.FindInput(p.PortNumber);
                             if (input != null)
                             {
                                 // The value is written straight into the native port object at
@@ -135,7 +135,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                             }
                             break;
                         case PortType.Output:
-                            BlockOutput output = block.FindOutput(p.PortNumber);
+                            BlockOutput output = (BlockOutput)block.FindOutput(p.PortNumber);
                             if (output != null)
                             {
                                 CProgramBlockIO* port = (CProgramBlockIO*)((BlockOutput)output).WrappedOutput;
@@ -180,7 +180,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                     switch (port.PortType)
                     {
                         case PortType.Input:
-                            BlockInput input = block.FindInput(port.PortNumber);
+                            BlockInput input = (BlockInput)block.FindInput(port.PortNumber);
                             if (input != null)
                             {
                                 byte ioNumber = input.IONumber;
@@ -188,7 +188,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                             }
                             break;
                         case PortType.Output:
-                            BlockOutput output = block.FindOutput(port.PortNumber);
+                            BlockOutput output = (BlockOutput)block.FindOutput(port.PortNumber);
                             if (output != null)
                             {
                                 byte ioNumber = output.IONumber;

@@ -22,6 +22,16 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// <summary>
         /// Progress goes out through the base worker's signal.
         /// </summary>
+        /// <summary>
+        /// Reading an event record's data from the device was done by the native engine, which
+        /// is not in the repo; nothing is read here and the result is false.
+        /// </summary>
+        protected override bool DoWork( ReadEventArguments arguments )
+        {
+            UpdateProgress( new ReadEventProgress( 0, 0 ) );
+            return false;
+        }
+
         private void UpdateProgress( ReadEventProgress msg )
         {
             base.WorkerProgressSignal( msg );

@@ -51,7 +51,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// </summary>
         /// <param name="arguments">Arguments.</param>
         /// <returns>True if the read was successful; otherwise, false.</returns>
-        public override Boolean DoWork( RegisterTaskArguments arguments )
+        protected override Boolean DoWork( RegisterTaskArguments arguments )
         {
             Boolean isSuccess = true; // Assume success until proven otherwise.
 

@@ -1,3 +1,4 @@
+using IObserver = Basler.BESTCOMSPro.Utilities.IObserver;
 using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;

@@ -53,7 +53,7 @@ internal class ReadMemoryAsync : WorkerBase<MemoryTaskArguments, string, bool>
     /// <param name="arguments">Arguments.</param>
     /// <returns>True if the read was successful; otherwise, false.</returns>
 #pragma warning disable CA1031 // Do not catch general exception types
-    public override bool DoWork( MemoryTaskArguments arguments )
+    protected override bool DoWork( MemoryTaskArguments arguments )
     {
         AddressGroup group = null;
         List<AddressGroup> groupList = null;

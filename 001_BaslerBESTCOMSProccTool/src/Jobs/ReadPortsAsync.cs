@@ -37,7 +37,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// </summary>
         /// <param name="arguments">Аргументы задачи</param>
         /// <returns>Результат выполнения</returns>
-        public override bool DoWork(TaskArguments arguments)
+        protected override bool DoWork(TaskArguments arguments)
         {
             bool result = false;
             bool is_connection_valid = true;

@@ -85,6 +85,29 @@ internal sealed class RegisterList : IDisposable
     /// Gets the count.
     /// </summary>
     /// <value>The count.</value>
+    /// <summary>
+    /// The registers of one type on one controller as groups of consecutive addresses, lowest
+    /// address first, so each group is read with one request.
+    /// </summary>
+    public IEnumerable<RegisterGroup> GetSortedRegisterGroups( Register registerType, int controllerID )
+    {
+        List<RegisterGroup> groups = new List<RegisterGroup>();
+        RegisterGroup current = null;
+        foreach ( RegisterEntity entry in Registers.Where( r => r.RegisterType == registerType && r.ControllerID == controllerID ).OrderBy( r => r.Address ) )
+        {
+            if ( current != null && entry.Address <= current.startRegister + current.registerCount )
+            {
+                current.registerCount = Math.Max( current.registerCount, entry.Address + entry.RegisterCount - current.startRegister );
+            }
+            else
+            {
+                current = new RegisterGroup { startRegister = entry.Address, registerCount = entry.RegisterCount, registerType = registerType, controllerID = controllerID };
+                groups.Add( current );
+            }
+        }
+        return groups;
+    }
+
     public int Count
     {
         get

@@ -234,6 +234,20 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
 
 
         #region EventHandlers
+        /// <summary>
+        /// Starts a read of the controller state when the job is to run, or always when forced,
+        /// unless a read is still under way.
+        /// </summary>
+        private void RunJob (bool force)
+        {
+            if ((State == JobState.Run || force) && !_manager.IsWorkerBusy)
+            {
+                _oldState = State;
+                _manager.StartWorker(true);
+                UpdateExecutionTime();
+            }
+        }
+
         void WorkerComplete (Object sender, WorkerDoneEventArgs<Boolean> e)
         {
             // Restores the captured cultures before notifying listeners so number and text
@@ -296,7 +310,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// <summary>
         /// Always returns true; when the domain has no document nothing is processed.
         /// </summary>
-        public override unsafe Boolean DoWork (IDomain domain)
+        protected override unsafe Boolean DoWork (IDomain domain)
         {
             var doc = domain.GetDocument ();
             if (doc != null)

@@ -34,7 +34,7 @@ namespace Basler.BESTCOMSPro.ccTool.Shell
         /// <summary>
         /// The security level is read live from native memory as a single byte.
         /// </summary>
-        public virtual unsafe byte SecurityLevel { get { return *((byte*)pInner + 60L); } }
+        public virtual unsafe byte SecurityLevel { get { return *((byte*)pInner + 60L); } set { *((byte*)pInner + 60L) = value; } }
 
         /// <summary>
         /// The controller number is read from the same native block, as an int.
@@ -64,6 +64,7 @@ namespace Basler.BESTCOMSPro.ccTool.Shell
             _uiCulture = uiCulture;
 
             _bridge = new Bridge.Bridge();
+            unsafe { _app = Engine.NativeApp.Create(); }
             // Message box requests from the bridge are forwarded to this class's own subscribers.
             _bridge.OnShowMessageBox += new Events.ShowMessageBoxHandler(this.ShowMessageBox);
         }
@@ -102,7 +103,7 @@ namespace Basler.BESTCOMSPro.ccTool.Shell
         /// </summary>
         public virtual ISecurity AppSecurity { get { return new AppSecurity(this); } }
 
-        public virtual string UserInitials { get { return _initials; } }
+        public virtual string UserInitials { get { return _initials; } set { _initials = value; } }
 
         public virtual unsafe void SetSecurityLevel() { Module1.heg(_app); }
 

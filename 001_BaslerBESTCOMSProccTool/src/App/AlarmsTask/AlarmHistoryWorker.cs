@@ -62,7 +62,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
         /// entries are saved in the database.
         /// </summary>
         [return: MarshalAs(UnmanagedType.U1)]
-        public override bool DoWork(AlarmHistoryTaskArguments arguments)
+        protected override bool DoWork(AlarmHistoryTaskArguments arguments)
         {
             this._arguments = arguments;
             

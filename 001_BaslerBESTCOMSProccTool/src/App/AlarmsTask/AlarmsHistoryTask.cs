@@ -72,7 +72,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
         {
             // This locks on the same object as ReadAndClearLogs, so entries added while a copy is
             // being taken are not lost in the clear.
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
             try
             {
                 object alarmLog2 = _alarmLog;
@@ -88,7 +88,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             }
             finally
             {
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
         }
 
@@ -132,7 +132,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             object alarmLog;
             AlarmLog returningLog = null;
 
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
             try
             {
                 alarmLog = this._alarmLog;
@@ -147,7 +147,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             }
             finally
             {
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
 
             return returningLog;
@@ -165,14 +165,14 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             {
                 bool flag = false;
 
-                Monitor.Enter(this);
+                System.Threading.Monitor.Enter(this);
                 try
                 {
                     flag = _isSleeping;
                 }
                 finally
                 {
-                    Monitor.Exit(this);
+                    System.Threading.Monitor.Exit(this);
                 }
 
                 return flag;
@@ -180,14 +180,14 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             [param: MarshalAs(UnmanagedType.U1)]
             set
             {
-                Monitor.Enter(this);
+                System.Threading.Monitor.Enter(this);
                 try
                 {
                     _isSleeping = value;
                 }
                 finally
                 {
-                    Monitor.Exit(this);
+                    System.Threading.Monitor.Exit(this);
                 }
             }
         }

@@ -141,7 +141,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
         /// sleeping in steps of 250 ms in between.
         /// </summary>
         [return: MarshalAs(UnmanagedType.U1)]
-        public override bool DoWork(TaskArguments arguments)
+        protected override bool DoWork(TaskArguments arguments)
         {
             this._arguments = arguments;
             this._currentState = AlarmsWorkerStates.Initialize;

@@ -178,7 +178,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     /// stays the same.
     /// </summary>
     private void OnBlockAssignmentChanged(string blockName) {
-      bool assigned = _block.IsAssigned(ConfigType.Settings);
+      bool assigned = _block.get_IsAssigned(ConfigType.Settings);
       if (_isAssigned == true && assigned == false) {
         if (_manager != null && _manager.IsWorkerBusy == true) {
           _manager.StopWorkerAndWait();
@@ -274,31 +274,31 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     public List<AutoTunePoint> Points {
       get {
         List<AutoTunePoint> points = new List<AutoTunePoint>();
-        Monitor.Enter(this);
+        System.Threading.Monitor.Enter(this);
         try {
           points.AddRange(_points);
         } finally {
-          Monitor.Exit(this);
+          System.Threading.Monitor.Exit(this);
         }
         return points;
       }
     }
 
     public void AddPoint(float value1, float value2) {
-      Monitor.Enter(this);
+      System.Threading.Monitor.Enter(this);
       try {
         _points.Add(new AutoTunePoint(value1, value2));
       } finally {
-        Monitor.Exit(this);
+        System.Threading.Monitor.Exit(this);
       }
     }
 
     public void Reset() {
-      Monitor.Enter(this);
+      System.Threading.Monitor.Enter(this);
       try {
         _points.Clear();
       } finally {
-        Monitor.Exit(this);
+        System.Threading.Monitor.Exit(this);
       }
     }
 
@@ -384,7 +384,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     /// Each run re-reads the header and restarts with no point read, so the first pass reads from
     /// the buffer start.
     /// </summary>
-    public override bool DoWork(TaskArguments arguments) {
+    protected override bool DoWork(TaskArguments arguments) {
       int count;
 
       DeviceReadData dataPoints = null;
@@ -471,14 +471,14 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
                   dataPoints = _arguments.GetDomain().ReadMemory(_lastRead, count);
                   s = dataPoints.Status;
 
-                  if (s == Communications.ConnectStatus.SUCCESS) { 
+                  if (s == Communications.ConnectStatus.Success) { 
                     int countOffset = _bufferStart;
                     int newCount = _bufferPtr - countOffset;
                     
                     DeviceReadData buffer2 = _arguments.GetDomain().ReadMemory(countOffset, newCount);
                     s = buffer2.Status;
                     
-                    if (s == Communications.ConnectStatus.SUCCESS) { 
+                    if (s == Communications.ConnectStatus.Success) { 
                       dataPoints.Append(buffer2);
                     }
                   }
@@ -490,7 +490,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
                 }
 
                 // If everything worked, parse the values and update the task progress.
-                if (s == Communications.ConnectStatus.SUCCESS) {
+                if (s == Communications.ConnectStatus.Success) {
                   // The read position advances only on a successful read, so a failed read is
                   // tried again from the same point next time.
                   _lastRead = _bufferPtr;
@@ -546,13 +546,13 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     /// call; callers should copy it if they keep it.
     /// </summary>
     public virtual List<AutoTunePoint> GetNextBuffer() {
-      Monitor.Enter(_lock);
+      System.Threading.Monitor.Enter(_lock);
       try {
         ClearBuffer(BufferType.Return);
         _returnBuffer.AddRange(_currentBuffer);
         ClearBuffer(BufferType.Current);
       } finally {
-        Monitor.Exit(_lock);
+        System.Threading.Monitor.Exit(_lock);
       }
       return _returnBuffer;
     }
@@ -608,7 +608,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
         return;
       }
 
-      Monitor.Enter(_lock);
+      System.Threading.Monitor.Enter(_lock);
       try {
         while (index < data.Count) {
           int nextIndex = index + 8;
@@ -623,7 +623,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
           index = nextIndex;
         }
       } finally {
-        Monitor.Exit(_lock);
+        System.Threading.Monitor.Exit(_lock);
       }
     }
 

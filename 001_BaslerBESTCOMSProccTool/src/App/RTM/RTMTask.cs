@@ -10,13 +10,11 @@ using Basler.BESTCOMSPro.Utilities.Events;
 
 using Basler.BESTCOMSPro.ccTool.Events;
 using Basler.BESTCOMSPro.ccTool.Config;
-using BClass = Basler.BESTCOMSPro.DataLibrary.Block;
 using Basler.BESTCOMSPro.ccTool.Commands;
 using System.Runtime.ExceptionServices;
 
 namespace Basler.BESTCOMSPro.ccTool.App.RTM
 {
-    public delegate void DataAvailableHandler(List<RTMChannel> channels);
 
     /// <summary>
     /// Runs the background monitoring worker while the device executes its application or blocks,
@@ -38,6 +36,28 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         private List<Object> _contextList;
         private List<RTMChannel> _currentBuffer;
         private List<RTMChannel> _returnBuffer;
+
+        /// <summary>
+        /// Sets up the worker for the block over the header table the device gives for it, and
+        /// follows the device state and the block's assignment.
+        /// </summary>
+        internal RTMTask(IDomain domain, IBlock block)
+        {
+            _domain = domain;
+            _block = block;
+            _contextList = new List<Object>();
+            _currentBuffer = new List<RTMChannel>();
+            int start, end;
+            Domain.FindTable(domain, RTM_HDR, out start, out end);
+            _arguments = new TaskArguments(domain, block, start, end, this);
+            _manager = new AsyncManager<TaskProgress, bool>("RTMTask", new RtmWorker(_arguments));
+            _manager.WorkerProgress += WorkerProgress;
+            _manager.WorkerDone += WorkerComplete;
+            _isAssigned = block.get_IsAssigned(ConfigType.RunningConfig);
+            _currentState = domain.CurrentControllerState.State;
+            ((Domain)_domain).OnStateChange += OnStateChanged;
+            ((Domain)_domain).OnAssignmentChanged += OnAssignmentChanged;
+        }
 
 
         private void _Dispose()
@@ -144,7 +164,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         {
             // The lock is taken before the try; creating the list cannot throw in a way that
             // leaves the lock held except on allocation failure.
-            Monitor.Enter(this);
+            System.Threading.Monitor.Enter(this);
 
             if (_returnBuffer == null)
                 _returnBuffer = new List<RTMChannel>();
@@ -175,7 +195,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
             }
             finally
             {
-                Monitor.Exit(this);
+                System.Threading.Monitor.Exit(this);
             }
 
             return _returnBuffer;
@@ -283,7 +303,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         {
             // Start or stop only on a change in assignment state; _isAssigned is updated
             // afterwards so the next call compares against this result.
-            bool bAssigned = _block.IsAssigned(ConfigType.RunningConfig);
+            bool bAssigned = _block.get_IsAssigned(ConfigType.RunningConfig);
 
             if (_isAssigned && (!bAssigned))
             {

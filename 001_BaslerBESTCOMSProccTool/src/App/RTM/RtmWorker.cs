@@ -54,7 +54,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM {
 			}
 		}
 
-		public override bool DoWork(TaskArguments arguments) {
+		protected override bool DoWork(TaskArguments arguments) {
 			_arguments = arguments;
 			_lastRead = -1;
 			_enabled = ((RTMBlock)arguments.Block).Enabled;
@@ -290,7 +290,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM {
 			for (int i = 1; i <= _numSignals; i++) {
 				IBlockIO port = ((RTMBlock)_arguments.Block).GetInput(i);
 				if (port != null) {
-					progress.Channels.Add(new RTMChannel(port, _arguments.GetDomain()));
+					progress.Channels.Add(new RTMChannel((BlockInput)port, _arguments.GetDomain()));
 				}
 			}
 

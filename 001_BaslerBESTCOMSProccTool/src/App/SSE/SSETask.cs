@@ -40,6 +40,27 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
         private List<object> _contextList;
         private int _activeSubscriberCount;
 
+        /// <summary>
+        /// Sets up the worker for the block over the header table the device gives for it, and
+        /// follows the device state and the block's assignment.
+        /// </summary>
+        internal SSETask(IDomain domain, IBlock block)
+        {
+            _domain = domain;
+            _block = block;
+            _contextList = new List<object>();
+            int start, end;
+            Domain.FindTable(domain, SSE_HDR, out start, out end);
+            _arguments = new TaskArguments(domain, block, start, end, this);
+            _manager = new AsyncManager<TaskProgress, bool>("SSETask", new SseWorker(_arguments));
+            _manager.WorkerProgress += WorkerProgress;
+            _manager.WorkerDone += WorkerComplete;
+            _isAssigned = block.get_IsAssigned(ConfigType.RunningConfig);
+            _currentState = domain.CurrentControllerState.State;
+            ((Domain)_domain).OnStateChange += OnStateChanged;
+            ((Domain)_domain).OnAssignmentChanged += OnAssignmentChanged;
+        }
+
 
         /// <summary>
         /// Event raised when SSE header data is available for display or viewing.

@@ -82,6 +82,26 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
                     base.Dispose(true);
             }
         }
+        /// <summary>
+        /// Polls until interrupted, signalling at each data interval; the SSE data itself was read
+        /// by the native engine, which is not in the repo.
+        /// </summary>
+        protected override unsafe bool DoWork(TaskArguments arguments)
+        {
+            int waited = 0;
+            while (!InterruptionRequested)
+            {
+                System.Threading.Thread.Sleep(BASE_SLEEP);
+                waited += BASE_SLEEP;
+                if (waited >= _dataInterval)
+                {
+                    waited = 0;
+                    UpdateProgress(false, false, null);
+                }
+            }
+            return true;
+        }
+
         #region IDisposable Members
 
         /// <summary>The standard Dispose method in IDisposable</summary>

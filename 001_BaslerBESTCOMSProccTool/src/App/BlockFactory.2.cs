@@ -1,0 +1,25 @@
+using Basler.BESTCOMSPro.Utilities;
+using Basler.BESTCOMSPro.ccTool.Engine;
+
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    /// <summary>
+    /// The rest of BlockFactory: the wrapper class of a block follows its name (the special
+    /// blocks named at the top of BlockFactory), every other block is a plain Block.
+    /// </summary>
+    public sealed partial class BlockFactory
+    {
+        internal unsafe IBlock CreateBlock(CProgramBlock* block, ConfigType config)
+        {
+            NativeBlock model = NativeHeap.Get<NativeBlock>(block);
+            if (model == null) return null;
+            string name = model.Name;
+            if (name == RTM_BLOCK) return new RTMBlock(block, _domain, config);
+            if (name == AUTO_TUNE_BLOCK) return new AutoTuneBlock(block, _domain, config);
+            if (name == SSE_BLOCK) return new SseBlock(block, _domain, config);
+            if (name == EVNT_BLOCK) return new EventRecordBlock(block, _domain, config);
+            if (name == DL_BLOCK) return new DataLogBlock(block, _domain, config);
+            return new Block(block, _domain, config);
+        }
+    }
+}

@@ -1,0 +1,56 @@
+using System;
+using System.Collections.Generic;
+using Basler.BESTCOMSPro.ccTool.Engine;
+
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    /// <summary>The rest of UserDefinitionsList: ending a transaction begun by BeginTransaction.</summary>
+    public partial class UserDefinitionsList
+    {
+        /// <summary>Keeps the edits and drops the copy taken at the start.</summary>
+        public virtual unsafe void CommitTransaction()
+        {
+            if (!_inTransaction) return;
+            Module1.cks(pClone);
+            pClone = null;
+            _inTransaction = false;
+        }
+
+        /// <summary>Puts back the definitions as they were at the start.</summary>
+        public virtual unsafe void RollBackTransaction()
+        {
+            if (!_inTransaction) return;
+            Module1.dla(pUserDefs, pClone);
+            AbortTransaction();
+        }
+
+        /// <summary>Empties the list.</summary>
+        public unsafe void RemoveAll()
+        {
+            NativeHeap.Get<List<IntPtr>>(pUserDefs).Clear();
+        }
+
+        /// <summary>Adds a definition with this name and description.</summary>
+        public unsafe void AddEntry(string name, string description)
+        {
+            NativeHeap.Get<List<IntPtr>>(pUserDefs).Add((IntPtr)Module1.NewUserDefinition(name, description));
+        }
+
+        /// <summary>Drops the lists this wrapper made.</summary>
+        private unsafe void CleanUp()
+        {
+            if (pClone != null) Module1.cks(pClone);
+            if (pUserDefs != null) Module1.cks(pUserDefs);
+            if (pAppDefs != null) Module1.cks(pAppDefs);
+            pClone = pUserDefs = pAppDefs = null;
+        }
+
+        public virtual unsafe void AbortTransaction()
+        {
+            if (!_inTransaction) return;
+            Module1.cks(pClone);
+            pClone = null;
+            _inTransaction = false;
+        }
+    }
+}

@@ -1,0 +1,313 @@
+using System;
+using System.Runtime.InteropServices;
+using Basler.BESTCOMSPro.Utilities;
+using Basler.BESTCOMSPro.ccTool;
+using Basler.BESTCOMSPro.ccTool.Engine;
+
+/// <summary>
+/// The engine functions the managed wrappers call, under the names they call them by (the native
+/// ones are in Module1*.cs, left out of the build): each does its work on the engine's managed
+/// model (Engine/*.cs).
+/// </summary>
+internal partial class Module1
+{
+    #region Memory
+
+    internal static unsafe void* @new(uint size)
+    {
+        IntPtr p = Marshal.AllocHGlobal((int)size);
+        for (int i = 0; i < size; i++) ((byte*)p)[i] = 0;
+        return (void*)p;
+    }
+
+    internal static unsafe void ___CxxCallUnwindDelDtor(delegate*<void*, void> destructor, void* memory)
+    {
+        destructor(memory);
+    }
+
+    internal static unsafe void cyv(void* handle) { FreeHandle(handle); }
+    internal static unsafe void gza(void* handle) { FreeHandle(handle); }
+    internal static unsafe void hch(void* handle) { FreeHandle(handle); }
+
+    /// <summary>A GC root handle keeps its GCHandle as a 4-byte int at offset 0.</summary>
+    private static unsafe void FreeHandle(void* handle)
+    {
+        int value = *(int*)handle;
+        if (value != 0)
+        {
+            GCHandle.FromIntPtr((IntPtr)value).Free();
+            *(int*)handle = 0;
+        }
+    }
+
+    internal static unsafe void cre(void* left, void* right)
+    {
+        Buffer.MemoryCopy(right, left, 256, 256);
+    }
+
+    /// <summary>The bits of a 32-bit word read as a float.</summary>
+    internal static float dfn(uint value)
+    {
+        return BitConverter.ToSingle(BitConverter.GetBytes(value), 0);
+    }
+
+    internal static unsafe CEngineerUnits* fse(CEngineerUnits* units)
+    {
+        units->Scale = 1f;
+        return units;
+    }
+
+    #endregion
+
+    #region Settings document
+
+    private static unsafe NativeDoc Doc(CFCAdminDoc* doc) { return NativeDoc.Of(doc); }
+
+    internal static unsafe int doh(CFCAdminDoc* doc) { return Doc(doc).CheckClose() ? 1 : 0; }
+    internal static unsafe void doi(CFCAdminDoc* doc) { Doc(doc).Close(); }
+    internal static unsafe int dop(CFCAdminDoc* doc) { return Doc(doc).Save() ? 1 : 0; }
+    internal static unsafe int doo(CFCAdminDoc* doc) { return Doc(doc).SaveAs() ? 1 : 0; }
+    internal static unsafe void dqr(CFCAdminDoc* doc, int modified) { if (Doc(doc) != null) Doc(doc).Modified = modified != 0; }
+    internal static unsafe int drk(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.File) ? 1 : 0; }
+    internal static unsafe int drl(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.File) ? 1 : 0; }
+    internal static unsafe int drm(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.RAM) ? 1 : 0; }
+    internal static unsafe int drn(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.FLASH) ? 1 : 0; }
+    internal static unsafe int drq(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.File, ConfigType.RAM) ? 1 : 0; }
+    internal static unsafe void duf(CFCAdminDoc* doc) { Doc(doc).Reset(); }
+    internal static unsafe void dsk(CFCAdminDoc* doc, CProgramBlock* block) { Doc(doc).RemoveBlock(NativeHeap.Get<NativeBlock>(block)); }
+
+    /// <summary>Asks for a controller state; the state the document then holds is returned.</summary>
+    internal static unsafe int drv(CFCAdminDoc* doc, int current, int requested)
+    {
+        Doc(doc).State = (DeviceState)requested;
+        return (int)Doc(doc).State;
+    }
+
+    /// <summary>The document takes the application's security level.</summary>
+    internal static unsafe void dsu(CFCAdminDoc* doc)
+    {
+        if (Doc(doc).App != null) Doc(doc).SecurityLevel = *((byte*)Doc(doc).App + 200 + 60);
+    }
+
+    internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
+    internal static unsafe void dte(CFCAdminDoc* doc) { }
+    internal static unsafe void dtg(CFCAdminDoc* doc) { }
+    internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
+    internal static unsafe void dtu(CFCAdminDoc* doc, ushort blockNumber, int refresh) { }
+    internal static unsafe void dpl(CFCAdminDoc* doc) { }
+    internal static unsafe void dqm(CFCAdminDoc* doc) { }
+    internal static unsafe void dum(CFCAdminDoc* doc) { }
+
+    internal static unsafe void dsc(CFCAdminDoc* doc) { }
+    internal static unsafe void dsd(CFCAdminDoc* doc) { }
+    internal static unsafe void dse(CFCAdminDoc* doc) { }
+    internal static unsafe void dsf(CFCAdminDoc* doc) { }
+    internal static unsafe void duc(CFCAdminDoc* doc) { }
+    internal static unsafe void dty(CFCAdminDoc* doc) { }
+    internal static unsafe void dtz(CFCAdminDoc* doc) { }
+
+    #endregion
+
+    #region Blocks and ports
+
+    private static unsafe NativeBlock Block(CProgramBlock* block) { return NativeHeap.Get<NativeBlock>(block); }
+    private static unsafe NativePort Port(void* port) { return NativeHeap.Get<NativePort>(port); }
+
+    internal static unsafe CProgramBlockInput* eum(CProgramBlock* block, int number)
+    {
+        NativePort port = Block(block).Port(number, PortType.Input);
+        return port == null ? null : (CProgramBlockInput*)port.Ptr;
+    }
+
+    internal static unsafe CProgramBlockOutput* eun(CProgramBlock* block, int number)
+    {
+        NativePort port = Block(block).Port(number, PortType.Output);
+        return port == null ? null : (CProgramBlockOutput*)port.Ptr;
+    }
+
+    /// <summary>The number of the index-th output, or 0 when there is none.</summary>
+    internal static unsafe int erz(CProgramBlock* block, int index, int hidden)
+    {
+        NativeBlock model = Block(block);
+        return index >= 0 && index < model.Outputs.Count ? model.Outputs[index].Number : 0;
+    }
+
+    internal static unsafe ushort esg(CProgramBlock* block, ConfigurationTypeLegacy config, int unused)
+    {
+        return Block(block).State((ConfigType)(int)config).ExecutionStrategy;
+    }
+
+    internal static unsafe void esf(CProgramBlock* block, ConfigurationTypeLegacy config, ushort strategy)
+    {
+        Block(block).State((ConfigType)(int)config).ExecutionStrategy = strategy;
+    }
+
+    /// <summary>Clears the input's assignment in the configuration.</summary>
+    internal static unsafe void fan(CProgramBlockInput* input, ConfigurationTypeLegacy config)
+    {
+        PortState state = Port(input).State((ConfigType)(int)config);
+        state.Assigned = false;
+        state.SourceBlock = state.SourcePort = -1;
+    }
+
+    internal static unsafe int fao(CProgramBlockInput* input, ConfigurationTypeLegacy config, int a, int b)
+    {
+        return Port(input).State((ConfigType)(int)config).Assigned ? 1 : 0;
+    }
+
+    /// <summary>The input is assigned to another block's output (not to a constant).</summary>
+    internal static unsafe int fci(CProgramBlockInput* input, ConfigurationTypeLegacy config)
+    {
+        PortState state = Port(input).State((ConfigType)(int)config);
+        return state.Assigned && state.SourceBlock >= 0 ? 1 : 0;
+    }
+
+    #endregion
+
+    #region Security and locale
+
+    internal static unsafe void heg(ccToolApp* app) { }
+
+    internal static unsafe void hfe(ccToolApp* app, uint lcid)
+    {
+        NativeHeap.Get<NativeApp>(app).Locale = (int)lcid;
+    }
+
+    #endregion
+}
+
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    /// <summary>The same engine functions, under the name the App files call them by.</summary>
+    internal class Module1 : global::Module1 { }
+}
+
+/// <summary>User definitions, alarms and dates of the engine.</summary>
+internal partial class Module1
+{
+    /// <summary>A user definition list: its entries as a managed list of CUserDefsEntry blocks.</summary>
+    internal static unsafe CUserDefs* dla(CUserDefs* target, CUserDefs* source)
+    {
+        System.Collections.Generic.List<System.IntPtr> entries = new System.Collections.Generic.List<System.IntPtr>();
+        System.Collections.Generic.List<System.IntPtr> from = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(source);
+        if (from != null) entries.AddRange(from);
+        CUserDefs* list = target != null && NativeHeap.Get<object>(target) != null ? target : NativeHeap.New<CUserDefs>(entries);
+        if (list == target && target != null)
+        {
+            System.Collections.Generic.List<System.IntPtr> mine = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(target);
+            mine.Clear();
+            mine.AddRange(entries);
+        }
+        return list;
+    }
+
+    internal static unsafe CUserDefs* dla(CUserDefs* target, CUserDefs* source, CWordArray* selection) { return dla(target, source); }
+
+    /// <summary>A new user definition entry with this name and description.</summary>
+    internal static unsafe CUserDefsEntry* NewUserDefinition(string name, string description)
+    {
+        CUserDefsEntry* entry = (CUserDefsEntry*)@new((uint)sizeof(CUserDefsEntry));
+        Copy(name, entry->name, 63);
+        Copy(description, entry->description, 159);
+        return entry;
+    }
+
+    private static unsafe void Copy(string text, char* target, int max)
+    {
+        int i = 0;
+        for (; text != null && i < text.Length && i < max; i++) target[i] = text[i];
+        target[i] = '\0';
+    }
+
+    internal static unsafe void cks(void* userDefs) { NativeHeap.Free(userDefs); }
+
+    internal static unsafe int gla(CUserDefs* userDefs)
+    {
+        System.Collections.Generic.List<System.IntPtr> entries = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(userDefs);
+        return entries == null ? 0 : entries.Count;
+    }
+
+    internal static unsafe CUserDefsEntry* gkw(CUserDefs* userDefs, int index)
+    {
+        return (CUserDefsEntry*)NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(userDefs)[index];
+    }
+
+    internal static unsafe int csr(ATL.COleDateTime* time) { return Date(time).Year; }
+    internal static unsafe int csp(ATL.COleDateTime* time) { return Date(time).Month; }
+    internal static unsafe int cso(ATL.COleDateTime* time) { return Date(time).Day; }
+    internal static unsafe int csn(ATL.COleDateTime* time) { return Date(time).Hour; }
+    internal static unsafe int csm(ATL.COleDateTime* time) { return Date(time).Minute; }
+    internal static unsafe int csl(ATL.COleDateTime* time) { return Date(time).Second; }
+
+    /// <summary>An OLE date: the double at offset 0.</summary>
+    private static unsafe DateTime Date(ATL.COleDateTime* time) { return DateTime.FromOADate(*(double*)time); }
+}
+
+/// <summary>Alarm structures and the other lists of the document.</summary>
+internal partial class Module1
+{
+    private const int SET_TIMES = 256, CLEAR_TIMES = 2304, DESCRIPTIONS = 4608, DESCRIPTION_SIZE = 112;
+
+    internal static unsafe void dyo(CAlarm* alarm)
+    {
+        for (int bit = 0; bit < CAlarm.MAX_BITS; bit++)
+        {
+            alarm->status[bit] = 0;
+            *(CTimeMSec*)((byte*)alarm + SET_TIMES + 64 * bit) = default(CTimeMSec);
+            *(CTimeMSec*)((byte*)alarm + CLEAR_TIMES + 64 * bit) = default(CTimeMSec);
+        }
+    }
+
+    internal static unsafe void* dyq(CAlarm* alarm, int bit) { return (byte*)alarm + SET_TIMES + 64 * bit; }
+
+    internal static unsafe void* dys(CAlarm* alarm, int bit) { return (byte*)alarm + CLEAR_TIMES + 64 * bit; }
+
+    internal static unsafe uint dzc(CAlarm* alarm) { return alarm->descriptionStart; }
+
+    internal static unsafe int dzd(CAlarm* alarm) { return alarm->descriptionSize; }
+
+    internal static unsafe AlarmStatus csb(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->status[bit]; }
+
+    internal static unsafe void csc(CAlarm* alarm, int bit, AlarmStatus status) { alarm->status[bit] = (byte)status; }
+
+    internal static unsafe AlarmStatus csd(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->logStatus[bit]; }
+
+    internal static unsafe void cse(CAlarm* alarm, int bit, AlarmStatus status) { alarm->logStatus[bit] = (byte)status; }
+
+    /// <summary>The text describing a bit of the alarm.</summary>
+    internal static unsafe string AlarmDescription(CAlarm* alarm, int bit)
+    {
+        return new string((char*)((byte*)alarm + DESCRIPTIONS + DESCRIPTION_SIZE * bit));
+    }
+
+    /// <summary>The alarm structure with this id in the document whose alarm storage number is given.</summary>
+    internal static unsafe CAlarm* dzi(int storage, int structureId)
+    {
+        NativeDoc doc = NativeDoc.FromStorage(storage);
+        return doc == null ? null : doc.Alarms->find(structureId);
+    }
+
+    /// <summary>Starts a parse of the device log: the logged states start from clear.</summary>
+    internal static unsafe void dzs(int storage)
+    {
+        NativeDoc doc = NativeDoc.FromStorage(storage);
+        if (doc == null) return;
+        for (int i = 0; i < doc.Alarms->items; i++)
+            for (int bit = 0; bit < CAlarm.MAX_BITS; bit++) doc.Alarms->pAlarms[i].logStatus[bit] = 0;
+    }
+
+    /// <summary>The y position of a channel's zero: its origin, moved by its centre value.</summary>
+    internal static unsafe int fjq(CChannelData* channel)
+    {
+        int originY = *(int*)((byte*)channel + 0x24);
+        float center = *(float*)((byte*)channel + 0x28);
+        return originY + (int)center;
+    }
+
+    /// <summary>The index-th entry of the document's configuration list.</summary>
+    internal static unsafe CConfigListEntry* fkx(CConfigList* list, int index)
+    {
+        NativeDoc doc = NativeHeap.Get<NativeDoc>(list);
+        return doc == null || index < 0 || index >= doc.ConfigEntries.Count ? null : (CConfigListEntry*)doc.ConfigEntries[index];
+    }
+}

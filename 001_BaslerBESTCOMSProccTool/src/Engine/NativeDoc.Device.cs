@@ -1,0 +1,270 @@
+using System;
+using System.Collections.Generic;
+using Basler.BESTCOMSPro.Communications;
+using Basler.BESTCOMSPro.Utilities;
+using Dev = Basler.BESTCOMSPro.Device;
+
+namespace Basler.BESTCOMSPro.ccTool.Engine
+{
+    /// <summary>
+    /// The document's settings file and device work, done through the Device model (005): a
+    /// settings file is read and written by its ConfigFile, a device is read by its load tables
+    /// task over the managed connection. The blocks of the model become the engine's blocks; on
+    /// saving, the File settings go back into the model.
+    /// </summary>
+    internal sealed unsafe partial class NativeDoc
+    {
+        private Dev.BaseBaslerDevice _device = new Dev.BaslerDevice();
+
+        /// <summary>Asks where to save when the document has no file yet; null cancels.</summary>
+        internal Func<string> AskFileName;
+
+        internal Dev.BaseBaslerDevice Device { get { return _device; } }
+
+        /// <summary>Reads a settings file into the File configuration.</summary>
+        internal bool Open(string fileName)
+        {
+            Dev.BaseBaslerDevice device = new Dev.BaslerDevice();
+            device.LoadConfigFile(fileName);
+            _device = device;
+            FileName = fileName;
+            LoadBlocks(ConfigType.File);
+            SetConfigName(ConfigType.File, device.get_ConfigName(ConfigType.File));
+            Modified = false;
+            return true;
+        }
+
+        internal bool Save()
+        {
+            if (string.IsNullOrEmpty(FileName)) return SaveAs();
+            StoreBlocks(ConfigType.File);
+            _device.SaveConfigFile(FileName);
+            Modified = false;
+            return true;
+        }
+
+        internal bool SaveAs()
+        {
+            string fileName = AskFileName == null ? null : AskFileName();
+            if (string.IsNullOrEmpty(fileName)) return false;
+            FileName = fileName;
+            return Save();
+        }
+
+        /// <summary>The controller type a settings file was made for, or empty when it can't be read.</summary>
+        internal static string ReadControllerType(string fileName)
+        {
+            try
+            {
+                using (Dev.BaseBaslerDevice device = new Dev.BaslerDevice())
+                {
+                    device.LoadConfigFile(fileName);
+                    return device.ProductInfo.ControllerType;
+                }
+            }
+            catch (Exception)
+            {
+                return string.Empty;
+            }
+        }
+
+        /// <summary>
+        /// Reads the tables, blocks and the RAM and Flash configurations of the connected device.
+        /// progress is told each step and returns false to stop.
+        /// </summary>
+        internal bool LoadFromDevice(IConnection connection, Func<LoaderAction, bool> progress)
+        {
+            Dev.BaseBaslerDevice device = new Dev.BaslerDevice();
+            device.Connection = connection;
+            Dev.LoaderState result = Dev.LoaderState.Err;
+            using (Dev.ILoadTablesTask task = device.GetLoadTablesTask(null))
+            {
+                task.Progress += (sender, state) => { if (!progress(ActionOf(state))) sender.Cancel(); };
+                task.Complete += (sender, state) => { if (result != Dev.LoaderState.Err) result = state; };
+                result = Dev.LoaderState.Connecting;
+                task.Start();
+            }
+            if (result != Dev.LoaderState.Complete) return false;
+
+            _device = device;
+            LoadBlocks(ConfigType.RAM, ConfigType.FLASH);
+            SetConfigName(ConfigType.RAM, device.get_ConfigName(ConfigType.RAM));
+            SetConfigName(ConfigType.FLASH, device.get_ConfigName(ConfigType.FLASH));
+            State = DeviceState.ExecutingApplication;
+            progress(LoaderAction.Complete);
+            return true;
+        }
+
+        private static LoaderAction ActionOf(Dev.LoaderState state)
+        {
+            switch (state)
+            {
+                case Dev.LoaderState.UploadTableOfTables: return LoaderAction.UploadTableOfTables;
+                case Dev.LoaderState.UploadBlockDefinitions: return LoaderAction.UploadBlockDefinitions;
+                case Dev.LoaderState.UploadAlarmDefinitions: return LoaderAction.UploadAlarmDefinitions;
+                case Dev.LoaderState.ReadRAMConfiguration: return LoaderAction.ReadRAMConfiguration;
+                case Dev.LoaderState.ReadFlashConfiguration: return LoaderAction.ReadFlashConfiguration;
+                case Dev.LoaderState.ValidatingController: return LoaderAction.ValidatingController;
+                case Dev.LoaderState.Complete: return LoaderAction.Complete;
+                default: return LoaderAction.Connecting;
+            }
+        }
+
+        /// <summary>
+        /// Makes the engine's blocks from the model's, with their settings in the given
+        /// configurations.
+        /// </summary>
+        private void LoadBlocks(params ConfigType[] configs)
+        {
+            List<NativeBlock> blocks = new List<NativeBlock>();
+            foreach (Dev.IBlock source in _device.BlockList)
+            {
+                NativeBlock block = new NativeBlock(this, source.BlockNumber, source.BlockName, source.BlockVersion, source.BlockRevision,
+                    source.BlockDate, (byte)source.BlockType, source.ExecutionTime, source.MaxExecutions, source.SpecialFunction);
+                block.TypeName = source.BlockTypeString;
+                block.Source = source;
+                foreach (Dev.IBlockInput input in source.BlockInputs)
+                {
+                    NativePort port = new NativePort(block, input.PortNumber, PortType.Input, input.PortName, (short)input.DataType, input.IsParameter);
+                    port.ShortName = input.ShortName;
+                    port.Source = input;
+                    block.Inputs.Add(port);
+                }
+                foreach (Dev.IBlockOutput output in source.BlockOutputs)
+                {
+                    NativePort port = new NativePort(block, output.PortNumber, PortType.Output, output.PortName, (short)output.DataType, false);
+                    port.ShortName = output.ShortName;
+                    port.Source = output;
+                    block.Outputs.Add(port);
+                }
+                blocks.Add(block);
+            }
+            SetBlocks(blocks);
+            UserDefinitions.Clear();
+            foreach (Dev.IUserDefinition definition in _device.UserDefinitions)
+            {
+                UserDefinitions.Add((IntPtr)Module1.NewUserDefinition(definition.Name, definition.Description));
+            }
+            foreach (NativeBlock block in Blocks)
+            {
+                foreach (ConfigType config in configs) LoadSettings(block, config);
+            }
+        }
+
+        private static void LoadSettings(NativeBlock block, ConfigType config)
+        {
+            Dev.IBlock source = (Dev.IBlock)block.Source;
+            BlockState state = block.State(config);
+            state.Assigned = source.get_IsAssigned(config);
+            state.Visible = source.get_Visible(config);
+            state.UserDescription = source.get_UserDescription(config) ?? string.Empty;
+            state.ExecutionStrategy = source.get_ExecutionStrategy(config);
+            state.ExecutionIndex = source.get_ExecutionOrder(config);
+            foreach (NativePort port in block.Inputs)
+            {
+                Dev.IBlockInput input = (Dev.IBlockInput)port.Source;
+                Dev.IAssignment assignment = input[config];
+                PortState portState = port.State(config);
+                portState.UserDescription = input.get_UserDescription(config) ?? string.Empty;
+                portState.Assigned = assignment.Type != Dev.AssignmentType.NotAssigned;
+                portState.SourceBlock = assignment.Type == Dev.AssignmentType.Port ? assignment.BlockNumber : -1;
+                portState.SourcePort = assignment.Type == Dev.AssignmentType.Port ? assignment.PortNumber : -1;
+                if (assignment.Type == Dev.AssignmentType.Constant && assignment.Value != null)
+                {
+                    portState.IntValue = assignment.Value.IntegerValue;
+                    portState.FloatValue = assignment.Value.FloatValue;
+                }
+            }
+            foreach (NativePort port in block.Outputs)
+            {
+                port.State(config).UserDescription = ((Dev.IBlockIO)port.Source).get_UserDescription(config) ?? string.Empty;
+            }
+        }
+
+        /// <summary>Puts the engine's settings of a configuration back into the model's blocks.</summary>
+        private void StoreBlocks(ConfigType config)
+        {
+            foreach (NativeBlock block in Blocks)
+            {
+                Dev.IBlock source = block.Source as Dev.IBlock;
+                if (source == null) continue;
+                BlockState state = block.State(config);
+                source.SetAssigned(config, state.Assigned);
+                source.set_Visible(config, state.Visible);
+                source.set_UserDescription(config, state.UserDescription);
+                foreach (NativePort port in block.Inputs)
+                {
+                    Dev.IBlockInput input = (Dev.IBlockInput)port.Source;
+                    PortState portState = port.State(config);
+                    input.set_UserDescription(config, portState.UserDescription);
+                    input.SetAssignment(config, new SettingAssignment(portState));
+                }
+                foreach (NativePort port in block.Outputs)
+                {
+                    ((Dev.IBlockIO)port.Source).set_UserDescription(config, port.State(config).UserDescription);
+                }
+            }
+        }
+
+        /// <summary>An input's setting as the Device model takes it.</summary>
+        private sealed class SettingAssignment : Dev.IAssignment
+        {
+            private readonly PortState _state;
+
+            internal SettingAssignment(PortState state) { _state = state; }
+
+            public Dev.AssignmentType Type
+            {
+                get
+                {
+                    if (!_state.Assigned) return Dev.AssignmentType.NotAssigned;
+                    return _state.SourceBlock >= 0 ? Dev.AssignmentType.Port : Dev.AssignmentType.Constant;
+                }
+            }
+
+            public string BlockName { get { return string.Empty; } }
+            public int BlockNumber { get { return Math.Max(0, _state.SourceBlock); } }
+            public string PortName { get { return string.Empty; } }
+            public int PortNumber { get { return Math.Max(0, _state.SourcePort); } }
+            public string StringValue { get { return _state.IntValue.ToString(); } }
+
+            /// <summary>For an output the model keeps the port number as the value.</summary>
+            public NumericValue Value
+            {
+                get
+                {
+                    NumericValue value = new NumericValue(_state.SourceBlock >= 0 ? _state.SourcePort : _state.IntValue);
+                    if (_state.SourceBlock < 0) value.SetValue(_state.FloatValue);
+                    return value;
+                }
+            }
+        }
+    }
+}
+
+namespace Basler.BESTCOMSPro.ccTool.Engine
+{
+    /// <summary>The product information of the device model.</summary>
+    internal sealed unsafe partial class NativeDoc
+    {
+        internal string ControllerType { get { return _device.ProductInfo.ControllerType; } }
+
+        internal string AppVersion(bool includeSvnVersion) { return _device.ProductInfo.FormattedAppVersion(includeSvnVersion); }
+
+        internal string BootVersion(bool includeSvnVersion) { return _device.ProductInfo.FormattedBootVersion(includeSvnVersion); }
+
+        internal DateTime AppVersionDate { get { return _device.ProductInfo.GetAppVersionDate(); } }
+
+        internal DateTime BootVersionDate { get { return _device.ProductInfo.GetBootVersionDate(); } }
+
+        internal string ExciterName
+        {
+            get { return _device.ProductInfo.ExciterName; }
+            set { _device.ProductInfo.ExciterName = value; }
+        }
+
+        internal string GetPassword(SecurityLevel level) { return _device.ProductInfo.GetPassword(level); }
+
+        internal bool SetPassword(SecurityLevel level, string password) { return _device.ProductInfo.SetPassword(level, password); }
+    }
+}
