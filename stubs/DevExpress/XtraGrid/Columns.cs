@@ -65,15 +65,16 @@ namespace DevExpress.XtraGrid.Columns
         public GridView View => Owner as GridView;
         public int AbsoluteIndex => Owner?.Columns.IndexOf(this) ?? -1;
         public int ColumnHandle => AbsoluteIndex;
+        internal bool PlaceSet;
         public bool Visible
         {
             get => visible;
-            set { if (visible == value) return; visible = value; visibleIndex = value ? (Owner?.Columns.Count(c => c.Visible && c != this) ?? 0) : -1; Owner?.OnColumnsChanged(); }
+            set { PlaceSet = true; if (visible == value) return; visible = value; visibleIndex = value ? (Owner?.Columns.Count(c => c.Visible && c != this) ?? 0) : -1; Owner?.OnColumnsChanged(); }
         }
         public int VisibleIndex
         {
             get => visibleIndex;
-            set { visibleIndex = value; visible = value >= 0; Owner?.OnColumnsChanged(); }
+            set { PlaceSet = true; visibleIndex = value; visible = value >= 0; Owner?.OnColumnsChanged(); }
         }
         public int Width { get => width; set { width = value; Owner?.OnColumnsChanged(); } }
         public int MinWidth { get; set; } = 20;

@@ -573,7 +573,10 @@ namespace DevExpress.XtraGrid.Views.Grid
         public override void EndInit()
         {
             base.EndInit();
-            if (Initializing > 0 || list == null) return;
+            if (Initializing > 0) return;
+            // Designer columns whose place was in resources that are not there: show them all, in order.
+            if (Columns.Count > 0 && !Columns.Any(c => c.PlaceSet)) foreach (var c in Columns.ToList()) c.VisibleIndex = Columns.IndexOf(c);
+            if (list == null) return;
             PopulateIfEmpty();
             BuildColumns();
             if (Surface.DataSource != list) Surface.DataSource = list;

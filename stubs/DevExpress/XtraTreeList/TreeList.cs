@@ -40,8 +40,9 @@ namespace DevExpress.XtraTreeList.Columns
         public string Name { get; set; } = "";
         public string FieldName { get; set; } = "";
         public string Caption { get => caption ?? FieldName; set { caption = value; Tree?.OnColumnsChanged(); } }
-        public bool Visible { get => visible; set { visible = value; if (value && visibleIndex < 0) visibleIndex = Tree?.Columns.Count(c => c.Visible) ?? 0; if (!value) visibleIndex = -1; Tree?.OnColumnsChanged(); } }
-        public int VisibleIndex { get => visibleIndex; set { visibleIndex = value; visible = value >= 0; Tree?.OnColumnsChanged(); } }
+        internal bool PlaceSet;
+        public bool Visible { get => visible; set { PlaceSet = true; visible = value; if (value && visibleIndex < 0) visibleIndex = Tree?.Columns.Count(c => c.Visible) ?? 0; if (!value) visibleIndex = -1; Tree?.OnColumnsChanged(); } }
+        public int VisibleIndex { get => visibleIndex; set { PlaceSet = true; visibleIndex = value; visible = value >= 0; Tree?.OnColumnsChanged(); } }
         public int Width { get; set; } = 75;
         public int MinWidth { get; set; } = 20;
         public int AbsoluteIndex => Tree?.Columns.IndexOf(this) ?? -1;
@@ -383,7 +384,13 @@ namespace DevExpress.XtraTreeList
         public void EndSort() { SortNodes(Nodes); dirty = true; EndUpdate(); }
         int initializing;
         public void BeginInit() => initializing++;
-        public void EndInit() { if (initializing > 0 && --initializing > 0) return; if (dataSource != null) LoadData(); else BuildColumns(); }
+        public void EndInit()
+        {
+            if (initializing > 0 && --initializing > 0) return;
+            // Designer columns whose place was in resources that are not there: show them all, in order.
+            if (Columns.Count > 0 && !Columns.Any(c => c.PlaceSet)) for (int i = 0; i < Columns.Count; i++) Columns[i].VisibleIndex = i;
+            if (dataSource != null) LoadData(); else BuildColumns();
+        }
         public void ForceInitialize() { }
         internal void OnNodeChanged(TreeListNode node) { int i = shown.IndexOf(node); if (i >= 0 && i < grid.RowCount) grid.InvalidateRow(i); }
 
