@@ -3,8 +3,8 @@ Imports System.Net.Sockets
 Imports System.Threading
 
 ''' <summary>
-''' A device on 127.0.0.1 speaking Modbus TCP and UDP (MBAP header) with function 65 'T', 'R'
-''' and 'W' over a 64 KB memory holding a big-endian table of tables at &H100:
+''' A device on 127.0.0.1 speaking Modbus TCP and UDP (MBAP header) with function 65 'T', 'R',
+''' 'W' and 'F' (answered with FileStatus) over a 64 KB memory holding a big-endian table of tables at &H100:
 ''' PRODUCT INFO ("ECM2") at &H200 and MAIN STATES at &H300.
 ''' </summary>
 Public Class FakeDevice
@@ -21,6 +21,7 @@ Public Class FakeDevice
     Friend Const TOT_ADDRESS As Integer = &H100
     Friend ReadOnly Memory(&HFFFF) As Byte
     Friend Property Mode As Behaviour = Behaviour.Normal
+    Friend Property FileStatus As Byte() = {}
     Friend ReadOnly Port As Integer
 
     Private ReadOnly _tcp As TcpListener
@@ -123,6 +124,9 @@ Public Class FakeDevice
             Case "T"c
                 reply.AddRange(BigEndian(TOT_ADDRESS))
                 reply.AddRange({0, 80, 0, 1})
+            Case "F"c
+                reply.AddRange({request(3), 0, CByte(FileStatus.Length)})
+                reply.AddRange(FileStatus)
             Case "R"c, "W"c
                 Dim address As Integer = CInt(request(3)) << 24 Or CInt(request(4)) << 16 Or CInt(request(5)) << 8 Or request(6)
                 Dim count As Integer = request(7)

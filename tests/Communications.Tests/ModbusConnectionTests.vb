@@ -44,6 +44,17 @@ Public Class ModbusConnectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FileTransferStatusIsParsed()
+        Using device As New FakeDevice(False), connection As ModbusConnection = Connect(device, EthernetProtocol.TCP)
+            device.FileStatus = {&H82, &HFE, 0, 0, 1, 2, CByte(AscW("N")), CByte(AscW("o"))}
+            Dim status = DirectCast(connection.FileOperationsCommand(FileOperationCommands.SendPacket, New EmptyPayload()), StatusResponsePayload)
+
+            Assert.Equal({"True", "WritingFlash", "UserDefined", "258", "No"},
+                         {status.BusyFlag.ToString(), status.Phase.ToString(), status.ErrorCode.ToString(), status.NextSequenceNumber.ToString(), status.ErrorText})
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(FakeDevice.Behaviour.ExceptionReply, ConnectStatus.CONNECT_STATUS_ERROR)>
     <InlineData(FakeDevice.Behaviour.Silent, ConnectStatus.CONNECT_STATUS_TIMEOUT)>
