@@ -218,6 +218,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             s.KeyDown += (o, e) => { if (e.KeyCode == Keys.F2 || e.KeyCode == Keys.Enter) { ShowEditor(); e.Handled = true; } };
             s.Scroll += (o, e) => { CloseEditor(); foreach (var d in details.Values) d.Visible = false; s.Invalidate(); };
             s.RowPostPaint += OnRowPostPaint;
+            s.Paint += (o, e) => { foreach (var kv in details) if (kv.Value.Visible) { int h = RowHandleOf(kv.Value); if (h < 0 || h >= s.Rows.Count || !s.Rows[h].Displayed) kv.Value.Visible = false; } };
             s.ColumnHeaderMouseClick += OnColumnHeaderMouseClick;
             s.DataBindingComplete += (o, e) => ApplyRowLayout();
         }
@@ -279,7 +280,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (Initializing == 0) PopulateIfEmpty();
             ApplyFilter(false); ApplySort();
             BuildColumns();
-            Surface.DataSource = list;
+            ShowList();
             ApplyOptions();
         }
 
@@ -500,7 +501,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (ReferenceEquals(next, list)) return;
             CloseEditor(); CollapseAllDetails();
             list = next;
-            if (Surface.DataSource != null) Surface.DataSource = list;
+            if (Surface.DataSource != null) ShowList();
         }
         static int CompareValues(object a, object b)
         {
@@ -579,7 +580,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (list == null) return;
             PopulateIfEmpty();
             BuildColumns();
-            if (Surface.DataSource != list) Surface.DataSource = list;
+            if (Surface.DataSource != list) ShowList();
         }
         /// <summary>A view given data without columns shows every field of the rows.</summary>
         void PopulateIfEmpty()
@@ -981,9 +982,23 @@ namespace DevExpress.XtraGrid.Views.Grid
             foreach (var kv in details.ToList()) RemoveHost(kv.Key, kv.Value);
             for (int i = 0; i < Surface.Rows.Count; i++) SetDetailSpace(i, 0);
         }
+        /// <summary>Binds the surface to the rows, following their changes to drop the details of rows that went away.</summary>
+        void ShowList()
+        {
+            if (Surface.DataSource is IBindingList old) old.ListChanged -= OnListChanged;
+            Surface.DataSource = list;
+            if (list is IBindingList now) now.ListChanged += OnListChanged;
+        }
+        void OnListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (details.Count == 0 || e.ListChangedType == ListChangedType.ItemChanged || e.ListChangedType == ListChangedType.ItemAdded) return;
+            if (Surface.IsHandleCreated) Surface.BeginInvoke((Action)ApplyRowLayout); else ApplyRowLayout();
+        }
         void ApplyRowLayout()
         {
             if (details.Count == 0) return;
+            var keys = new HashSet<object>(Enumerable.Range(0, RowCount).Select(RowKey));
+            foreach (var kv in details.Where(kv => !keys.Contains(kv.Key)).ToList()) RemoveHost(kv.Key, kv.Value);
             for (int i = 0; i < Surface.Rows.Count; i++) SetDetailSpace(i, details.TryGetValue(RowKey(i), out var h) ? h.Height0 : 0);
         }
         /// <summary>Makes a row taller by the detail's height, its cells' text kept in the top part (the detail panel covers the rest).</summary>
