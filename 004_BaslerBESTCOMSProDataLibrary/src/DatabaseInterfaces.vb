@@ -144,7 +144,6 @@ Public Enum AppSettingsEnum
     AlarmsTaskInterval
     AutoTuneTimer
     ChangesMadeInGraph
-    ComPort
     ComTimeout
     CompanyName
     ComtradeTimeout
@@ -152,13 +151,10 @@ Public Enum AppSettingsEnum
     ConfigsSharedPath
     ConfigurationFilePath
     ConnectingLines
-    ConnectionTimeout
     CursorSnapsToDataPoint
-    DefaultAdminPath
     DeviceConnectionTimeout
     DisplayChannelNameInGraph
     DisplayUserDsc
-    EventFilePath
     FirmwareDownloadPath
     FirmwareFilePath
     HideGridLines
@@ -169,7 +165,6 @@ Public Enum AppSettingsEnum
     LastPath
     LastSaveDirectory
     MaxDataSize
-    ModbusReceiveWaitSeconds
     MonitorFilePath
     Monitor_PollingInterval
     PackageTransferPacketTimeout
@@ -180,15 +175,13 @@ Public Enum AppSettingsEnum
     ShowDataPoints
     ShowDemoDevice
     ShowHideDescriptionToolTip
-    UDPbaud
-    UDPdataBits
-    UDPparity
-    UDPstop
     XferXmodemMsgTimeout
     <Description("UserInitials")> AppSettingUserInitials = USER_INITIALS
     <Description("SseDataUpdateMS")> KEY_SSE_DATAINTERVAL = SseDataRefresh
     <Description("SseHeaderRefreshMS")> KEY_SSE_HEADERINTERVAL = SseHeaderRefresh
     <Description("UserInitials")> UserInitials = USER_INITIALS
+    <Description("ConfigFileSearchList")> DefaultAdminPath = ConfigFilePaths
+    <Description("DefaultEventFolder")> EventFilePath = DefaultEventPath
 End Enum
 
 ' Interface to handle strings from the database.

@@ -1142,7 +1142,7 @@ Public Class ConnectDialog
         Dim timeout As Double
         ' The timeout is in seconds, so "2.5" gives 2.5 s. A missing or unparseable value falls
         ' back to 5 seconds.
-        If Not Double.TryParse(AppDatabase.ReadSettingShared(AppSettingsEnum.ConnectionTimeout, "5"), timeout) Then
+        If Not Double.TryParse(AppDatabase.ReadSettingShared(AppSettingsEnum.CommReadTimeout, "5"), timeout) Then
             timeout = 5
         End If
         _connectionParms.ReceiveTimeout = TimeSpan.FromSeconds(timeout)

@@ -3375,7 +3375,7 @@ Public Class ModbusConnection
     Public Sub NotifyAppSettingsChange() Implements IDatabaseObserver.NotifyAppSettingsChange
         _reconnectAttempts = UserSettings.Get().Core.Communications.CommunicationRetries
         ' Reaches the transport at the next GetMaster call. The default is 5 seconds.
-        _receiveTimeout = System.Convert.ToInt32(TimeSpan.FromSeconds(AppDatabase.ReadSettingShared(AppSettingsEnum.ModbusReceiveWaitSeconds, 5)).TotalMilliseconds)
+        _receiveTimeout = System.Convert.ToInt32(TimeSpan.FromSeconds(AppDatabase.ReadSettingShared(AppSettingsEnum.CommReadTimeout, 5)).TotalMilliseconds)
     End Sub
 
 #End Region

@@ -187,11 +187,11 @@ Friend Class RemoteComSettings
 
     Private Sub SaveData()
         Using db As New AppDatabase
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.ComPort, uiComPort.SelectedItem.ToString)
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPbaud, uiBaudRate.Text.ToString)
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPdataBits, uiDataBits.Text.ToString)
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPstop, uiStopBits.SelectedItem.ToString)
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.UDPparity, uiParity.SelectedItem.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemComPort, uiComPort.SelectedItem.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemBaudRate, uiBaudRate.Text.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemDataBits, uiDataBits.Text.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemStopBits, uiStopBits.SelectedItem.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemParity, uiParity.SelectedItem.ToString)
         End Using
     End Sub
 
