@@ -172,6 +172,13 @@ Public Enum NumberBaseType As Short
     ' Used by Device (005).
     FloatingPoint = [Decimal]
     Units = EngUnits
+    ' ScreenLibrary (014): memory view octal display, monitor register display, the default
+    ' display of engineering units (fractional, integer, scientific).
+    Octal = 7
+    UnsignedInteger = [Decimal]
+    [Integer] = 8
+    ScientificNotation = 9
+    Fractional = 10
 End Enum
 
 ''' <summary>
@@ -228,6 +235,12 @@ Public Enum IODataType As Short
     INT16X = Logic_16
     INT16I = [Short]
     INT16O = [Word]
+    ' ScreenLibrary (014): range check integer/float types, virtual (logic) meter ports.
+    signedShort = [Short]
+    unsignedShort = [Word]
+    floatType = [Float]
+    UnsignedByte = 10
+    Virtual = 11
 End Enum
 
 Public Enum ScalingOption

@@ -10,4 +10,14 @@ Public Enum DisplaySymbolType
     AnalogOutput
     DigitalInput
     DigitalOutput
+    ' ScreenLibrary (014): the hardware symbols of a block (Hardware = none chosen yet).
+    Hardware
+    LightContactor
+    DFR
+    Regulator1
+    Regulator2
+    Rectifier1
+    Rectifier2
+    Switchgear1
+    Switchgear2
 End Enum

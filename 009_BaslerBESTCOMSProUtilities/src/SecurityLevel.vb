@@ -9,4 +9,12 @@ Public Enum SecurityLevel
     COE
     Admin
     Administrator = Admin
+    ' ScreenLibrary (014): the password levels listed as Tune, Change, COE and Administrator
+    ' (Monitor, Operator = Tune; Engineer = Change; OEM = COE); block execution strategies are
+    ' editable from Tune up, like the other block settings.
+    Monitor = Tune
+    [Operator] = Tune
+    Engineer = Change
+    OEM = COE
+    DirectAccess = Tune
 End Enum
