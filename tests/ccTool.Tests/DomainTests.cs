@@ -1,0 +1,89 @@
+using System;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using Basler.BESTCOMSPro.ccTool;
+using Basler.BESTCOMSPro.ccTool.App;
+using Basler.BESTCOMSPro.Utilities;
+using Xunit;
+
+namespace ccTool.Tests
+{
+    /// <summary>The jobs the plug-ins do through ccTool's Domain, as the shell joins them.</summary>
+    public class DomainTests
+    {
+        private static Domain NewDomain()
+        {
+            Basler.BESTCOMSPro.ccTool.Shell.ccTool tool = new Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture);
+            return tool.createDomain();
+        }
+
+        /// <summary>Reads the configuration of the connected device as the load dialog does.</summary>
+        private static LoaderProgress ReadDevice(Domain domain)
+        {
+            LoaderProgress result = null;
+            using (AsyncManager<LoaderProgress, LoaderProgress> manager = new AsyncManager<LoaderProgress, LoaderProgress>("load", new TableOfTablesLoader(domain)))
+            {
+                manager.WorkerDone += (sender, e) => result = e.Result;
+                manager.StartWorker(false);
+            }
+            return result;
+        }
+
+        /// <summary>A settings file saved from the stand-in's configuration.</summary>
+        private static string SavedFromDevice()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                domain.CopyRamToFile();
+                domain.AssociateFile(file);
+                domain.SaveConfigFile();
+            }
+            return file;
+        }
+
+        [Fact]
+        public void ChangesASettingInAFileAndSavesIt()
+        {
+            string file = SavedFromDevice();
+            Domain domain = NewDomain();
+            Assert.True(domain.OpenConfigFile(file));
+            Block avr = (Block)domain.BlockList.GetBlock("AVR");
+            Assert.Equal(new[] { "SETPOINT", "ENABLE" }, avr.get_InputList(ConfigType.File).Cast<IBlockIO>().Select(p => p.Name));
+            BlockInput setpoint = (BlockInput)avr.FindInput("SETPOINT");
+
+            Assert.True(setpoint.UpdateAssignment(new Assignment("123", setpoint.DataType, NumberBaseType.Decimal), ConfigType.File));
+            Assert.True(domain.SaveConfigFile());
+
+            Domain reopened = NewDomain();
+            Assert.True(reopened.OpenConfigFile(file));
+            Assignment saved = ((Block)reopened.BlockList.GetBlock("AVR")).FindInput("SETPOINT").get_Assignment(ConfigType.File);
+            Assert.Equal(AssignmentType.Constant, saved.Type);
+            Assert.Equal("123", saved.StringValue);
+        }
+
+        [Fact]
+        public void ReadsTheDeviceAndSavesItsSettingsToAFile()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                LoaderProgress progress = ReadDevice(domain);
+
+                Assert.Equal(LoaderState.Success, progress.State);
+                string[] names = domain.BlockList.Cast<IBlock>().Select(b => b.BlockName).ToArray();
+                Assert.Contains("AVR", names);
+                Assert.True(domain.CopyRamToFile());
+                domain.AssociateFile(file);
+                Assert.True(domain.SaveConfigFile());
+            }
+            Assert.True(File.Exists(file));
+        }
+    }
+}
