@@ -251,9 +251,9 @@ namespace DevExpress.XtraTreeList
             grid.CurrentCellChanged += (s, e) => { if (!rebuilding && grid.CurrentCell != null && grid.CurrentCell.RowIndex < shown.Count) FocusNode(shown[grid.CurrentCell.RowIndex]); };
             grid.KeyDown += OnGridKeyDown;
             grid.Scroll += (s, e) => CloseEditor();
-            grid.MouseDown += (s, e) => OnMouseDown(e);
-            grid.MouseUp += (s, e) => OnMouseUp(e);
-            grid.MouseMove += (s, e) => OnMouseMove(e);
+            grid.MouseDown += (s, e) => { dragNode = e.Button == MouseButtons.Left ? CalcHitInfo(e.Location).Node : null; dragStart = e.Location; OnMouseDown(e); };
+            grid.MouseUp += (s, e) => { dragNode = null; OnMouseUp(e); };
+            grid.MouseMove += (s, e) => { OnMouseMove(e); StartDrag(e); };
             grid.MouseClick += (s, e) => OnMouseClick(e);
             grid.DoubleClick += (s, e) => OnDoubleClick(e);
             grid.Click += (s, e) => OnClick(e);
@@ -614,6 +614,17 @@ namespace DevExpress.XtraTreeList
             }
             grid.Controls.Remove(ed);
             ed.Dispose();
+        }
+        Point dragStart; TreeListNode dragNode;
+        /// <summary>With a DragNodesMode, dragging a node with the left button starts a drag of that node (data: the TreeListNode).</summary>
+        void StartDrag(MouseEventArgs e)
+        {
+            if (dragNode == null || e.Button != MouseButtons.Left || OptionsDragAndDrop.DragNodesMode == DragNodesMode.None) return;
+            if (Math.Abs(e.X - dragStart.X) < SystemInformation.DragSize.Width && Math.Abs(e.Y - dragStart.Y) < SystemInformation.DragSize.Height) return;
+            var node = dragNode; dragNode = null;
+            CloseEditor();
+            grid.AllowDrop = true;
+            grid.DoDragDrop(new DataObject(node), DragDropEffects.Move | DragDropEffects.Copy);
         }
         protected override void OnDragOver(DragEventArgs e)
         {
