@@ -85,5 +85,27 @@ namespace ccTool.Tests
             }
             Assert.True(File.Exists(file));
         }
+
+        [Fact]
+        public void CopiesOneConfigurationOntoAnotherAndReportsTheirDifferences()
+        {
+            Domain domain = NewDomain();
+            domain.OpenConfigFile(SavedFromDevice());
+            BlockInput setpoint = (BlockInput)((Block)domain.BlockList.GetBlock("AVR")).FindInput("SETPOINT");
+            setpoint.UpdateAssignment(new Assignment("5", setpoint.DataType, NumberBaseType.Decimal), ConfigType.File);
+
+            Assert.Contains("AVR.SETPOINT", domain.GetConfigurationDifferences(ConfigDiffReportFilters.Assignments));
+            Assert.True(domain.CopyFileToRam());
+            Assert.Equal(string.Empty, domain.GetConfigurationDifferences(ConfigDiffReportFilters.Assignments));
+        }
+
+        [Fact]
+        public void ANewDomainTakesTheSecurityLevelTheShellSet()
+        {
+            Basler.BESTCOMSPro.ccTool.Shell.ccTool tool = new Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture);
+            tool.AppSecurity.SecurityLevel = 3;
+
+            Assert.Equal(3, tool.createDomain().GetSecurityLevel());
+        }
     }
 }

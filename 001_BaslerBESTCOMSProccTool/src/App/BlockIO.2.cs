@@ -76,21 +76,26 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         /// <summary>
-        /// The port's value in a configuration: the constant it is assigned, or for an output or
-        /// a port assigned to another block's output, the value last read for it.
+        /// The port's value in a configuration. In the running (RAM) configuration it is the value
+        /// last read from the device (the CNumberIO at 72, which the read jobs fill); otherwise
+        /// the constant the input is assigned, or the running value of the output it follows.
         /// </summary>
         public virtual unsafe NumericValue get_Value(ConfigType type, bool showEngineerUnits)
         {
+            NumericContext context = new NumericContext(Context);
+            context.Configuration = type;
+            context.ShowEngineeringUnits = showEngineerUnits;
             PortState state = Model.State(type);
+            if (type == ConfigType.RAM || this.Type == PortType.Output || !state.Assigned)
+            {
+                return new NumericValue((byte*)this.pInner + 72, DataType, context);
+            }
             if (state.SourceBlock >= 0)
             {
                 NativeBlock source = Model.Block.Doc.FindBlock(state.SourceBlock);
                 NativePort output = source == null ? null : source.Port(state.SourcePort, PortType.Output);
-                if (output != null) state = output.State(type);
+                if (output != null) return new NumericValue((byte*)output.Ptr + 72, DataType, context);
             }
-            NumericContext context = new NumericContext(Context);
-            context.Configuration = type;
-            context.ShowEngineeringUnits = showEngineerUnits;
             NumericValue value = new NumericValue();
             value.DataType = DataType;
             *value.WrappedValue = DataType == IODataType.Float ? new CNumberIO(state.FloatValue) : new CNumberIO(state.IntValue);

@@ -125,11 +125,11 @@ internal partial class Module1
         return port == null ? null : (CProgramBlockOutput*)port.Ptr;
     }
 
-    /// <summary>The number of the index-th output, or 0 when there is none.</summary>
+    /// <summary>The number of the index-th output (counting from 1), or 0 when there is none.</summary>
     internal static unsafe int erz(CProgramBlock* block, int index, int hidden)
     {
         NativeBlock model = Block(block);
-        return index >= 0 && index < model.Outputs.Count ? model.Outputs[index].Number : 0;
+        return index >= 1 && index <= model.Outputs.Count ? model.Outputs[index - 1].Number : 0;
     }
 
     internal static unsafe ushort esg(CProgramBlock* block, ConfigurationTypeLegacy config, int unused)

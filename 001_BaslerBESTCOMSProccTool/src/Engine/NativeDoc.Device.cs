@@ -128,6 +128,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                     NativePort port = new NativePort(block, input.PortNumber, PortType.Input, input.PortName, (short)input.DataType, input.IsParameter);
                     port.ShortName = input.ShortName;
                     port.Source = input;
+                    SetPortFields(port, input);
                     block.Inputs.Add(port);
                 }
                 foreach (Dev.IBlockOutput output in source.BlockOutputs)
@@ -135,11 +136,13 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                     NativePort port = new NativePort(block, output.PortNumber, PortType.Output, output.PortName, (short)output.DataType, false);
                     port.ShortName = output.ShortName;
                     port.Source = output;
+                    SetPortFields(port, output);
                     block.Outputs.Add(port);
                 }
                 blocks.Add(block);
             }
             SetBlocks(blocks);
+            SetTables(_device.TablesList);
             UserDefinitions.Clear();
             foreach (Dev.IUserDefinition definition in _device.UserDefinitions)
             {
@@ -149,6 +152,32 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             {
                 foreach (ConfigType config in configs) LoadSettings(block, config);
             }
+        }
+
+        /// <summary>Where the port's running value is in the device's RAM, and how it is shown.</summary>
+        private static void SetPortFields(NativePort port, Dev.IBlockIO io)
+        {
+            byte* p = (byte*)port.Ptr;
+            *(int*)(p + 52) = (int)io.DisplayBase;
+            *(int*)(p + 56) = (int)io.DefaultBase;
+            *(int*)(p + 68) = (int)io.RamValueAddress;
+            *(int*)(p + 196) = (int)io.SymbolType;
+        }
+
+        /// <summary>The device's tables, as the table list reads them from the document.</summary>
+        private void SetTables(IEnumerable<Dev.ITableEntry> tables)
+        {
+            List<Dev.ITableEntry> list = new List<Dev.ITableEntry>(tables);
+            CAddressListEntry* entries = (CAddressListEntry*)Module1.@new((uint)(Math.Max(1, list.Count) * sizeof(CAddressListEntry)));
+            for (int i = 0; i < list.Count; i++)
+            {
+                *(uint*)((byte*)&entries[i] + 8) = list[i].StartAddress;
+                *(uint*)((byte*)&entries[i] + 12) = list[i].EndAddress;
+                string name = list[i].Name ?? string.Empty;
+                for (int c = 0; c < name.Length && c < 63; c++) entries[i].name[c] = name[c];
+            }
+            Ptr->m_AddressList.m_pEntries = entries;
+            Ptr->m_AddressList.m_belEntries = list.Count;
         }
 
         private static void LoadSettings(NativeBlock block, ConfigType config)
