@@ -163,7 +163,7 @@ Public Class ProductInfo
         End Get
     End Property
 
-    Friend Property DeviceType As DeviceTypes
+    Public Property DeviceType As DeviceTypes
 
     Private ReadOnly Property ResolveVersion As Byte
         Get

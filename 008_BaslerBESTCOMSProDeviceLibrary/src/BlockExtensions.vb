@@ -14,6 +14,7 @@ Public Module BlockExtensions
    ''' <returns>
    ''' A <see cref="String"/> of the form "#.#", where # is a number.
    ''' </returns>
+   <System.Runtime.CompilerServices.Extension>
    Public Function FormattedBlockVersion(block As IBlock) As String
       ' Throw here rather than let a null block fail later on the property read, so callers get
       ' the parameter name.
@@ -34,13 +35,14 @@ Public Module BlockExtensions
    ''' <returns>
    ''' True if it is a mainline block; False, if not.
    ''' </returns>
+   <System.Runtime.CompilerServices.Extension>
    Public Function IsMainline(block As IBlock) As Boolean
       If block Is Nothing Then
          Throw New ArgumentNullException(NameOf(block))
       End If
       ' BlockType is tested as a bit set, so a block with other type bits also set still counts
       ' as mainline.
-      Return (block.BlockType And BlockTypes.Mainline) <> 0
+      Return (block.BlockType And BlockType.Mainline) <> 0
    End Function
 
 End Module

@@ -836,7 +836,7 @@ Friend Class DifferenceReportController
                     Dim sourceDeviceBlock As Basler.BESTCOMSPro.Device.IBlock = sourceDevice.Device.GetBlock(tempPort.AssignedBlockNumber)
                     ' A block with the same number but a different name counts as missing.
                     Dim sourceBlockExists As Boolean = sourceDeviceBlock IsNot Nothing AndAlso sourceDeviceBlock.BlockName = blockName
-                    Dim isAssigned = sourceBlockExists AndAlso sourceDeviceBlock.IsAssigned(sourceDeviceBlock.ConfigurationType)
+                    Dim isAssigned = sourceBlockExists AndAlso sourceDeviceBlock.IsAssigned(sourceDeviceBlock.Context.ConfigurationType)
                     ' Reasons are chosen in this order: the assigned block is missing, then it
                     ' is not assigned on the receiving side, otherwise the assigned port is
                     ' the missing piece.
@@ -918,7 +918,7 @@ Friend Class DifferenceReportController
             Select Case info.ConnectionType
                 ' A missing file returns False with no message here, and the caller reports
                 ' the failure.
-                Case ConfigFileCompareController.CompareSources.ConfigFile
+                Case ConfigFileCompareController.CompareSources.SettingsFromFile
                     If System.IO.File.Exists(info.Filename) Then
                         info.Device.LoadConfigFile(info.Filename)
                         ' ConfigurationType decides what a side may do: only ConfigType.File
@@ -956,7 +956,7 @@ Friend Class DifferenceReportController
                 Using dialog As New LoadTableOfTablesDialog With {.HideCancelButton = True, .IgnoreMessages = True}
                     ' A partial load counts as success. Only a non-OK result or AllFailed is
                     ' treated as failure.
-                    If dialog.ShowDialog(_view, device) = DialogResult.OK AndAlso dialog.State <> BConfig.LoaderState.AllFailed Then
+                    If dialog.ShowDialog(_view, device) = DialogResult.OK AndAlso dialog.State <> BConfig.LoaderState.Err Then
                         retVal = True
                     End If
                 End Using

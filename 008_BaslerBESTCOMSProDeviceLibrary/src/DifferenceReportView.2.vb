@@ -59,7 +59,7 @@ Partial Friend Class DifferenceReportView
     Friend Function IsBlockExpanded(blockNumber As Integer, blockName As String) As Boolean
         ' A block matches only when both its number and its name are equal. A number alone is not
         ' used to identify a block.
-        Dim row As Integer = Me.ConfigDifferences.BlockDifferences.ToArray.FindIndex(Function(b) b.BlockNumber = blockNumber AndAlso b.BlockName = blockName)
+        Dim row As Integer = Me.ConfigDifferences.BlockDifferences.ToList.FindIndex(Function(b) b.BlockNumber = blockNumber AndAlso b.BlockName = blockName)
         Dim handle As Integer = Me.uiReportData.GetRowHandle(row)
         Dim visibleRow As Integer = Me.uiReportData.GetVisibleRowHandle(handle)
         Return Me.uiReportData.GetMasterRowExpanded(visibleRow)

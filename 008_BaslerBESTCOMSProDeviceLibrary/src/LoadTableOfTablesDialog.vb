@@ -30,47 +30,47 @@ Friend Class LoadTableOfTablesDialog
 
     Private Sub UpdateProgress(state As Device.LoaderState)
         log.VerboseFormat("state: {0}", state)
-        ' ConnectedToOID hides the dialog at once and has no step of its own below; the task's
+        ' BootMode hides the dialog at once and has no step of its own below; the task's
         ' Complete event decides the result.
-        If (state = Device.LoaderState.ConnectedToOID) Then
+        If (state = Device.LoaderState.BootMode) Then
             Me.Hide()
         End If
         Select Case state
-            Case Device.LoaderState.ConnectStarted
+            Case Device.LoaderState.Connecting
                 ' Image index 0 is the arrow (step started) and 1 is the check (step done), by the
                 ' order of ImageList1.
                 uiConnecting.ImageIndex = 0
-            Case Device.LoaderState.ConnectComplete
+            Case Device.LoaderState.ConnectionComplete
                 lblStaticConnecting.ForeColor = Color.DarkGray
                 uiConnecting.ImageIndex = 1
-            Case Device.LoaderState.AddressTableStarted
+            Case Device.LoaderState.UploadTableOfTables
                 uiTables.ImageIndex = 0
-            Case Device.LoaderState.AddressTableComplete
+            Case Device.LoaderState.UploadTableOfTablesComplete
                 lblStaticAddresstable.ForeColor = Color.DarkGray
                 uiTables.ImageIndex = 1
-            Case Device.LoaderState.BlocksStarted
+            Case Device.LoaderState.UploadBlockDefinitions
                 uiBlocks.ImageIndex = 0
-            Case Device.LoaderState.BlocksComplete
+            Case Device.LoaderState.UploadBlockDefinitionsComplete
                 lblStaticBlockdefinitions.ForeColor = Color.DarkGray
                 uiBlocks.ImageIndex = 1
-            Case Device.LoaderState.RamConfigStarted
+            Case Device.LoaderState.ReadRAMConfiguration
                 uiRAM.ImageIndex = 0
-            Case Device.LoaderState.RamConfigComplete
+            Case Device.LoaderState.ReadRAMConfigurationComplete
                 lblStaticRamconfiguratin.ForeColor = Color.DarkGray
                 uiRAM.ImageIndex = 1
-            Case Device.LoaderState.FlashConfigStarted
+            Case Device.LoaderState.ReadFlashConfiguration
                 uiFlash.ImageIndex = 0
-            Case Device.LoaderState.FlashConfigComplete
+            Case Device.LoaderState.ReadFlashConfigurationComplete
                 lblStaticFlashconfiguration.ForeColor = Color.DarkGray
                 uiFlash.ImageIndex = 1
-            Case Device.LoaderState.AlarmsStarted
+            Case Device.LoaderState.UploadAlarmDefinitions
                 uiAlarms.ImageIndex = 0
-            Case Device.LoaderState.AlarmsComplete
+            Case Device.LoaderState.UploadAlarmDefinitionsComplete
                 lblStaticAlarms.ForeColor = Color.DarkGray
                 uiAlarms.ImageIndex = 1
-            Case Device.LoaderState.ValidateStarted
+            Case Device.LoaderState.ValidatingController
                 uiValidating.ImageIndex = 0
-            Case Device.LoaderState.ValidateComplete
+            Case Device.LoaderState.ValidatingControllerComplete
                 lblStaticValidate.ForeColor = Color.DarkGray
                 uiValidating.ImageIndex = 1
             Case Else
@@ -85,13 +85,13 @@ Friend Class LoadTableOfTablesDialog
             _state = state
             Try
                 Select Case state
-                    Case Device.LoaderState.Completed
+                    Case Device.LoaderState.Complete
                         ' Setting DialogResult on a modal form closes it, so each case below ends
                         ' the dialog.
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                     Case Device.LoaderState.Cancelled
                         Me.DialogResult = Windows.Forms.DialogResult.Cancel
-                    Case Device.LoaderState.TcpError
+                    Case Device.LoaderState.Err
                         ' Detaches this dialog from further Complete and Progress events before
                         ' the task is cancelled.
                         RemoveHandler _loaderTask.Complete, AddressOf _loaderTask_Complete
@@ -100,7 +100,7 @@ Friend Class LoadTableOfTablesDialog
                             _loaderTask.Cancel()
                         End If
                         Me.DialogResult = Windows.Forms.DialogResult.Abort
-                    Case Device.LoaderState.ConnectedToOID
+                    Case Device.LoaderState.BootMode
                         ' The task is cancelled, yet the load still counts as OK for the caller.
                         _loaderTask.Cancel()
                         Me.DialogResult = Windows.Forms.DialogResult.OK

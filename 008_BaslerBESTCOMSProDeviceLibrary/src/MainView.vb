@@ -77,8 +77,8 @@ Public Class MainView
 
         Using connectDialog As New BEC.ConnectDialog
             If connectDialog.ShowDialog(
-                Me, allowCastillianConnection:=False, restrictedTransports:=BEC.ConnectionMethod.Basler,
-                lockTransport:=False, hostList:=BEC.BaseHost.HostList) = DialogResult.OK Then
+                Me, False, 3, BEC.ConnectionMethod.Basler,
+                False, BEC.BaseHost.HostList) = DialogResult.OK Then
 
                 ' The parameters are cloned before the Using block disposes the dialog.
                 connectionParms = DirectCast(connectDialog.ConnectionParms.Clone, BEC.IConnectionParms)
@@ -102,6 +102,47 @@ Public Class MainView
                 }
             End If
             LoadTableOfTables(_device)
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Connects to a device through a Basler bridge. The device read this way is kept apart
+    ''' from _device and is the one the settings report shows while the bridge flag is set.
+    ''' </summary>
+    Private Sub uiBridge_Click(sender As Object, e As EventArgs) Handles uiBridge.Click
+
+        Dim connectionParms As BEC.IConnectionParms = Nothing
+
+        Using connectDialog As New BEC.ConnectDialog
+            If connectDialog.ShowDialog(
+                Me, False, 3, BEC.ConnectionMethod.Basler,
+                False, BEC.BaseHost.HostList) = DialogResult.OK Then
+
+                connectionParms = DirectCast(connectDialog.ConnectionParms.Clone, BEC.IConnectionParms)
+
+            End If
+        End Using
+
+        If connectionParms IsNot Nothing Then
+            Using bridgeDialog As New BEC.BridgeConnectDialog
+                If bridgeDialog.Initialize(connectionParms) <> DialogResult.OK Then
+                    Return
+                End If
+                connectionParms.IsBridgeConnect = True
+                connectionParms.BridgeNumber = bridgeDialog.BridgeChoosen
+            End Using
+
+            If _bridge IsNot Nothing Then
+                _bridge.Dispose()
+                _bridge = Nothing
+            End If
+
+            _isBridgeConnect = True
+            _bridge = New BED.BaslerDevice() With {
+                .Connection = New BEC.ModbusConnection(connectionParms)
+            }
+            LoadTableOfTables(_bridge)
         End If
 
     End Sub
@@ -136,7 +177,7 @@ Public Class MainView
 
                         ' LoadConfigFile is called by the WaitView with configFilename as its
                         ' args.
-                        waitView.Initialize(
+                        waitView.InitializeStatus(
                             "Loading...",
                             "*EMPTY*",
                             "*EMPTY*",
@@ -227,6 +268,10 @@ Public Class MainView
         If _device IsNot Nothing Then
             _device.Dispose()
             _device = Nothing
+        End If
+        If _bridge IsNot Nothing Then
+            _bridge.Dispose()
+            _bridge = Nothing
         End If
     End Sub
 
@@ -332,8 +377,8 @@ Public Class MainView
 
         Using connectDialog As New BEC.ConnectDialog
             If connectDialog.ShowDialog(
-                Me, allowCastillianConnection:=False, restrictedTransports:=BEC.ConnectionMethod.Basler,
-                lockTransport:=False, hostList:=BEC.BaseHost.HostList) = DialogResult.OK Then
+                Me, False, 3, BEC.ConnectionMethod.Basler,
+                False, BEC.BaseHost.HostList) = DialogResult.OK Then
 
                 connectionParms = DirectCast(connectDialog.ConnectionParms.Clone, BEC.IConnectionParms)
 

@@ -138,6 +138,7 @@ Friend Module SettingsDataSetExtensions
    ''' A new dataset should be used prior to filling. Once filled the data can be used for various purposes.
    ''' For example: sorting, filtering, and reviewing.
    ''' </remarks>
+   <System.Runtime.CompilerServices.Extension>
    Friend Sub Fill(settings As Settings, app As IDevice, Optional ByVal config As ConfigType = Nothing)
       Using log.VerboseCall()
          ' Any exception is logged and swallowed, leaving the rows of blocks already filled in

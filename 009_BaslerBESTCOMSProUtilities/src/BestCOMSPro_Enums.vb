@@ -103,6 +103,11 @@ Public Enum ConfigType
     Config2 = FlashConfiguration
     LoadFromFile = NA
     Any = NA
+    ' DeviceLibrary (008): a side read from a device (its RAM configuration) and a file whose
+    ' configuration is not known yet.
+    Device = RAMConfiguration
+    Expanded = RAMConfiguration
+    Unknown = NA
 End Enum
 
 Public Enum LoggerType
@@ -148,6 +153,12 @@ Public Enum PortType As Short
     DigitalInput = 6
     SiteInputPort = 7
     Port = 8
+    ' DeviceLibrary (008) difference report: ip an input port, serial the output port an input
+    ' is assigned to, DP a parameter, disabled a port of no type.
+    ip = Input
+    serial = Output
+    DP = Parameter
+    disabled = UNDEFINED
 End Enum
 
 Public Enum NumberBaseType As Short

@@ -1,0 +1,104 @@
+Imports Basler.BESTCOMSPro.Device
+Imports Basler.BESTCOMSPro.DeviceLibrary
+Imports Basler.BESTCOMSPro.Utilities
+Imports Basler.ConfigSettings
+
+''' <summary>
+''' Settings files compared as the difference report compares them. Settings.bpf holds blocks
+''' 258 "SOURCE" and 3 "GATE", both assigned in the file configuration; GATE is described
+''' "Main gate", runs in slot 2 every 4th cycle and its input GATE_IN is assigned to SOURCE_OUT.
+''' </summary>
+Public Class DifferenceReportTests
+
+    Private Shared ReadOnly Fixture As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings.bpf")
+
+    ''' <summary>Loads a settings file as one side of the comparison, as the report does.</summary>
+    Private Shared Function Side(file As String) As DifferenceReportModel.DeviceData
+        Dim device As New BaslerDevice()
+        device.LoadConfigFile(file)
+        Return New DifferenceReportModel.DeviceData With {.Device = device, .Filename = file, .ConfigurationType = ConfigType.File,
+                                                         .ConnectionType = ConfigFileCompareController.CompareSources.SettingsFromFile}
+    End Function
+
+    ''' <summary>Saves a copy of Settings.bpf with the given change and returns its path.</summary>
+    Private Shared Function ChangedCopy(change As Action(Of IDevice)) As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".bpf")
+        Using device As New BaslerDevice()
+            device.LoadConfigFile(Fixture)
+            change(device)
+            device.SaveConfigFile(file)
+        End Using
+        Return file
+    End Function
+
+    Private Shared Function Report(rightFile As String, configure As Action(Of TextReportGenerator, DifferenceReportModel)) As String
+        Using left = Side(Fixture), right = Side(rightFile)
+            Dim model As New DifferenceReportModel()
+            model.LoadDifferences(left, right)
+            Dim generator As New TextReportGenerator(model)
+            configure(generator, model)
+            Return generator.GenerateReport()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub TwoSettingsFilesDifferingInOneSettingListThatDifference()
+        Dim file As String = ChangedCopy(Sub(device) device.GetBlock("GATE").UserDescription(ConfigType.File) = "Spare gate")
+        Try
+            Dim text As String = Report(file, Sub(generator, model)
+                                                  generator.IncludeAssignmentDifferences = True
+                                                  generator.IncludeExecutionStrategyDifferences = True
+                                                  generator.IncludeUserDescriptionDifferences = True
+                                                  generator.ShowDifferencesOnly = True
+                                              End Sub)
+            Dim lines As String() = text.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(line) line.Trim()).ToArray()
+            ' Only GATE is listed, with the one setting that differs.
+            Assert.Equal({"GATE", "User Description               Main gate                               Spare gate"}, lines.Skip(1).Take(2))
+            Assert.DoesNotContain(lines, Function(line) line.StartsWith("SOURCE"))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The Ignore options of the user's compare settings leave assignment, execution strategy
+    ''' and user description differences out of the report and say so at its top.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub IgnoreOptionsLeaveTheirDifferencesOut(ignore As Boolean)
+        Dim file As String = ChangedCopy(Sub(device)
+                                             Dim gate As IBlock = device.GetBlock("GATE")
+                                             gate.UserDescription(ConfigType.File) = "Spare gate"
+                                             gate.SetExecutionsPerCycle(ConfigType.File, 1, 2)
+                                             ' The file holds no RAM configuration, so this assigns the constant 0.
+                                             Dim input As IBlockInput = gate.BlockInputs.GetPort(1)
+                                             input.SetAssignment(ConfigType.File, input(ConfigType.RAM))
+                                         End Sub)
+        Dim compare = UserSettings.Get().ConfigFileCompare
+        Try
+            compare.IgnoreAssignmentDifferences = ignore
+            compare.IgnoreExecutionStrategyDifferences = ignore
+            compare.IgnoreUserDescriptionDifferences = ignore
+            Dim text As String = Report(file, Sub(generator, model)
+                                                  generator.IncludeAssignmentDifferences = model.IncludeAssignmentDifferences
+                                                  generator.IncludeExecutionStrategyDifferences = model.IncludeExecutionStrategyDifferences
+                                                  generator.IncludeUserDescriptionDifferences = model.IncludeUserDescriptionDifferences
+                                                  generator.ShowDifferencesOnly = True
+                                              End Sub)
+            Assert.Equal(Not ignore, text.Contains("Strategy = 2222, Order = 0              Strategy = 4040, Order = 0"))
+            Assert.Equal(Not ignore, text.Contains("Main gate                               Spare gate"))
+            Assert.Equal(Not ignore, text.Contains("GATE_IN                        SOURCE_OUT                              0"))
+            Assert.Equal(ignore, text.StartsWith("Assignment differences are not displayed." & Environment.NewLine &
+                                                 "Execution Strategy differences are not displayed." & Environment.NewLine &
+                                                 "User Description differences are not displayed."))
+        Finally
+            compare.IgnoreAssignmentDifferences = False
+            compare.IgnoreExecutionStrategyDifferences = False
+            compare.IgnoreUserDescriptionDifferences = False
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+End Class
