@@ -20,11 +20,21 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             _doc = NativeDoc.Create(_app);
             Document.AskFileName = AskSaveFileName;
+            Document.AskSaveChanges = AskSaveChanges;
             _diagramList = new Dictionary<IntPtr, IDiagramViewWrapper>();
             _navigationViewList = new Dictionary<IntPtr, IDiagramViewWrapper>();
         }
 
         private unsafe NativeDoc Document { get { return NativeDoc.Of(_doc); } }
+
+        /// <summary>Asks the plug-in, through the message box event, whether to save the changes.</summary>
+        private System.Windows.Forms.DialogResult AskSaveChanges()
+        {
+            MessageBoxEventArgs args = new MessageBoxEventArgs("Save the changes to the settings file?",
+                System.Windows.Forms.MessageBoxButtons.YesNoCancel, System.Windows.Forms.MessageBoxIcon.Question);
+            ShowMessageBox(args);
+            return args.Result;
+        }
 
         /// <summary>Asks the plug-in, through the save dialog event, where to save the settings file.</summary>
         private string AskSaveFileName()

@@ -123,6 +123,8 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                     source.BlockDate, (byte)source.BlockType, source.ExecutionTime, source.MaxExecutions, source.SpecialFunction);
                 block.TypeName = source.BlockTypeString;
                 block.Source = source;
+                *((byte*)block.Ptr + 244) = source.BlockGroup;
+                *(int*)((byte*)block.Ptr + 336) = source.IsPurchased() ? 1 : 0;
                 foreach (Dev.IBlockInput input in source.BlockInputs)
                 {
                     NativePort port = new NativePort(block, input.PortNumber, PortType.Input, input.PortName, (short)input.DataType, input.IsParameter);

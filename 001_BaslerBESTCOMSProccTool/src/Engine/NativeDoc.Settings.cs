@@ -103,10 +103,22 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             return string.Format("State: {0}, Modified: {1}, Blocks: {2}", State, Modified, Blocks.Count);
         }
 
-        /// <summary>The document can close unless it holds unsaved changes of a named file.</summary>
+        /// <summary>Asks whether to save unsaved changes: Yes, No or Cancel.</summary>
+        internal Func<System.Windows.Forms.DialogResult> AskSaveChanges;
+
+        /// <summary>
+        /// The document can close when it holds no unsaved changes; otherwise the user is asked:
+        /// Yes saves first, No closes without saving, Cancel keeps it open.
+        /// </summary>
         internal bool CheckClose()
         {
-            return !Modified || string.IsNullOrEmpty(FileName);
+            if (!Modified || AskSaveChanges == null) return true;
+            switch (AskSaveChanges())
+            {
+                case System.Windows.Forms.DialogResult.Yes: return Save();
+                case System.Windows.Forms.DialogResult.Cancel: return false;
+                default: return true;
+            }
         }
 
         internal void Close()
