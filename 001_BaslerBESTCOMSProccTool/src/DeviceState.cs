@@ -24,6 +24,32 @@ namespace Basler.BESTCOMSPro.ccTool
         OnlinePassword = ExecutingBlocks,
         OnlineNoPassword = ExecutingApplication,
         Run = ExecutingBlocks,
-        TestMode = ExecutingApplication
+        TestMode = ExecutingApplication,
+        // The names the plug-ins (002, 011, 014, 016) use: not connected, running its
+        // application, idle with its blocks, settings not yet resolved, resolved, or in boot.
+        Disconnected = NotConnected,
+        Error_Cannot_Connect = NotConnected,
+        Error_Not_Connected = NotConnected,
+        Connected = ExecutingApplication,
+        Application = ExecutingApplication,
+        UserMode = ExecutingApplication,
+        Streaming = ExecutingApplication,
+        CommunicatingRunning = ExecutingApplication,
+        CollectingData = ExecutingApplication,
+        EnabledRead = ExecutingApplication,
+        EnabledTesting = ExecutingApplication,
+        OperationalIdle = ExecutingBlocks,
+        Online_File = ExecutingBlocks,
+        CommunicatingPaused = ExecutingBlocks,
+        DisabledRead = ExecutingBlocks,
+        DataCollectionComplete = ExecutingBlocks,
+        ProgramIdle = Initialized,
+        DirtySettings = Unresolved,
+        ConfigurationDifferent = Unresolved,
+        UserResolve = Unresolved,
+        SystemResolve = Resolved,
+        Calibration = Unknown,
+        Updating = Boot,
+        Shutdown = Boot
     };
 }

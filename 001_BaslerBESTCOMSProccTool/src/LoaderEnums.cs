@@ -21,6 +21,15 @@ namespace Basler.BESTCOMSPro.ccTool
         UploadAlarmDefinitions = 3,
         UploadBlockDefinitions = 2,
         Connecting = 0,
+        // The names the load dialog (002) shows the steps by.
+        LoadAddressTable = UploadTableOfTables,
+        LoadingBlocksTable = UploadBlockDefinitions,
+        LoadingBlockdefinitions = ReadBlockDescriptions,
+        LoadingBlockAlarms = UploadAlarmDefinitions,
+        LoadingRamSetting = ReadRAMConfiguration,
+        LoadFlash = ReadFlashConfiguration,
+        LoadDiagramInfo = ReadBlockDiagramInfo,
+        Validating = ValidatingController,
     }
 
     /// <summary>
@@ -36,6 +45,12 @@ namespace Basler.BESTCOMSPro.ccTool
         Success = 4,
         InProgress = 0,
         Cancelled = 3,
-        Error = 2
+        Error = 2,
+        // The names the load dialog (002) reads the result by.
+        Loaded = Success,
+        FailedLoaded = Error,
+        Canceled = Cancelled,
+        NotLoaded = InProgress,
+        NotConfigured = Boot
     }
 }
