@@ -280,11 +280,11 @@ internal partial class Module1
         return new string((char*)((byte*)alarm + DESCRIPTIONS + DESCRIPTION_SIZE * bit));
     }
 
-    /// <summary>The alarm structure with this id in the document whose alarm storage number is given.</summary>
-    internal static unsafe CAlarm* dzi(int storage, int structureId)
+    /// <summary>The index-th alarm structure of the document whose alarm storage number is given.</summary>
+    internal static unsafe CAlarm* dzi(int storage, int index)
     {
         NativeDoc doc = NativeDoc.FromStorage(storage);
-        return doc == null ? null : doc.Alarms->find(structureId);
+        return doc == null || index < 0 || index >= doc.Alarms->items ? null : &doc.Alarms->pAlarms[index];
     }
 
     /// <summary>Starts a parse of the device log: the logged states start from clear.</summary>
