@@ -6,4 +6,8 @@ Public Enum MRU_KeyType
     [LogicFiles]
     [PackageFiles]
     [MiscellaneousFiles]
+    ' MainLibrary (002): IApplication.UpdateDeviceMRU's default key, and settings files opened
+    ' from the shell's open dialog.
+    UserFolder
+    Device
 End Enum
