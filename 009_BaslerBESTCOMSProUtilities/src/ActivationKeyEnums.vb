@@ -9,6 +9,14 @@ Public Enum ActivationKeyType As Byte
     ''' </summary>
     ''' <remarks></remarks>
     PurchaseBlock
+
+    ''' <summary>
+    ''' Names the shell library (013) uses: a corporate key is a site license, a PC or workstation
+    ''' key a PC license.
+    ''' </summary>
+    Corporate = SiteLicense
+    PC = PcLicense
+    Workstation = PcLicense
 End Enum
 
 ''' <summary>
