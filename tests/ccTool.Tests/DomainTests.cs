@@ -107,5 +107,14 @@ namespace ccTool.Tests
 
             Assert.Equal(3, tool.createDomain().GetSecurityLevel());
         }
+
+        [Fact]
+        public void AFileThatIsNoSettingsFileIsNotOpened()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
+            File.WriteAllText(file, "not a settings file");
+
+            Assert.False(NewDomain().OpenConfigFile(file));
+        }
     }
 }

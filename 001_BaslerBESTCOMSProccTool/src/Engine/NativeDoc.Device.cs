@@ -25,7 +25,16 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         internal bool Open(string fileName)
         {
             Dev.BaseBaslerDevice device = new Dev.BaslerDevice();
-            device.LoadConfigFile(fileName);
+            try
+            {
+                device.LoadConfigFile(fileName);
+            }
+            catch (Exception e)
+            {
+                // An unreadable or newer file is reported and leaves the document as it was.
+                Utils.AddExceptionToEventsLog(e, false);
+                return false;
+            }
             _device = device;
             FileName = fileName;
             LoadBlocks(ConfigType.File);
@@ -38,7 +47,15 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         {
             if (string.IsNullOrEmpty(FileName)) return SaveAs();
             StoreBlocks(ConfigType.File);
-            _device.SaveConfigFile(FileName);
+            try
+            {
+                _device.SaveConfigFile(FileName);
+            }
+            catch (Exception e)
+            {
+                Utils.AddExceptionToEventsLog(e, false);
+                return false;
+            }
             Modified = false;
             return true;
         }
