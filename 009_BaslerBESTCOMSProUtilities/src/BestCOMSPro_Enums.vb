@@ -252,6 +252,13 @@ Public Enum IODataType As Short
     floatType = [Float]
     UnsignedByte = 10
     Virtual = 11
+    ' DataLoggers (012): input types recorded with an event: an input instance (shown as a logic
+    ' constant), an edge (recorded as 0 or 1), and the radius and reactance settings (shown in
+    ' decimal).
+    InputInstance = 12
+    Edge = 13
+    Radius = 14
+    Reactance = 15
 End Enum
 
 Public Enum ScalingOption

@@ -187,11 +187,8 @@ Public Class ZGphOptions
         Dim val As Object = GetItemValue(id)
         If val Is Nothing Then Return defVal
 
-        Try
-            Return val
-        Catch ex As Exception
-            Return defVal
-        End Try
+        ' No Try here: a Try around a plain Return makes Mono's JIT abort the process.
+        Return val
     End Function
 
     '-------------------------------------------------------------------------------

@@ -195,6 +195,11 @@ Public NotInheritable Class ZGphUtils
         gph.GraphPane.YAxis.Scale.MaxAuto = auto
     End Sub
 
+    Public Shared Sub SetAutoY2MinMax(ByVal gph As ZedGraphControl, ByVal auto As Boolean)
+        gph.GraphPane.Y2Axis.Scale.MinAuto = auto
+        gph.GraphPane.Y2Axis.Scale.MaxAuto = auto
+    End Sub
+
     ''' <summary>Every axis back to automatic scaling.</summary>
     Public Shared Sub SetScaleToDefault(ByVal gph As ZedGraphControl)
         For Each ax As Axis In {gph.GraphPane.XAxis, gph.GraphPane.YAxis, gph.GraphPane.Y2Axis}
