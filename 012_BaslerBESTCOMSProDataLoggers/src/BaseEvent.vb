@@ -19,7 +19,7 @@ Friend MustInherit Class BaseEvent : Implements IEvent
 
     Protected ReadOnly channelColors As Color() = {Color.Red, Color.Green, Color.Blue, Color.Yellow, Color.Magenta, Color.Cyan, Color.OrangeRed, Color.Teal}
 
-    Private ReadOnly log As Logger = Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.BaseEvent")
+    Protected log As Logger = Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.BaseEvent")
 
     Protected Const MAGNITUDE_HEADER As String = "Magnitude"
     Protected Const TIME_HEADER As String = "Time"
@@ -27,7 +27,11 @@ Friend MustInherit Class BaseEvent : Implements IEvent
 
     Protected Const CONSTANT_ASSIGNMENT_HEADER As String = "constant="
 
-    Protected Const MESSAGEBOX_CAPTION As String = "BESTCOMS™Pro Message"
+    Protected Overridable ReadOnly Property MESSAGEBOX_CAPTION As String
+        Get
+            Return "BESTCOMS™Pro Message"
+        End Get
+    End Property
 
 #End Region
 
@@ -36,6 +40,13 @@ Friend MustInherit Class BaseEvent : Implements IEvent
     ' Some constants to use in the file save/load.
     Protected Const INPUT_ASSIGNMENTS_TAG As String = "Input Assignments"
     Protected Const BLOCK_ASSIGNMENT_TAG As String = "block"
+    Protected Const OUTPUT_ASSIGNMENT_TAG As String = "output"
+    Protected Const CONTROLLERID_TAG As String = "ControllerID="
+    Protected Const TAB_CHARACTER As Char = ControlChars.Tab
+
+    ' Markers of the sample block in a binary data archive.
+    Protected Const DATA_HEADER As String = "DATA"
+    Protected Const NUM_CHANNELS_HEADER As String = "NUM_CHANNELS="
 
 #End Region
 
@@ -195,6 +206,11 @@ Friend MustInherit Class BaseEvent : Implements IEvent
 #Region "Load & Save Methods"
 
 #Region "String Constants Methods"
+
+    ''' <summary>The text of the header line that starts a text file of this event kind.</summary>
+    Protected MustOverride ReadOnly Property FILE_HEADER As String
+
+    Friend MustOverride Sub Serialize(ByVal ar As Archive) Implements IEvent.Serialize
 
     ''' <summary>
     ''' These header properties affect only what is recognised on load. SaveTextFile writes the
@@ -410,7 +426,7 @@ Friend MustInherit Class BaseEvent : Implements IEvent
                         ' ParseInputAssignments uses to recognise Single constants.
                         writer.WriteLine(String.Format("{0}:  constant={1}", Me.InputNames(i), constant.StringValue(CultureInfo.InvariantCulture)))
                     Else
-                        writer.WriteLine(String.Format("{0}:  Block={1} Output={2}", Me.InputNames(i), Me.AssignedBlockNames(i), Me.AssignedOutputNames(i)))
+                        writer.WriteLine(String.Format("{0}:  block={1} output={2}", Me.InputNames(i), Me.AssignedBlockNames(i), Me.AssignedOutputNames(i)))
                     End If
                 Next
                 writer.WriteLine()

@@ -8,6 +8,11 @@ Imports Basler.BESTCOMSPro.Utilities.ArchiveSerialization
 Friend Class DLBlockEvent
     Inherits BaseEvent
 
+    ' Stored with the archive. A fixed-format event keeps each channel's samples in one block;
+    ' otherwise the samples are stored row by row with a time stamp.
+    Private _isDynamic As Boolean
+    Private _isFixedDataFormat As Boolean
+
     Public Sub New()
         MyBase.New()
 

@@ -1,4 +1,4 @@
-Partial Public Class EventControl
+Partial Friend Class EventControl
 #Region "Declarations"
     Private ReadOnly log As TracerX.Logger = TracerX.Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.EventControl")
 #End Region

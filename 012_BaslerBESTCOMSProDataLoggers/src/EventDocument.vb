@@ -252,7 +252,7 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
     ''' Returns the number of samples in the data
     ''' </summary>
     ''' 
-    ReadOnly Property SampleCount() As Integer Implements IEventDocument.TotalSamples
+    ReadOnly Property SampleCount() As Integer Implements IEventDocument.SampleCount
         <DebuggerStepThrough>
         Get
             Return _event.TotalSamples
@@ -332,7 +332,7 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
                 ' FileMode.Create replaces an existing file of the same name.
                 Using fs As FileStream = File.Open(fileNameAndPath, FileMode.Create)
 
-                    Dim arch As New Archive(fs, ArchiveOp.Save)
+                    Dim arch As New Archive(fs, ArchiveOp.Store)
                     Me.Serialize(arch)
 
                     fs.Flush()
@@ -408,7 +408,7 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
 
     Friend Overridable Sub Serialize(ByVal ar As Archive) Implements IArchiveSerialization.Serialize
         Using log.VerboseCall
-            ThrowIfNull(ar, "ar")
+            ar.ThrowIfNull("ar")
 
             If (ar.IsStoring) Then
                 ' The write order must mirror the version 5 load path: version, type, pixels,

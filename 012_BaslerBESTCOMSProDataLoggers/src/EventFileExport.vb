@@ -27,7 +27,7 @@ Public NotInheritable Class EventFileExport
         Using waitDialog As New WaitView(owner)
             ' AddressOf resolves to the private callback overload, the one whose signature
             ' fits WaitViewDelegate.
-            waitDialog.Initialize(ml_string(148, "Saving data..."),
+            waitDialog.InitializeStatus(ml_string(148, "Saving data..."),
                                 "*EMPTY*", "*EMPTY*", False, 100, 1, True,
                                 New WaitView.WaitViewDelegate(AddressOf SaveEventDocument), args)
             waitDialog.UseWaitCursor = True
@@ -55,7 +55,7 @@ Public NotInheritable Class EventFileExport
     ''' An I/O error occurs while saving to <paramref name="fileName"/>.
     ''' </exception>
     Public Shared Sub SaveEventDocument(eventDoc As IEventDocument, fileName As String)
-        ThrowIfNull(eventDoc, "eventDoc")
+        eventDoc.ThrowIfNull("eventDoc")
         ThrowIfNullOrEmpty(fileName, "fileName")
 
         ' Throws if Channels is Nothing, which happens when the document holds no event.
@@ -87,7 +87,7 @@ Public NotInheritable Class EventFileExport
     ''' <returns>The file name for the saved event document, or an empty string if the save was canceled</returns>
     Public Shared Function SaveEventDocument(ByVal owner As Windows.Forms.ContainerControl,
                                              ByVal eventDoc As IEventDocument) As String
-        ThrowIfNull(eventDoc, "eventDoc")
+        eventDoc.ThrowIfNull("eventDoc")
 
         Dim fileName As String = GetEventDocumentName(owner, eventDoc.EventType)
 
@@ -145,7 +145,7 @@ Public NotInheritable Class EventFileExport
 
     Public Shared Sub SaveCsvFile(ByVal fileName As String, ByVal table As DataTable)
         ThrowIfNullOrEmpty(fileName, "fileName")
-        ThrowIfNull(table, "table")
+        table.ThrowIfNull("table")
 
         ' Follows the current culture, for example "," in en-US and ";" in many European
         ' cultures, so readers must use the same culture.
@@ -183,7 +183,7 @@ Public NotInheritable Class EventFileExport
 
     Public Shared Sub SaveCsvFile(ByVal fileName As String, ByVal grid As DataGridView)
         ThrowIfNullOrEmpty(fileName, "fileName")
-        ThrowIfNull(grid, "grid")
+        grid.ThrowIfNull("grid")
 
         Dim numberSeparator As String = CultureInfo.CurrentCulture.TextInfo.ListSeparator
 

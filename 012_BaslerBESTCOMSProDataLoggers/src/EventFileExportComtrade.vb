@@ -18,7 +18,7 @@ Public NotInheritable Class EventFileExportComtrade
   ''' <param name="fileName"> The name of the file to save to. </param>
   ''' <param name="eventDoc"> The EventDocument to save. </param>
   Public Shared Sub Save(fileName As String, eventDoc As IEventDocument)
-    fileName.ThrowIfNullOrEmpty("fileName")
+    ThrowIfNullOrEmpty(fileName, "fileName")
     eventDoc.ThrowIfNull("eventDoc")
 
     ' One entry per channel, indexed by channel number in GetConfigChannel; a document with no

@@ -39,4 +39,24 @@ Friend Enum GraphOption
    ShowDataPoints = 1003
    ConnectingLineType = 1004
    ShowDataPointsOnMouseOver = 1005
+
+   ''' <summary>
+   ''' The span of x shown in real-time mode, a TimeSpan.
+   ''' </summary>
+   RealTimeSpan = 22
+
+   ''' <summary>
+   ''' Other names the views use for the options above.
+   ''' </summary>
+   HighlightSelected = BoldSelected
+   SnapCursorsToPoints = SnapCursor
+   ShowDates = XAxisShowDates
+   DataStartDateTime = StartDate
+   HeightGridValue = GridHeight
+   EnableZoomForAllCurves = ZoomAllChannels
+   XAxisGridVisible = ShowGridLines
+   ShowDataSymbols = ShowDataPoints
+   Symbols = ShowDataPoints
+   LineType = ConnectingLineType
+   LineStyle = ConnectingLineType
 End Enum

@@ -27,4 +27,12 @@ End Interface
 ''' </summary>
 Public Interface IEventChannel
    Property Color() As Color
+   ReadOnly Property AssignedBlockName() As String
+   ReadOnly Property AssignedOutputName() As String
+   ReadOnly Property ChannelData() As IEnumerable(Of Single)
+   ReadOnly Property ChannelName() As String
+   ReadOnly Property MaxValue() As Single
+   ReadOnly Property MinValue() As Single
+   ReadOnly Property VerticalScale() As Single
+   ReadOnly Property Visible() As Boolean
 End Interface

@@ -7,9 +7,25 @@ Imports Basler.BESTCOMSPro.Utilities.ArchiveSerialization
 Public Interface IEventDocument
    Inherits IArchiveSerialization, IDisposable
 
-   Sub OpenDocument(ByVal fileNameAndPath As String, Optional ByVal type As LoggerType = LoggerType.InvalidLogger)
+   Sub OpenDocument(ByVal fileNameAndPath As String, Optional ByVal type As LoggerType = LoggerType.NA)
    Sub SaveDocument(ByVal fileNameAndPath As String)
    Function GetChannelCount() As Integer
+
+   ReadOnly Property BlockName() As String
+   ReadOnly Property Channels() As IEnumerable(Of IEventChannel)
+   ReadOnly Property ControllerID() As String
+   ReadOnly Property ControllerName() As String
+   ReadOnly Property EndTime() As Date
+   ReadOnly Property EventProperties() As String
+   Property EventType() As EventDataType
+   ReadOnly Property FileName() As String
+   Property FileNameAndPath() As String
+   ReadOnly Property PreTriggerSamples() As Integer
+   ReadOnly Property SampleCount() As Integer
+   ReadOnly Property SampleRate() As TimeSpan
+   ReadOnly Property StartTime() As Date
+   ReadOnly Property TickInterval() As TimeSpan
+   ReadOnly Property TickIntervalMsec() As Double
 
    ''' <summary>
    ''' UndefinedEvent is zero, the default value of an unset EventDataType field.
@@ -19,6 +35,8 @@ Public Interface IEventDocument
       EventRecorder = &H4552
       DataLogger = &H444C
       SSEBlockEvent = &H5345
+      FaultWaveform = &H4657
+      SequenceOfEvents = &H534F
    End Enum
 
 End Interface

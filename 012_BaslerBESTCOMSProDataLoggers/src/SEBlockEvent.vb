@@ -519,6 +519,16 @@ Friend Class SEBlockEvent
 
 #Region " Private/protected Class Variables "
 
+    ' The markers of the text file: a header line, the block and time line, the inputs and the
+    ' data columns, the first of which holds the frequencies.
+    Private Const HEADER_TAG As String = "[SSE Plot]"
+    Private Const BLOCK_HEADER As String = "Block:"
+    Private Const START_TIME_HEADER As String = "Start Time:"
+    Private Const END_TIME_HEADER As String = "End Time:"
+    Private Const INPUTS_TAG As String = "[Inputs]"
+    Private Const DATA_START_TAG As String = "[Data]"
+    Private Const FREQUENCY_TAG As String = "FREQUENCY"
+
     Private ReadOnly channelColors() As Color
 
     ''' <summary>

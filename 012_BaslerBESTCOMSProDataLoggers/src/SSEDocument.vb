@@ -223,6 +223,13 @@ Friend Class SSEDocument
 
     End Sub
 
+    ''' <summary>
+    ''' Tells the views showing this document that its channel data has changed.
+    ''' </summary>
+    Public Sub OnNewData() Implements ISSEDocument.OnNewData
+        RaiseEvent NewDataReceived(Me, EventArgs.Empty)
+    End Sub
+
 #End Region
 
 #Region "Serialization"

@@ -107,7 +107,7 @@ Friend Class TestView
                 If Not String.IsNullOrWhiteSpace(filePath) Then
                     Using statusEventsView As New WaitView
                         ' filePath is handed to LoadEventDocument as args.
-                        statusEventsView.Initialize("Loading...", "*EMPTY*", "*EMPTY*", False, 100, 1, True, AddressOf LoadEventDocument, filePath)
+                        statusEventsView.InitializeStatus("Loading...", "*EMPTY*", "*EMPTY*", False, 100, 1, True, AddressOf LoadEventDocument, filePath)
                         statusEventsView.UseWaitCursor = True
                         ' Blocks until LoadEventDocument invokes the close delegate.
                         statusEventsView.ShowDialog(Me)

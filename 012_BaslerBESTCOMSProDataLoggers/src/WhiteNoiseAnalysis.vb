@@ -29,7 +29,7 @@ Friend Class WhiteNoiseAnalysis
             ValidateSampleSize(properties)
             ' Before summing, every frame is median-filtered on worker tasks. After summing,
             ' one filter is applied to the average.
-            If properties.MedianFilterLocation = WhiteNoiseResponseProperties.FilterLocation.BeforeSumming Then
+            If properties.MedianFilterLocation = WhiteNoiseResponseProperties.MedianFilterPoint.BeforeSumAndAverage Then
                 Return GenerateFrequencyResponse_MedianFilterBeforeSummer(input, output, properties)
             Else
                 Return GenerateFrequencyResponse_MedianFilterAfterSummer(input, output, properties)

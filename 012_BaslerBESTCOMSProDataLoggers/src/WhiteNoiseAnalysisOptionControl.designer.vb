@@ -80,36 +80,36 @@ Partial Class WhiteNoiseAnalysisOptionControl
         '
         'uiWindow
         '
-        Me.uiWindow.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiWindow.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiWindow.BackColor = System.Drawing.SystemColors.Window
+        Me.uiWindow.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiWindow, "uiWindow")
         Me.uiWindow.Name = "uiWindow"
-        Me.uiWindow.OldState = Basler.BESTCOMSPro.CustomControls.BaslerComboBoxAndLabel.ComboState.inactive
+        Me.uiWindow.OldState = 0
         Me.uiWindow.SelectedIndex = -1
         Me.uiWindow.SelectedItem = Nothing
-        Me.uiWindow.Tag1 = Nothing
+        Me.uiWindow.Tag = Nothing
         '
         'uiTransformSize
         '
-        Me.uiTransformSize.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiTransformSize.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiTransformSize.BackColor = System.Drawing.SystemColors.Window
+        Me.uiTransformSize.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiTransformSize, "uiTransformSize")
         Me.uiTransformSize.Name = "uiTransformSize"
-        Me.uiTransformSize.OldState = Basler.BESTCOMSPro.CustomControls.BaslerComboBoxAndLabel.ComboState.inactive
+        Me.uiTransformSize.OldState = 0
         Me.uiTransformSize.SelectedIndex = -1
         Me.uiTransformSize.SelectedItem = Nothing
-        Me.uiTransformSize.Tag1 = Nothing
+        Me.uiTransformSize.Tag = Nothing
         '
         'uiTransformStep
         '
-        Me.uiTransformStep.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiTransformStep.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiTransformStep.BackColor = System.Drawing.SystemColors.Window
+        Me.uiTransformStep.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiTransformStep, "uiTransformStep")
         Me.uiTransformStep.Name = "uiTransformStep"
-        Me.uiTransformStep.OldState = Basler.BESTCOMSPro.CustomControls.BaslerComboBoxAndLabel.ComboState.inactive
+        Me.uiTransformStep.OldState = 0
         Me.uiTransformStep.SelectedIndex = -1
         Me.uiTransformStep.SelectedItem = Nothing
-        Me.uiTransformStep.Tag1 = Nothing
+        Me.uiTransformStep.Tag = Nothing
         '
         'uiFFTCount
         '
@@ -227,14 +227,14 @@ Partial Class WhiteNoiseAnalysisOptionControl
         '
         'uiMedianFilterWindowSize
         '
-        Me.uiMedianFilterWindowSize.ComboBackColor = System.Drawing.SystemColors.Window
-        Me.uiMedianFilterWindowSize.ComboBoxSize = New System.Drawing.Size(120, 21)
+        Me.uiMedianFilterWindowSize.BackColor = System.Drawing.SystemColors.Window
+        Me.uiMedianFilterWindowSize.ControlSize = New System.Drawing.Size(120, 21)
         resources.ApplyResources(Me.uiMedianFilterWindowSize, "uiMedianFilterWindowSize")
         Me.uiMedianFilterWindowSize.Name = "uiMedianFilterWindowSize"
-        Me.uiMedianFilterWindowSize.OldState = Basler.BESTCOMSPro.CustomControls.BaslerComboBoxAndLabel.ComboState.inactive
+        Me.uiMedianFilterWindowSize.OldState = 0
         Me.uiMedianFilterWindowSize.SelectedIndex = -1
         Me.uiMedianFilterWindowSize.SelectedItem = Nothing
-        Me.uiMedianFilterWindowSize.Tag1 = Nothing
+        Me.uiMedianFilterWindowSize.Tag = Nothing
         '
         'uiApply
         '

@@ -115,9 +115,9 @@ Friend Class WhiteNoiseDocument : Inherits SSEDocument
          End Using
       Else
          Using fs As FileStream = File.Open(fileNameAndPath, FileMode.Open, FileAccess.Read, FileShare.Read)
-            Dim ar As Archive = New Archive(fs, ArchiveOp.kLoad)
+            Dim ar As Archive = New Archive(fs, ArchiveOp.Load)
             ' The tag is all ASCII, so this is 17 bytes.
-            Dim byteCount As Integer = WHITE_NOISE_TAG.UTF8StringToByteArray().Count
+            Dim byteCount As Integer = StringUtils.UTF8StringToByteArray(WHITE_NOISE_TAG).Count
             ' VB sizes arrays by their upper bound, so this holds byteCount + 1 bytes. Only the
             ' first byteCount are filled.
             Dim tccByteArray(byteCount) As Byte
@@ -126,7 +126,7 @@ Friend Class WhiteNoiseDocument : Inherits SSEDocument
             ' file.
             ar.BaseStream.Position = ar.BaseStream.Length - byteCount  ' read last characters in the file
             ar.Read(tccByteArray, byteCount)
-            rtnVal = tccByteArray.ConvertUTF8ArrayToString() = WHITE_NOISE_TAG
+            rtnVal = StringUtils.ConvertUTF8ArrayToString(tccByteArray) = WHITE_NOISE_TAG
          End Using
       End If
 
@@ -275,7 +275,7 @@ Friend Class WhiteNoiseDocument : Inherits SSEDocument
             ar.Write(Properties.OutputFilterTimeConstant)
             ' The tag is written but never read back on load. It exists only for IsValid's
             ' check at the end of the file.
-            Dim tag As Byte() = WHITE_NOISE_TAG.UTF8StringToByteArray
+            Dim tag As Byte() = StringUtils.UTF8StringToByteArray(WHITE_NOISE_TAG)
             ar.Write(tag)
          Else ' Loading data - e.g. reading from archive.
             ' Uses local variables in case loaded data won't deserialize.

@@ -43,6 +43,23 @@ Friend Class WhiteNoiseEvent
         End Get
     End Property
 
+    ''' <summary>
+    ''' Starts a test from its properties: the input assignments become the event's assignment
+    ''' lists and the raw data columns are emptied for the download.
+    ''' </summary>
+    Public Sub Initialize(ByVal properties As WhiteNoiseResponseProperties)
+        _properties = properties
+        InitializeRawDataCollection()
+        For i As Integer = 0 To properties.InputNames.Count - 1
+            Dim value As String = properties.AssignedValues.ElementAt(i)
+            InputNames.Add(properties.InputNames.ElementAt(i))
+            InputTypes.Add(CByte(properties.DataTypes.ElementAt(i)))
+            AssignedBlockNames.Add(properties.AssignedBlockNames.ElementAt(i))
+            AssignedOutputNames.Add(properties.AssignedOutputNames.ElementAt(i))
+            InputAssignments.Add(If(String.IsNullOrEmpty(value), 0UI, ConvertToInt(value, properties.DataTypes.ElementAt(i))))
+        Next
+    End Sub
+
     Public Sub AddChannelData(ByVal data As IEnumerable(Of IEnumerable(Of FrequencyResponseValue)))
         Using log.VerboseCall()
             Dim channelIndex As Integer = 1

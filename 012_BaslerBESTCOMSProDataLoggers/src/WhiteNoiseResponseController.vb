@@ -50,7 +50,7 @@ Friend Class WhiteNoiseResponseController : Inherits SSEViewController
          RefreshAnalysis()
 
          'displays the view
-         MyBase.ShowDocument(_doc, Nothing, Nothing)
+         MyBase.ShowDocument(_doc, CType(Nothing, Form), Nothing)
          ' Reached only when the download completed. After a cancel, the form is returned
          ' without being shown here.
          View.Text = MLString.ml_string(217, "White Noise Response")
@@ -150,9 +150,9 @@ Friend Class WhiteNoiseResponseController : Inherits SSEViewController
                                                     cancel.Cancel() 'set the cancel token
                                                  End If
                                               End Sub
-         progressDialog.Initialize(MLString.ml_string(217, "White Noise Response"),
+         progressDialog.InitializeStatus(MLString.ml_string(217, "White Noise Response"),
                                  MLString.ml_string(262, "Downloading data from device..."),
-                                 Strings.Empty, True, 100, 1,
+                                 String.Empty, True, 100, 1,
                                  True, Sub(closeFormDelegate, waitView, args)
                                           Using log.VerboseCall
                                              ' Need Using block for Downloader for it's Dispose method.
@@ -186,9 +186,9 @@ Friend Class WhiteNoiseResponseController : Inherits SSEViewController
    ''' possibly filled with raw data.. It also assumes all existing transfer functions have already been removed. We re-create them in this method.</remarks>
    Private Sub RefreshAnalysis()
       Using wv As WaitView = New WaitView(View)
-         wv.Initialize(MLString.ml_string(217, "White Noise Response"),
+         wv.InitializeStatus(MLString.ml_string(217, "White Noise Response"),
                    MLString.ml_string(270, "Calculating the response..."),
-                   Strings.Empty, True, 100, 1,
+                   String.Empty, True, 100, 1,
                    True, Sub(closeFormDelegate, waitView, args)
                             Using log.VerboseCall
                                Dim oldVal As Integer = 0

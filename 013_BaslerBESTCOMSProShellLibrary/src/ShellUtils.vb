@@ -483,6 +483,7 @@ Public NotInheritable Class ShellUtils
         EventRecorder = 1
         DataLogger = 2
         SSEBlockEvent = 3
+        SSE = SSEBlockEvent
     End Enum
 
 End Class

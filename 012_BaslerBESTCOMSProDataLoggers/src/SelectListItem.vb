@@ -1,4 +1,4 @@
-Friend Class SelectListItem
+Public Class SelectListItem
 
     ''' <summary>
     ''' Stays empty until OK is pressed with an item selected.
@@ -12,7 +12,7 @@ Friend Class SelectListItem
 
     End Sub
 
-    Friend Overloads Function ShowDialog(ByVal owner As IWin32Window, ByVal caption As String) As DialogResult
+    Public Overloads Function ShowDialog(ByVal owner As IWin32Window, ByVal caption As String) As DialogResult
         uilblCaption.Text = caption
         Return MyBase.ShowDialog(owner)
     End Function

@@ -1,0 +1,146 @@
+Imports System.Globalization
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.DataLoggers
+
+''' <summary>
+''' Data-log and event-recorder documents as the shell opens them (DocumentFactory): read from the
+''' text files the program exports, saved as .dlg/.evt documents, exported and shown.
+''' </summary>
+Public Class EventDocumentTests
+    Implements IDisposable
+
+    Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "DataLoggersTests_" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(_folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(_folder, True)
+    End Sub
+
+    ''' <summary>
+    ''' A recording as BaseEvent.SaveTextFile writes it: block DL1 records two inputs assigned to
+    ''' block outputs, three samples 2 time units apart, 4 units of them before the trigger.
+    ''' </summary>
+    Private Function WriteTextLog(fileHeader As String) As String
+        Dim fileName As String = Path.Combine(_folder, "log.txt")
+        File.WriteAllLines(fileName, {
+            "DL1  " & fileHeader & "  Date=12/01/2026  Time=10:20:30.500",
+            "ControllerID=1A2B",
+            "",
+            "Input Assignments",
+            "Vgen:  block=MET output=VAB",
+            "Ifd:  block=MET output=IFD",
+            "",
+            "",
+            "3" & vbTab & "0" & vbTab & "0",
+            "2" & vbTab & "0" & vbTab & "0",
+            "4" & vbTab & "0" & vbTab & "0",
+            "1.5" & vbTab & "-2.25" & vbTab & "0",
+            "3" & vbTab & "0.5" & vbTab & "2",
+            "4.75" & vbTab & "8" & vbTab & "4"})
+        Return fileName
+    End Function
+
+    <Theory>
+    <InlineData("Data Logged: ", IEventDocument.EventDataType.DataLogger, ".dlg", 2000.0)>
+    <InlineData("Triggered: ", IEventDocument.EventDataType.EventRecorder, ".evt", 2.0)>
+    Public Sub SavedDocumentOpensWithTheSameChannelsAndSamples(fileHeader As String, type As IEventDocument.EventDataType,
+                                                              extension As String, sampleRateMs As Double)
+        Dim saved As String = Path.Combine(_folder, "log" & extension)
+        Using text As IEventDocument = DocumentFactory.OpenDocument(WriteTextLog(fileHeader), type)
+            text.SaveDocument(saved)
+        End Using
+
+        ' The type is read from the file; the extension only picks the document class.
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(saved)
+            Assert.Equal(type, doc.EventType)
+            Assert.Equal("DL1", doc.BlockName)
+            Assert.Equal("00001A2B", doc.ControllerID)
+            ' Data-log rates are in seconds, event-recorder rates in milliseconds.
+            Assert.Equal(sampleRateMs, doc.SampleRate.TotalMilliseconds)
+            Assert.Equal({"Vgen", "Ifd"}, doc.Channels.Select(Function(c) c.ChannelName))
+            Assert.Equal({"VAB", "IFD"}, doc.Channels.Select(Function(c) c.AssignedOutputName))
+            Assert.Equal({1.5F, 3.0F, 4.75F}, doc.Channels(0).ChannelData)
+            Assert.Equal({-2.25F, 0.5F, 8.0F}, doc.Channels(1).ChannelData)
+            Assert.Equal(8.0F, doc.Channels(1).MaxValue)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EventRecorderTextGivesPreTriggerTimeInSamples()
+        ' 4 ms before the trigger at 2 ms a sample.
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(WriteTextLog("Triggered: "), IEventDocument.EventDataType.EventRecorder)
+            Assert.Equal(2, doc.PreTriggerSamples)
+            Assert.Equal(3, doc.SampleCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataLogExportedAsTextImportsWithItsAssignments()
+        Dim exported As String = Path.Combine(_folder, "export.txt")
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(WriteTextLog("Data Logged: "), IEventDocument.EventDataType.DataLogger)
+            EventFileExport.SaveEventDocument(doc, exported)
+        End Using
+
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(exported, IEventDocument.EventDataType.DataLogger)
+            Assert.Equal({"VAB", "IFD"}, doc.Channels.Select(Function(c) c.AssignedOutputName))
+            Assert.Equal({4.75F, 8.0F}, doc.Channels.Select(Function(c) c.ChannelData.Last()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataLogIsExportedAsCsvWithATimeColumn()
+        Dim csv As String = Path.Combine(_folder, "log.csv")
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(WriteTextLog("Data Logged: "), IEventDocument.EventDataType.DataLogger)
+            EventFileExport.SaveEventDocument(doc, csv)
+        End Using
+
+        ' The event properties come first, then the channel names and one row per sample with
+        ' the time in seconds last.
+        Dim sep As String = CultureInfo.CurrentCulture.TextInfo.ListSeparator
+        Dim lines As String() = File.ReadAllLines(csv)
+        Assert.StartsWith("Block:  DL1", lines(0))
+        Dim rows As String() = lines.SkipWhile(Function(l) Not l.StartsWith("Vgen" & sep)).ToArray()
+        Assert.Equal(String.Join(sep, "Vgen", "Ifd", "TIMESTAMP (seconds)"), rows(0))
+        Assert.Equal(String.Join(sep, 1.5F.ToString(), (-2.25F).ToString(), "0"), rows(1))
+        Assert.Equal(String.Join(sep, 4.75F.ToString(), "8", "4"), rows(3))
+    End Sub
+
+    ''' <summary>
+    ''' The view takes its icon from the shell's MainLibrary, which is not loaded here; the test
+    ''' assembly stands in for it with a blank icon of the same name.
+    ''' </summary>
+    Private Shared Function ResolveMainLibrary(sender As Object, e As ResolveEventArgs) As Reflection.Assembly
+        Return If(e.Name.StartsWith("Basler.BESTCOMSPro.MainLibrary"), GetType(EventDocumentTests).Assembly, Nothing)
+    End Function
+
+    <Fact>
+    Public Sub OpenedDataLogIsShownWithOneLinePerChannel()
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        Dim before As Integer = Application.OpenForms.Count
+        DocumentFactory.ShowDocument(WriteTextLog("Data Logged: "), Nothing, IEventDocument.EventDataType.DataLogger)
+        Dim view As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+        Try
+            Assert.Equal(before + 1, Application.OpenForms.Count)
+            Dim graph As ZedGraph.ZedGraphControl = FindGraph(view)
+            ' Each line is tagged with its channel's position and holds that channel's samples.
+            Dim lines = graph.GraphPane.CurveList.Where(Function(c) {"0", "1"}.Contains(CStr(c.Tag))).ToList()
+            Assert.Equal(2, lines.Count)
+            Assert.All(lines, Sub(c) Assert.Equal(3, c.Points.Count))
+        Finally
+            view.Close()
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+    End Sub
+
+    Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
+        For Each child As Control In parent.Controls
+            Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
+            If graph IsNot Nothing Then Return graph
+        Next
+        Return Nothing
+    End Function
+
+End Class
