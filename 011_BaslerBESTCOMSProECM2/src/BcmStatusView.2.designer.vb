@@ -5,6 +5,8 @@ Partial Class BcmStatusView
 
     Implements BridgeStatusController.IBridgeStatusView
 
+    Private components As System.ComponentModel.IContainer
+
     Private WithEvents uiNotExecutingAlarm As EZMeterLEDNormal
     Private WithEvents uiAcStuckClosedAlarm As EZMeterLEDNormal
     Private WithEvents uiAcStuckOpenAlarm As EZMeterLEDNormal

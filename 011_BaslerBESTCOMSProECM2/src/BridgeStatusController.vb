@@ -121,7 +121,7 @@ Public Class BridgeStatusController
             ' without setting a message.
             If Not String.IsNullOrEmpty(BlockName) Then
                 Dim blk = App.BlockList.GetBlock(BlockName)
-                If blk IsNot Nothing AndAlso blk.IsAssigned(ConfigurationType) Then
+                If blk IsNot Nothing AndAlso blk.get_IsAssigned(ConfigurationType) Then
                     rc = True
                 Else
                     Dim msg As String = BLOCK_DOES_NOT_EXIST_MSG

@@ -38,7 +38,7 @@ Public Class GenSimLogicBlock
             If (fields.Type = PORTTYPE.OPEN) Then
                 retVal = Nothing
             Else
-                retVal = fields.Assignment(config)
+                retVal = fields.get_Assignment(config)
             End If
         Else
             retVal = Nothing

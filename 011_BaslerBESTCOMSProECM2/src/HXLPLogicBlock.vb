@@ -131,7 +131,7 @@ Public Class HXLPLogicBlock : Inherits BaseLogicBlock
 
     End Function
 
-    Public Function IsAssigned() As Boolean
+    Public Overloads Function IsAssigned() As Boolean
         Return IsAssigned(BlockKeys(CInt(selectedBlock)))
     End Function
 

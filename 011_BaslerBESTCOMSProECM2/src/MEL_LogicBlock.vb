@@ -205,7 +205,7 @@ Public Class MEL_LogicBlock : Inherits BaseLogicBlock
 
     End Function
 
-    Public Function IsAssigned() As Boolean
+    Public Overloads Function IsAssigned() As Boolean
         Return IsAssigned(KEY)
     End Function
 

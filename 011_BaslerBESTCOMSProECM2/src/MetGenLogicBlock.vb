@@ -37,7 +37,7 @@ Public Class MetGenLogicBlock : Inherits BaseLogicBlock
 
 #Region "Methods"
 
-    Public Function IsAssigned() As Boolean
+    Public Overloads Function IsAssigned() As Boolean
         Return IsAssigned(KEY)
     End Function
 

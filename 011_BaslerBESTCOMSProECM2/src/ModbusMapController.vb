@@ -275,7 +275,7 @@ Public Class ModbusMapController
 			' if spare input is assigned to an output, then output description
 			If port.Type = PortType.ip AndAlso port.IsAssigned(_config) Then
 				' The assignment object is disposed once the description has been read.
-				Using _assignment = port.Assignment(_config)
+				Using _assignment = port.get_Assignment(_config)
 					If _assignment IsNot Nothing Then
 						Select Case _assignment.Type
 
@@ -284,7 +284,7 @@ Public Class ModbusMapController
 								' The output is only read when the assignment targets an
 								' output port and the source block is itself assigned.
 								' Otherwise the input keeps its own description.
-								If (block IsNot Nothing) AndAlso (_assignment.PortType = PortType.op) AndAlso block.IsAssigned(_config) Then
+								If (block IsNot Nothing) AndAlso (_assignment.PortType = PortType.op) AndAlso block.get_IsAssigned(_config) Then
 									input = block.GetOutput(_assignment.PortNumber)
 									strDescription = input.UserDescription(_config)
 								End If
@@ -310,7 +310,7 @@ Public Class ModbusMapController
 		If port IsNot Nothing Then
 			If port.Type = PortType.op Then
 				' Only output ports list links; inputs and null ports give an empty string.
-				Array.ForEach(port.Links(_config).ToArray, Sub(ByVal link As ILink) assignment &= String.Format("{0}, ", link.EndPoint.ToString()))
+				Array.ForEach(port.get_Links(_config).ToArray, Sub(ByVal link As ILink) assignment &= String.Format("{0}, ", link.EndPoint.ToString()))
 			End If
 		End If
 
@@ -366,7 +366,7 @@ Public Class ModbusMapController
 
 						' Process Input Register
 						modbusData.AddRange((From portDef As DataRow In dtModbusMap.AsEnumerable()
-											 Join port As IBlockIO In blockItem.InputList(True)
+											 Join port As IBlockIO In blockItem.get_InputList(True)
 											 On portDef.Field(Of Integer)("PortNumber") Equals port.IONumber And
 											 portDef.Field(Of Integer)("PortType") Equals port.Type
 											 Where portDef.Field(Of Integer)("BlockNumber") = blockItem.BlockNumber And
@@ -379,7 +379,7 @@ Public Class ModbusMapController
 															 .PortType = port.Type,
 															 .Description = GetPortDescription(port),
 															 .ModbusAddress = portDef.Field(Of Integer)("ModbusAddress"),
-															 .Assignment = CType(port.Assignment(_config), Assignment).ToString,
+															 .Assignment = CType(port.get_Assignment(_config), Assignment).ToString,
 															 .ModbusType = ModbusFieldType.Register}))
 					End If
 
@@ -409,7 +409,7 @@ Public Class ModbusMapController
 
 						' Process Input Coil
 						modbusData.AddRange((From portDef As DataRow In dtModbusMap.AsEnumerable()
-											 Join port As IBlockIO In blockItem.InputList(True)
+											 Join port As IBlockIO In blockItem.get_InputList(True)
 											 On portDef.Field(Of Integer)("PortNumber") Equals port.IONumber And
 											 portDef.Field(Of Integer)("PortType") Equals port.Type
 											 Where portDef.Field(Of Integer)("BlockNumber") = blockItem.BlockNumber And
@@ -422,7 +422,7 @@ Public Class ModbusMapController
 															 .PortType = port.Type,
 															 .Description = GetPortDescription(port),
 															 .ModbusAddress = portDef.Field(Of Integer)("ModbusAddress"),
-															 .Assignment = CType(port.Assignment(_config), Assignment).ToString,
+															 .Assignment = CType(port.get_Assignment(_config), Assignment).ToString,
 															 .ModbusType = ModbusFieldType.Coil}))
 					End If
 				Next

@@ -3,6 +3,7 @@ Imports System.Threading
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraPrintingLinks
+Imports IPrintable = Basler.BESTCOMSPro.MainLibrary.IPrintable
 
 Public Class ModbusMapView
     Inherits BaseSettingsView

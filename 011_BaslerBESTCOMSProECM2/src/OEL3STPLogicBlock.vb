@@ -136,7 +136,7 @@ Public Class OEL3STPLogicBlock : Inherits BaseLogicBlock
         Return list
     End Function
 
-    Public Function IsAssigned() As Boolean
+    Public Overloads Function IsAssigned() As Boolean
         Return IsAssigned(BlockKeys(CInt(selectedBlock)))
     End Function
 

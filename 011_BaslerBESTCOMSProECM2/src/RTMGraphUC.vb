@@ -94,6 +94,7 @@ Friend Class RTMGraphUC
         Running
         Halted
         ViewingFile
+        NotAvailable
     End Enum 'RunStates
 #End Region
 

@@ -384,7 +384,7 @@ Friend Class SSE_LogicBlock
         Dim block As Block = App.BlockList.GetBlock(GetBlockNumber(SSE_KEY))
         ' WhiteNoiseOutputSampleRate is expressed in TINTs, but this is not the ECM2's real execution rate
         ' The real ECM2 execution rate is equal to block executions per TINT.
-        Dim millisecondDuration As Double = WhiteNoiseOutputSampleRate * App.ProductInfo.TintRate.TotalMilliseconds * 16 / block.ExecutionStrategy(ConfigType.Target).CurrentExecutionsPerCycle
+        Dim millisecondDuration As Double = WhiteNoiseOutputSampleRate * App.ProductInfo.TintRate.TotalMilliseconds * 16 / block.get_ExecutionStrategy(ConfigType.Target).CurrentExecutionsPerCycle
 
         ' One TimeSpan tick is 100 ns, so there are 10000 ticks per millisecond. CLng rounds to
         ' the nearest tick.
@@ -427,7 +427,7 @@ Friend Class SSE_LogicBlock
         Dim block As Block = App.BlockList.GetBlock(GetBlockNumber(SSE_KEY))
         ' WhiteNoiseSampleRate is expressed in TINTs, but this is not the ECM2's real execution rate
         ' The real ECM2 execution rate is equal to block executions per TINT.
-        Dim millisecondDuration As Double = WhiteNoiseSampleRate * App.ProductInfo.TintRate.TotalMilliseconds * 16 / block.ExecutionStrategy(ConfigType.Target).CurrentExecutionsPerCycle
+        Dim millisecondDuration As Double = WhiteNoiseSampleRate * App.ProductInfo.TintRate.TotalMilliseconds * 16 / block.get_ExecutionStrategy(ConfigType.Target).CurrentExecutionsPerCycle
 
         Return TimeSpan.FromTicks(CLng(millisecondDuration * 10000))
     End Function
@@ -437,7 +437,7 @@ Friend Class SSE_LogicBlock
 
         ' WhiteNoiseSampleRate is expressed in TINTs, but this is not the ECM2's real execution rate
         ' The real ECM2 execution rate is equal to block executions per TINT.
-        Dim tintDuration As Double = WhiteNoiseSampleRate * App.ProductInfo.TintRate.TotalMilliseconds * 16 / block.ExecutionStrategy(ConfigType.Target).CurrentExecutionsPerCycle
+        Dim tintDuration As Double = WhiteNoiseSampleRate * App.ProductInfo.TintRate.TotalMilliseconds * 16 / block.get_ExecutionStrategy(ConfigType.Target).CurrentExecutionsPerCycle
         ' Total time is the per-sample time multiplied by the sample count. For example, 2 ms *
         ' 5000 samples = 10 s.
         Dim millisecondDuration As Double = tintDuration * WhiteNoiseSampleCount
@@ -513,10 +513,10 @@ Friend Class SSE_LogicBlock
 
     Protected Sub ResetAllFrequencyTestSigLoc()
         Dim blockIO As IBlockIO = GetBlockIO(SSE_KEY, SSE_LogicBlockKeys.Setting_TestSignal_SELCTR, ConfigurationType)
-        If blockIO IsNot Nothing AndAlso blockIO.Links(ConfigurationType).Count <> 0 Then
+        If blockIO IsNot Nothing AndAlso blockIO.get_Links(ConfigurationType).Count <> 0 Then
             ' The first exception ends the loop, and any links after it keep their values.
             Try
-                For Each lnk As ILink In blockIO.Links(ConfigurationType)
+                For Each lnk As ILink In blockIO.get_Links(ConfigurationType)
                     ' Endpoints without an IO point, and links back into the selector's own block,
                     ' are left unchanged.
                     If lnk.EndPoint.IOPoint IsNot Nothing AndAlso lnk.EndPoint.IOPoint.ParentBlock.BlockNumber <> blockIO.ParentBlock.BlockNumber Then

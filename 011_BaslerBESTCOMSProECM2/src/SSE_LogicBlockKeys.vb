@@ -29,4 +29,31 @@ Friend Enum SSE_LogicBlockKeys
     NUM_SAMP = 34
     OFLT_EN = 35
     OFLT_T = 36
+    ' The same keys under the names the SSE screens use.
+    TriggerOutput = Trigger
+    AbortOutput = Abort
+    TestModeSelect = Config
+    Frequency1Low = F1_LF
+    Frequency1High = F1_HF
+    Magnitude = F1_LM
+    Magnitude2 = F1_HM
+    Frequency1StepCount = NUM1
+    Frequency2Low = F2_LF
+    Frequency2High = F2_HF
+    TimeRespSineMultStepAmp1 = F2_LM
+    TimeRespSineSweptMagnitude = F2_HM
+    Frequency2StepCount = NUM2
+    TimeRespStepCount = RPT_COUNT
+    StepDuration = Tpre
+    TestDone = DONE
+    Setting_TestSignal_SELCTR = EXC_SIG
+    OutputCurrentTestFrequency = FREQUENCY
+    OutputCurrentTestMagnitude = AMPLITUDE1
+    OutputCurrentTestPhase = PHASE1
+    WhiteNoiseSigma = SIGMA
+    WhiteNoiseSampleRate = IN_SAMP
+    WhiteNoiseOutputSampleRate = OUT_SAMP
+    WhiteNoiseSampleCount = NUM_SAMP
+    OutputFilterEnabled = OFLT_EN
+    OutputFilterTimeConstant = OFLT_T
 End Enum

@@ -26,20 +26,20 @@ Friend Class SSE_TestController
 
 		Select Case _state
 			Case IFrequencyResponseApp.TestState.Idle
-                   If _sse.IsStarted() Then
+                   If _sse.IsRunning() Then
                        _state = IFrequencyResponseApp.TestState.Running
                    End If
 			Case IFrequencyResponseApp.TestState.Running
-                   If Not _sse.IsStarted() Then
+                   If Not _sse.IsRunning() Then
                        _state = IFrequencyResponseApp.TestState.Idle            'Transition from "RUNNING back to IDLE
                    End If
 
                Case IFrequencyResponseApp.TestState.WaitForStart
-                   If _sse.IsStarted() Then
+                   If _sse.IsRunning() Then
                        _state = IFrequencyResponseApp.TestState.TestInProgress
                    End If
 			Case IFrequencyResponseApp.TestState.TestInProgress
-                   If Not _sse.IsStarted() Then
+                   If Not _sse.IsRunning() Then
                        ' Read only after the started flag clears, so a finished test becomes
                        ' Aborted or Completed from the block's own flag.
                        If _sse.IsAborted() Then

@@ -52,7 +52,7 @@ Public Class SimCon_LogicBlock
             If io.Type = PortType.Bit Then
                 Return Nothing
             Else
-                Return io.Assignment(config)
+                Return io.get_Assignment(config)
             End If
         Else
             Return Nothing

@@ -157,7 +157,7 @@ Public Class SwitchTestBlock
 
         ' A missing block counts as not existing rather than as an error.
         If ssd IsNot Nothing Then
-            If ssd.IsAssigned(config) Then
+            If ssd.get_IsAssigned(config) Then
                 result = True
             End If
         End If
@@ -174,7 +174,7 @@ Public Class SwitchTestBlock
 
         If ssd IsNot Nothing Then
             For Each bio As IBlockIO In DirectCast(ssd, Block).ParameterList
-                If bio IsNot Nothing AndAlso bio.Type = PortType.Logic AndAlso bio.DataType = IODataType.DIS AndAlso Convert.ToBoolean(bio(config).IntegerValue) = True Then
+                If bio IsNot Nothing AndAlso bio.Type = PortType.Logic AndAlso bio.DataType = IODataType.DIS AndAlso Convert.ToBoolean(bio.get_Value(config).IntegerValue) = True Then
                     ' Matches the switch port to its definition by key, block number, version,
                     ' port number and port type.
                     Dim ObjDef = (From def As DB_ObjDef In DbData.DB.ObjDefs Where def.Key = KEY And def.BlockIO.BlockNumber = bio.ParentBlock.BlockNumber And def.BlockIO.Version = bio.ParentBlock.Version And def.BlockIO.PortNumber = bio.IONumber And def.BlockIO.PortType = bio.Type Select def).FirstOrDefault
@@ -221,7 +221,7 @@ Public Class SwitchTestBlock
         Dim bRet As Boolean = False
         Dim bio As IBlockIO = GetPort(PortKeys.EXT_EN)
         If bio IsNot Nothing AndAlso bio.Type = PortType.AnalogInput AndAlso bio.DataType = IODataType.DIS Then
-            bRet = Convert.ToBoolean(bio(ConfigurationType).IntegerValue)
+            bRet = Convert.ToBoolean(bio.get_Value(ConfigurationType).IntegerValue)
         End If
         Return bRet
     End Function
@@ -277,7 +277,7 @@ Public Class SwitchTestBlock
                 ' Every switch that is set is cleared first, so after the call at most the one
                 ' switch enabled by CheckAndEnableOutput is on.
                 For Each bio As IBlockIO In DirectCast(ssd, Block).ParameterList
-                    If bio IsNot Nothing AndAlso bio.Type = PortType.Logic AndAlso bio.DataType = IODataType.DIS AndAlso Convert.ToBoolean(bio(config).IntegerValue) = True Then
+                    If bio IsNot Nothing AndAlso bio.Type = PortType.Logic AndAlso bio.DataType = IODataType.DIS AndAlso Convert.ToBoolean(bio.get_Value(config).IntegerValue) = True Then
                         'found a port that has been set to 1
                         bio.AssignLogicFalse(config)
                     End If
@@ -299,7 +299,7 @@ Public Class SwitchTestBlock
         If enablePort IsNot Nothing AndAlso enablePort.Type = PortType.Logic AndAlso enablePort.DataType = IODataType.DIS Then
             If outport IsNot Nothing AndAlso outport.Type = PortType.AnalogOutput Then
                 ' First check to force an assignment to be done only to the source signal
-                For Each lnk As Link In outport.Links(config)
+                For Each lnk As Link In outport.get_Links(config)
                     Dim ep As IPort = lnk.EndPoint
                     Dim blocknum As Integer = ep.Block.BlockNumber
                     Dim portnum As Integer = ep.PortNumber
@@ -323,7 +323,7 @@ Public Class SwitchTestBlock
                     bRet = portDef.TestSignal.IOPoint.UpdateAssignment(assign, config)
                 End If
                 ' Check to see if the enable bit needs to be set
-                If bRet = True AndAlso Convert.ToBoolean(enablePort(config).IntegerValue) = False Then
+                If bRet = True AndAlso Convert.ToBoolean(enablePort.get_Value(config).IntegerValue) = False Then
                     'assign the logic 1
                     enablePort.AssignLogicTrue(config)
                 End If

@@ -27,7 +27,7 @@ Public Class SyncPanelController : Inherits BaseEZMeterController
 			' If the block is missing, not assigned online, or has no port 7, the work ends at
 			' once and returns 0 with no progress.
 			If pBlock IsNot Nothing Then
-				If pBlock.IsAssigned(ConfigType.Online) Then
+				If pBlock.get_IsAssigned(ConfigType.Online) Then
 					Dim pPort As ccTool.App.IBlockIO = pBlock.GetPort(PORT_NUM, PortType.Output)
 					If pPort IsNot Nothing Then
 						Do While Not InterruptionRequested

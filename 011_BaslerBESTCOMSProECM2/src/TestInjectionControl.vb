@@ -46,8 +46,8 @@ Public Class TestInjectionControl
         Me.ReloadList()
 
         ' Now connect the drop down list to the represent the signal
-        If spcPort IsNot Nothing AndAlso spcPort.Links(cfgType).Count > 0 Then
-          Me.SetSelectedItem(spcPort.Links(cfgType).Item(0).EndPoint)
+        If spcPort IsNot Nothing AndAlso spcPort.get_Links(cfgType).Count > 0 Then
+          Me.SetSelectedItem(spcPort.get_Links(cfgType).Item(0).EndPoint)
         Else
           Me.SetSelectedItem(Nothing)
         End If

@@ -124,7 +124,7 @@ Public Class TimeRespController
         _testTimer.Stop()
         ' The test is reset and aborted only when, after the deadline, the tester is still
         ' waiting to start and the device has not reported a stop.
-        If (_sseTester.GetState() = IFrequencyResponseApp.TestState.WaitForStart) AndAlso _sseBlock.DeviceStopped = False Then
+        If (_sseTester.GetState() = IFrequencyResponseApp.TestState.WaitForStart) AndAlso _sseBlock.IsRunning(True) Then
             _sseTester.SSE_TestController.Reset()
             _sseBlock.Abort()
         End If

@@ -172,7 +172,7 @@ Public Class WhiteNoiseResponseController
             Dim wnrProps As New WhiteNoiseResponseProperties
             Dim sse As ccTool.App.Block = App.BlockList.GetBlock("SSE")
 
-            For Each io As ccTool.App.BlockInput In sse.InputList(True)
+            For Each io As ccTool.App.BlockInput In sse.get_InputList(True)
                 If io Is Nothing Then Continue For
 
                 Dim a As ccTool.App.Assignment = io.Assignment(ConfigType.ProjectSettings)
@@ -197,7 +197,7 @@ Public Class WhiteNoiseResponseController
             Next
 
             ' Both sample rates are converted with the same TintRate and executions-per-cycle.
-            Dim executionsPerCycle As Integer = sse.ExecutionStrategy(ConfigType.ProjectSettings).CurrentExecutionsPerCycle
+            Dim executionsPerCycle As Integer = sse.get_ExecutionStrategy(ConfigType.ProjectSettings).CurrentExecutionsPerCycle
             wnrProps.SetSampleRate(_sseBlock.WhiteNoiseSampleRate, App.ProductInfo.TintRate, executionsPerCycle)
             wnrProps.SetNoiseSampleRate(_sseBlock.WhiteNoiseOutputSampleRate, App.ProductInfo.TintRate, executionsPerCycle)
             wnrProps.SetTestProperties(_sseBlock.WhiteNoiseSigma, _sseBlock.WhiteNoiseSampleCount, _

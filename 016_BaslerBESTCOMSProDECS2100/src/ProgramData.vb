@@ -9,33 +9,33 @@ Public NotInheritable Class ProgramData
       MyBase.New()
    End Sub
 
-   Friend Property InternalVersion() As Integer = 1
+   Friend Property InternalVersion() As Integer = 1 Implements MainLibrary.IProgramData.InternalVersion
 
    ''' <summary>
    ''' Has no initializer, so it is Nothing until set, unlike UpgradeFileName, which starts
    ''' empty.
    ''' </summary>
-   Friend Property UpgradeDataFileVersion() As String
+   Friend Property UpgradeDataFileVersion() As String Implements MainLibrary.IProgramData.UpgradeDataFileVersion
 
-   Friend Property UpgradeFileExists() As Boolean = False
+   Friend Property UpgradeFileExists() As Boolean = False Implements MainLibrary.IProgramData.UpgradeFileExists
 
-   Friend Property UpgradeFileName() As String = String.Empty
+   Friend Property UpgradeFileName() As String = String.Empty Implements MainLibrary.IProgramData.UpgradeFileName
 
    Private _DataFileInBeta As Boolean = True
 
-   Friend Property DisplayBetaString() As Boolean = True
+   Friend Property DisplayBetaString() As Boolean = True Implements MainLibrary.IProgramData.DisplayBetaString
 
-   Friend Property InEditMode() As Boolean = True
+   Friend Property InEditMode() As Boolean = True Implements MainLibrary.IProgramData.InEditMode
 
-   Friend Property InTestMode() As Boolean = True
+   Friend Property InTestMode() As Boolean = True Implements MainLibrary.IProgramData.InTestMode
 
-   Friend ReadOnly Property AppNamespace() As String
+   Friend ReadOnly Property AppNamespace() As String Implements MainLibrary.IProgramData.AppNamespace
       Get
          Return APP_NAME_SPACE
       End Get
    End Property
 
-   Friend ReadOnly Property DatabaseFileName() As String
+   Friend ReadOnly Property DatabaseFileName() As String Implements MainLibrary.IProgramData.DatabaseFileName
       Get
          Return DATABASE_FILENAME
       End Get
@@ -53,7 +53,7 @@ Public NotInheritable Class ProgramData
       End Get
    End Property
 
-   Friend ReadOnly Property DeviceLanguageIsEnabled() As Boolean
+   Friend ReadOnly Property DeviceLanguageIsEnabled() As Boolean Implements MainLibrary.IProgramData.DeviceLanguageIsEnabled
       Get
          Return True
       End Get
@@ -74,19 +74,19 @@ Public NotInheritable Class ProgramData
       End Get
    End Property
 
-   Friend ReadOnly Property PackageFileCC() As Integer
+   Friend ReadOnly Property PackageFileCC() As Integer Implements MainLibrary.IProgramData.PackageFileCC
       Get
          Return 1
       End Get
    End Property
 
-   Friend ReadOnly Property ProgramCC() As Integer
+   Friend ReadOnly Property ProgramCC() As Integer Implements MainLibrary.IProgramData.ProgramCC
       Get
          Return 1
       End Get
    End Property
 
-   Friend ReadOnly Property RootNamespace() As String
+   Friend ReadOnly Property RootNamespace() As String Implements MainLibrary.IProgramData.RootNamespace
       Get
          Return ROOT_NAME_SPACE
       End Get
@@ -104,7 +104,7 @@ Public NotInheritable Class ProgramData
 
    Private _inDeveloperMode As Boolean = False
 
-   Friend Property InDeveloperMode() As Boolean
+   Friend Property InDeveloperMode() As Boolean Implements MainLibrary.IProgramData.InDeveloperMode
       Get
          Return _inDeveloperMode
       End Get
@@ -115,7 +115,7 @@ Public NotInheritable Class ProgramData
 
    Private _inEmulationMode As Boolean = False
 
-   Friend Property InEmulationMode() As Boolean
+   Friend Property InEmulationMode() As Boolean Implements MainLibrary.IProgramData.InEmulationMode
       Get
          Return _inEmulationMode
       End Get
@@ -124,7 +124,7 @@ Public NotInheritable Class ProgramData
       End Set
    End Property
 
-   Friend ReadOnly Property ConnList() As ConnectionMethod
+   Friend ReadOnly Property ConnList() As ConnectionMethod Implements MainLibrary.IProgramData.ConnList
       Get
          ' CType accepts any integer for an enum without checking it, so this value must be
          ' kept in step with the ConnectionMethod members by hand.
