@@ -1,0 +1,80 @@
+Imports Basler.BESTCOMSPro.MainLibrary
+
+''' <summary>
+''' Control panel screen: start/stop of the excitation controller (PCCONTROL) and raise/lower of
+''' the AVR (ACVLTADJ), manual (MANADJ), VAR (VARCONTR) and PF (PFCONTR) set points. A raise or
+''' lower input is held True while its button is held and set False on release.
+''' </summary>
+Public Class ControlPanelController
+    Inherits BaseEZSettingsMeterController
+
+    ''' <summary>
+    ''' The set points are changed only while the screen is enabled.
+    ''' </summary>
+    Friend ReadOnly Property IsEditable As Boolean
+        Get
+            Return Me.IsScreenEnabled
+        End Get
+    End Property
+
+    Friend Sub FireStartEvent()
+        Using block As New ECM2.PcControlLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.PcControlLogicBlock.PcControlSubKeys.StartPC, True)
+        End Using
+    End Sub
+
+    Friend Sub FireStopEvent()
+        Using block As New ECM2.PcControlLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.PcControlLogicBlock.PcControlSubKeys.StopPC, True)
+        End Using
+    End Sub
+
+    Friend Sub RaiseAutoSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.AcVltAdjLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.AcVltAdjLogicBlock.ACVLTADJ_SubKeys.Up, enable)
+        End Using
+    End Sub
+
+    Friend Sub LowerAutoSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.AcVltAdjLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.AcVltAdjLogicBlock.ACVLTADJ_SubKeys.Down, enable)
+        End Using
+    End Sub
+
+    Friend Sub RaiseManualSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.ManAdjLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.ManAdjLogicBlock.MANADJ_SubKeys.Up, enable)
+        End Using
+    End Sub
+
+    Friend Sub LowerManualSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.ManAdjLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.ManAdjLogicBlock.MANADJ_SubKeys.Down, enable)
+        End Using
+    End Sub
+
+    Friend Sub RaiseVARSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.VarContrLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.VarContrLogicBlock.VARCONTR_SubKeys.Param_PC_Raise, enable)
+        End Using
+    End Sub
+
+    Friend Sub LowerVARSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.VarContrLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.VarContrLogicBlock.VARCONTR_SubKeys.Param_PC_Lower, enable)
+        End Using
+    End Sub
+
+    Friend Sub RaisePFSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.PfContrLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.PfContrLogicBlock.PFCONTR_SubKeys.Param_PC_Raise, enable)
+        End Using
+    End Sub
+
+    Friend Sub LowerPFSetPt(ByVal enable As Boolean)
+        Using block As New ECM2.PfContrLogicBlock(App, ConfigurationType)
+            block.UpdateBooleanValue(ECM2.PfContrLogicBlock.PFCONTR_SubKeys.Param_PC_Lower, enable)
+        End Using
+    End Sub
+
+End Class
