@@ -108,6 +108,19 @@ Public Enum ConfigType
     Device = RAMConfiguration
     Expanded = RAMConfiguration
     Unknown = NA
+    ' ECM2 (011): the factory (ROM) configuration; the file the Modbus map and the white noise
+    ' test read (OP, ProjectSettings); the live values of a connected device that the SSE tests,
+    ' the Modbus map and the sync panel use (Edit, Gen6, ConfigActive, Boot); configurations the
+    ' clock and PSS screens test for but none of them sets (BasicSettings, SettingGroup).
+    ConfigFactory = ROMConfiguration
+    OP = FileConfiguration
+    ProjectSettings = FileConfiguration
+    Edit = RAMConfiguration
+    Gen6 = RAMConfiguration
+    ConfigActive = RAMConfiguration
+    Boot = RAMConfiguration
+    BasicSettings = 10
+    SettingGroup = 11
 End Enum
 
 Public Enum LoggerType
@@ -159,6 +172,13 @@ Public Enum PortType As Short
     serial = Output
     DP = Parameter
     disabled = UNDEFINED
+    ' ECM2 (011): the logic settings of a block's parameter list (Logic, Bit), a test output
+    ' (AnalogOutput), an output port (op) and a port that is not connected (OPEN).
+    Logic = Parameter
+    Bit = Parameter
+    AnalogOutput = Output
+    op = Output
+    OPEN = UNDEFINED
 End Enum
 
 Public Enum NumberBaseType As Short
@@ -259,6 +279,10 @@ Public Enum IODataType As Short
     Edge = 13
     Radius = 14
     Reactance = 15
+    ' ECM2 (011): discrete (switch) values and boolean ports.
+    DIS = Discrete
+    IODigital = Discrete
+    IOBool = [Boolean]
 End Enum
 
 Public Enum ScalingOption
