@@ -501,6 +501,8 @@ Public Class LEDState
         Red
         Blue
         Yellow
+        ' ECM2 (011) names the blue scheme LEDBlue.
+        LEDBlue = Blue
     End Enum
 
     Public Structure ColorSchemeNames
