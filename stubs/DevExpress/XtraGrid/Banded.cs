@@ -18,15 +18,16 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
         public GridBandCollection Bands { get; } = new GridBandCollection();
         public event BandHeaderCustomDrawEventHandler CustomDrawBandHeader;
         BandedGridView BV => (BandedGridView)V;
+        internal override GridColumn CreateColumn() => new BandedGridColumn();
 
-        internal override int BandHeight(int headerHeight) => OptionsView.ShowBands && Bands.Count > 0 ? headerHeight : 0;
+        internal override int BandHeight(int headerHeight) => Bands.Count > 0 ? headerHeight : 0;
 
         /// <summary>Columns in band order, then in their order within the band; columns of no band last.</summary>
         internal override IEnumerable<GridColumn> VisibleColumnsOrdered
         {
             get
             {
-                var banded = Bands.Where(b => b.Visible).Select((b, i) => new { b, i }).OrderBy(x => x.b.VisibleIndex).ThenBy(x => x.i)
+                var banded = Bands.Select((b, i) => new { b, i }).OrderBy(x => x.b.VisibleIndex).ThenBy(x => x.i)
                     .SelectMany(x => x.b.Columns.Where(c => c.Visible && Columns.Contains(c)).OrderBy(c => c.VisibleIndex)).Cast<GridColumn>().ToList();
                 return banded.Concat(base.VisibleColumnsOrdered.Where(c => !banded.Contains(c))).ToList();
             }
@@ -47,8 +48,6 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
         HeaderObjectInfoArgs BandHeaderInfo(GridBand band, Rectangle bounds, Graphics g)
         {
             var info = new HeaderObjectInfoArgs { Bounds = bounds, Caption = band.Caption, CaptionRect = Rectangle.Inflate(bounds, -4, -1), Cache = g == null ? null : new GraphicsCache(g) };
-            info.Appearance.Assign(Appearance.BandPanel);
-            if (!band.AppearanceHeader.ForeColor.IsEmpty) info.Appearance.ForeColor = band.AppearanceHeader.ForeColor;
             info.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center;
             return info;
         }
@@ -92,7 +91,7 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
             var v = (BandedGridView)clone;
             foreach (var b in Bands)
             {
-                var nb = new GridBand { Name = b.Name, Caption = b.Caption, ToolTip = b.ToolTip, Tag = b.Tag, VisibleIndex = b.VisibleIndex, Visible = b.Visible };
+                var nb = new GridBand { Name = b.Name, Caption = b.Caption, ToolTip = b.ToolTip, Tag = b.Tag, VisibleIndex = b.VisibleIndex };
                 foreach (var c in b.Columns) { int i = Columns.IndexOf(c); if (i >= 0 && v.Columns[i] is BandedGridColumn nc) nb.Columns.Add(nc); }
                 v.Bands.Add(nb);
             }
@@ -107,9 +106,7 @@ namespace DevExpress.XtraGrid.Views.Card
     {
         public int CardWidth { get; set; } = 200;
         public int MaximumCardRows { get; set; } = -1;
-        public int MaximumCardColumns { get; set; } = -1;
         public int FocusedCardTopFieldIndex { get; set; }
-        public string CardCaptionFormat { get; set; }
         public event CardCaptionCustomDrawEventHandler CustomDrawCardCaption;
         public event RowCellCustomDrawEventHandler CustomDrawCardFieldValue { add => CustomDrawCell += value; remove => CustomDrawCell -= value; }
     }

@@ -43,7 +43,6 @@ namespace DevExpress.XtraGrid.Columns
         public bool AllowMove { get; set; } = true;
         public bool AllowSort { get; set; } = true;
         public bool AllowGroup { get; set; } = true;
-        public bool AllowSize { get; set; } = true;
         public bool FixedWidth { get; set; }
         public bool ShowCaption { get; set; } = true;
         public bool ShowInCustomizationForm { get; set; } = true;
@@ -83,7 +82,6 @@ namespace DevExpress.XtraGrid.Columns
         public ColumnSortMode SortMode { get; set; }
         public ColumnSortOrder SortOrder { get => sortOrder; set { sortOrder = value; Owner?.OnSortChanged(); } }
         public int SortIndex { get; set; } = -1;
-        public int GroupIndex { get; set; } = -1;
         public string UnboundExpression { get; set; } = "";
         public UnboundColumnType UnboundType { get; set; }
         public FormatInfo DisplayFormat { get; } = new FormatInfo();
@@ -112,12 +110,10 @@ namespace DevExpress.XtraGrid.Columns
         readonly ColumnView view;
         internal GridColumnCollection(ColumnView view) { this.view = view; }
         public GridColumn this[string fieldName] => this.FirstOrDefault(c => string.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase));
-        public GridColumn ColumnByFieldName(string fieldName) => this[fieldName];
-        public GridColumn ColumnByName(string name) => this.FirstOrDefault(c => c.Name == name);
         public new void Add(GridColumn column) { column.Owner = view; base.Add(column); view?.OnColumnsChanged(); }
         public void AddRange(GridColumn[] columns) { foreach (var c in columns) { c.Owner = view; base.Add(c); } view?.OnColumnsChanged(); }
-        public GridColumn AddField(string fieldName) { var c = new GridColumn { FieldName = fieldName, Name = "col" + fieldName }; Add(c); return c; }
-        public GridColumn AddVisible(string fieldName) { var c = AddField(fieldName); c.Visible = true; return c; }
+        public GridColumn AddField(string fieldName) { var c = view.CreateColumn(); c.FieldName = fieldName; c.Name = "col" + fieldName; Add(c); return c; }
+        internal GridColumn AddVisible(string fieldName) { var c = AddField(fieldName); c.Visible = true; return c; }
         public new void Clear() { base.Clear(); view?.OnColumnsChanged(); }
         internal void AddNoLayout(GridColumn column) => base.Add(column);
     }
@@ -143,7 +139,7 @@ namespace DevExpress.XtraGrid.Columns
 
 namespace DevExpress.XtraGrid.Views.BandedGrid
 {
-    public class OptionsBand { public bool AllowMove { get; set; } = true; public bool AllowSize { get; set; } = true; public bool ShowCaption { get; set; } = true; }
+    public class OptionsBand { public bool AllowMove { get; set; } = true; }
 
     public class BandedGridColumn : Columns.GridColumn
     {
@@ -165,11 +161,8 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
         public string ToolTip { get; set; }
         public object Tag { get; set; }
         public int VisibleIndex { get; set; }
-        public bool Visible { get; set; } = true;
-        public int Width { get; set; }
         public BandedGridColumnCollection Columns { get; }
         public OptionsBand OptionsBand { get; } = new OptionsBand();
-        public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
     }
     public class GridBandCollection : List<GridBand>
     {

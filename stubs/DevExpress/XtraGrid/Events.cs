@@ -27,13 +27,6 @@ namespace DevExpress.XtraGrid.Views.Base
     }
     public delegate void CellValueChangedEventHandler(object sender, CellValueChangedEventArgs e);
 
-    public class FocusedRowChangedEventArgs : EventArgs
-    {
-        public FocusedRowChangedEventArgs(int prev, int focused) { PrevFocusedRowHandle = prev; FocusedRowHandle = focused; }
-        public int PrevFocusedRowHandle { get; }
-        public int FocusedRowHandle { get; }
-    }
-    public delegate void FocusedRowChangedEventHandler(object sender, FocusedRowChangedEventArgs e);
 
     public class CustomDrawEventArgs : EventArgs
     {
@@ -186,10 +179,6 @@ namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
         public GridColumn Column { get; set; }
         public GridHitTest HitTest { get; set; }
         public bool InRowCell => HitTest == GridHitTest.RowCell;
-        public bool InRow => HitTest == GridHitTest.RowCell || HitTest == GridHitTest.Row || HitTest == GridHitTest.RowIndicator;
-        public bool InColumn => HitTest == GridHitTest.Column;
-        public bool InColumnPanel => HitTest == GridHitTest.Column || HitTest == GridHitTest.ColumnEdge;
-        public bool IsValid => HitTest != GridHitTest.None;
         public Point HitPoint { get; set; }
         public Views.Base.BaseView View { get; set; }
         public void Clear() { RowHandle = GridControl.InvalidRowHandle; Column = null; HitTest = GridHitTest.None; }

@@ -44,7 +44,6 @@ namespace DevExpress.XtraGrid
         DevExpress.Utils.ToolTipController toolTips;
         public DevExpress.Utils.ToolTipController ToolTipController { get => toolTips; set { toolTips = value; value?.Watch(this); } }
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; }
-        public bool UseEmbeddedNavigator { get; set; }
         public string DataMember { get; set; } = "";
         public event ViewOperationEventHandler ViewRegistered;
 
@@ -76,7 +75,6 @@ namespace DevExpress.XtraGrid
 
         /// <summary>The view that last had the focus (a detail view when the user works in one), else the main view.</summary>
         public BaseView FocusedView { get => focusedView != null && AllViews.Contains(focusedView) ? focusedView : mainView; internal set => focusedView = value; }
-        public BaseView DefaultView => mainView;
 
         public object DataSource
         {
@@ -89,7 +87,6 @@ namespace DevExpress.XtraGrid
         public void EndUpdate() => mainView?.EndUpdate();
         public void BeginInit() { }
         public void EndInit() => mainView?.SetDataSource(dataSource, DataMember);
-        public void ForceInitialize() { }
 
         /// <summary>The view under a point of this control (a detail view when the point is on one).</summary>
         public BaseView GetViewAt(Point pt)

@@ -86,10 +86,10 @@ namespace DevExpress.XtraGrid.Views.Base
         protected ColumnView() { Columns = new GridColumnCollection(this); SortInfo = new GridColumnSortInfoCollection(this); }
         public GridColumnCollection Columns { get; }
         public GridColumnSortInfoCollection SortInfo { get; }
-        public FormatInfo DefaultFormat { get; } = new FormatInfo();
         internal abstract void OnColumnsChanged();
         internal abstract void OnSortChanged();
         internal abstract void BestFitColumn(GridColumn column);
+        internal virtual GridColumn CreateColumn() => new GridColumn();
     }
 }
 
@@ -103,7 +103,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool ShowIndicator { get; set; } = true;
         public bool ColumnAutoWidth { get; set; } = true;
         public bool ShowColumnHeaders { get; set; } = true;
-        public bool ShowBands { get; set; } = true;
         public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
         public bool EnableAppearanceEvenRow { get; set; }
         public bool EnableAppearanceOddRow { get; set; }
@@ -113,9 +112,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public GridAnimationType AnimationType { get; set; }
         public bool ShowCardExpandButton { get; set; }
         public bool ShowQuickCustomizeButton { get; set; }
-        public bool ShowHorizontalLines { get; set; } = true;
-        public bool ShowVerticalLines { get; set; } = true;
-        public bool ShowFooter { get; set; }
     }
     public class GridOptionsCustomization
     {
@@ -163,7 +159,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool PrintDetails { get; set; }
         public bool ExpandAllDetails { get; set; }
         public bool PrintPreview { get; set; }
-        public bool PrintHeader { get; set; } = true;
     }
     public class GridOptionsFilter
     {
@@ -177,13 +172,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public AppearanceObject HeaderPanel { get; } = new AppearanceObject();
         public AppearanceObject SelectedRow { get; } = new AppearanceObject();
         public AppearanceObject EvenRow { get; } = new AppearanceObject();
-        public AppearanceObject OddRow { get; } = new AppearanceObject();
         public AppearanceObject FocusedRow { get; } = new AppearanceObject();
-        public AppearanceObject FocusedCell { get; } = new AppearanceObject();
         public AppearanceObject HideSelectionRow { get; } = new AppearanceObject();
-        public AppearanceObject Row { get; } = new AppearanceObject();
-        public AppearanceObject Empty { get; } = new AppearanceObject();
-        public AppearanceObject BandPanel { get; } = new AppearanceObject();
     }
 
     /// <summary>Rows and columns of a data source in a DataGridView, with the DevExpress row handles (row index in the shown order).</summary>
@@ -205,7 +195,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             s.CellFormatting += OnCellFormatting;
             s.CellPainting += OnCellPainting;
             s.CellMouseClick += OnCellMouseClick;
-            s.CurrentCellChanged += (o, e) => { var h = FocusedRowHandle; V.FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(lastFocused, h)); lastFocused = h; };
             s.SelectionChanged += (o, e) => V.SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, FocusedRowHandle));
             s.MouseDown += (o, e) => RaiseMouse(0, e);
             s.MouseUp += (o, e) => RaiseMouse(1, e);
@@ -215,14 +204,13 @@ namespace DevExpress.XtraGrid.Views.Grid
             s.Enter += (o, e) => { if (GridControl != null) GridControl.FocusedView = this; };
             s.ColumnDisplayIndexChanged += (o, e) => V.ColumnPositionChanged?.Invoke(this, EventArgs.Empty);
             s.ColumnWidthChanged += (o, e) => { if (e.Column.Tag is GridColumn c) c.WidthNoLayout(e.Column.Width); };
-            s.KeyDown += (o, e) => { if (e.KeyCode == Keys.F2 || e.KeyCode == Keys.Enter) { ShowEditor(); e.Handled = true; } };
+            s.KeyDown += (o, e) => { if (e.KeyCode == Keys.F2 || e.KeyCode == Keys.Enter) { ShowEditor(FocusedRowHandle, FocusedColumn); e.Handled = true; } };
             s.Scroll += (o, e) => { CloseEditor(); foreach (var d in details.Values) d.Visible = false; s.Invalidate(); };
             s.RowPostPaint += OnRowPostPaint;
             s.Paint += (o, e) => { foreach (var kv in details) if (kv.Value.Visible) { int h = RowHandleOf(kv.Value); if (h < 0 || h >= s.Rows.Count || !s.Rows[h].Displayed) kv.Value.Visible = false; } };
             s.ColumnHeaderMouseClick += OnColumnHeaderMouseClick;
             s.DataBindingComplete += (o, e) => ApplyRowLayout();
         }
-        int lastFocused = GridControl.InvalidRowHandle;
         internal GridView V => Pattern ?? this;
 
         public GridOptionsView OptionsView { get; } = new GridOptionsView();
@@ -241,7 +229,6 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         public event RowCellStyleEventHandler RowCellStyle;
         public event CellValueChangedEventHandler CellValueChanged, CellValueChanging;
-        public event FocusedRowChangedEventHandler FocusedRowChanged;
         public event EventHandler HiddenEditor, ShownEditor, ColumnPositionChanged;
         public event CancelEventHandler ShowingEditor;
         public event ColumnHeaderCustomDrawEventHandler CustomDrawColumnHeader;
@@ -253,7 +240,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event RowCellAlignmentEventHandler RowCellDefaultAlignment;
         public event CustomColumnSortEventHandler CustomColumnSort;
         public event CustomMasterRowEventHandler MasterRowExpanded, MasterRowCollapsed;
-        public event MasterRowCanExpandEventHandler MasterRowCollapsing, MasterRowExpanding;
+        public event MasterRowCanExpandEventHandler MasterRowCollapsing;
         public event MasterRowEmptyEventHandler MasterRowEmpty;
         public event MasterRowGetChildListEventHandler MasterRowGetChildList;
         public event MasterRowGetLevelDefaultViewEventHandler MasterRowGetLevelDefaultView;
@@ -312,7 +299,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 dc.DataPropertyName = p != null && string.IsNullOrEmpty(c.UnboundExpression) ? p.Name : "";
                 dc.MinimumWidth = Math.Max(2, c.MinWidth); dc.Width = Math.Max(dc.MinimumWidth, c.Width); dc.FillWeight = Math.Max(1, c.Width);
                 dc.SortMode = c.OptionsColumn.AllowSort && OptionsCustomization.AllowSort ? DataGridViewColumnSortMode.Programmatic : DataGridViewColumnSortMode.NotSortable;
-                if (c.OptionsColumn.FixedWidth || !c.OptionsColumn.AllowSize) dc.Resizable = DataGridViewTriState.False;
+                if (c.OptionsColumn.FixedWidth) dc.Resizable = DataGridViewTriState.False;
                 dc.ToolTipText = c.ToolTip ?? "";
                 s.Columns.Add(dc);
             }
@@ -338,13 +325,11 @@ namespace DevExpress.XtraGrid.Views.Grid
             s.ColumnHeadersHeight = BandHeight(header) + header;
         }
         internal virtual int BandHeight(int headerHeight) => 0;
-        public void PopulateColumns() { Columns.Clear(); SetDataSource(source, member); }
 
         public int RowCount => list?.Count ?? 0;
         public int DataRowCount => RowCount;
         public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < RowCount;
         public int GetVisibleRowHandle(int rowVisibleIndex) => IsValidRowHandle(rowVisibleIndex) ? rowVisibleIndex : GridControl.InvalidRowHandle;
-        public int GetVisibleIndex(int rowHandle) => rowHandle;
         /// <summary>The handle of the row at a position of the data source (for a table: of its Rows).</summary>
         public int GetRowHandle(int dataSourceIndex)
         {
@@ -357,11 +342,9 @@ namespace DevExpress.XtraGrid.Views.Grid
             }
             return GetVisibleRowHandle(dataSourceIndex);
         }
-        public int GetDataSourceRowIndex(int rowHandle) => dataView != null && GetRow(rowHandle) is DataRowView drv ? dataView.Table.Rows.IndexOf(drv.Row) : rowHandle;
         public int GetDataRowHandleByGroupRowHandle(int groupRowHandle) => groupRowHandle;
         public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? list[rowHandle] : null;
         public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
-        public object GetFocusedRow() => GetRow(FocusedRowHandle);
         public DataRow GetFocusedDataRow() => GetDataRow(FocusedRowHandle);
 
         public object GetRowCellValue(int rowHandle, string fieldName)
@@ -427,7 +410,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (v == null || v is DBNull) return "";
             return column.DisplayFormat.FormatType != FormatType.None ? column.DisplayFormat.GetDisplayText(v) : Convert.ToString(v, CultureInfo.CurrentCulture);
         }
-        public string GetFocusedDisplayText() => GetRowCellDisplayText(FocusedRowHandle, FocusedColumn);
 
         RepositoryItem GetCellEdit(int rowHandle, GridColumn column)
         {
@@ -444,7 +426,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         public string ActiveFilterString { get => filter; set { filter = value ?? ""; ApplyFilter(true); } }
         public CriteriaOperator ActiveFilterCriteria { get => CriteriaOperator.Parse(filter); set { filter = value?.ToString() ?? ""; ApplyFilter(true); } }
         public bool ActiveFilterEnabled { get => filterEnabled; set { filterEnabled = value; ApplyFilter(true); } }
-        public void ClearColumnsFilter() => ActiveFilterString = "";
         void ApplyFilter(bool rebuildDetails)
         {
             if (dataView == null) return;
@@ -561,9 +542,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public int SelectedRowsCount => GetSelectedRows().Length;
         public void ClearSelection() => Surface.ClearSelection();
         public void SelectRow(int rowHandle) { if (IsValidRowHandle(rowHandle)) Surface.Rows[rowHandle].Selected = true; }
-        public void MakeRowVisible(int rowHandle) { if (IsValidRowHandle(rowHandle) && !Surface.Rows[rowHandle].Displayed) TopRowIndex = rowHandle; }
         public void ExpandAllGroups() { }
-        public void CollapseAllGroups() { }
         public void ExpandGroupRow(int rowHandle) { }
 
         public override void BeginUpdate() { updates++; Surface.SuspendLayout(); }
@@ -596,7 +575,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             Surface.Invalidate();
         }
         public override void LayoutChanged() { ApplyOptions(); base.LayoutChanged(); }
-        public void RefreshRow(int rowHandle) { if (IsValidRowHandle(rowHandle)) Surface.InvalidateRow(rowHandle); }
 
         public void BestFitColumns()
         {
@@ -759,8 +737,6 @@ namespace DevExpress.XtraGrid.Views.Grid
         #region editing
         bool CanEdit(GridColumn c) => OptionsBehavior.Editable && !OptionsBehavior.ReadOnly && c.OptionsColumn.AllowEdit && !c.OptionsColumn.ReadOnly;
         public BaseEdit ActiveEditor => editor;
-        public bool IsEditing => editor != null;
-        public void ShowEditor() => ShowEditor(FocusedRowHandle, FocusedColumn);
         void ShowEditor(int row, GridColumn c)
         {
             CloseEditor();
@@ -788,9 +764,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             V.ShownEditor?.Invoke(this, EventArgs.Empty);
         }
         /// <summary>Ends editing and writes the edited value to the row.</summary>
-        public void CloseEditor() => EndEdit(true);
-        public void HideEditor() => EndEdit(false);
-        public bool PostEditor() { if (editor != null && !editReadOnly) Commit(editor.EditValue); return true; }
+        void CloseEditor() => EndEdit(true);
+        void HideEditor() => EndEdit(false);
         void EndEdit(bool commit)
         {
             var ed = editor;
@@ -839,14 +814,14 @@ namespace DevExpress.XtraGrid.Views.Grid
             V.MasterRowGetRelationCount?.Invoke(this, e);
             return e.RelationCount;
         }
-        public string GetRelationName(int rowHandle, int relationIndex)
+        string GetRelationName(int rowHandle, int relationIndex)
         {
             var rel = Relations.ElementAtOrDefault(relationIndex);
             var e = new MasterRowGetRelationNameEventArgs(rowHandle, relationIndex, rel?.RelationName ?? "Level" + (relationIndex + 1));
             V.MasterRowGetRelationName?.Invoke(this, e);
             return e.RelationName;
         }
-        public string GetRelationDisplayName(int rowHandle, int relationIndex)
+        string GetRelationDisplayName(int rowHandle, int relationIndex)
         {
             var e = new MasterRowGetRelationNameEventArgs(rowHandle, relationIndex, GetRelationName(rowHandle, relationIndex));
             V.MasterRowGetRelationDisplayCaption?.Invoke(this, e);
@@ -885,7 +860,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             var v = CreateInstance();
             v.Pattern = Pattern ?? this;
-            foreach (var c in Columns) { var n = c is Views.BandedGrid.BandedGridColumn ? new Views.BandedGrid.BandedGridColumn() : new GridColumn(); c.CopyTo(n); n.Owner = v; v.Columns.AddNoLayout(n); }
+            foreach (var c in Columns) { var n = v.CreateColumn(); c.CopyTo(n); n.Owner = v; v.Columns.AddNoLayout(n); }
             foreach (var o in new object[][] { new object[] { OptionsView, v.OptionsView }, new object[] { OptionsBehavior, v.OptionsBehavior }, new object[] { OptionsCustomization, v.OptionsCustomization },
                 new object[] { OptionsSelection, v.OptionsSelection }, new object[] { OptionsMenu, v.OptionsMenu }, new object[] { OptionsPrint, v.OptionsPrint } })
                 foreach (var p in o[0].GetType().GetProperties().Where(p => p.CanWrite)) p.SetValue(o[1], p.GetValue(o[0]));
@@ -903,7 +878,6 @@ namespace DevExpress.XtraGrid.Views.Grid
             => IsValidRowHandle(rowHandle) && details.TryGetValue(RowKey(rowHandle), out var h) ? (h.Tabs != null ? h.Tabs.SelectedIndex : h.Views.Keys.FirstOrDefault()) : -1;
         public void ExpandMasterRow(int rowHandle) => SetMasterRowExpandedEx(rowHandle, 0, true);
         public void ExpandMasterRow(int rowHandle, int relationIndex) => SetMasterRowExpandedEx(rowHandle, relationIndex, true);
-        public void CollapseMasterRow(int rowHandle) => SetMasterRowExpanded(rowHandle, false);
         public void SetMasterRowExpanded(int rowHandle, bool expand) => SetMasterRowExpandedEx(rowHandle, -1, expand);
 
         /// <summary>Opens (or closes) the details of a master row; relationIndex picks the relation shown (-1: the first one with rows).</summary>
@@ -930,9 +904,6 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (relationIndex >= 0 && host.Tabs != null && relationIndex < host.Tabs.TabCount) host.Tabs.SelectedIndex = relationIndex;
                 return;
             }
-            var e = new MasterRowCanExpandEventArgs(rowHandle, Math.Max(0, relationIndex));
-            V.MasterRowExpanding?.Invoke(this, e);
-            if (!e.Allow) return;
             host = new DetailHost { BorderStyle = BorderStyle.FixedSingle, Visible = false };
             var lists = new Dictionary<int, IList>();
             var shown = new List<int>();
@@ -1031,7 +1002,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var widths = cols.Select(c => (float)(SurfaceColumn(c)?.Width ?? c.Width)).ToList();
             if (OptionsPrint.AutoWidth && widths.Sum() > 0) { float k = Math.Max(200f, graph.PageWidth - x) / widths.Sum(); widths = widths.Select(w => w * k).ToList(); }
             var aligns = cols.Select(c => c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Far ? StringAlignment.Far : c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Center ? StringAlignment.Center : StringAlignment.Near).ToList();
-            y = graph.DrawTable(x, y, OptionsPrint.PrintHeader ? cols.Select(c => c.Caption).ToList() : null, widths, new string[0][]);
+            y = graph.DrawTable(x, y, cols.Select(c => c.Caption).ToList(), widths, new string[0][]);
             for (int r = 0; r < RowCount; r++)
             {
                 int row = r;

@@ -29,7 +29,6 @@ namespace DevExpress.XtraTreeList.Columns
         public bool AllowSort { get; set; } = true;
         public bool AllowSize { get; set; } = true;
         public bool ShowInCustomizationForm { get; set; } = true;
-        public bool FixedWidth { get; set; }
     }
 
     public class TreeListColumn : Component
@@ -44,17 +43,13 @@ namespace DevExpress.XtraTreeList.Columns
         public bool Visible { get => visible; set { PlaceSet = true; visible = value; if (value && visibleIndex < 0) visibleIndex = Tree?.Columns.Count(c => c.Visible) ?? 0; if (!value) visibleIndex = -1; Tree?.OnColumnsChanged(); } }
         public int VisibleIndex { get => visibleIndex; set { PlaceSet = true; visibleIndex = value; visible = value >= 0; Tree?.OnColumnsChanged(); } }
         public int Width { get; set; } = 75;
-        public int MinWidth { get; set; } = 20;
         public int AbsoluteIndex => Tree?.Columns.IndexOf(this) ?? -1;
         public SortOrder SortOrder { get; set; }
         public RepositoryItem ColumnEdit { get; set; }
-        public DevExpress.XtraGrid.Views.Base.ShowButtonModeEnum ShowButtonMode { get; set; }
         public FormatInfo Format { get; } = new FormatInfo();
         public TreeListOptionsColumn OptionsColumn { get; } = new TreeListOptionsColumn();
         public AppearanceObject AppearanceCell { get; } = new AppearanceObject();
         public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
-        public object Tag { get; set; }
-        public void BestFit() => Tree?.BestFitColumns();
         public override string ToString() => Caption;
     }
 
@@ -63,7 +58,6 @@ namespace DevExpress.XtraTreeList.Columns
         readonly TreeList tree;
         internal TreeListColumnCollection(TreeList tree) { this.tree = tree; }
         public TreeListColumn this[string fieldName] => this.FirstOrDefault(c => string.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase)) ?? this.FirstOrDefault(c => c.Name == fieldName);
-        public TreeListColumn ColumnByFieldName(string fieldName) => this[fieldName];
         public new void Add(TreeListColumn c) { c.Tree = tree; base.Add(c); tree.OnColumnsChanged(); }
         public void AddRange(TreeListColumn[] columns) { foreach (var c in columns) { c.Tree = tree; base.Add(c); } tree.OnColumnsChanged(); }
         public TreeListColumn AddField(string fieldName) { var c = new TreeListColumn { FieldName = fieldName, Name = "col" + fieldName }; Add(c); return c; }
@@ -76,8 +70,6 @@ namespace DevExpress.XtraTreeList.Nodes
     {
         internal TreeListNode Owner;
         public TreeListNode FirstNode => Count > 0 ? this[0] : null;
-        public TreeListNode LastNode => Count > 0 ? this[Count - 1] : null;
-        public TreeList TreeList { get; internal set; }
     }
 
     /// <summary>A row of the tree: a value per column, child nodes, and a place (ParentNode, Level).</summary>
@@ -86,7 +78,7 @@ namespace DevExpress.XtraTreeList.Nodes
         internal readonly Dictionary<string, object> Values = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
         internal object Record;
         bool expanded, hasChildren;
-        internal TreeListNode(TreeList tree, int id) { TreeList = tree; Id = id; Nodes = new TreeListNodes { Owner = this, TreeList = tree }; }
+        internal TreeListNode(TreeList tree, int id) { TreeList = tree; Id = id; Nodes = new TreeListNodes { Owner = this }; }
         public TreeList TreeList { get; }
         public int Id { get; }
         public TreeListNodes Nodes { get; }
@@ -94,12 +86,8 @@ namespace DevExpress.XtraTreeList.Nodes
         public int Level => ParentNode == null ? 0 : ParentNode.Level + 1;
         public object Tag { get; set; }
         public int StateImageIndex { get; set; } = -1;
-        public int ImageIndex { get; set; } = -1;
-        public int SelectImageIndex { get; set; } = -1;
-        public bool Checked { get; set; }
-        public bool Visible { get; set; } = true;
         public bool HasChildren { get => hasChildren || Nodes.Count > 0; set { hasChildren = value; TreeList?.Rebuild(); } }
-        public bool Expanded
+        internal bool Expanded
         {
             get => expanded;
             set
@@ -111,7 +99,6 @@ namespace DevExpress.XtraTreeList.Nodes
             }
         }
         internal void SetExpanded(bool value) => expanded = value;
-        public bool Focused => TreeList?.FocusedNode == this;
 
         /// <summary>The value of a column (given as the column, its field name or its index).</summary>
         public object GetValue(object column)
@@ -137,7 +124,6 @@ namespace DevExpress.XtraTreeList.Nodes
             if (v == null || v is DBNull) return "";
             return c != null && c.Format.FormatType != FormatType.None ? c.Format.GetDisplayText(v) : Convert.ToString(v, CultureInfo.CurrentCulture);
         }
-        public void ExpandAll() { expanded = true; foreach (var n in Nodes) n.ExpandAll(); TreeList?.Rebuild(); }
         public override string ToString() => TreeList?.Columns.Count > 0 ? GetDisplayText(0) : base.ToString();
     }
 }
@@ -187,8 +173,6 @@ namespace DevExpress.XtraTreeList
         public bool ShowButtons { get; set; } = true;
         public bool ShowHorzLines { get; set; } = true;
         public bool ShowVertLines { get; set; } = true;
-        public bool ShowColumns { get; set; } = true;
-        public bool AutoWidth { get; set; } = true;
     }
     public class TreeListOptionsBehavior
     {
@@ -205,7 +189,7 @@ namespace DevExpress.XtraTreeList
         public bool UsePrintStyles { get; set; } = true;
     }
     public class TreeListOptionsMenu { public bool EnableColumnMenu { get; set; } = true; public bool EnableFooterMenu { get; set; } = true; }
-    public class TreeListOptionsSelection { public bool EnableAppearanceFocusedCell { get; set; } = true; public bool MultiSelect { get; set; } }
+    public class TreeListOptionsSelection { public bool EnableAppearanceFocusedCell { get; set; } = true; }
     public class TreeListOptionsCustomization { public bool AllowQuickHideColumns { get; set; } = true; }
     public class TreeListOptionsDragAndDrop { public DragNodesMode DragNodesMode { get; set; } public bool ExpandNodeOnDrag { get; set; } = true; }
     public class TreeListOptionsNavigation { public bool MoveOnEdit { get; set; } = true; }
@@ -216,8 +200,6 @@ namespace DevExpress.XtraTreeList
         public AppearanceObject HeaderPanel { get; } = new AppearanceObject();
         public AppearanceObject Lines { get; } = new AppearanceObject();
         public AppearanceObject Row { get; } = new AppearanceObject();
-        public AppearanceObject FocusedNode { get; } = new AppearanceObject();
-        public AppearanceObject SelectedRow { get; } = new AppearanceObject();
     }
 
     public class TreeListMultiSelection : List<TreeListNode> { }
@@ -240,7 +222,7 @@ namespace DevExpress.XtraTreeList
         public TreeList()
         {
             Columns = new TreeListColumnCollection(this);
-            Nodes = new TreeListNodes { TreeList = this };
+            Nodes = new TreeListNodes();
             Size = new Size(200, 200);
             typeof(DataGridView).GetProperty("DoubleBuffered", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)?.SetValue(grid, true);
             grid.CellValueNeeded += (s, e) => { if (e.RowIndex < shown.Count && grid.Columns[e.ColumnIndex].Tag is TreeListColumn c) e.Value = grid.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? CheckValue(shown[e.RowIndex].GetValue(c)) : (object)shown[e.RowIndex].GetDisplayText(c); };
@@ -280,13 +262,11 @@ namespace DevExpress.XtraTreeList
         public string ParentFieldName { get; set; } = "ParentID";
         public string DataMember { get; set; } = "";
         public object StateImageList { get; set; }
-        public object SelectImageList { get; set; }
         public override bool AllowDrop { get => base.AllowDrop; set { base.AllowDrop = value; grid.AllowDrop = value; } }
 
         public event FocusedNodeChangedEventHandler FocusedNodeChanged;
-        public event NodeEventHandler AfterFocusNode, BeforeFocusNode, AfterExpand, AfterCollapse, AfterCheckNode;
+        public event NodeEventHandler AfterFocusNode, BeforeFocusNode, AfterExpand;
         public event CalcNodeDragImageIndexEventHandler CalcNodeDragImageIndex;
-        public event EventHandler CellValueChanged;
 
         #region data
         public object DataSource { get => dataSource; set { dataSource = value; if (initializing == 0) LoadData(); } }
@@ -357,8 +337,7 @@ namespace DevExpress.XtraTreeList
         }
         public object GetDataRecordByNode(TreeListNode node) => node?.Record;
         public TreeListNode FindNodeByKeyID(object keyID) => All(Nodes).FirstOrDefault(n => Equals(n.Record != null ? RecordValue(n.Record, KeyFieldName) : n.GetValue(KeyFieldName), keyID));
-        public TreeListNode FindNodeByID(int id) => All(Nodes).FirstOrDefault(n => n.Id == id);
-        public TreeListNode FindNodeByFieldValue(string field, object value) => All(Nodes).FirstOrDefault(n => Equals(n.GetValue(field), value));
+        TreeListNode FindNodeByID(int id) => All(Nodes).FirstOrDefault(n => n.Id == id);
         internal static IEnumerable<TreeListNode> All(IEnumerable<TreeListNode> nodes) { foreach (var n in nodes) { yield return n; foreach (var c in All(n.Nodes)) yield return c; } }
 
         /// <summary>Adds a node whose values are given in the order of Columns.</summary>
@@ -374,7 +353,6 @@ namespace DevExpress.XtraTreeList
             Rebuild();
             return n;
         }
-        public void DeleteNode(TreeListNode node) { if (node == null) return; (node.ParentNode?.Nodes ?? Nodes).Remove(node); if (focused == node) focused = null; Rebuild(); }
         public void ClearNodes() { Nodes.Clear(); focused = null; Rebuild(); }
         public void BeginUnboundLoad() => BeginUpdate();
         public void EndUnboundLoad() => EndUpdate();
@@ -391,7 +369,6 @@ namespace DevExpress.XtraTreeList
             if (Columns.Count > 0 && !Columns.Any(c => c.PlaceSet)) for (int i = 0; i < Columns.Count; i++) Columns[i].VisibleIndex = i;
             if (dataSource != null) LoadData(); else BuildColumns();
         }
-        public void ForceInitialize() { }
         internal void OnNodeChanged(TreeListNode node) { int i = shown.IndexOf(node); if (i >= 0 && i < grid.RowCount) grid.InvalidateRow(i); }
 
         void SortNodes(TreeListNodes nodes)
@@ -415,15 +392,13 @@ namespace DevExpress.XtraTreeList
                 var p = props?.Find(c.FieldName, true);
                 bool check = c.ColumnEdit is RepositoryItemCheckEdit || c.ColumnEdit == null && p != null && p.PropertyType == typeof(bool);
                 DataGridViewColumn dc = check ? (DataGridViewColumn)new DataGridViewCheckBoxColumn { ThreeState = OptionsBehavior.AllowIndeterminateCheckState } : new DataGridViewTextBoxColumn();
-                dc.Tag = c; dc.Name = c.Name; dc.HeaderText = c.Caption; dc.MinimumWidth = Math.Max(2, c.MinWidth); dc.Width = Math.Max(dc.MinimumWidth, c.Width); dc.FillWeight = Math.Max(1, c.Width);
+                dc.Tag = c; dc.Name = c.Name; dc.HeaderText = c.Caption; dc.Width = Math.Max(dc.MinimumWidth, c.Width); dc.FillWeight = Math.Max(1, c.Width);
                 dc.SortMode = DataGridViewColumnSortMode.NotSortable;
-                if (!c.OptionsColumn.AllowSize || c.OptionsColumn.FixedWidth) dc.Resizable = DataGridViewTriState.False;
+                if (!c.OptionsColumn.AllowSize) dc.Resizable = DataGridViewTriState.False;
                 grid.Columns.Add(dc);
             }
             grid.RowHeadersVisible = OptionsView.ShowIndicator;
-            grid.ColumnHeadersVisible = OptionsView.ShowColumns;
-            grid.AutoSizeColumnsMode = OptionsView.AutoWidth ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
-            grid.MultiSelect = OptionsSelection.MultiSelect;
+            grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill;
             if (OptionsView.EnableAppearanceEvenRow && !Appearance.EvenRow.BackColor.IsEmpty) grid.AlternatingRowsDefaultCellStyle.BackColor = Appearance.EvenRow.BackColor;
             Rebuild();
         }
@@ -435,7 +410,7 @@ namespace DevExpress.XtraTreeList
             dirty = false;
             CloseEditor();
             shown.Clear();
-            void Add(IEnumerable<TreeListNode> nodes) { foreach (var n in nodes) { if (!n.Visible) continue; shown.Add(n); if (n.Expanded) Add(n.Nodes); } }
+            void Add(IEnumerable<TreeListNode> nodes) { foreach (var n in nodes) { shown.Add(n); if (n.Expanded) Add(n.Nodes); } }
             Add(Nodes);
             rebuilding = true;
             try
@@ -454,9 +429,8 @@ namespace DevExpress.XtraTreeList
         }
 
         public void ExpandAll() { foreach (var n in All(Nodes)) n.SetExpanded(true); Rebuild(); }
-        public void CollapseAll() { foreach (var n in All(Nodes)) n.SetExpanded(false); Rebuild(); }
         internal void RaiseAfterExpand(TreeListNode node) => AfterExpand?.Invoke(this, new NodeEventArgs(node));
-        public void BestFitColumns() { if (!OptionsView.AutoWidth) grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells); }
+        public void BestFitColumns() { }
         public void MakeNodeVisible(TreeListNode node)
         {
             if (node == null) return;
@@ -472,7 +446,6 @@ namespace DevExpress.XtraTreeList
             set { if (value >= 0 && value < grid.RowCount) try { grid.FirstDisplayedScrollingRowIndex = value; } catch (InvalidOperationException) { } }
         }
         public int GetVisibleIndexByNode(TreeListNode node) => shown.IndexOf(node);
-        public TreeListNode GetNodeByVisibleIndex(int index) => index >= 0 && index < shown.Count ? shown[index] : null;
         public int GetNodeIndex(TreeListNode node) => node == null ? -1 : (node.ParentNode?.Nodes ?? Nodes).IndexOf(node);
         public void SetNodeIndex(TreeListNode node, int index)
         {
@@ -485,7 +458,6 @@ namespace DevExpress.XtraTreeList
 
         #region focus
         public TreeListNode FocusedNode { get => focused; set => SetFocusedNode(value); }
-        public TreeListColumn FocusedColumn { get => grid.CurrentCell == null ? null : grid.Columns[grid.CurrentCell.ColumnIndex].Tag as TreeListColumn; }
         public TreeListMultiSelection Selection
         {
             get
@@ -509,7 +481,6 @@ namespace DevExpress.XtraTreeList
             FocusNode(node);
         }
         public void MoveFirst() => SetFocusedNode(shown.FirstOrDefault());
-        public void MoveNext() { int i = shown.IndexOf(focused); if (i + 1 < shown.Count) SetFocusedNode(shown[i + 1]); }
         void FocusNode(TreeListNode node)
         {
             if (node == focused) return;
@@ -570,7 +541,7 @@ namespace DevExpress.XtraTreeList
         {
             if (e.RowIndex < 0 || e.RowIndex >= shown.Count || e.Button != MouseButtons.Left) return;
             var n = shown[e.RowIndex];
-            if (e.ColumnIndex == FirstColumnIndex && e.X < (n.Level + 1) * Indent && n.HasChildren) { n.Expanded = !n.Expanded; if (!n.Expanded) AfterCollapse?.Invoke(this, new NodeEventArgs(n)); return; }
+            if (e.ColumnIndex == FirstColumnIndex && e.X < (n.Level + 1) * Indent && n.HasChildren) { n.Expanded = !n.Expanded; return; }
             if (grid.Columns[e.ColumnIndex].Tag is TreeListColumn c) ShowEditor(n, c, e.ColumnIndex, e.RowIndex, true);
         }
         void OnGridKeyDown(object sender, KeyEventArgs e)
@@ -581,7 +552,6 @@ namespace DevExpress.XtraTreeList
         }
 
         bool CanEdit(TreeListColumn c) => OptionsBehavior.Editable && c.OptionsColumn.AllowEdit && !c.OptionsColumn.ReadOnly;
-        public BaseEdit ActiveEditor => editor;
         void ShowEditor(TreeListNode n, TreeListColumn c, int col, int row, bool click)
         {
             CloseEditor();
@@ -600,7 +570,7 @@ namespace DevExpress.XtraTreeList
             ed.Focus();
             if (click && ed is CheckEdit ce) ce.Checked = !ce.Checked;
         }
-        public void CloseEditor()
+        void CloseEditor()
         {
             var ed = editor;
             if (ed == null) return;
@@ -609,8 +579,6 @@ namespace DevExpress.XtraTreeList
             if (!Equals(old is DBNull ? null : old, value) && !(old == null && value as string == ""))
             {
                 editNode.SetValue(editColumn, value);
-                CellValueChanged?.Invoke(this, EventArgs.Empty);
-                if (ed is CheckEdit) AfterCheckNode?.Invoke(this, new NodeEventArgs(editNode));
             }
             grid.Controls.Remove(ed);
             ed.Dispose();
