@@ -86,6 +86,20 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
         public new BandedGridHitInfo CalcHitInfo(int x, int y) => CalcHitInfo(new Point(x, y));
         public BandedGridViewInfo GetViewInfo() => new BandedGridViewInfo(this);
 
+        /// <summary>Prints the band captions over their columns.</summary>
+        internal override float PrintBands(DevExpress.XtraPrinting.BrickGraphics graph, float x, float y, List<GridColumn> cols, List<float> widths)
+        {
+            if (Bands.Count == 0) return y;
+            var captions = new List<string>(); var spans = new List<float>();
+            for (int i = 0; i < cols.Count; i++)
+            {
+                var band = (cols[i] as BandedGridColumn)?.OwnerBand;
+                if (i > 0 && band != null && band == (cols[i - 1] as BandedGridColumn)?.OwnerBand) { spans[spans.Count - 1] += widths[i]; continue; }
+                captions.Add(band?.Caption ?? ""); spans.Add(widths[i]);
+            }
+            return graph.DrawTable(x, y, captions, spans, new string[0][]);
+        }
+
         internal override void CopyTo(GridView clone)
         {
             var v = (BandedGridView)clone;

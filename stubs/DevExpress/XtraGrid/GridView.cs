@@ -870,6 +870,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             return v;
         }
         internal virtual void CopyTo(GridView clone) { }
+        internal virtual float PrintBands(BrickGraphics graph, float x, float y, List<GridColumn> cols, List<float> widths) => y;
 
         public bool GetMasterRowExpanded(int rowHandle) => IsValidRowHandle(rowHandle) && details.ContainsKey(RowKey(rowHandle));
         public BaseView GetDetailView(int rowHandle, int relationIndex)
@@ -1002,6 +1003,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var widths = cols.Select(c => (float)(SurfaceColumn(c)?.Width ?? c.Width)).ToList();
             if (OptionsPrint.AutoWidth && widths.Sum() > 0) { float k = Math.Max(200f, graph.PageWidth - x) / widths.Sum(); widths = widths.Select(w => w * k).ToList(); }
             var aligns = cols.Select(c => c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Far ? StringAlignment.Far : c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Center ? StringAlignment.Center : StringAlignment.Near).ToList();
+            y = PrintBands(graph, x, y, cols, widths);
             y = graph.DrawTable(x, y, cols.Select(c => c.Caption).ToList(), widths, new string[0][]);
             for (int r = 0; r < RowCount; r++)
             {
