@@ -121,6 +121,12 @@ Public Enum ConfigType
     Boot = RAMConfiguration
     BasicSettings = 10
     SettingGroup = 11
+    ' DECS-2100 (016) simulation panel: the connected device's values (Hardware, DECS2100), the
+    ' file (FileRamFlash), and recorder-format data that is never edited (FilerecorderFormat).
+    Hardware = RAMConfiguration
+    DECS2100 = RAMConfiguration
+    FileRamFlash = FileConfiguration
+    FilerecorderFormat = 12
 End Enum
 
 Public Enum LoggerType
