@@ -116,5 +116,24 @@ namespace ccTool.Tests
 
             Assert.False(NewDomain().OpenConfigFile(file));
         }
+
+        [Fact]
+        public void ImportsADataLogAndSavesAndReopensIt()
+        {
+            string text = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".txt"), saved = Path.ChangeExtension(text, ".dlg");
+            File.WriteAllLines(text, new[] {
+                "DL1  Data Logged:   Date=12/01/2026  Time=10:20:30.500", "ControllerID=1A2B", "", "Input Assignments",
+                "Vgen:  block=MET output=VAB", "Ifd:  block=MET output=IFD", "", "",
+                "3\t0\t0", "2\t0\t0", "4\t0\t0", "1.5\t-2.25\t0", "3\t0.5\t2", "4.75\t8\t4" });
+            Domain domain = NewDomain();
+
+            EventsDocument imported = domain.ImportDataLoggerFile(text);
+            imported.SaveAs(saved);
+            EventsDocument reopened = domain.OpenDataLoggerFile(saved);
+
+            Assert.Equal(new[] { "Vgen", "Ifd" }, reopened.DataChannels.Select(c => c.Name));
+            Assert.Equal(new[] { "VAB", "IFD" }, reopened.DataChannels.Select(c => c.AssignedOutputName));
+            Assert.Equal(new[] { 1.5f, 3f, 4.75f }, reopened.GetChannelData(0).Data);
+        }
     }
 }

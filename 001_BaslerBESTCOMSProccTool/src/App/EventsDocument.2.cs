@@ -5,8 +5,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 {
     /// <summary>
     /// The rest of EventsDocument: the event's header values kept in its CEventDoc, and opening,
-    /// importing and saving it. The record file format was the native engine's, which is not in
-    /// the repo: opening and importing report false, saving writes the channels as text.
+    /// importing and saving it through the event documents of DataLoggers.
     /// </summary>
     public partial class EventsDocument
     {
@@ -26,16 +25,24 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get { return string.Format("{0}: {1} samples, {2} channels", _eventType, SampleCount, GetChannelCount()); }
         }
 
-        public virtual bool OpenDocument(string filename)
+        /// <summary>The record file's document (DataLoggers) this document was read from.</summary>
+        private Basler.BESTCOMSPro.DataLoggers.IEventDocument _source;
+
+        /// <summary>Reads a record file; false when it holds no channels.</summary>
+        public virtual unsafe bool OpenDocument(string filename)
         {
-            log.WarnFormat("EventsDocument::OpenDocument({0}): no reader for this record format", filename);
-            return false;
+            Basler.BESTCOMSPro.DataLoggers.IEventDocument source = Engine.EventDocuments.Open(filename, _eventType);
+            if (source == null) return false;
+            Engine.EventDocuments.Fill(GetDocument(), source, _eventType);
+            _source = source;
+            _fileName = filename;
+            return true;
         }
 
+        /// <summary>Channel data exported as text (.txt) is read like a record file.</summary>
         public virtual bool ImportChannelData(string filename)
         {
-            log.WarnFormat("EventsDocument::ImportChannelData({0}): no reader for this record format", filename);
-            return false;
+            return OpenDocument(filename);
         }
 
         /// <summary>Takes the named block as this event's source; its data is read by a ReadEventTask.</summary>
@@ -45,9 +52,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return _block != null;
         }
 
+        /// <summary>
+        /// Saves the record it was read from under the new name (as text for .txt); a document
+        /// not read from a file is written as text.
+        /// </summary>
         public virtual void SaveAs(string filename)
         {
-            System.IO.File.WriteAllText(filename, ExportAsText());
+            if (_source != null) _source.SaveDocument(filename);
+            else System.IO.File.WriteAllText(filename, ExportAsText());
             _fileName = filename;
         }
 
