@@ -101,7 +101,7 @@ Public Class BridgeStatusController
                     CType(obj, BaslerMeterValue).UpdateValue(_logicBlock.GetValue(obj.ObjDefsKey, obj.ObjDefsSubKey, False), "#0.0", True)
                 ElseIf TypeOf (obj) Is EZMeterLEDNormal Then
                     ' The LED receives the Boolean as the text "True" or "False".
-                    CType(obj, EZMeterBaseLED).DXSetValue(_logicBlock.GetBooleanValue(obj.ObjDefsKey, obj.ObjDefsSubKey).ToString, "")
+                    CType(obj, EZMeterBaseLED).SetValue(_logicBlock.GetBooleanValue(obj.ObjDefsKey, obj.ObjDefsSubKey).ToString, "")
                 End If
 
             End If

@@ -12,6 +12,8 @@ Public Class GenSimLogicBlock
     Public Enum GENSIM_SubKeys As Integer
         TM_Input = 1
         EFD_Input = 2
+        ' The engine's speed (mechanical) input as the simulation panel names it.
+        Speed = TM_Input
     End Enum
 #End Region
 

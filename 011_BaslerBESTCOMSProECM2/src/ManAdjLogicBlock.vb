@@ -21,6 +21,9 @@ Public Class ManAdjLogicBlock
         Ref = 50
         RefAtMax_F1 = 57
         RefAtMin_F2 = 58
+        ' The raise/lower inputs as the simulation panel names them.
+        Up = Param_PC_Raise
+        Down = Param_PC_Lower
     End Enum
 #End Region
 

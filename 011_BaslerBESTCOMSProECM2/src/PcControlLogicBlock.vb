@@ -23,6 +23,8 @@ Public Class PcControlLogicBlock
         AutoEnable_Monitor = 111
         ManualEnable = 6
         ManualEnable_Monitor = 112
+        ToAutomatic = AutoEnable
+        ToManual = ManualEnable
     End Enum
 
 #End Region

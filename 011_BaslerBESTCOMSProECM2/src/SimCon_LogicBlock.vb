@@ -228,6 +228,13 @@ Public Class SimCon_LogicBlock
         Out_Spd_PP_Lower = 68
         Out_Turbine_Mode = 71
 
+        ' The same keys as the simulation panel and its settings name them.
+        ExcitationControlOut = REG_OUT_Input
+        AdjustUp = Param_Spd_Raise
+        AdjustDown = Param_Spd_Lower
+        PB_SIMCON_SIMCON_PCCNTR = Out_PCCtrlEnabled
+        EZ_SIMCON_PCCNTR = Param_PCCtrlEnabled
+
     End Enum
 #End Region
 

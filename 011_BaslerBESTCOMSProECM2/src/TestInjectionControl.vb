@@ -36,7 +36,7 @@ Public Class TestInjectionControl
 
     ' Test mode requires the block to be assigned and its Item to be true for this configuration.
     ' Otherwise the control falls back to the normal base binding.
-    If _switchTestBlock IsNot Nothing AndAlso _switchTestBlock.IsAssigned(MyBase.cfgType) AndAlso _switchTestBlock.Item(MyBase.cfgType) _
+    If _switchTestBlock IsNot Nothing AndAlso _switchTestBlock.IsAssigned(MyBase.cfgType) AndAlso _switchTestBlock.IsInternalSignalConnected(MyBase.cfgType) _
        AndAlso blkio IsNot Nothing Then
       ' The list is not rebuilt while it is dropped down, so an open list is not replaced under
       ' the user.
@@ -59,7 +59,7 @@ Public Class TestInjectionControl
   End Sub
 
   Protected Overloads Overrides Sub OnManualAssignmentSelected(ByVal e As Basler.BESTCOMSPro.MainLibrary.CustomPortSelectedEventArguments)
-    If _switchTestBlock IsNot Nothing AndAlso _switchTestBlock.IsAssigned(MyBase.cfgType) AndAlso _switchTestBlock.Item(MyBase.cfgType) Then
+    If _switchTestBlock IsNot Nothing AndAlso _switchTestBlock.IsAssigned(MyBase.cfgType) AndAlso _switchTestBlock.IsInternalSignalConnected(MyBase.cfgType) Then
       ' In test mode the chosen port is connected as the test signal and e.Handled takes the
       ' result. The base handler still runs afterwards with that flag.
       e.Handled = Me._switchTestBlock.ConnectTestSignal(e.BlockNumber, e.BlockVersion, e.PortNumber, e.PortType, MyBase.cfgType)
@@ -70,7 +70,7 @@ Public Class TestInjectionControl
 
   Protected Overloads Overrides Sub OnSelectionChanged(ByVal e As Basler.BESTCOMSPro.MainLibrary.CustomPortSelectedEventArguments)
     ' Determine if we are in test mode and if so, then perform the assignment
-    If _switchTestBlock IsNot Nothing AndAlso _switchTestBlock.IsAssigned(MyBase.cfgType) AndAlso _switchTestBlock.Item(MyBase.cfgType) Then
+    If _switchTestBlock IsNot Nothing AndAlso _switchTestBlock.IsAssigned(MyBase.cfgType) AndAlso _switchTestBlock.IsInternalSignalConnected(MyBase.cfgType) Then
       e.Handled = Me._switchTestBlock.ConnectTestSignal(e.BlockNumber, e.BlockVersion, e.PortNumber, e.PortType, MyBase.cfgType)
     End If
 

@@ -175,7 +175,7 @@ Public Class WhiteNoiseResponseController
             For Each io As ccTool.App.BlockInput In sse.get_InputList(True)
                 If io Is Nothing Then Continue For
 
-                Dim a As ccTool.App.Assignment = io.Assignment(ConfigType.ProjectSettings)
+                Dim a As ccTool.App.Assignment = io.get_Assignment(ConfigType.ProjectSettings)
                 If a Is Nothing Then Continue For
 
                 ' None assignments add nothing; Value assignments record the value; Port

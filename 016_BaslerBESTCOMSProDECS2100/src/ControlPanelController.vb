@@ -31,25 +31,25 @@ Public Class ControlPanelController
 
     Friend Sub RaiseAutoSetPt(ByVal enable As Boolean)
         Using block As New ECM2.AcVltAdjLogicBlock(App, ConfigurationType)
-            block.UpdateBooleanValue(ECM2.AcVltAdjLogicBlock.ACVLTADJ_SubKeys.Up, enable)
+            block.UpdateBooleanValue(ECM2.AcVltAdjLogicBlock.ACVLTADJ_SubKeys.Param_PC_Raise, enable)
         End Using
     End Sub
 
     Friend Sub LowerAutoSetPt(ByVal enable As Boolean)
         Using block As New ECM2.AcVltAdjLogicBlock(App, ConfigurationType)
-            block.UpdateBooleanValue(ECM2.AcVltAdjLogicBlock.ACVLTADJ_SubKeys.Down, enable)
+            block.UpdateBooleanValue(ECM2.AcVltAdjLogicBlock.ACVLTADJ_SubKeys.Param_PC_Lower, enable)
         End Using
     End Sub
 
     Friend Sub RaiseManualSetPt(ByVal enable As Boolean)
         Using block As New ECM2.ManAdjLogicBlock(App, ConfigurationType)
-            block.UpdateBooleanValue(ECM2.ManAdjLogicBlock.MANADJ_SubKeys.Up, enable)
+            block.UpdateBooleanValue(ECM2.ManAdjLogicBlock.MANADJ_SubKeys.Param_PC_Raise, enable)
         End Using
     End Sub
 
     Friend Sub LowerManualSetPt(ByVal enable As Boolean)
         Using block As New ECM2.ManAdjLogicBlock(App, ConfigurationType)
-            block.UpdateBooleanValue(ECM2.ManAdjLogicBlock.MANADJ_SubKeys.Down, enable)
+            block.UpdateBooleanValue(ECM2.ManAdjLogicBlock.MANADJ_SubKeys.Param_PC_Lower, enable)
         End Using
     End Sub
 

@@ -112,7 +112,7 @@ Public NotInheritable Class Domain
         MyBase.ClosePlugin()
     End Sub
 
-    Public Overrides Function CreateController(ByVal controllerName As String, Optional ByVal viewType As MainLibrary.TreeViewCollection.TreeViewLoadType = MainLibrary.TreeViewCollection.TreeViewLoadType.Nodes) As MainLibrary.BaseController
+    Public Overrides Function CreateController(ByVal controllerName As String, Optional ByVal viewType As MainLibrary.TreeViewCollection.TreeViewLoadType = MainLibrary.TreeViewCollection.TreeViewLoadType.Settings) As MainLibrary.BaseController
         ' Both factories resolve names through NamespaceSearchList, so plugin types override
         ' base types with the same name.
         Return CreateController(controllerName, NamespaceSearchList, viewType)
@@ -277,10 +277,10 @@ Public NotInheritable Class Domain
 
         ' Only GPH, MTP and SSE events have an attention view; any other type returns Nothing.
         Select Case eventDoc.EventType
-            Case ccTool.EventType.GPH, ccTool.EventType.MTP
+            Case Global.Basler.BESTCOMSPro.ccTool.EventType.GPH, Global.Basler.BESTCOMSPro.ccTool.EventType.MTP
                 controller = New ScreenLibrary.GphChannelViewController
 
-            Case ccTool.EventType.SSE
+            Case Global.Basler.BESTCOMSPro.ccTool.EventType.SSE
                 controller = New ScreenLibrary.SSEViewController(New ECM2.PhaseCompensationApp(Me))
         End Select
 

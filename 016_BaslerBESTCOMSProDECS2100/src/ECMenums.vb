@@ -4,6 +4,7 @@ Public Enum ATExciterType
    ''' Bracketed because Static is a VB keyword; it has the value 1.
    ''' </summary>
    [Static]
+   Stationary = [Static]
 End Enum
 
 ''' <summary>

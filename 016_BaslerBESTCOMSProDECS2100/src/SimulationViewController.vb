@@ -30,7 +30,7 @@ Public Class SimulationViewController
     ''' configuration, or any device state other than online or connected, makes the screen
     ''' read-only.
     ''' </summary>
-    Protected Overrides ReadOnly Property IsEditable() As Boolean
+    Protected Overrides ReadOnly Property IsEditable() As Boolean Implements ISimulationControllerBase.IsEditable
         Get
             'ascertain editability based on users screen availability
             Dim appEditMode As Boolean = IsScreenEditable
