@@ -696,6 +696,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (e.Button != MouseButtons.Left) return;
             ShowEditor(e.RowIndex, c);
             if (editor is CheckEdit ce && !editReadOnly) ce.Checked = !ce.Checked;
+            else if (editor != null) ForwardClick(editor, Surface.PointToScreen(new Point(r.X + e.X, r.Y + e.Y)));
         }
         void OnColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
         {
@@ -762,6 +763,19 @@ namespace DevExpress.XtraGrid.Views.Grid
             Surface.Controls.Add(ed);
             ed.Focus();
             V.ShownEditor?.Invoke(this, EventArgs.Empty);
+        }
+        /// <summary>The click that opened an in-place editor also acts on it: a single-click link opens, a button under the mouse is pressed.</summary>
+        internal static void ForwardClick(BaseEdit editor, Point screen)
+        {
+            if (editor is HyperLinkEdit link) { if (link.Properties.SingleClick) link.ShowLink(); return; }
+            Control c = editor;
+            var pt = editor.PointToClient(screen);
+            for (Control next = c; next != null;)
+            {
+                c = next; c.PerformLayout(); next = null;
+                foreach (Control k in c.Controls) if (k.Visible && k.Bounds.Contains(pt)) { next = k; pt.Offset(-k.Left, -k.Top); break; }
+            }
+            (c as Button)?.PerformClick();
         }
         /// <summary>Ends editing and writes the edited value to the row.</summary>
         void CloseEditor() => EndEdit(true);

@@ -542,7 +542,10 @@ namespace DevExpress.XtraTreeList
             if (e.RowIndex < 0 || e.RowIndex >= shown.Count || e.Button != MouseButtons.Left) return;
             var n = shown[e.RowIndex];
             if (e.ColumnIndex == FirstColumnIndex && e.X < (n.Level + 1) * Indent && n.HasChildren) { n.Expanded = !n.Expanded; return; }
-            if (grid.Columns[e.ColumnIndex].Tag is TreeListColumn c) ShowEditor(n, c, e.ColumnIndex, e.RowIndex, true);
+            if (!(grid.Columns[e.ColumnIndex].Tag is TreeListColumn c)) return;
+            ShowEditor(n, c, e.ColumnIndex, e.RowIndex, true);
+            var r = grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
+            if (editor != null && !(editor is CheckEdit)) DevExpress.XtraGrid.Views.Grid.GridView.ForwardClick(editor, grid.PointToScreen(new Point(r.X + e.X, r.Y + e.Y)));
         }
         void OnGridKeyDown(object sender, KeyEventArgs e)
         {
