@@ -187,6 +187,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         BaseEdit editor; int editRow; GridColumn editColumn; bool editReadOnly; object editStart;
         readonly Dictionary<object, DetailHost> details = new Dictionary<object, DetailHost>();
         internal GridView Pattern;
+        Font linkFont;
 
         public GridView()
         {
@@ -605,6 +606,11 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (V.RowCellDefaultAlignment != null) { var a = new RowCellAlignmentEventArgs(e.RowIndex, c, align); V.RowCellDefaultAlignment(this, a); align = a.HorzAlignment; }
             if (align != HorzAlignment.Default) e.CellStyle.Alignment = align == HorzAlignment.Center ? DataGridViewContentAlignment.MiddleCenter : align == HorzAlignment.Far ? DataGridViewContentAlignment.MiddleRight : DataGridViewContentAlignment.MiddleLeft;
             else if (value is IConvertible && !(value is string) && !(value is bool) && !(value is DateTime)) e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleRight;
+            if (GetCellEdit(e.RowIndex, c) is RepositoryItemHyperLinkEdit)
+            {
+                if (linkFont == null || linkFont.Size != e.CellStyle.Font.Size) linkFont = new Font(e.CellStyle.Font, FontStyle.Underline);
+                e.CellStyle.Font = linkFont; e.CellStyle.ForeColor = Color.Blue;
+            }
             var app = CellAppearance(e.RowIndex, c, value);
             if (!app.BackColor.IsEmpty) e.CellStyle.BackColor = app.BackColor;
             if (!app.ForeColor.IsEmpty) e.CellStyle.ForeColor = app.ForeColor;
@@ -622,7 +628,11 @@ namespace DevExpress.XtraGrid.Views.Grid
         void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
         {
             if (e.RowIndex == -1 && e.ColumnIndex >= 0 && Surface.Columns[e.ColumnIndex].Tag is GridColumn hc) { PaintHeader(e, hc); return; }
-            if (e.RowIndex < 0 || e.ColumnIndex < 0 || V.CustomDrawCell == null || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+            if (e.RowIndex < 0 || e.ColumnIndex < 0 || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
+            if (GetCellEdit(e.RowIndex, c) is RepositoryItemButtonEdit be && !(be is RepositoryItemHyperLinkEdit) && !(be is RepositoryItemPopupBase) && !(be is RepositoryItemSpinEdit)
+                && (c.ShowButtonMode == ShowButtonModeEnum.ShowAlways || be.TextEditStyle == DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor))
+            { PaintButtons(e, be); return; }
+            if (V.CustomDrawCell == null) return;
             bool selected = (e.State & DataGridViewElementStates.Selected) != 0;
             var app = new AppearanceObject { BackColor = selected ? e.CellStyle.SelectionBackColor : e.CellStyle.BackColor, ForeColor = selected ? e.CellStyle.SelectionForeColor : e.CellStyle.ForeColor, Font = e.CellStyle.Font };
             app.TextOptions.HAlignment = e.CellStyle.Alignment == DataGridViewContentAlignment.MiddleRight ? HorzAlignment.Far : e.CellStyle.Alignment == DataGridViewContentAlignment.MiddleCenter ? HorzAlignment.Center : HorzAlignment.Near;
@@ -635,6 +645,25 @@ namespace DevExpress.XtraGrid.Views.Grid
                 else DrawText(e.Graphics, args.DisplayText, app, new Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width, e.CellBounds.Height - e.CellStyle.Padding.Bottom));
             }
             e.Paint(e.ClipBounds, DataGridViewPaintParts.Border | DataGridViewPaintParts.Focus);
+            e.Handled = true;
+        }
+        /// <summary>A cell whose editor's buttons show always: the buttons are drawn at its right (filling it when the text is hidden).</summary>
+        void PaintButtons(DataGridViewCellPaintingEventArgs e, RepositoryItemButtonEdit item)
+        {
+            bool hide = item.TextEditStyle == DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor;
+            e.Paint(e.ClipBounds, hide ? DataGridViewPaintParts.All & ~DataGridViewPaintParts.ContentForeground : DataGridViewPaintParts.All);
+            var buttons = item.Buttons.Where(b => b.Visible).ToList();
+            int right = e.CellBounds.Right - 1;
+            for (int i = buttons.Count - 1; i >= 0; i--)
+            {
+                var b = buttons[i];
+                int w = b.Width > 0 ? b.Width : hide && buttons.Count == 1 ? e.CellBounds.Width - 2 : Math.Max(20, TextRenderer.MeasureText(b.Text, e.CellStyle.Font).Width + 8);
+                var r = new Rectangle(right - w, e.CellBounds.Y + 1, w, e.CellBounds.Height - 3 - e.CellStyle.Padding.Bottom);
+                ControlPaint.DrawButton(e.Graphics, r, b.Enabled ? ButtonState.Normal : ButtonState.Inactive);
+                if (b.Image != null) e.Graphics.DrawImage(b.Image, r.X + (r.Width - b.Image.Width) / 2, r.Y + (r.Height - b.Image.Height) / 2, b.Image.Width, b.Image.Height);
+                else TextRenderer.DrawText(e.Graphics, b.Text, e.CellStyle.Font, r, SystemColors.ControlText, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
+                right -= w;
+            }
             e.Handled = true;
         }
         internal static void DrawText(Graphics g, string text, AppearanceObject app, Rectangle r)
