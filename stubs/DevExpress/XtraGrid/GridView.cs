@@ -187,6 +187,16 @@ namespace DevExpress.XtraGrid.Views.Grid
         BaseEdit editor; int editRow; GridColumn editColumn; bool editReadOnly; object editStart;
         readonly Dictionary<object, DetailHost> details = new Dictionary<object, DetailHost>();
         internal GridView Pattern;
+        string lastSelection; bool selectionPending;
+        /// <summary>Once the surface has settled, tells of a selection that differs from the last one told.</summary>
+        void RaiseSelectionChanged()
+        {
+            selectionPending = false;
+            string now = string.Join(",", GetSelectedRows()) + ";" + FocusedRowHandle;
+            if (now == lastSelection) return;
+            lastSelection = now;
+            V.SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, FocusedRowHandle));
+        }
         Font linkFont;
 
         public GridView()
@@ -196,7 +206,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             s.CellFormatting += OnCellFormatting;
             s.CellPainting += OnCellPainting;
             s.CellMouseClick += OnCellMouseClick;
-            s.SelectionChanged += (o, e) => V.SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, FocusedRowHandle));
+            s.SelectionChanged += (o, e) => { if (s.IsHandleCreated && !selectionPending) { selectionPending = true; s.BeginInvoke((Action)RaiseSelectionChanged); } };
             s.MouseDown += (o, e) => RaiseMouse(0, e);
             s.MouseUp += (o, e) => RaiseMouse(1, e);
             s.MouseMove += (o, e) => RaiseMouse(2, e);
