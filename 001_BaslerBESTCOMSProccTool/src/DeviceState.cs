@@ -50,6 +50,11 @@ namespace Basler.BESTCOMSPro.ccTool
         SystemResolve = Resolved,
         Calibration = Unknown,
         Updating = Boot,
-        Shutdown = Boot
+        Shutdown = Boot,
+        // Online modes in which the main library (002) lets the block list be edited; it
+        // compares them by name, so they keep numbers of their own.
+        stopped = 8,
+        warning = 9,
+        paused = 10
     };
 }

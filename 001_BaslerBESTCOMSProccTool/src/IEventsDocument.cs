@@ -15,6 +15,7 @@ namespace Basler.BESTCOMSPro.ccTool
         MonitorData         = 0x4D4E,   //'MN'
         SSEBlockEvent       = 0x5345,   //'SE'
         EventRecorder       = 0x4552,   //'ER'
+        SSE                 = SSEBlockEvent,
     }
 }
 

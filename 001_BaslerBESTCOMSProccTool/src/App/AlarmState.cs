@@ -13,6 +13,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         AckCleared,
         Alarm,
         AckAlarm,
-        Event
+        Event,
+        // The alarms the main library (002) picks out to announce: those in alarm.
+        Pick = Alarm
     }
 }

@@ -12,6 +12,17 @@ namespace Basler.BESTCOMSPro.ccTool.App
         Port,
         Constant,
         Unassigned = NotAssigned,
-        Zero = NotAssigned
+        Zero = NotAssigned,
+        // The names the main library (002) uses: an output of a block, a constant, or nothing.
+        BlockIO = Port,
+        BLOCK_IO = Port,
+        BlockOutput = Port,
+        Block = Port,
+        OUTPUT = Port,
+        Setting = Port,
+        Assignment = Port,
+        Value = Constant,
+        None = NotAssigned,
+        Undefined = NotAssigned
     };
 }

@@ -108,7 +108,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         public string FileConfigName { get { return Document.ConfigName(ConfigType.File); } }
-        public string RamConfigName { get { return Document.ConfigName(ConfigType.RAM); } }
+        public string RamConfigName
+        {
+            get { return Document.ConfigName(ConfigType.RAM); }
+            set { Document.SetConfigName(ConfigType.RAM, value); }
+        }
         public string FlashConfigName { get { return Document.ConfigName(ConfigType.FLASH); } }
         public string FileConfigNamenPath { get { return Document.FileName; } }
 

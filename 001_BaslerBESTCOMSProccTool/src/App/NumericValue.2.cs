@@ -41,6 +41,22 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _context = context ?? new NumericContext();
         }
 
+        /// <summary>
+        /// The number as text in the context's display base: hexadecimal, binary, or decimal (a
+        /// float type as a float).
+        /// </summary>
+        public unsafe string StringValue
+        {
+            get
+            {
+                NumberBaseType display = _context == null ? NumberBaseType.Decimal : _context.DisplayBase;
+                if (display == NumberBaseType.Hexadecimal) return "0x" + ((uint)IntegerValue).ToString(ByteCount == 2 ? "X4" : "X8", CultureInfo.InvariantCulture);
+                if (display == NumberBaseType.Binary) return Convert.ToString(ByteCount == 2 ? IntegerValue & 0xFFFF : IntegerValue, 2);
+                if (_dataType == IODataType.Float) return FloatValue.ToString(CultureInfo.InvariantCulture);
+                return IntegerValue.ToString(CultureInfo.InvariantCulture);
+            }
+        }
+
         /// <summary>Sets the number from text in the given base (hexadecimal, binary or decimal).</summary>
         public unsafe void SetValue(string value, NumberBaseType displayType)
         {
