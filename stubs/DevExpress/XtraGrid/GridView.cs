@@ -1055,7 +1055,9 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (cols.Count == 0) return y;
             var widths = cols.Select(c => (float)(SurfaceColumn(c)?.Width ?? c.Width)).ToList();
             if (OptionsPrint.AutoWidth && widths.Sum() > 0) { float k = Math.Max(200f, graph.PageWidth - x) / widths.Sum(); widths = widths.Select(w => w * k).ToList(); }
-            var aligns = cols.Select(c => c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Far ? StringAlignment.Far : c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Center ? StringAlignment.Center : StringAlignment.Near).ToList();
+            Func<GridColumn, bool> numeric = c => { var t = props?.Find(c.FieldName, true)?.PropertyType; t = t == null ? null : Nullable.GetUnderlyingType(t) ?? t; return t != null && t.IsPrimitive && t != typeof(bool) && t != typeof(char) || t == typeof(decimal); };
+            var aligns = cols.Select(c => c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Far || c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Default && numeric(c) ? StringAlignment.Far
+                : c.AppearanceCell.TextOptions.HAlignment == HorzAlignment.Center ? StringAlignment.Center : StringAlignment.Near).ToList();
             y = PrintBands(graph, x, y, cols, widths);
             y = graph.DrawTable(x, y, cols.Select(c => c.Caption).ToList(), widths, new string[0][]);
             for (int r = 0; r < RowCount; r++)
