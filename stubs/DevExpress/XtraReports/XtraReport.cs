@@ -59,19 +59,21 @@ namespace DevExpress.XtraReports.UI
         public BandCollection Bands { get; } = new BandCollection();
         public PrintingSystem PrintingSystem { get; } = new PrintingSystem();
 
-        /// <summary>Lays the bands out one under the other (pixels at 96 dpi) on the printing system.</summary>
+        /// <summary>Lays the bands out one under the other (pixels at 96 dpi) on the printing system; page header bands repeat at the top of every page.</summary>
         public void CreateDocument()
         {
-            var g = new BrickGraphics();
-            float y = 0;
+            BrickGraphics g = new BrickGraphics(), header = new BrickGraphics();
+            float y = 0, hy = 0;
             foreach (var band in Bands)
             {
+                bool top = band is PageHeaderBand;
                 foreach (var c in band.Controls)
-                    g.DrawBrick(c.CreateBrick(), new RectangleF(c.Location.X * 0.96f, y + c.Location.Y * 0.96f, c.Size.Width * 0.96f, c.Size.Height * 0.96f));
-                y += band.ActualHeight * 0.96f;
+                    (top ? header : g).DrawBrick(c.CreateBrick(), new RectangleF(c.Location.X * 0.96f, (top ? hy : y) + c.Location.Y * 0.96f, c.Size.Width * 0.96f, c.Size.Height * 0.96f));
+                if (top) hy += band.ActualHeight * 0.96f; else y += band.ActualHeight * 0.96f;
             }
+            header.Height = hy;
             PrintingSystem.PageSettings.Margins = Margins;
-            PrintingSystem.SetContent(g, null);
+            PrintingSystem.SetContent(g, null, hy > 0 ? header : null);
         }
 
         public void ShowPreviewDialog()
