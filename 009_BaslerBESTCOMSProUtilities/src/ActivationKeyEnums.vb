@@ -17,6 +17,8 @@ Public Enum ActivationKeyType As Byte
     Corporate = SiteLicense
     PC = PcLicense
     Workstation = PcLicense
+    ' ScreenLibrary (014) purchase dialogs: a key that buys a block.
+    Purchase = PurchaseBlock
 End Enum
 
 ''' <summary>

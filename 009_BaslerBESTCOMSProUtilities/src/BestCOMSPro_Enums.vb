@@ -127,6 +127,21 @@ Public Enum ConfigType
     DECS2100 = RAMConfiguration
     FileRamFlash = FileConfiguration
     FilerecorderFormat = 12
+    ' ScreenLibrary (014): Setup/Curr (running values), Offline/Connected (settings vs. device),
+    ' the File/RAM/Flash grids of the block settings view, I/O (device configurations), and
+    ' BestConfiguration/Metering, which no caller passes.
+    Setup = RAMConfiguration
+    Curr = RAMConfiguration
+    Offline = FileConfiguration
+    Connected = RAMConfiguration
+    FromDisk = FlashConfiguration
+    FileInUtilBlock = FileConfiguration
+    RamInUtilBlock = RAMConfiguration
+    FlashInUtilBlock = FlashConfiguration
+    I = RAMConfiguration
+    O = FlashConfiguration
+    BestConfiguration = 14
+    Metering = 15
 End Enum
 
 Public Enum LoggerType
@@ -142,6 +157,9 @@ Public Enum LoggerType
     DataLogging = DataLogger
     ERECORD = EventRecorder
     EventRecord = EventRecorder
+    ' ScreenLibrary (014): multi-sample data loggers and single-shot (triggered) event recorders.
+    Multi = DataLogger
+    [Single] = EventRecorder
 End Enum
 
 Public Enum DebugLevel
@@ -185,6 +203,18 @@ Public Enum PortType As Short
     AnalogOutput = Output
     op = Output
     OPEN = UNDEFINED
+    ' ScreenLibrary (014): binary/block ports, constants (parameters), and the device-specific
+    ' Command and Status inputs.
+    BinaryInput = Input
+    BinaryOutput = Output
+    BlockInput = Input
+    [_Input] = Input
+    [_Output] = Output
+    InputString = Input
+    Constant = Parameter
+    None = UNDEFINED
+    Command = 9
+    Status = 10
 End Enum
 
 Public Enum NumberBaseType As Short

@@ -29,6 +29,9 @@ Public Class PageSetupDialog
     Public Enum ScaleMode
         FitToPage = 0
         AdjustToPercentage = 1
+        ' ScreenLibrary (014) diagram printing.
+        Custom = AdjustToPercentage
+        FitToSelection = FitToPage
     End Enum
 
     ' Indicate parent form for page setup dialog to be modal to.
