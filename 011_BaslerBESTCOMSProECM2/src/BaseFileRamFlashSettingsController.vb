@@ -173,10 +173,10 @@ Public MustInherit Class BaseFileRamFlashSettingsController
             For Each blknum As Integer In MyBase.App.GetDatabase.DB.GetViewUniqueBlockNumList(MyBase.View.Name, False)
                 ' ElseIf counts each block once under its highest-priority configuration. A
                 ' block in both LOGIC and FLASH counts only as LOGIC.
-                If MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.SETTINGS) = True Then
+                If MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.RamCfg) = True Then
                     _settingBlocks += 1
                     Exit For
-                ElseIf MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.LOGIC) = True Then
+                ElseIf MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.FileCfg) = True Then
                     _loggingBlocks += 1
                 ElseIf MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.FLASH) = True Then
                     _clpTransientBlocks += 1
@@ -184,8 +184,8 @@ Public MustInherit Class BaseFileRamFlashSettingsController
 
             Next
 
-            If _settingBlocks > 0 Then Return ConfigType.SETTINGS
-            If _loggingBlocks > 0 Then Return ConfigType.LOGIC
+            If _settingBlocks > 0 Then Return ConfigType.RamCfg
+            If _loggingBlocks > 0 Then Return ConfigType.FileCfg
             If _clpTransientBlocks > 0 Then Return ConfigType.FLASH
             Return _configState
 
@@ -193,8 +193,8 @@ Public MustInherit Class BaseFileRamFlashSettingsController
             ' When disconnected, only LOGIC is considered. This is the configuration
             ' UpdateScreen pairs with the File option. Otherwise -1 is returned.
             For Each blknum As Integer In MyBase.App.GetDatabase.DB.GetViewUniqueBlockNumList(MyBase.View.Name, False)
-                If MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.LOGIC) = True Then
-                    Return ConfigType.LOGIC
+                If MyBase.LogBlockUtils.BlockExistsInConfiguration(blknum, ConfigType.FileCfg) = True Then
+                    Return ConfigType.FileCfg
                 End If
             Next
 
@@ -377,9 +377,9 @@ Public MustInherit Class BaseFileRamFlashSettingsController
                 ' The options pair as File to LOGIC, RAM to SETTINGS and Flash to FLASH. For
                 ' example, if LOGIC is selected and File has just become unavailable, the
                 ' selection falls back to the default.
-                If ((_canFile = False) And (_cfgState = ConfigType.LOGIC)) Then
+                If ((_canFile = False) And (_cfgState = ConfigType.FileCfg)) Then
                     _reset = True
-                ElseIf ((_canRAM = False) And (_cfgState = ConfigType.SETTINGS)) Then
+                ElseIf ((_canRAM = False) And (_cfgState = ConfigType.RamCfg)) Then
                     _reset = True
                 ElseIf ((_canFlash = False) And (_cfgState = ConfigType.FLASH)) Then
                     _reset = True

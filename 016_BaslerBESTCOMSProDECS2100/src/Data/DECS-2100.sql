@@ -1,25 +1,24 @@
 -- DECS-2100 device database (SQLite): built into out/Data/DECS-2100.dat by the project file.
 -- Navigation trees: a row per node; folders have no controller.
-CREATE TABLE SettingsTreeSetup (TreeAddress TEXT PRIMARY KEY, TreeNodeNameID INTEGER, TreeNodeName TEXT, ControllerName TEXT, TemplateName TEXT, ViewName TEXT, ViewNameSuffix TEXT, ValidScreen INTEGER, ScreenReady INTEGER, ApplicationField TEXT, SecurityLevel INTEGER, Parameters TEXT, PrintScreen INTEGER, PrintOrder INTEGER, VsnChkRule TEXT);
-CREATE TABLE MeteringTreeSetup (TreeAddress TEXT PRIMARY KEY, TreeNodeNameID INTEGER, TreeNodeName TEXT, ControllerName TEXT, TemplateName TEXT, ViewName TEXT, ViewNameSuffix TEXT, ValidScreen INTEGER, ScreenReady INTEGER, ApplicationField TEXT, SecurityLevel INTEGER, Parameters TEXT, PrintScreen INTEGER, PrintOrder INTEGER, VsnChkRule TEXT);
+CREATE TABLE SettingsTreeSetup (TreeAddress nvarchar(20), TreeNodeNameID int, TreeNodeName nvarchar(100), ControllerName nvarchar(100), TemplateName nvarchar(100), ViewName nvarchar(100), ViewNameSuffix nvarchar(20), ValidScreen bit, ScreenReady bit, ApplicationField nvarchar(50), SecurityLevel int, Parameters nvarchar(100), PrintScreen bit, PrintOrder int, VsnChkRule nvarchar(50));
+CREATE TABLE MeteringTreeSetup (TreeAddress nvarchar(20), TreeNodeNameID int, TreeNodeName nvarchar(100), ControllerName nvarchar(100), TemplateName nvarchar(100), ViewName nvarchar(100), ViewNameSuffix nvarchar(20), ValidScreen bit, ScreenReady bit, ApplicationField nvarchar(50), SecurityLevel int, Parameters nvarchar(100), PrintScreen bit, PrintOrder int, VsnChkRule nvarchar(50));
 -- Screen building and binding (MainLibrary DB_Data).
-CREATE TABLE ObjDefs (Key TEXT, SubKey INTEGER, BlockName TEXT, BlockNumber INTEGER, BlockVersion INTEGER, PortNameRef TEXT, PortNum INTEGER, IOType INTEGER);
-CREATE TABLE ObjDefsCompatibility (ObjDefKey TEXT, ObjDefSubKey INTEGER, BlockNumber INTEGER, BlockVersion INTEGER, BlockRevision INTEGER);
-CREATE TABLE ListMappings (Key TEXT, Value INTEGER, SortOrder INTEGER, DescriptionID INTEGER, Description TEXT);
-CREATE TABLE UIScreenDef (ScreenID INTEGER PRIMARY KEY, ControllerName TEXT, ViewName TEXT);
-CREATE TABLE UIScreenDefControls (ID INTEGER PRIMARY KEY, ScreenID INTEGER, UIView TEXT, UIElement TEXT, ControlType TEXT, ControlOrder INTEGER, ContainerID INTEGER);
-CREATE TABLE UIScreenDefContainers (ID INTEGER PRIMARY KEY, ScreenID INTEGER, ContainerTypeID INTEGER, ContainerOrder INTEGER, AreaName TEXT, ParentAreaName TEXT);
-CREATE TABLE UIScreenDefContainerProperties (ContainerID INTEGER, PropertyType INTEGER, StringID INTEGER, ValueString TEXT, Value REAL);
-CREATE TABLE UIScreenDefControlProperties (ControlID INTEGER, PropertyType INTEGER, StringID INTEGER, ValueString TEXT, Value REAL);
-CREATE TABLE UiBindings (BindingID INTEGER PRIMARY KEY, Key TEXT, SubKey INTEGER, UIView TEXT, UIElement TEXT);
-CREATE TABLE UIBindingProperties (UID INTEGER PRIMARY KEY, BindingID INTEGER, PropertyTYpe INTEGER, StringID INTEGER, ValueString TEXT, Value REAL);
-CREATE TABLE UIAssignmentList (AssignmentID INTEGER PRIMARY KEY, Category TEXT, Name TEXT, NameIntlID INTEGER, BlockName TEXT, BlockNum INTEGER, BlockVersion INTEGER, DescRef TEXT, PortNum INTEGER, IOType INTEGER);
-CREATE TABLE UIAssignmentListProperties (PropertyID INTEGER PRIMARY KEY, AssignmentID INTEGER, PropertyType INTEGER, StringID INTEGER, ValueString TEXT, Value REAL);
-CREATE TABLE UIBindingFormulas (FormulaID INTEGER PRIMARY KEY, FormulaName TEXT, Definition TEXT);
-CREATE TABLE MonitorViews (ID INTEGER PRIMARY KEY, Name TEXT, Locked INTEGER);
+CREATE TABLE ObjDefs (Key nvarchar(50), SubKey nvarchar(50), BlockName nvarchar(50), BlockNumber int, BlockVersion nvarchar(10), PortNameRef nvarchar(50), PortNum int, IOType int);
+CREATE TABLE ObjDefsCompatibility (ObjDefKey nvarchar(50), ObjDefSubKey nvarchar(50), Key nvarchar(50), SubKey nvarchar(50), BlockNumber int, BlockVersion int, BlockRevision int);
+CREATE TABLE ListMappings (Key nvarchar(50), Value nvarchar(50), SortOrder int, DescriptionID int, Description nvarchar(100));
+CREATE TABLE UIScreenDef (ScreenID int, ControllerName nvarchar(100), ViewName nvarchar(100));
+CREATE TABLE UIScreenDefControls (ID int, ScreenID int, UIView nvarchar(100), UIElement nvarchar(100), ControlType nvarchar(100), ControlOrder int, ContainerID int);
+CREATE TABLE UIScreenDefContainers (ID int, ScreenID int, ContainerTypeID int, ContainerOrder int, AreaName nvarchar(100), ParentAreaName nvarchar(100));
+CREATE TABLE UIScreenDefContainerProperties (ContainerID int, PropertyType int, StringID int, ValueString nvarchar(100), Value nvarchar(100));
+CREATE TABLE UIScreenDefControlProperties (ControlID int, PropertyType int, StringID int, ValueString nvarchar(100), Value nvarchar(100));
+CREATE TABLE UiBindings (BindingID int, Key nvarchar(50), SubKey nvarchar(50), UIView nvarchar(100), UIElement nvarchar(100));
+CREATE TABLE UIBindingProperties (UID int, BindingID int, PropertyTYpe int, StringID int, ValueString nvarchar(100), Value nvarchar(100));
+CREATE TABLE UIAssignmentList (AssignmentID int, Category nvarchar(50), Name nvarchar(50), NameIntlID int, BlockName nvarchar(50), BlockNum int, BlockVersion int, DescRef nvarchar(50), PortNum int, IOType int);
+CREATE TABLE UIAssignmentListProperties (PropertyID int, AssignmentID int, PropertyType int, StringID int, ValueString nvarchar(100), Value nvarchar(100));
+CREATE TABLE UIBindingFormulas (FormulaID int, FormulaName nvarchar(50), Definition nvarchar(200));
 -- ECM2 screens: Modbus map (ModbusMapController) and test injection signals (SwitchTestBlock).
-CREATE TABLE ModbusMapping (BlockNumber INTEGER, BlockVersion INTEGER, PortNumber INTEGER, PortType INTEGER, ModbusType INTEGER);
-CREATE TABLE TestInjectionSignals (BlockName TEXT, BlockNumber INTEGER, BlockVersion INTEGER, PortName TEXT, PortNumber INTEGER, PortType INTEGER);
+CREATE TABLE ModbusMapping (BlockNumber int, BlockVersion int, PortNumber int, PortType int, ModbusType int);
+CREATE TABLE TestInjectionSignals (BlockName nvarchar(50), BlockNumber int, BlockVersion int, PortName nvarchar(50), PortNumber int, PortType int);
 
 -- SettingsTreeSetup: TreeAddress, TreeNodeNameID (-1: the name as written), TreeNodeName, ControllerName, TemplateName, ViewName, ViewNameSuffix, ValidScreen, ScreenReady, ApplicationField, SecurityLevel, Parameters, PrintScreen, PrintOrder, VsnChkRule
 INSERT INTO SettingsTreeSetup VALUES ('1', -1, 'Clock', 'ClockController', NULL, 'ClockView', '', 1, 1, '', 0, '', 1, 1, '');
