@@ -26,12 +26,19 @@ Public NotInheritable Class DateTimeUtils
     End Function
 
     ''' <summary>
-    ''' Reads the first "Date=MM/dd/yyyy" and "Time=HH:mm:ss[.fff]" found in text as a local time.
+    ''' Reads the first "Date=MM/dd/yyyy" and "Time=HH:mm:ss[.fff]" found in text as a local time;
+    ''' without those keys, the "MM/dd/yyyy HH:mm:ss[.fff]" after the first colon, as SSE plot
+    ''' files write "Start Time: 12/01/2026 10:20:30.500".
     ''' </summary>
     Public Shared Function ParseDateTime(ByVal text As String, ByRef result As DateTime) As Boolean
         Dim dateText As String = ValueAfter(text, "Date=")
         Dim timeText As String = ValueAfter(text, "Time=")
-        If dateText Is Nothing OrElse timeText Is Nothing Then Return False
+        If dateText Is Nothing OrElse timeText Is Nothing Then
+            Dim words As String() = text.Substring(text.IndexOf(":"c) + 1).Split({" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+            If words.Length < 2 Then Return False
+            dateText = words(0)
+            timeText = words(1)
+        End If
         Return DateTime.TryParseExact(dateText & " " & timeText, {"MM/dd/yyyy HH:mm:ss.fff", "MM/dd/yyyy HH:mm:ss"},
                                       CultureInfo.InvariantCulture, DateTimeStyles.AssumeLocal, result)
     End Function

@@ -11,11 +11,19 @@ Public Class EventDocumentTests
 
     Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "DataLoggersTests_" & Guid.NewGuid().ToString("N"))
 
+    ''' <summary>
+    ''' A file that does not load as expected makes the program ask in a message box, which would
+    ''' wait here for ever; any dialog that opens is closed, so the test fails instead.
+    ''' </summary>
+    Private ReadOnly _closeDialogs As New Timer With {.Interval = 500, .Enabled = True}
+
     Public Sub New()
         Directory.CreateDirectory(_folder)
+        AddHandler _closeDialogs.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        _closeDialogs.Dispose()
         Directory.Delete(_folder, True)
     End Sub
 
@@ -65,6 +73,35 @@ Public Class EventDocumentTests
             Assert.Equal({1.5F, 3.0F, 4.75F}, doc.Channels(0).ChannelData)
             Assert.Equal({-2.25F, 0.5F, 8.0F}, doc.Channels(1).ChannelData)
             Assert.Equal(8.0F, doc.Channels(1).MaxValue)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SsePlotImportedFromTextIsSavedAndOpened()
+        ' An SSE plot text file as SEBlockEvent.SaveTextFile writes it: the frequencies and one
+        ' gain/phase pair.
+        Dim text As String = Path.Combine(_folder, "plot.txt")
+        File.WriteAllLines(text, {
+            "[SSE Plot]",
+            "Block: SSE1" & vbTab & "Start Time: 12/01/2026 10:20:30.500  " & vbTab & "End Time: 12/01/2026 10:21:00.000  ",
+            "ControllerID=1A2B",
+            "",
+            "[Data]",
+            "FREQUENCY" & vbTab & "AMPLITUDE1" & vbTab & vbTab & "PHASE1" & vbTab & vbTab,
+            "1.0e+000" & vbTab & "2.5e+000" & vbTab & "-1.0e+001" & vbTab,
+            "1.0e+001" & vbTab & "1.5e+000" & vbTab & "-4.5e+001" & vbTab})
+        Dim saved As String = Path.Combine(_folder, "plot.sse")
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(text, IEventDocument.EventDataType.SSEBlockEvent)
+            doc.SaveDocument(saved)
+        End Using
+
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(saved)
+            Assert.IsAssignableFrom(Of ISSEDocument)(doc)
+            Assert.Equal("SSE1", doc.BlockName)
+            Assert.Equal(New DateTime(2026, 12, 1, 10, 20, 30, 500), doc.StartTime.ToLocalTime())
+            Assert.Equal({"FREQUENCY", "AMPLITUDE1", "PHASE1"}, doc.Channels.Select(Function(c) c.ChannelName))
+            Assert.Equal({1.0F, 10.0F}, doc.Channels(0).ChannelData)
+            Assert.Equal({-10.0F, -45.0F}, doc.Channels(2).ChannelData)
         End Using
     End Sub
 
