@@ -58,3 +58,9 @@ INSERT INTO MeteringTreeSetup VALUES ('7', -1, 'Bridge Status', 'BridgeStatusCon
 INSERT INTO MeteringTreeSetup VALUES ('8', -1, 'Simulation', 'SimulationViewController', NULL, 'SimulationViewII', '', 1, 1, '', 0, '', 1, 8, '');
 INSERT INTO MeteringTreeSetup VALUES ('9', -1, 'Control Panel', 'ControlPanelController', NULL, 'ControlPanelView', '', 1, 1, '', 0, '', 1, 9, '');
 INSERT INTO MeteringTreeSetup VALUES ('10', -1, 'AutoTune', 'AutoTuneController', NULL, 'AutoTuneView', '', 1, 1, '', 0, '', 1, 10, '');
+
+-- Blocks of the device the screens bind to (Key, SubKey -> block and port), as the stand-in device has them:
+-- the AVR block (number 2, version 1, revision 0) and its SETPOINT input (1), shown on the control panel.
+INSERT INTO ObjDefs VALUES ('AVR', '1', 'AVR', 2, '1', 'SETPOINT', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('AVR', '1', 'AVR', '1', 2, 1, 0);
+INSERT INTO UiBindings VALUES (1, 'AVR', '1', 'ControlPanelView', 'uiAvrSetpoint');
