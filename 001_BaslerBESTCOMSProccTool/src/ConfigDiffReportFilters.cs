@@ -19,6 +19,9 @@ namespace Basler.BESTCOMSPro.ccTool
         /// <summary>
         /// All sets 16 bits, covering every defined flag and leaving room for more up to 0x8000.
         /// </summary>
-        All = 0xFFFF
+        All = 0xFFFF,
+        // ScreenLibrary (014) names.
+        Diagrams = Diagram,
+        UserDescription = UserDescr
     }
 }

@@ -11,5 +11,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         Undefined = 0,
         AlarmEntry,
         SOE_Entry,
+        // ScreenLibrary (014): sequence-of-events entries.
+        Event = SOE_Entry
     };
 }

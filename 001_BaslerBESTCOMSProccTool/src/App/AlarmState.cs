@@ -15,6 +15,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         AckAlarm,
         Event,
         // The alarms the main library (002) picks out to announce: those in alarm.
-        Pick = Alarm
+        Pick = Alarm,
+        // ScreenLibrary (014): alarms in alarm (active, repeated) and utility events.
+        Active = Alarm,
+        Repeated = AckAlarm,
+        Utility = Event
     }
 }

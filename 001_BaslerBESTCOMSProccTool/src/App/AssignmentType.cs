@@ -23,6 +23,18 @@ namespace Basler.BESTCOMSPro.ccTool.App
         Assignment = Port,
         Value = Constant,
         None = NotAssigned,
-        Undefined = NotAssigned
+        Undefined = NotAssigned,
+        // ScreenLibrary (014): assignments from another block's port, constant values (literal,
+        // fixed, relay and character values), and XML assignments.
+        Output = Port,
+        Input = Port,
+        Internal = Port,
+        Direct = Port,
+        PortReference = Port,
+        Literal = Constant,
+        FixedValue = Constant,
+        Relay = Constant,
+        Character = Constant,
+        XML = 3
     };
 }

@@ -11,6 +11,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         CnfgAddress,
         CnfgTime,
         CnfgComm,
-        CnfgEthernet
+        CnfgEthernet,
+        // ScreenLibrary (014): COM port and Modbus unit (address) settings.
+        ComPort = CnfgComm,
+        UnitInformation = CnfgAddress
     };
 }

@@ -10,11 +10,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             AllInputs = 0,
             InputsWithPointers = 1,
+            // ScreenLibrary (014) name.
+            All = AllInputs
         }
         public enum OutputSelectionType
         {
             AllOutputs = 0,
             OutputsWithOver3Pointers = 1,
+            // ScreenLibrary (014) names.
+            All = AllOutputs,
+            OutputsWithPointers = OutputsWithOver3Pointers
         }
 
         private Basler.BESTCOMSPro.Utilities.ConfigType _config;

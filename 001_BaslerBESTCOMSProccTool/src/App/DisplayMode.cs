@@ -12,6 +12,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         Byte,
         Word16,
-        Word32
+        Word32,
+        // ScreenLibrary (014) memory view: 8, 16 and 32 bit display.
+        Base8 = Byte,
+        Base16 = Word16,
+        Base32 = Word32
     };
 }
