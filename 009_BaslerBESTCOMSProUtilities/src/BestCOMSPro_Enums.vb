@@ -142,6 +142,8 @@ Public Enum ConfigType
     O = FlashConfiguration
     BestConfiguration = 14
     Metering = 15
+    ' ECS-2100 (017): the configuration blocks are added to, configured in and removed from.
+    Setpoint = FileConfiguration
 End Enum
 
 Public Enum LoggerType
