@@ -40,6 +40,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         /// <summary>Parts of a second the device counts event times in (1000: milliseconds).</summary>
         public int TimeFraction { get { return Document.TimeFraction; } }
+
+        /// <summary>
+        /// The controller's clock (ECS-2100 clock setup). The device model keeps it as its distance
+        /// from the PC's clock, so once set it runs on with the PC's.
+        /// </summary>
+        public DateTime ControllerTime
+        {
+            get { return DateTime.Now + Document.ClockOffset; }
+            set { Document.ClockOffset = value - DateTime.Now; }
+        }
     }
 
     public partial class FlashInfo

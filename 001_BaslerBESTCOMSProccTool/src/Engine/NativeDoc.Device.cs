@@ -311,6 +311,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             set { _device.ProductInfo.ExciterName = value; }
         }
 
+        /// <summary>How far the controller's clock is from the PC's.</summary>
+        internal TimeSpan ClockOffset;
+
         internal string GetPassword(SecurityLevel level) { return _device.ProductInfo.GetPassword(level); }
 
         internal bool SetPassword(SecurityLevel level, string password) { return _device.ProductInfo.SetPassword(level, password); }
