@@ -49,15 +49,16 @@ INSERT INTO SettingsTreeSetup VALUES ('7', -1, 'Data Recorder', 'DataRecorderSet
 INSERT INTO SettingsTreeSetup VALUES ('8', -1, 'Product Information', 'ProductInfoController', NULL, 'ProductInfoView', '', 1, 1, '', 0, '', 1, 26, '');
 -- MeteringTreeSetup: TreeAddress, TreeNodeNameID (-1: the name as written), TreeNodeName, ControllerName, TemplateName, ViewName, ViewNameSuffix, ValidScreen, ScreenReady, ApplicationField, SecurityLevel, Parameters, PrintScreen, PrintOrder, VsnChkRule
 INSERT INTO MeteringTreeSetup VALUES ('1', -1, 'Real Time Monitor', 'RTViewController', NULL, 'RTView', '', 1, 1, '', 0, '', 1, 1, '');
-INSERT INTO MeteringTreeSetup VALUES ('2', -1, 'Frequency Response', 'FreqRespController', NULL, 'FreqRespView', '', 1, 1, '', 0, '', 1, 2, '');
-INSERT INTO MeteringTreeSetup VALUES ('3', -1, 'Time Response', 'TimeRespController', NULL, 'TimeRespView', '', 1, 1, '', 0, '', 1, 3, '');
-INSERT INTO MeteringTreeSetup VALUES ('4', -1, 'White Noise Response', 'WhiteNoiseResponseController', NULL, 'WhiteNoiseResponseView', '', 1, 1, '', 0, '', 1, 4, '');
-INSERT INTO MeteringTreeSetup VALUES ('5', -1, 'Test Injection', 'TestInjectionController', NULL, 'TestInjectionScreen', '', 1, 1, '', 0, '', 1, 5, '');
-INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Sync Panel', 'SyncPanelController', NULL, 'SyncPanelView', '', 1, 1, '', 0, '', 1, 6, '');
-INSERT INTO MeteringTreeSetup VALUES ('7', -1, 'Bridge Status', 'BridgeStatusController', NULL, 'BridgeStatusView', '', 1, 1, '', 0, '', 1, 7, '');
-INSERT INTO MeteringTreeSetup VALUES ('8', -1, 'Simulation', 'SimulationViewController', NULL, 'SimulationViewII', '', 1, 1, '', 0, '', 1, 8, '');
-INSERT INTO MeteringTreeSetup VALUES ('9', -1, 'Control Panel', 'ControlPanelController', NULL, 'ControlPanelView', '', 1, 1, '', 0, '', 1, 9, '');
-INSERT INTO MeteringTreeSetup VALUES ('10', -1, 'AutoTune', 'AutoTuneController', NULL, 'AutoTuneView', '', 1, 1, '', 0, '', 1, 10, '');
+INSERT INTO MeteringTreeSetup VALUES ('2', -1, 'Analysis', '', NULL, '', '', 0, 0, '', 0, '', 0, 2, '');
+INSERT INTO MeteringTreeSetup VALUES ('2.1', -1, 'Frequency Response', 'FreqRespController', NULL, 'FreqRespView', '', 1, 1, '', 0, '', 1, 3, '');
+INSERT INTO MeteringTreeSetup VALUES ('2.2', -1, 'Time Response', 'TimeRespController', NULL, 'TimeRespView', '', 1, 1, '', 0, '', 1, 4, '');
+INSERT INTO MeteringTreeSetup VALUES ('2.3', -1, 'White Noise Response', 'WhiteNoiseResponseController', NULL, 'WhiteNoiseResponseView', '', 1, 1, '', 0, '', 1, 5, '');
+INSERT INTO MeteringTreeSetup VALUES ('2.4', -1, 'Test Injection', 'TestInjectionController', NULL, 'TestInjectionScreen', '', 1, 1, '', 0, '', 1, 6, '');
+INSERT INTO MeteringTreeSetup VALUES ('2.5', -1, 'AutoTune', 'AutoTuneController', NULL, 'AutoTuneView', '', 1, 1, '', 0, '', 1, 7, '');
+INSERT INTO MeteringTreeSetup VALUES ('3', -1, 'Sync Panel', 'SyncPanelController', NULL, 'SyncPanelView', '', 1, 1, '', 0, '', 1, 8, '');
+INSERT INTO MeteringTreeSetup VALUES ('4', -1, 'Bridge Status', 'BridgeStatusController', NULL, 'BridgeStatusView', '', 1, 1, '', 0, '', 1, 9, '');
+INSERT INTO MeteringTreeSetup VALUES ('5', -1, 'Simulation', 'SimulationViewController', NULL, 'SimulationViewII', '', 1, 1, '', 0, '', 1, 10, '');
+INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Control Panel', 'ControlPanelController', NULL, 'ControlPanelView', '', 1, 1, '', 0, '', 1, 11, '');
 
 -- Blocks of the device the screens bind to (Key, SubKey -> block and port), as the stand-in device has them:
 -- the AVR block (number 2, version 1, revision 0) and its SETPOINT input (1), shown on the control panel.
