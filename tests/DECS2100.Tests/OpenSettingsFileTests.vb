@@ -1,0 +1,42 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.DECS_2100
+Imports Basler.BESTCOMSPro.MainLibrary
+
+''' <summary>
+''' File > Open of a settings file as the shell hands it to the DECS-2100 plug-in: the domain reads
+''' the file and shows its window, with the navigation trees of the device database.
+''' </summary>
+Public Class OpenSettingsFileTests
+
+    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild As Control In AllControls(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    <Fact>
+    Public Sub SettingsFileOpensTheWindowWithItsNavigationTrees()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
+        Dim app As New Domain(tool, shell)
+        Dim opened As Boolean = False
+        AddHandler app.DomainInitialized, Sub(cancel) opened = Not cancel
+        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
+        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Application.DoEvents()
+
+        Assert.True(opened)
+        Dim window As Form = shell.MdiChildren.Single()
+        Assert.Contains("DECS-2100", window.Text)
+        Dim trees As List(Of TreeView) = AllControls(window).OfType(Of TreeView)().ToList()
+        Assert.Contains(trees, Function(tree) tree.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "Limiters"))
+        Assert.Contains(trees, Function(tree) tree.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "Control Panel"))
+        shell.Close()
+    End Sub
+
+End Class
