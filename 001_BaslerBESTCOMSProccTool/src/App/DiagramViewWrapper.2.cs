@@ -7,21 +7,21 @@ namespace Basler.BESTCOMSPro.ccTool.App
 {
     /// <summary>
     /// The rest of DiagramViewWrapper. The drawing itself was the native CDrawView's, which is not
-    /// in the repo; the view's position, zoom and canvas are kept in its CDrawView memory and the
-    /// comments in the document's comment list.
+    /// in the repo; the view's position, zoom and canvas are kept in its CDrawView memory, the
+    /// comments in the document's comment list, and the diagram is drawn by DiagramDrawing.cs.
     /// </summary>
     public partial class DiagramViewWrapper
     {
         /// <summary>
-        /// Makes the view's CDrawView (a navigation view shares its diagram view's) and wires the
-        /// view's events to this wrapper.
+        /// Makes the view's CDrawView (a navigation view keeps its own zoom and scroll, and knows its
+        /// diagram view's) and wires the view's events and its control to this wrapper.
         /// </summary>
         private unsafe void Initialize()
         {
             _doc = _domain.GetDocument();
             _nativeConfig = (ConfigurationTypeLegacy)_config;
-            _drawView = _parentDrawView != null ? _parentDrawView : Engine.NativeHeap.New<CDrawView>(this);
-            if (_parentDrawView == null) _drawView->FZoomFactor = 1f;
+            _drawView = Engine.NativeHeap.New<CDrawView>(this);
+            _drawView->FZoomFactor = 1f;
             _paperSize = new System.Drawing.Printing.PaperSize("Letter", 850, 1100);
             _paperOrientation = PageOrientation.Landscape;
             _drawViewEvents = new DrawViewEvents();
@@ -31,6 +31,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _drawViewEvents.OnUpdateStatusMessage += new SendTextHandler(this.SetStatusText);
             _drawViewEvents.OnUpdateCursorCoordinates += new SendTextHandler(this.UpdateCursorCoordinates);
             _drawViewEvents.OnConfirmAssignment += new ConfirmAssignmentHandler(this.ConfirmAssignment);
+            AttachControl();
         }
 
         public virtual unsafe void ZoomIn(int xCoord, int yCoord)
@@ -47,9 +48,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
             ZoomOut();
         }
 
-        public virtual unsafe ValueType GetCurrentPosition()
+        /// <summary>Where the mouse last was in the diagram, at the current zoom.</summary>
+        public virtual ValueType GetCurrentPosition()
         {
-            return new Point(_drawView->ScrollX, _drawView->ScrollY);
+            return MousePosition;
         }
 
         public virtual unsafe void ScrollToPosition(ValueType point)
@@ -86,19 +88,35 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
         }
 
+        /// <summary>Pages across and down that the drawing takes on the paper (in hundredths of an inch, a unit each).</summary>
         public virtual Size PageLayout
         {
-            get { return _paperSize == null ? Size.Empty : new Size(_paperSize.Width, _paperSize.Height); }
+            get
+            {
+                if (_paperSize == null || _paperSize.Width <= 0 || _paperSize.Height <= 0) return Size.Empty;
+                Size page = PageSize, drawing = DrawingSize;
+                return new Size((drawing.Width + page.Width - 1) / page.Width, (drawing.Height + page.Height - 1) / page.Height);
+            }
+        }
+
+        private Size PageSize
+        {
+            get
+            {
+                int small = Math.Min(_paperSize.Width, _paperSize.Height), large = Math.Max(_paperSize.Width, _paperSize.Height);
+                return _paperOrientation == PageOrientation.Landscape ? new Size(large, small) : new Size(small, large);
+            }
         }
 
         public virtual ValueType GetDrawingSize()
         {
-            return CanvasSize;
+            return DrawingSize;
         }
 
+        /// <summary>The block, input or output at a point of the view's control; null where there is none.</summary>
         public virtual SelectedItem GetObjectAtPosition(int xCoord, int yCoord)
         {
-            return new SelectedItem();
+            return ItemAt(new Point(xCoord, yCoord));
         }
 
         public virtual unsafe string GetDebugMsg()
@@ -106,11 +124,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return string.Format("{0} view of {1}, zoom {2}", _mode, _config, _drawView->FZoomFactor);
         }
 
-        /// <summary>One page covering the canvas.</summary>
+        /// <summary>The pages of the drawing, across then down, each its part of the metafile GenerateMetaFile makes.</summary>
         public virtual IEnumerable<PageProperties> BeginPrint(bool printSelectedRegion)
         {
             _isPrinting = true;
-            return new[] { new PageProperties(1, 1f, 1f, new Rectangle(Point.Empty, CanvasSize)) };
+            List<PageProperties> pages = new List<PageProperties>();
+            Size layout = PageLayout, page = PageSize;
+            for (int down = 0; down < layout.Height; down++)
+                for (int across = 0; across < layout.Width; across++)
+                    pages.Add(new PageProperties(pages.Count + 1, 1f, 1f, new Rectangle(across * page.Width, down * page.Height, page.Width, page.Height)));
+            return pages;
         }
 
         /// <summary>Adds a comment to the configuration's comment table, under the next free id.</summary>

@@ -78,6 +78,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
       /// </summary>
       private void CleanUp()
       {
+         DetachControl();
          if (_drawViewEvents != null)
          {
             _drawViewEvents.MouseMove -= new MouseHandler(this.OnMouseMove);
@@ -413,8 +414,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
       /// <returns></returns>
       public virtual unsafe Metafile GenerateMetaFile()
       {
-         // The metafile takes ownership of the native handle and deletes it when it is disposed.
-         return new Metafile((IntPtr)ImportWrappers.DrawView.GenerateMetaFile(_drawView), true);
+         return RecordMetafile();
       }
 
       /// <summary>

@@ -7,7 +7,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// The drawing-view and user-area functions of the native engine. The engine's drawing
     /// (CDrawView painting, metafiles, printing) is not in the repo: these keep the view's
-    /// settings in its CDrawView memory, which the wrappers read back.
+    /// settings in its CDrawView memory, which the wrappers read back; fitting and panning are
+    /// done on the stand-in drawing (DiagramDrawing.cs) of the view's wrapper.
     /// </summary>
     internal static unsafe class ImportWrappers
     {
@@ -16,8 +17,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             internal static void ZoomIn(CDrawView* view) { view->FZoomFactor = (view->FZoomFactor <= 0 ? 1f : view->FZoomFactor) * 1.25f; }
             internal static void ZoomOut(CDrawView* view) { view->FZoomFactor = (view->FZoomFactor <= 0 ? 1f : view->FZoomFactor) / 1.25f; }
             internal static void OnZoomIn(CDrawView* view) { ZoomIn(view); }
-            internal static void ZoomToBase(CDrawView* view) { view->FZoomFactor = 1f; }
-            internal static void ZoomToFit(CDrawView* view, int force) { view->FZoomFactor = 1f; }
+            internal static void ZoomToBase(CDrawView* view) { view->FZoomFactor = 1f; view->ScrollX = view->ScrollY = 0; }
+            internal static void ZoomToFit(CDrawView* view, int force) { NativeHeap.Get<DiagramViewWrapper>(view).FitToControl(); }
             internal static void OnZoomToBox(CDrawView* view) { }
             internal static void SetDisplayUserDscMode(CDrawView* view, ViewUserDscMode mode) { view->NDisplayUserDscMode = (int)mode; }
             internal static void SetDisplayRamValues(CDrawView* view, int value) { view->BDisplayedInitValues = value; }
@@ -29,6 +30,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 view->PageWidth = width;
                 view->PageHeight = height;
+                CFCAdminDoc* doc = NativeHeap.Get<DiagramViewWrapper>(view).WrappedDocument;
+                doc->fPageWidth = width;
+                doc->fPageHeight = height;
             }
             internal static void AlignGridObjects(CDrawView* view) { }
             internal static void AlignObjectsToGrid(CDrawView* view) { }
@@ -36,10 +40,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             internal static void CompactRam(CFCAdminDoc* doc) { }
             internal static void EndPrinting(CDrawView* view) { }
             internal static void ExportMetafile(CDrawView* view) { }
-            internal static void* GenerateMetaFile(CDrawView* view) { return null; }
-            internal static void PanToBlock(CDrawView* view, string blockName) { }
-            internal static void PanToBlock(CDrawView* view, CProgramBlock* block) { }
-            internal static void ShowBlock(CDrawView* view, CProgramBlock* block) { }
+            internal static void PanToBlock(CDrawView* view, string blockName) { NativeHeap.Get<DiagramViewWrapper>(view).CenterOnBlock(blockName, false); }
+            internal static void PanToBlock(CDrawView* view, CProgramBlock* block) { PanToBlock(view, NativeHeap.Get<NativeBlock>(block).Name); }
+            internal static void ShowBlock(CDrawView* view, CProgramBlock* block) { NativeHeap.Get<DiagramViewWrapper>(view).CenterOnBlock(NativeHeap.Get<NativeBlock>(block).Name, true); }
             internal static CUserAreaCommentInfo* ConvertCommentIndexToPointer(CUserAreaCommentInfoTable* table, int index)
             {
                 return index >= 0 && index < table->nAreaCommentCountFull ? &table->pComments[index] : null;
