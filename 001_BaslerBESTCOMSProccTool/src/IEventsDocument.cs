@@ -16,6 +16,9 @@ namespace Basler.BESTCOMSPro.ccTool
         SSEBlockEvent       = 0x5345,   //'SE'
         EventRecorder       = 0x4552,   //'ER'
         SSE                 = SSEBlockEvent,
+        // DECS-2100 (016): graph (data logger) and monitor event files.
+        GPH                 = DataLogger,
+        MTP                 = MonitorData,
     }
 }
 

@@ -35,6 +35,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         FixedValue = Constant,
         Relay = Constant,
         Character = Constant,
-        XML = 3
+        XML = 3,
+        // ECM2 (011) and DECS-2100 (016): an input assigned from another block's port.
+        IO = Port,
+        ExternalLogic = Port,
+        Blk_i = Port
     };
 }

@@ -14,6 +14,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         CnfgEthernet,
         // ScreenLibrary (014): COM port and Modbus unit (address) settings.
         ComPort = CnfgComm,
-        UnitInformation = CnfgAddress
+        UnitInformation = CnfgAddress,
+        // ECM2 (011): the connection setup (Ethernet) entries its Ethernet screen lists.
+        ConnectionSetup = CnfgEthernet
     };
 }
