@@ -22,6 +22,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _nativeConfig = (ConfigurationTypeLegacy)_config;
             _drawView = Engine.NativeHeap.New<CDrawView>(this);
             _drawView->FZoomFactor = 1f;
+            // The drawing area starts at the Device model's default size (DEFAULT_DRAWVIEW_WIDTH/HEIGHT).
+            _drawView->CanvasWidth = _drawView->CanvasHeight = 1000;
             _paperSize = new System.Drawing.Printing.PaperSize("Letter", 850, 1100);
             _paperOrientation = PageOrientation.Landscape;
             _drawViewEvents = new DrawViewEvents();
