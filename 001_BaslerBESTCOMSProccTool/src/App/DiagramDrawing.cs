@@ -23,6 +23,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private static readonly Font NameFont = new Font(FontFamily.GenericSansSerif, 8f, FontStyle.Bold);
 
         private Control _control;
+        private DiagramViewWrapper _navigation;   // the navigation view last opened on this view
         private NativeBlock _selectedBlock;
         private NativePort _selectedPort;
         private Point _mouse, _dragFrom;
@@ -54,10 +55,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         /// <summary>Draws into the control the view handed in, and takes its mouse.</summary>
-        private void AttachControl()
+        private unsafe void AttachControl()
         {
             _control = Control.FromHandle(_hwnd);
             if (_control == null) return;
+            DiagramViewWrapper main = NativeHeap.Get<DiagramViewWrapper>(_parentDrawView);
+            if (main != null) main._navigation = this;
             _control.Paint += OnControlPaint;
             _control.MouseDown += OnControlMouseDown;
             _control.MouseMove += OnControlMouseMove;
@@ -77,6 +80,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private void OnControlPaint(object sender, PaintEventArgs e)
         {
             Draw(e.Graphics);
+            if (_navigation != null) Invalidate(_navigation._control);
         }
 
         private unsafe void OnControlMouseDown(object sender, MouseEventArgs e)
@@ -123,12 +127,17 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get { return new Point(_mouse.X + _drawView->ScrollX, _mouse.Y + _drawView->ScrollY); }
         }
 
-        /// <summary>Repaints this view and the views drawn with it (its navigation view, or the diagram view of this navigation view).</summary>
+        /// <summary>Repaints this view, and the diagram view of a navigation view (which repaints its navigation view).</summary>
         internal unsafe void Repaint()
         {
-            if (_control != null) _control.Invalidate();
-            DiagramViewWrapper other = _navigationView as DiagramViewWrapper ?? NativeHeap.Get<DiagramViewWrapper>(_parentDrawView);
-            if (other != null && other._control != null) other._control.Invalidate();
+            Invalidate(_control);
+            DiagramViewWrapper main = NativeHeap.Get<DiagramViewWrapper>(_parentDrawView);
+            if (main != null) Invalidate(main._control);
+        }
+
+        private static void Invalidate(Control control)
+        {
+            if (control != null && !control.IsDisposed) control.Invalidate();
         }
 
         /// <summary>The blocks shown in this view's configuration, each in its box.</summary>
