@@ -135,5 +135,19 @@ namespace ccTool.Tests
             Assert.Equal(new[] { "VAB", "IFD" }, reopened.DataChannels.Select(c => c.AssignedOutputName));
             Assert.Equal(new[] { 1.5f, 3f, 4.75f }, reopened.GetChannelData(0).Data);
         }
+
+        [Fact]
+        public void ImportsAFrequencyResponsePlot()
+        {
+            string text = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".txt");
+            File.WriteAllLines(text, new[] {
+                "[SSE Plot]", "Block: SSE1\tStart Time: 12/01/2026 10:20:30.500  \tEnd Time: 12/01/2026 10:21:00.000  ", "ControllerID=1A2B", "",
+                "[Data]", "FREQUENCY\tAMPLITUDE1\t\tPHASE1\t\t", "1.0e+000\t2.5e+000\t-1.0e+001\t", "1.0e+001\t1.5e+000\t-4.5e+001\t" });
+
+            BodeEventsDocument plot = NewDomain().ImportSSEPlotFile(text);
+
+            Assert.Equal(new[] { "FREQUENCY", "AMPLITUDE1", "PHASE1" }, plot.DataChannels.Select(c => c.Name));
+            Assert.Equal(new[] { -10f, -45f }, plot.GetChannelData(2).Data);
+        }
     }
 }

@@ -26,7 +26,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         /// <summary>The record file's document (DataLoggers) this document was read from.</summary>
-        private Basler.BESTCOMSPro.DataLoggers.IEventDocument _source;
+        private protected Basler.BESTCOMSPro.DataLoggers.IEventDocument _source;
 
         /// <summary>Reads a record file; false when it holds no channels.</summary>
         public virtual unsafe bool OpenDocument(string filename)

@@ -48,9 +48,17 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
     }
 
-    /// <summary>More of BodeEventsDocument: releasing it and passing on read progress.</summary>
+    /// <summary>More of BodeEventsDocument: reading a plot, releasing it and passing on read progress.</summary>
     public unsafe partial class BodeEventsDocument
     {
+        /// <summary>Reads an SSE plot file into the Bode document; false when it holds no channels.</summary>
+        public override bool OpenDocument(string filename)
+        {
+            if (!base.OpenDocument(filename)) return false;
+            Engine.EventDocuments.Fill(GetDocument(), _source);
+            return true;
+        }
+
         private void ReleaseManagedResources()
         {
             Close();

@@ -13,22 +13,22 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
     /// </summary>
     internal static unsafe class EventDocuments
     {
-        internal static LoggerType LoggerTypeOf(EventType type)
-        {
-            switch (type)
-            {
-                case EventType.DataLogger: return LoggerType.DataLogger;
-                case EventType.EventRecorder: return LoggerType.EventRecorder;
-                case EventType.SSEBlockEvent: return LoggerType.SSE;
-                default: return LoggerType.NA;
-            }
-        }
-
-        /// <summary>Reads a record file; null when it holds no channels.</summary>
+        /// <summary>
+        /// Reads a record file as the program opens one (DocumentFactory picks the document class
+        /// by kind); null when it can't be read or holds no channels.
+        /// </summary>
         internal static DL.IEventDocument Open(string fileName, EventType type)
         {
-            DL.EventDocument source = new DL.EventDocument();
-            source.OpenDocument(fileName, LoggerTypeOf(type));
+            DL.IEventDocument source;
+            try
+            {
+                source = DL.DocumentFactory.OpenDocument(fileName, (DL.IEventDocument.EventDataType)(int)type);
+            }
+            catch (Exception e)
+            {
+                Utils.AddExceptionToEventsLog(e, false);
+                return null;
+            }
             if (source.Channels == null || !source.Channels.Any())
             {
                 source.Dispose();
@@ -48,23 +48,45 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             CChannelData* data = (CChannelData*)Module1.@new((uint)(Math.Max(1, channels.Count) * sizeof(CChannelData)));
             for (int i = 0; i < channels.Count; i++)
             {
-                CChannelData* channel = &data[i];
-                Copy(channels[i].ChannelName, channel->m_name);
-                Copy(channels[i].AssignedBlockName, channel->m_blockName);
-                Copy(channels[i].AssignedOutputName, channel->m_outputName);
-                *(float*)((byte*)channel + 0x2c) = channels[i].MinValue;
-                *(float*)((byte*)channel + 0x30) = channels[i].MaxValue;
-                float[] samples = channels[i].ChannelData.ToArray();
-                channel->m_fData = (float*)Module1.@new((uint)(Math.Max(1, samples.Length) * sizeof(float)));
-                for (int s = 0; s < samples.Length; s++) channel->m_fData[s] = samples[s];
-                channel->m_iNumberOfSamples = samples.Length;
+                FillChannel(&data[i], channels[i]);
             }
             doc->m_pChannels = data;
             doc->m_iNumberOfChannels = channels.Count;
             doc->m_iNumberOfSamples = source.SampleCount;
             doc->m_iPreTriggerPoints = source.PreTriggerSamples;
             doc->m_eventTime.m_dt = source.StartTime.ToOADate();
-            doc->m_iActiveScale = (int)(type == EventType.DataLogger ? source.SampleRate.TotalSeconds : source.SampleRate.TotalMilliseconds);
+            // A frequency response (SSE) has no sample rate.
+            if (type != EventType.SSEBlockEvent)
+                doc->m_iActiveScale = (int)(type == EventType.DataLogger ? source.SampleRate.TotalSeconds : source.SampleRate.TotalMilliseconds);
+        }
+
+        /// <summary>The same for an SSE (Bode) document: its channels, sample counts and start time.</summary>
+        internal static void Fill(CBodeEventDoc* doc, DL.IEventDocument source)
+        {
+            List<DL.IEventChannel> channels = source.Channels.ToList();
+            CBodeChannelData* data = (CBodeChannelData*)Module1.@new((uint)(Math.Max(1, channels.Count) * sizeof(CBodeChannelData)));
+            for (int i = 0; i < channels.Count; i++)
+            {
+                FillChannel(&data[i].channel, channels[i]);
+            }
+            doc->m_pChannels = data;
+            doc->m_iNumberOfChannels = channels.Count;
+            doc->m_iNumberOfSamples = source.SampleCount;
+            doc->m_iPreSamples = source.PreTriggerSamples;
+            doc->m_eventTime.m_dt = source.StartTime.ToOADate();
+        }
+
+        private static void FillChannel(CChannelData* channel, DL.IEventChannel source)
+        {
+            Copy(source.ChannelName, channel->m_name);
+            Copy(source.AssignedBlockName, channel->m_blockName);
+            Copy(source.AssignedOutputName, channel->m_outputName);
+            *(float*)((byte*)channel + 0x2c) = source.MinValue;
+            *(float*)((byte*)channel + 0x30) = source.MaxValue;
+            float[] samples = source.ChannelData.ToArray();
+            channel->m_fData = (float*)Module1.@new((uint)(Math.Max(1, samples.Length) * sizeof(float)));
+            for (int s = 0; s < samples.Length; s++) channel->m_fData[s] = samples[s];
+            channel->m_iNumberOfSamples = samples.Length;
         }
 
         private static void Copy(string text, char* target)
