@@ -24,6 +24,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _drawView->FZoomFactor = 1f;
             // The drawing area starts at the Device model's default size (DEFAULT_DRAWVIEW_WIDTH/HEIGHT).
             _drawView->CanvasWidth = _drawView->CanvasHeight = 1000;
+            _drawView->BPanMode = 1;   // the screen starts with its pan tool checked
             _paperSize = new System.Drawing.Printing.PaperSize("Letter", 850, 1100);
             _paperOrientation = PageOrientation.Landscape;
             _drawViewEvents = new DrawViewEvents();
