@@ -90,6 +90,11 @@ internal partial class Module1
     }
 
     internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
+
+    // The native engine's device state machine, controller-state upload, RAM user-area
+    // compaction, legacy firmware upload and the export and import of user definitions,
+    // descriptions and input assignments to files are not in the repo, and the managed model
+    // has nothing to do them with: these calls change nothing.
     internal static unsafe void dte(CFCAdminDoc* doc) { }
     internal static unsafe void dtg(CFCAdminDoc* doc) { }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
@@ -166,6 +171,7 @@ internal partial class Module1
 
     #region Security and locale
 
+    /// <summary>The level is set on the application (AppSecurity); each document takes it when made.</summary>
     internal static unsafe void heg(ccToolApp* app) { }
 
     internal static unsafe void hfe(ccToolApp* app, uint lcid)
