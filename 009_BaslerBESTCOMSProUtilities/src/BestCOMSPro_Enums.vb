@@ -47,6 +47,9 @@ Public Enum DeviceTypes
     MxD = 7
     ' The function generator of ccTool's alarm log (001).
     PF_FGEN = 8
+    ' MainLibrary (002).
+    DECS = DECS2100
+    BE1 = 9
 End Enum
 
 Public Enum ConfigType
@@ -144,6 +147,20 @@ Public Enum ConfigType
     Metering = 15
     ' ECS-2100 (017): the configuration blocks are added to, configured in and removed from.
     Setpoint = FileConfiguration
+    ' MainLibrary (002): the live values of a connected device (Runtime, OnlineMode, Working, A,
+    ' ActiveConfiguration), the settings file (OfflineMode, STANDARD, StandardConfiguration), the
+    ' Flash configuration (B, NewConfiguration) and no configuration (Undefined).
+    Runtime = RAMConfiguration
+    OnlineMode = RAMConfiguration
+    Working = RAMConfiguration
+    OfflineMode = FileConfiguration
+    Undefined = NA
+    STANDARD = FileConfiguration
+    A = RAMConfiguration
+    B = FlashConfiguration
+    StandardConfiguration = FileConfiguration
+    ActiveConfiguration = RAMConfiguration
+    NewConfiguration = FlashConfiguration
 End Enum
 
 Public Enum LoggerType
@@ -217,6 +234,12 @@ Public Enum PortType As Short
     None = UNDEFINED
     Command = 9
     Status = 10
+    ' MainLibrary (002): an input that carries an assignment (Slave); special, switch and
+    ' user-defined ports are kinds of their own.
+    Slave = Input
+    Special = 11
+    Switch = 12
+    USER_DEFINED = 13
 End Enum
 
 Public Enum NumberBaseType As Short
@@ -248,6 +271,8 @@ Public Enum NumberBaseType As Short
     [Integer] = 8
     ScientificNotation = 9
     Fractional = 10
+    ' MainLibrary (002).
+    Unknown = UndefinedBase
 End Enum
 
 ''' <summary>
@@ -321,6 +346,23 @@ Public Enum IODataType As Short
     DIS = Discrete
     IODigital = Discrete
     IOBool = [Boolean]
+    ' MainLibrary (002): 32-bit float and unsigned values, 16-bit logic, analog and binary ports;
+    ' digital ports (read as booleans), ASCII characters, DNP range scaling factors and the small
+    ' integer kinds of the hex value control are kinds of their own.
+    f32bit = [Float]
+    ui32bit = [Dword]
+    LOGIC = Logic_16
+    AnalogInput = [Float]
+    BinaryInput = [Word]
+    BinaryOutput = [Word]
+    DigitalInput = 16
+    DigitalOutput = 17
+    AsciiCharacter = 18
+    DNPRangeScalingFactor = 19
+    [SByte] = 20
+    [Byte] = 21
+    [Integer] = 22
+    Ascii = 23
 End Enum
 
 Public Enum ScalingOption

@@ -32,6 +32,9 @@ Public Class PageSetupDialog
         ' ScreenLibrary (014) diagram printing.
         Custom = AdjustToPercentage
         FitToSelection = FitToPage
+        ' MainLibrary (002) report printing.
+        Percent = AdjustToPercentage
+        Fit = FitToPage
     End Enum
 
     ' Indicate parent form for page setup dialog to be modal to.

@@ -267,6 +267,13 @@ Partial Public Class WaitView
     End Property
 
     ''' <summary>
+    ''' InitializeStatus under the name MainLibrary (002) and the shell call it by.
+    ''' </summary>
+    Public Sub Initialize(Optional ByVal title As String = EMPTY, Optional ByVal messageLine1 As String = EMPTY, Optional ByVal messageLine2 As String = EMPTY, Optional ByVal showProgressBar As Boolean = False, Optional ByVal progressBarMax As Integer = 100, Optional ByVal progressBarStep As Integer = 1, Optional ByVal isTopMost As Boolean = True, Optional ByVal theDelegate As WaitViewDelegate = Nothing, Optional ByVal delegateState As Object = Nothing)
+        InitializeStatus(title, messageLine1, messageLine2, showProgressBar, progressBarMax, progressBarStep, isTopMost, theDelegate, delegateState)
+    End Sub
+
+    ''' <summary>
     ''' Initializes the view with a given title and progress bar setup.
     ''' </summary>
     ''' <param name="title">The title of this form, with a default value of *EMPTY*.</param>

@@ -61,6 +61,11 @@ Namespace Worker
             _thread.Start()
         End Sub
 
+        ''' <summary>Clears a stop request, so the work can be run again (a retry).</summary>
+        Protected Sub ClearInterruptRequest()
+            Volatile.Write(_interruptionRequested, False)
+        End Sub
+
         Public Sub StopWorker() Implements IWorker.StopWorker
             Volatile.Write(_interruptionRequested, True)
         End Sub
