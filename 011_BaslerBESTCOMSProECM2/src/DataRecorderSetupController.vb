@@ -23,7 +23,7 @@ Public Class DataRecorderSetupController
     Public Overrides ReadOnly Property DataRecorders() As Basler.BESTCOMSPro.ccTool.App.DataLoggers
         Get
             ' Recorders follow the configuration currently shown on the screen.
-            Return _plugin(Me.ConfigurationType)
+            Return _plugin.DataRecorders(Me.ConfigurationType)
         End Get
     End Property
 

@@ -60,7 +60,7 @@ Public Class PhaseCompensationApp
     ' A block missing from the block list counts as unassigned rather than raising an error.
     Dim block As IBlock = App.BlockList.GetBlock(BLOCK_NAME)
     If Not block Is Nothing Then
-      assigned = block.IsAssigned(config)
+      assigned = block.get_IsAssigned(config)
     End If
     Return assigned
   End Function
