@@ -271,7 +271,7 @@ Public Class ModbusMapController
 		Dim block As IBlock = Nothing
 
 		If port IsNot Nothing Then
-			strDescription = port.UserDescription(_config)
+			strDescription = port.get_UserDescription(_config)
 			' if spare input is assigned to an output, then output description
 			If port.Type = PortType.ip AndAlso port.IsAssigned(_config) Then
 				' The assignment object is disposed once the description has been read.
@@ -286,7 +286,7 @@ Public Class ModbusMapController
 								' Otherwise the input keeps its own description.
 								If (block IsNot Nothing) AndAlso (_assignment.PortType = PortType.op) AndAlso block.get_IsAssigned(_config) Then
 									input = block.GetOutput(_assignment.PortNumber)
-									strDescription = input.UserDescription(_config)
+									strDescription = input.get_UserDescription(_config)
 								End If
 
 

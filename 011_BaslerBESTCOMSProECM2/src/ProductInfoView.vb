@@ -27,9 +27,9 @@ Public Class ProductInfoView
             uiControllerName.Text = .ControllerType
             ' Hex ID padded to eight digits, e.g. 419 becomes "000001A3".
             uiControllerID.Text = .ControllerID.ToString("X").PadLeft(8, "0"c)
-            uiCommVersion.Text = .FormattedComVersion(_showFullVersion)
+            uiCommVersion.Text = .get_FormattedComVersion(_showFullVersion)
             uiCommVersionDate.Text = .CommVersionDate
-            uiSoftwareVersion.Text = .FormattedSwVersion(_showFullVersion)
+            uiSoftwareVersion.Text = .get_FormattedSwVersion(_showFullVersion)
             uiSoftwareVersionDate.Text = .SoftwareVersionDate
             uiExciterName.Text = .ExciterName
             uiSerialNumber.Text = .SerialNumber
