@@ -209,7 +209,7 @@ Public Class AssignmentControl
 
     Private Sub LoadBlocks(ByVal config As ConfigType)
         uiBlockList.DataSource = (From blk In _app.BlockList
-                                    Where blk.IsAssigned(config)
+                                    Where blk.get_IsAssigned(config)
                                     Order By blk.BlockName
                                     Select blk).ToList()
         uiBlockList.DisplayMember = "BlockName"
@@ -230,7 +230,7 @@ Public Class AssignmentControl
                 If p IsNot Nothing Then
                     Dim newPort As New ListViewItem() With {.Text = p.ShortName}
                     newPort.Tag = p
-                    Dim description As String = p.UserDescription(_config)
+                    Dim description As String = p.get_UserDescription(_config)
                     ' A user-defined description is preferred over the EZName.
                     If String.IsNullOrEmpty(description) Then
                         'No user-defined description exists. Use the EZName

@@ -109,7 +109,7 @@ Public MustInherit Class BaseBaslerDevice
 #End Region
 
 #Region "IDevice Properties"
-    ReadOnly Property Alarms As Alarms Implements IDevice.Alarms
+    ReadOnly Property Alarms As Basler.BESTCOMSPro.ccTool.App.Alarms Implements IDevice.Alarms
         Get
             Return ccToolDomain.Alarms
         End Get
@@ -133,15 +133,15 @@ Public MustInherit Class BaseBaslerDevice
         End Get
     End Property
 
-    ReadOnly Property BlockList() As BlockList
+    ReadOnly Property BlockList() As BlockList Implements IDevice.BlockList
         Get
             Return ccToolDomain.BlockList
         End Get
     End Property
 
-    ReadOnly Property BlockList(ByVal configuration As ConfigType) As BlockList
+    ReadOnly Property BlockList(ByVal configuration As ConfigType) As BlockList Implements IDevice.BlockList
         Get
-            Return ccToolDomain.BlockList(configuration)
+            Return ccToolDomain.get_BlockList(configuration)
         End Get
     End Property
 
@@ -205,7 +205,7 @@ Public MustInherit Class BaseBaslerDevice
         End Get
     End Property
 
-    ReadOnly Property DataLoggerBlocks() As DataLoggers
+    ReadOnly Property DataLoggerBlocks() As DataLoggers Implements IDevice.DataLoggerBlocks
         Get
             Return ccToolDomain.DataLoggerBlocks
         End Get
@@ -213,7 +213,7 @@ Public MustInherit Class BaseBaslerDevice
 
     ReadOnly Property DataLoggerBlocks(ByVal config As ConfigType) As DataLoggers Implements IDevice.DataLoggerBlocks
         Get
-            Return ccToolDomain.DataLoggerBlocks(config)
+            Return ccToolDomain.get_DataLoggerBlocks(config)
         End Get
     End Property
 

@@ -30,7 +30,7 @@ Public Class BaseEZSettingsController
     ''' <param name="viewType">The type of view to create.</param>
     ''' <param name="controllerName">The name of this controller.</param>
     ''' <remarks>controllerName, commController, commBlock and genericComm Block are defaulted if not specified</remarks>
-    Protected Overrides Sub Initialize(ByVal app As ccTool.App.IApplication,
+    Protected Overrides Sub Initialize(ByVal app As IApplication,
                                        ByVal viewNameSuffix As String,
                                        ByVal viewText As String,
                                        ByVal viewName As String,
@@ -50,7 +50,7 @@ Public Class BaseEZSettingsController
     End Sub
 
     ' Modified for ViewName property
-    Protected Overrides Sub InitializeController(ByVal app As ccTool.App.IApplication, ByVal viewName As String, ByVal viewNameSuffix As String, ByVal viewText As String)
+    Protected Overrides Sub InitializeController(ByVal app As IApplication, ByVal viewName As String, ByVal viewNameSuffix As String, ByVal viewText As String)
         MyBase.InitializeController(app, viewName, viewNameSuffix, viewText)
         'set auto refresh faster if needed
         AutoRefreshTimeIntervalMS = 3000

@@ -9,7 +9,7 @@ Public Class BaseLogicBlock
     ''' <summary>
     ''' An empty or whitespace dbKey falls back to blockName.
     ''' </summary>
-    Public Sub New(app As ccTool.App.IApplication, configuration As ConfigType, blockName As String, Optional dbKey As String = "")
+    Public Sub New(app As IApplication, configuration As ConfigType, blockName As String, Optional dbKey As String = "")
         MyBase.New(app, configuration)
 
         _blockName = blockName
@@ -37,7 +37,7 @@ Public Class BaseLogicBlock
         Return DoesBlockExistInCurrentConfiguration() AndAlso IsBlockVersionValid()
     End Function
 
-    Public Function IsBlockVersionValid() As Boolean
+    Public Overloads Function IsBlockVersionValid() As Boolean
         ' Validity and existence are both checked by DbKey, not BlockName.
         Return IsBlockVersionValid(DbKey)
     End Function

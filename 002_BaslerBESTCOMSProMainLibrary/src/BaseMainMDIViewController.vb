@@ -164,19 +164,19 @@ Public MustInherit Class BaseMainMDIViewController
         End Get
     End Property
 
-    Protected ReadOnly Property MeteringControllers() As BaseControllerCollection
+    Protected Friend ReadOnly Property MeteringControllers() As BaseControllerCollection
         Get
             Return _meteringControllers
         End Get
     End Property
 
-    Protected ReadOnly Property SettingControllers() As BaseControllerCollection
+    Protected Friend ReadOnly Property SettingControllers() As BaseControllerCollection
         Get
             Return _settingControllers
         End Get
     End Property
 
-    Protected ReadOnly Property View() As MainMDIView
+    Protected Friend ReadOnly Property View() As MainMDIView
         Get
             Return _mainMDIView
         End Get
@@ -908,7 +908,7 @@ Public MustInherit Class BaseMainMDIViewController
                 _mainMDIView.uiDebugMenu.AddItem(item)
                 menuItem.Id = item.Id
 
-                AddHandler item.ItemClick, AddressOf menuItem.Test
+                AddHandler item.ItemClick, menuItem.Test
             Next
         End Using
     End Sub
@@ -1390,8 +1390,8 @@ Public MustInherit Class BaseMainMDIViewController
     End Sub
 
     Private Sub _mainMDIView_ViewActivated(ByVal content As WeifenLuo.WinFormsUI.Docking.IDockContent, ByVal viewType As TreeViewCollection.TreeViewLoadType) Handles _mainMDIView.ViewActivated
-        If Not content Is Nothing AndAlso Not content.DockHandler.Tag Is Nothing Then
-            Dim address As String = content.DockHandler.Tag.ToString()
+        If Not content Is Nothing AndAlso Not content.DockHandler.Form.Tag Is Nothing Then
+            Dim address As String = content.DockHandler.Form.Tag.ToString()
             Dim panelControllers As BaseControllerCollection = Nothing
 
             Select Case viewType
@@ -1432,9 +1432,9 @@ Public MustInherit Class BaseMainMDIViewController
     End Sub
 
     Private Sub _mainMDIView_ViewDeActivated(ByVal content As WeifenLuo.WinFormsUI.Docking.IDockContent, ByVal viewType As TreeViewCollection.TreeViewLoadType) Handles _mainMDIView.ViewDeActivated
-        If Not content Is Nothing AndAlso Not content.DockHandler.Tag Is Nothing Then
+        If Not content Is Nothing AndAlso Not content.DockHandler.Form.Tag Is Nothing Then
             Dim panelControllers As BaseControllerCollection = Nothing
-            Dim address As String = content.DockHandler.Tag.ToString()
+            Dim address As String = content.DockHandler.Form.Tag.ToString()
 
             Select Case viewType
                 Case TreeViewCollection.TreeViewLoadType.Settings
@@ -1453,8 +1453,8 @@ Public MustInherit Class BaseMainMDIViewController
     End Sub
 
     Private Sub _mainMDIView_ViewClosed(ByVal content As WeifenLuo.WinFormsUI.Docking.IDockContent, ByVal viewType As TreeViewCollection.TreeViewLoadType) Handles _mainMDIView.ViewClosed
-        If Not content.DockHandler.Tag Is Nothing Then
-            Dim address As String = content.DockHandler.Tag.ToString()
+        If Not content.DockHandler.Form.Tag Is Nothing Then
+            Dim address As String = content.DockHandler.Form.Tag.ToString()
 
             If viewType = TreeViewCollection.TreeViewLoadType.Metering Then
                 If Not _meteringControllers Is Nothing AndAlso _meteringControllers.ControllerExists(address) Then

@@ -581,6 +581,21 @@ Public Class BaseView
         End If
     End Sub
 
+    ''' <summary>
+    ''' Every panel of the dock manager reports its visibility changes to DockPanel_VisibilityChanged.
+    ''' </summary>
+    Private Sub AddDockPanelHandlers()
+        For Each panel As DevExpress.XtraBars.Docking.DockPanel In _dockManager.Panels
+            AddHandler panel.VisibilityChanged, AddressOf DockPanel_VisibilityChanged
+        Next
+    End Sub
+
+    Private Sub RemoveDockpanelHandlers()
+        For Each panel As DevExpress.XtraBars.Docking.DockPanel In _dockManager.Panels
+            RemoveHandler panel.VisibilityChanged, AddressOf DockPanel_VisibilityChanged
+        Next
+    End Sub
+
 #End Region
 
     Private Sub BaseView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown

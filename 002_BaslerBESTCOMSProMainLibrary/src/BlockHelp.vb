@@ -20,7 +20,7 @@ Public Class BlockHelp
             _isPdfInitialized = False
 
             Dim Block As IBlock = app.BlockList.GetBlock(blockName)
-            Dim controllerType As Utilities.ControllerType = app.ProductInfo.ControllerType
+            Dim controllerType As String = app.ProductInfo.ControllerType
 
             Dim helpFiles As BlockHelpCollection = app.Dac.BlockHelpFiles
             Dim htmlFile As String = helpFiles.FindHTML(Block)

@@ -331,13 +331,13 @@ Public Class ConfigureInputControl
                             uiAssignmentValue.Text = String.Format(MLString.ml_string(334, "Constant: {0}"), newAssignment.StringValue)
                         End If
                     Else
-                        If (port.Assignment(config).Type = AssignmentType.BlockOutput) Then
+                        If (port.get_Assignment(config).Type = AssignmentType.BlockOutput) Then
                             'Assignment is a block - show the block tab page
                             uiTabPages.SelectedIndex = 0
                             HighlightAssignment(port.Assignment.BlockName, port.Assignment.PortNumber)
                             'Warning state
                             uiTabPages.TabPages(1).Enabled = IsBlock_ListEnabled 'OTT-853
-                        ElseIf (port.Assignment(config).Type = AssignmentType.Value) Then
+                        ElseIf (port.get_Assignment(config).Type = AssignmentType.Value) Then
                             'Assignment is a constant - show the constants tab page
                             uiTabPages.SelectedIndex = 1
                             uiHexValueControl.Initialize(port, config)
@@ -370,7 +370,7 @@ Public Class ConfigureInputControl
                     Else
                         ' Both branches make the same call; the hex control chooses the default
                         ' when there is no constant.
-                        If (port.Assignment(Me._config).Type = AssignmentType.Value) Then
+                        If (port.get_Assignment(Me._config).Type = AssignmentType.Value) Then
                             'Assignment is a constant - show the constants tab page
                             'Highlight the assigned value. If there was no assignment, it the 
                             'HexValueControl will choose a reasonable default.
@@ -517,8 +517,8 @@ Public Class ConfigureInputControl
                     uiAssignmentValue.Text = String.Format(MLString.ml_string(335, "Output: {0}"), selectedPortObj.Name)
                     ' The description is appended in single quotes. For example, name OUT1 with
                     ' description Trip gives "Output: OUT1 'Trip'" with the fallback format.
-                    If Not String.IsNullOrEmpty(selectedPortObj.UserDescription(Me._config)) Then
-                        uiAssignmentValue.Text &= $" '{selectedPortObj.UserDescription(Me._config)}'"
+                    If Not String.IsNullOrEmpty(selectedPortObj.get_UserDescription(Me._config)) Then
+                        uiAssignmentValue.Text &= $" '{selectedPortObj.get_UserDescription(Me._config)}'"
                     End If
 
 
@@ -583,7 +583,7 @@ Public Class ConfigureInputControl
                                                                 .Tag = output}
                     'Adding the description
                     'To-Do 451 [OTT-481] Client Side: Networking Tab--Ethernet Fiber Port 2--The option type value is displayed instead of description
-                    Dim newPortDescription As New ListViewItem.ListViewSubItem() With {.Text = output.UserDescription(_config)}
+                    Dim newPortDescription As New ListViewItem.ListViewSubItem() With {.Text = output.get_UserDescription(_config)}
                     newPortItem.SubItems.Add(newPortDescription)
 
                     'Setting the text from the object

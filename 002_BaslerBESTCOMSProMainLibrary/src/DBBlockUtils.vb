@@ -150,7 +150,7 @@ Public Class DBBlockUtils
             ' Version must equal blockVersion exactly. The assigned check is made against the
             ' given configuration.
             If blk.Version = blockVersion Then
-                If blk.IsAssigned(configType) Then
+                If blk.get_IsAssigned(configType) Then
                     retval = True
                 End If
             End If

@@ -437,19 +437,19 @@ Public NotInheritable Class DB_Data
                                    .PortType = def.Field(Of Integer)("IOType")
                                })
 
-            For Each io In ObjDefList
+            For Each objDefRow In ObjDefList
                 Dim tempObjDef As New DB_ObjDef(_app)
-                tempObjDef.Key = io.Key
-                tempObjDef.SubKey = io.SubKey
+                tempObjDef.Key = objDefRow.Key
+                tempObjDef.SubKey = objDefRow.SubKey
 
                 Dim tempDef As DB_BlockIO = tempObjDef.BlockIO
 
-                tempDef.BlockName = io.BlockName
-                tempDef.BlockNumber = io.BlockNumber
-                tempDef.Version = io.BlockVersion
-                tempDef.PortName = io.PortName
-                tempDef.PortNumber = io.PortNumber
-                tempDef.PortType = CType(io.PortType, PortType)
+                tempDef.BlockName = objDefRow.BlockName
+                tempDef.BlockNumber = objDefRow.BlockNumber
+                tempDef.Version = objDefRow.BlockVersion
+                tempDef.PortName = objDefRow.PortName
+                tempDef.PortNumber = objDefRow.PortNumber
+                tempDef.PortType = CType(objDefRow.PortType, PortType)
 
                 DB.ObjDefs.Add(tempObjDef)
             Next

@@ -9,6 +9,7 @@ Module DB_TablesExtensions
     ''' This returns a list of the properties associated with a MeterBinding in the UIBindings
     ''' </summary>
     ''' <returns>A list of DXMeterProperty objects that contains the information of the MeterBindings and all of their properties</returns>
+    <System.Runtime.CompilerServices.Extension()>
     Function GetControlPropertyDictionary(ByVal dbdata As DB_Data, ByVal view As String, ctrlname As String) As List(Of DXMeterProperty)
 
         Dim uibindlist As List(Of DB_UIBinding) = dbdata.DB.GetControlBindings(view, ctrlname)

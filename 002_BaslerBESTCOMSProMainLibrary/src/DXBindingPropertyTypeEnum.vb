@@ -19,4 +19,5 @@ Public Enum DXBindingPropertyTypeEnum
     DataExchangeType = 15
     CustomPropertyString = 16
     Units = 17
+    MeterStypeCaption = Caption
 End Enum

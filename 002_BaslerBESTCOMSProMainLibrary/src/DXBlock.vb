@@ -91,7 +91,7 @@ Public Class DXBlock
         If bnum >= 0 Then
             Dim blk As IBlock = _app.BlockList.GetBlock(bnum)
             If blk IsNot Nothing Then
-                rv = blk.IsAssigned(config)
+                rv = blk.get_IsAssigned(config)
             End If
         End If
         Return rv
@@ -207,11 +207,11 @@ Public Class DXBlock
             Else
                 If blkio IsNot Nothing Then
                     If (blkio.DataType = IODataType.f32bit) Then
-                        val = blkio.Value(CfgType).FloatValue.ToString
+                        val = blkio.get_Value(CfgType).FloatValue.ToString
                     ElseIf blkio.DataType = IODataType.DigitalInput Or blkio.DataType = IODataType.DigitalOutput Then
-                        val = CType(blkio.Value(CfgType).IntegerValue.ToString, Boolean).ToString
+                        val = CType(blkio.get_Value(CfgType).IntegerValue.ToString, Boolean).ToString
                     Else
-                        val = blkio.Value(CfgType).IntegerValue.ToString
+                        val = blkio.get_Value(CfgType).IntegerValue.ToString
                     End If
                 End If
             End If

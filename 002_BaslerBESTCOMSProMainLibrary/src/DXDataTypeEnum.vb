@@ -6,4 +6,5 @@ Public Enum DXDataTypeEnum
     DB_Decimal
     DB_Bool
     DB_String
+    DB_Logic
 End Enum

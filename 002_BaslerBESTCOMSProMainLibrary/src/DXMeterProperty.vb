@@ -11,4 +11,9 @@ Public Class DXMeterProperty
         Me.Context = ctx
     End Sub
 
+    ''' <summary>Meter property types read by name (binding property types).</summary>
+    Public Enum Types
+        Custom = DXBindingPropertyTypeEnum.CustomPropertyString
+    End Enum
+
 End Class

@@ -75,7 +75,7 @@ Public Class EZCheckBox
             End If
             ShowError(uiCheck, String.Empty)
             ' Boolean.ToString, so the stored value is "True" or "False".
-            fnValChanged(uiCheck.Checked.ToString(), Me)
+            fnValChanged.Invoke(uiCheck.Checked.ToString(), Me)
             EvtDataSaved()
         End If
     End Function

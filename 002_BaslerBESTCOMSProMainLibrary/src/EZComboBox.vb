@@ -196,12 +196,12 @@ Public Class EZComboBox
             If ValidateData() = False Then Exit Function
             ClearError(uiList)
             If IsEditable() = True Then
-                fnValChanged(uiList.Text, Me)
+                fnValChanged.Invoke(uiList.Text, Me)
             Else
                 ' Saves the raw Data without Mask, unlike GetSelectedData. If nothing is selected
                 ' the exception is logged.
                 Dim strData As String = CType(uiList.SelectedItem, DB_NameDataPair).Data
-                fnValChanged(strData, Me)
+                fnValChanged.Invoke(strData, Me)
             End If
 
             _Text = uiList.Text

@@ -307,7 +307,7 @@ Public Class EZDataExchangeSettings
                 ' shows the port value.
                 If blkio.Port.PortType = PortType.Slave Or blkio.Port.PortType = PortType.Special Then
                     Dim assigntyp As AssignmentType = AssignmentType.Constant
-                    If blkio.Assignment(ConfigurationType) IsNot Nothing Then assigntyp = blkio.Assignment.Type
+                    If blkio.get_Assignment(ConfigurationType) IsNot Nothing Then assigntyp = blkio.Assignment.Type
                     Dim val As String = String.Empty
                     ' Constant and Assignment are handled alike. The port value is read and
                     ' passed through the block's override before display. NotAssigned shows a
@@ -358,7 +358,7 @@ Public Class EZDataExchangeSettings
 
                 If blkio.Port.PortType = PortType.Slave Or blkio.Port.PortType = PortType.Special Then
                     Dim assigntyp As AssignmentType = AssignmentType.Constant
-                    If blkio.Assignment(Me.ConfigurationType) IsNot Nothing Then assigntyp = blkio.Assignment.Type
+                    If blkio.get_Assignment(Me.ConfigurationType) IsNot Nothing Then assigntyp = blkio.Assignment.Type
                     Dim val As String = String.Empty
                     Select Case assigntyp
                         Case AssignmentType.Constant

@@ -244,6 +244,7 @@ Public MustInherit Class EZMeterBaseLED
     Public Enum EnumControlStyle
         Normal = 0
         BlackBackgoundWhiteText = 1
+        LED = 2
     End Enum
 
     <Description("LED Range (i.e. True,Green;False,Red or upper,lower,color;upper,lower,color)")>

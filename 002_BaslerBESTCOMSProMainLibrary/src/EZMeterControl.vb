@@ -206,7 +206,7 @@ Partial Public Class EZMeterControl
         _readonly = ro
     End Sub
 
-    Property SimulatedData() As Boolean
+    Property SimulatedData() As Boolean Implements IEZMeterControl.SimulatedData
         Get
             Return _simulatedData
         End Get
@@ -215,7 +215,7 @@ Partial Public Class EZMeterControl
         End Set
     End Property
 
-    ReadOnly Property Initialized() As Boolean
+    ReadOnly Property Initialized() As Boolean Implements IEZMeterControl.Initialized
         Get
             Return _initialized
         End Get
@@ -252,7 +252,7 @@ Partial Public Class EZMeterControl
         SetCurrentValue(val, context)
     End Sub
 
-    Public Overridable Function CurrentValue(Optional ByVal context As String = "") As String
+    Public Overridable Function CurrentValue(Optional ByVal context As String = "") As String Implements IEZMeterControl.CurrentValue
         Return GetCurrentValue(context)
     End Function
 

@@ -129,7 +129,7 @@ Public Class EZMeterSyncGraph
                 Dim zpt As New ZGphPoint(frequency, rms)
                 Call Me.AddPoint(zpt)
 
-                Me.CurrentValue.Clear()
+                Me.CurrentValues.Clear()
             End If
         Catch ex As Exception
             EventUtils.AddWarning(String.Format("EZMeterSyncGraph.DXSetValue: {0}", ex.Message))

@@ -7,7 +7,7 @@ Public Class EZMeterTextBase
         InitializeComponent()
     End Sub
 
-    Public Overrides Sub Init(app As Utilities.IApplication, proplst As List(Of Global.Basler.BESTCOMSPro.MainLibrary.DXMeterProperty))
+    Public Overrides Sub Init(app As IApplication, proplst As List(Of Global.Basler.BESTCOMSPro.MainLibrary.DXMeterProperty))
         MyBase.Init(app, proplst)
     End Sub
 

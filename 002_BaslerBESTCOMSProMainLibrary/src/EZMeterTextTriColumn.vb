@@ -141,7 +141,7 @@ Public Class EZMeterTextTriColumn
                 Me.uiCalculated.Text = MyBase.GetCurrentValue(Context_Rated)
                 ' Clearing only happens after both labels are written, so the next pair starts
                 ' from empty.
-                MyBase.CurrentValue.Clear()
+                MyBase.CurrentValues.Clear()
             End If
 
         Catch ex As Exception

@@ -161,7 +161,7 @@ Public Class EZMultiselect
         Dim arvals() = vals.Split("|")
 
         Dim sellist As New List(Of Integer)
-        For Each val In arvals
+        For Each val As String In arvals
             sellist.Add(CInt(val))
         Next
 

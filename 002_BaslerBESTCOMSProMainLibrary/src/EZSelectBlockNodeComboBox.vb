@@ -340,9 +340,9 @@ Partial Public Class EZSelectBlockNodeComboBox
         For Each asi As DB_AssignmentListItem In _asgnlist
             If asi IsNot Nothing Then
                 ' Hidden items are matched as well.
-                If asi.Item(CfgType).BlockNumber = port.ParentBlock.BlockNumber AndAlso
-                   asi.Item(CfgType).PortNumber = port.Port.PortNumber AndAlso
-                   asi.Item(CfgType).PortType = port.Port.PortType Then
+                If asi.CurrentAssignment(CfgType).BlockNumber = port.ParentBlock.BlockNumber AndAlso
+                   asi.CurrentAssignment(CfgType).PortNumber = port.Port.PortNumber AndAlso
+                   asi.CurrentAssignment(CfgType).PortType = port.Port.PortType Then
                     Return asi
                 End If
             End If

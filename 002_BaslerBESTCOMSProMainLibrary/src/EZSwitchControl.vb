@@ -276,7 +276,7 @@ Public Class EZSwitchControl : Inherits EZSettingsControl
             Else
                 rtn = [Boolean].TrueString
             End If
-            Fnvalchanged(rtn, Me)
+            Fnvalchanged.Invoke(rtn, Me)
             EvtDataSaved()
         End If
 

@@ -113,6 +113,23 @@ Public Class EZTextBoxBase
         ''' renumbering changes what is passed to DXPropertyDataTypeFmt.
         ''' </summary>
         TextString = 3
+        ' Names the designers of the device screens use for the same three types.
+        [Integer] = NumberInteger
+        Int = NumberInteger
+        IntegerType = NumberInteger
+        UnsignedNumeric = NumberInteger
+        [Decimal] = NumberDecimal
+        [Double] = NumberDecimal
+        DoubleType = NumberDecimal
+        DoublePrecision = NumberDecimal
+        FloatType = NumberDecimal
+        FltPtSinglePrecision = NumberDecimal
+        FP = NumberDecimal
+        Real = NumberDecimal
+        Numeric_Real = NumberDecimal
+        eNumeric = NumberDecimal
+        USEZEROTHROUGHNINES = NumberDecimal
+        String_1 = TextString
     End Enum
 
 #End Region

@@ -144,7 +144,7 @@ Public Class ExportAlarms
     Private Sub AddReportHeader(ByVal app As IApplication, ByVal writer As StreamWriter)
         writer.WriteLine(String.Format("Export Alarms - {0}", Date.Now))
         writer.WriteLine(String.Format("Controller - {0}", app.ProductInfo.ControllerType))
-        writer.WriteLine(String.Format("Firmware Version - {0}", app.ProductInfo.FormattedComVersion(True)))
+        writer.WriteLine(String.Format("Firmware Version - {0}", app.ProductInfo.get_FormattedComVersion(True)))
         writer.WriteLine(String.Format("Firmware Version Date - {0}", app.ProductInfo.CommVersionDate))
         writer.WriteLine()
     End Sub

@@ -21,9 +21,9 @@ Public NotInheritable Class FileRamFlashStatus
             ' three flags, even if it is in RAM or flash.
             Dim blk As IBlock = app.BlockList(Utilities.ConfigType.File).GetBlock(i)
             If (blk IsNot Nothing) Then
-                status.File = blk.IsAssigned(Utilities.ConfigType.File)
-                status.Ram = blk.IsAssigned(Utilities.ConfigType.Ram)
-                status.Flash = blk.IsAssigned(Utilities.ConfigType.Flash)
+                status.File = blk.get_IsAssigned(Utilities.ConfigType.File)
+                status.Ram = blk.get_IsAssigned(Utilities.ConfigType.Ram)
+                status.Flash = blk.get_IsAssigned(Utilities.ConfigType.Flash)
             End If
 
             results.Add(status)

@@ -12,6 +12,10 @@ Public Class FileRamFlashUC
     Public Enum FileRamFlashLayout
         Column
         Row
+        Horizontal = Row
+        Vertical = Column
+        ButtonsRight = Row
+        ViewLayout = Column
     End Enum
 
 #End Region

@@ -339,7 +339,7 @@ Public Class FindDialog
             For Each theBlock As Block In _app.BlockList
 
                 If theBlock.BlockName = currentNode.GetValue(CInt(TreeColumn.BlockName)).ToString() Then
-                    For Each blockioInput As BlockInput In theBlock.InputList(True)
+                    For Each blockioInput As BlockInput In theBlock.get_InputList(True)
                         If blockioInput IsNot Nothing Then
                             Dim isNodeAssigned As String = String.Empty
 
@@ -422,40 +422,40 @@ Public Class FindDialog
                             ' views need it assigned and visible in their own source. Execution
                             ' views need it assigned in that source and an interrupt block.
                             ' Mainline lists a block only by IsMainline, ignoring assignment.
-                            If theBlock.IsAssigned(ConfigType.File) OrElse _
-                                theBlock.IsAssigned(ConfigType.Flash) OrElse _
-                                theBlock.IsAssigned(ConfigType.RAM) Then
+                            If theBlock.get_IsAssigned(ConfigType.File) OrElse _
+                                theBlock.get_IsAssigned(ConfigType.Flash) OrElse _
+                                theBlock.get_IsAssigned(ConfigType.RAM) Then
                                 _isSelectionAvailable = True
                             End If
 
                         Case IFindInWindowApp.AvailableWindows.Diagram_File
-                            If theBlock.IsAssigned(ConfigType.File) AndAlso theBlock.IsVisible(ConfigType.File) Then
+                            If theBlock.get_IsAssigned(ConfigType.File) AndAlso theBlock.IsVisible(ConfigType.File) Then
                                 _isSelectionAvailable = True
                             End If
 
                         Case IFindInWindowApp.AvailableWindows.Diagram_Flash
-                            If theBlock.IsAssigned(ConfigType.Flash) AndAlso theBlock.IsVisible(ConfigType.Flash) Then
+                            If theBlock.get_IsAssigned(ConfigType.Flash) AndAlso theBlock.IsVisible(ConfigType.Flash) Then
                                 _isSelectionAvailable = True
                             End If
 
                         Case IFindInWindowApp.AvailableWindows.Diagram_RAM
-                            If theBlock.IsAssigned(ConfigType.RAM) AndAlso theBlock.IsVisible(ConfigType.RAM) Then
+                            If theBlock.get_IsAssigned(ConfigType.RAM) AndAlso theBlock.IsVisible(ConfigType.RAM) Then
                                 _isSelectionAvailable = True
                             End If
 
                         Case IFindInWindowApp.AvailableWindows.Execution_File
-                            If theBlock.IsAssigned(ConfigType.File) AndAlso _
+                            If theBlock.get_IsAssigned(ConfigType.File) AndAlso _
                                 theBlock.IsInterruptBlock() Then
                                 _isSelectionAvailable = True
                             End If
 
                         Case IFindInWindowApp.AvailableWindows.Execution_Flash
-                            If theBlock.IsAssigned(ConfigType.Flash) AndAlso _
+                            If theBlock.get_IsAssigned(ConfigType.Flash) AndAlso _
                                 theBlock.IsInterruptBlock() Then
                                 _isSelectionAvailable = True
                             End If
                         Case IFindInWindowApp.AvailableWindows.Execution_RAM
-                            If theBlock.IsAssigned(ConfigType.RAM) AndAlso _
+                            If theBlock.get_IsAssigned(ConfigType.RAM) AndAlso _
                                 theBlock.IsInterruptBlock() Then
                                 _isSelectionAvailable = True
                             End If

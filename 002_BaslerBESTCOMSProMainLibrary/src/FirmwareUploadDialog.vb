@@ -713,7 +713,7 @@ Partial Friend Class FirmwareUploadDialog
                 ' below.
                 If sw.ElapsedMilliseconds > MAX_TIMEOUT Then
                     log.Warn("WaitForReady: Timeout after 10 minutes")
-                    response.SetError(FirmwareUploadErrorCode.UserDefined1, MLString.ml_string(890, "Timed out waiting for device."))
+                    response.SetError(FirmwareUploadErrorCode.UserDefined, MLString.ml_string(890, "Timed out waiting for device."))
                     errorCode = 254
                 End If
 
@@ -809,7 +809,7 @@ Partial Friend Class FirmwareUploadDialog
                     ElseIf sw.ElapsedMilliseconds > MAX_TIMEOUT Then
                         complete = True
                         log.Warn("WaitForComplete: Timeout after 10 minutes")
-                        response.SetError(FirmwareUploadErrorCode.UserDefined1, MLString.ml_string(889, "Timed out waiting for device programming to complete."))
+                        response.SetError(FirmwareUploadErrorCode.UserDefined, MLString.ml_string(889, "Timed out waiting for device programming to complete."))
                     End If
 
                 Loop Until complete

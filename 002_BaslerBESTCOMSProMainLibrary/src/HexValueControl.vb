@@ -55,7 +55,7 @@ Public Class HexValueControl
         DisplayBase = port.DisplayBase
 
         If newAssignment Is Nothing Then
-            _currAssignment = New Assignment(port.Assignment(config))
+            _currAssignment = New Assignment(port.get_Assignment(config))
         Else
             _currAssignment = New Assignment(newAssignment)
             DisplayBase = newAssignment.DisplayType

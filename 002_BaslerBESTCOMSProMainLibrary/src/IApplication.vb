@@ -52,6 +52,7 @@ Public Interface IApplication
     ''' Parameterized property: the block list returned depends on the configuration passed.
     ''' </summary>
     ReadOnly Property BlockList(ByVal configuration As ConfigType) As Basler.BESTCOMSPro.ccTool.App.BlockList
+    ReadOnly Property BlockList() As Basler.BESTCOMSPro.ccTool.App.BlockList
     ReadOnly Property ProductInfo As Basler.BESTCOMSPro.ccTool.App.ProductInfo
     ReadOnly Property ProductType() As ProductTypes
     ReadOnly Property DatabaseFileNamenPath As String
@@ -76,6 +77,7 @@ Public Interface IApplication
     ReadOnly Property TableOfTables As Basler.BESTCOMSPro.ccTool.App.TableList
     ReadOnly Property Dac As BaseDac
     ReadOnly Property MainView As MainMDIView
+    ReadOnly Property MainMDIViewController As IMainMDIViewController
     ReadOnly Property DeviceState As Basler.BESTCOMSPro.ccTool.App.ControllerState
     Property ID As String
     ReadOnly Property ControllerTitle As String
@@ -107,6 +109,8 @@ Public Interface IApplication
         Unknown
         LegacyEcs
         ECM2
+        ECS
+        DECS
     End Enum
     ''' <summary>
     ''' SettingsData is 0 and therefore the default.

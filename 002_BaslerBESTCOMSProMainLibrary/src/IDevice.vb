@@ -58,6 +58,10 @@ Public Interface IDevice
 
     ReadOnly Property Attentions() As App.Attentions
 
+    ReadOnly Property BlockList() As App.BlockList
+
+    ReadOnly Property BlockList(configuration As ConfigType) As App.BlockList
+
     ReadOnly Property AutoTuneBlock() As App.AutoTuneBlock
 
     ''' <summary>
@@ -78,6 +82,8 @@ Public Interface IDevice
     ''' <summary>
     ''' The data loggers are also looked up per ConfigType.
     ''' </summary>
+    ReadOnly Property DataLoggerBlocks() As App.DataLoggers
+
     ReadOnly Property DataLoggerBlocks(config As ConfigType) As App.DataLoggers
 
     ReadOnly Property DesKey() As String

@@ -12,4 +12,10 @@ Public Interface IEZMeterControl
 
     Sub SetValue(val As String, Optional Context As String = "")
 
+    ReadOnly Property Initialized As Boolean
+
+    Property SimulatedData As Boolean
+
+    Function CurrentValue(Optional context As String = "") As String
+
 End Interface

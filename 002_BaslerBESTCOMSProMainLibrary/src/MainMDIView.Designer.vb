@@ -139,10 +139,10 @@ Partial Class MainMDIView
         Me.BarButtonItem1 = New DevExpress.XtraBars.BarButtonItem()
         Me.RepositoryItemButtonEdit1 = New DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit()
         Me.uiMeteringPanel = New System.Windows.Forms.Panel()
-        Me.uiMeteringDockPanel = New WeifenLuo.WinFormsUI.Docking.DockPanel()
+        Me.uiMeteringDockPanel = New ValidatingDockPanel()
         Me.uiSplitter = New System.Windows.Forms.Splitter()
         Me.uiSettingsPanel = New System.Windows.Forms.Panel()
-        Me.uiSettingsDockPanel = New WeifenLuo.WinFormsUI.Docking.DockPanel()
+        Me.uiSettingsDockPanel = New ValidatingDockPanel()
         Me.Bar1 = New DevExpress.XtraBars.Bar()
         Me.BindingSource1 = New System.Windows.Forms.BindingSource(Me.components)
         CType(Me.BarManager, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -835,7 +835,7 @@ Partial Class MainMDIView
         DockPaneStripToolWindowGradient1.InactiveTabGradient = TabGradient7
         DockPaneStripSkin1.ToolWindowGradient = DockPaneStripToolWindowGradient1
         DockPanelSkin1.DockPaneStripSkin = DockPaneStripSkin1
-        Me.uiMeteringDockPanel.Skin = DockPanelSkin1
+        Me.uiMeteringDockPanel.Theme = New PlainDockTheme(DockPanelSkin1)
         '
         'uiSplitter
         '
@@ -901,7 +901,7 @@ Partial Class MainMDIView
         DockPaneStripToolWindowGradient2.InactiveTabGradient = TabGradient14
         DockPaneStripSkin2.ToolWindowGradient = DockPaneStripToolWindowGradient2
         DockPanelSkin2.DockPaneStripSkin = DockPaneStripSkin2
-        Me.uiSettingsDockPanel.Skin = DockPanelSkin2
+        Me.uiSettingsDockPanel.Theme = New PlainDockTheme(DockPanelSkin2)
         '
         'Bar1
         '
@@ -945,8 +945,8 @@ Partial Class MainMDIView
     Friend WithEvents uiViewShowSettingsPanel As DevExpress.XtraBars.BarCheckItem
     Public WithEvents uiViewShowMeteringPanel As DevExpress.XtraBars.BarCheckItem
     Friend WithEvents uiSplitter As System.Windows.Forms.Splitter
-    Public WithEvents uiSettingsDockPanel As WeifenLuo.WinFormsUI.Docking.DockPanel
-    Public WithEvents uiMeteringDockPanel As WeifenLuo.WinFormsUI.Docking.DockPanel
+    Public WithEvents uiSettingsDockPanel As ValidatingDockPanel
+    Public WithEvents uiMeteringDockPanel As ValidatingDockPanel
     Public WithEvents uiMeteringPanel As System.Windows.Forms.Panel
     Public WithEvents uiSettingsPanel As System.Windows.Forms.Panel
     Friend WithEvents uiStatusBar As DevExpress.XtraBars.Bar

@@ -148,7 +148,7 @@ Public Class MainMDIViewController
                                         ' Actually add it to the treeviewcollection object that was passed into this function
                                         treeView.Add(subNode)
                                     Catch ex As Exception
-                                        AddExceptionToEventLog(ex, True)
+                                        EventUtils.AddExceptionToEventLog(ex, True)
                                     End Try
                                 End If
                                 'Increment the blocksetting number within the current group
@@ -177,7 +177,7 @@ Public Class MainMDIViewController
 
                                 treeView.Add(node)
                             Catch ex As Exception
-                                AddExceptionToEventLog(ex, True)
+                                EventUtils.AddExceptionToEventLog(ex, True)
                             End Try
                         End If
                     Next
@@ -328,7 +328,7 @@ Public Class MainMDIViewController
             If App.SecurityLevel < treeItem.SecurityLevel Then
                 ' A user below the item's level still sees it at TypeBasler level in developer
                 ' mode.
-                If Not (App.SecurityLevel = SecurityLevel.SecurityLevelTypes.TypeBasler AndAlso App.ProgramData.InDeveloperMode) Then
+                If Not (App.SecurityLevel = SecurityLevels.Developer AndAlso App.ProgramData.InDeveloperMode) Then
                     returnValue = False
                 End If
             End If
@@ -430,9 +430,9 @@ Public Class MainMDIViewController
             Dim block As IBlock
             block = _app.BlockList.FindBlock(treeItem.TreeNodeName)
             If block IsNot Nothing Then
-                returnValue = block.IsAssigned(ConfigType.ActiveConfiguration) Or
-                              block.IsAssigned(ConfigType.NewConfiguration) Or
-                              block.IsAssigned(ConfigType.StandardConfiguration)
+                returnValue = block.get_IsAssigned(ConfigType.ActiveConfiguration) Or
+                              block.get_IsAssigned(ConfigType.NewConfiguration) Or
+                              block.get_IsAssigned(ConfigType.StandardConfiguration)
             End If
             Dim kids As List(Of TreeViewCollection.TreeViewItem) = GetChildNodes(treeItem)
             If kids IsNot Nothing AndAlso kids.Count > 0 Then
@@ -440,9 +440,9 @@ Public Class MainMDIViewController
                 For Each bsTreeItem As TreeViewCollection.TreeViewItem In kids
                     block = App.BlockList.FindBlock(bsTreeItem.TreeNodeName)
                     If block IsNot Nothing Then
-                        returnValue = block.IsAssigned(ConfigType.ActiveConfiguration) Or
-                                      block.IsAssigned(ConfigType.NewConfiguration) Or
-                                      block.IsAssigned(ConfigType.StandardConfiguration)
+                        returnValue = block.get_IsAssigned(ConfigType.ActiveConfiguration) Or
+                                      block.get_IsAssigned(ConfigType.NewConfiguration) Or
+                                      block.get_IsAssigned(ConfigType.StandardConfiguration)
                     End If
                     If returnValue Then
                         Exit For
@@ -462,9 +462,9 @@ Public Class MainMDIViewController
                 For Each bsTreeItem As TreeViewCollection.TreeViewItem In kids
                     Dim block As IBlock = App.BlockList.FindBlock(bsTreeItem.TreeNodeName)
                     If block IsNot Nothing Then
-                        returnValue = block.IsAssigned(ConfigType.ActiveConfiguration) Or
-                                  block.IsAssigned(ConfigType.NewConfiguration) Or
-                                  block.IsAssigned(ConfigType.StandardConfiguration)
+                        returnValue = block.get_IsAssigned(ConfigType.ActiveConfiguration) Or
+                                  block.get_IsAssigned(ConfigType.NewConfiguration) Or
+                                  block.get_IsAssigned(ConfigType.StandardConfiguration)
                     Else
                         'look for grandchildren 
                         Dim gcKids As List(Of TreeViewCollection.TreeViewItem) = GetChildNodes(bsTreeItem)
@@ -472,9 +472,9 @@ Public Class MainMDIViewController
                         For Each gcTreeItem As TreeViewCollection.TreeViewItem In gcKids
                             block = App.BlockList.FindBlock(gcTreeItem.TreeNodeName)
                             If block IsNot Nothing Then
-                                returnValue = block.IsAssigned(ConfigType.ActiveConfiguration) Or
-                                  block.IsAssigned(ConfigType.NewConfiguration) Or
-                                  block.IsAssigned(ConfigType.StandardConfiguration)
+                                returnValue = block.get_IsAssigned(ConfigType.ActiveConfiguration) Or
+                                  block.get_IsAssigned(ConfigType.NewConfiguration) Or
+                                  block.get_IsAssigned(ConfigType.StandardConfiguration)
                             End If
                             If returnValue Then
                                 Exit For

@@ -178,8 +178,8 @@ Public Class RTDataExchange
             c.Refresh()
         End If
 
-        If (TypeOf Data.Ctrl Is Label) Then
-            Dim c As Label = Data.Ctrl
+        If (TypeOf Data.Ctrl Is System.Windows.Forms.Label) Then
+            Dim c As System.Windows.Forms.Label = Data.Ctrl
             If (String.IsNullOrEmpty(Data.Fmt)) Then
                 c.Text = Data.Value
             Else

@@ -115,7 +115,7 @@ Public Class SelectBlockIO
                     If io IsNot Nothing Then
                         ' The Tag keeps the port object that uiOK_Click reads back.
                         Dim li As New ListViewItem With {.Text = io.ShortName, .Tag = io}
-                        Dim subitm As New ListViewItem.ListViewSubItem() With {.Text = io.UserDescription(_config)}
+                        Dim subitm As New ListViewItem.ListViewSubItem() With {.Text = io.get_UserDescription(_config)}
                         li.SubItems.Add(subitm)
                         uiPortList.Items.Add(li)
                     End If
@@ -124,7 +124,7 @@ Public Class SelectBlockIO
                 For Each io As ccTool.App.BlockInput In blk.InputList
                     If io IsNot Nothing Then
                         Dim li As New ListViewItem With {.Text = io.ShortName, .Tag = io}
-                        Dim subitm As New ListViewItem.ListViewSubItem() With {.Text = io.UserDescription(_config)}
+                        Dim subitm As New ListViewItem.ListViewSubItem() With {.Text = io.get_UserDescription(_config)}
                         li.SubItems.Add(subitm)
                         uiPortList.Items.Add(li)
                     End If

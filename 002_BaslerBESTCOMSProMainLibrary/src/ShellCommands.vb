@@ -237,6 +237,38 @@ Public NotInheritable Class ShellCommands
         '''     Open Stand-Alone Memory View in default state (empty)
         ''' </summary>
         OpenStandAloneMemoryView
+        ''' <summary>
+        '''     The main shell window was restored from minimized.
+        ''' </summary>
+        MainShellRestored
+        ''' <summary>
+        '''     Show the messages window.
+        ''' </summary>
+        ShowMessagesWindow
+        ''' <summary>
+        '''     Drop the device connection and connect again.
+        ''' </summary>
+        ResetDeviceConnection
+        ''' <summary>
+        '''     Disconnect from the device.
+        ''' </summary>
+        CmdDisconnect
+        ' Other names the shell, the screens and the device domains use for the commands above.
+        DebugMenu = ShowDebugMenu
+        InitApplication = Initialize
+        PurchaseBlocks = PurchaseBlock
+        ConfigureBlocks = ConfigureBlock
+        ShowDifferences = ShowConfigDifferences
+        ShowConfigurationDifferences = ShowConfigDifferences
+        MemoryView = OpenStandAloneMemoryView
+        SPARView = OpenStandAloneMemoryView
+        UpdateFirmware = UploadFirmware
+        CustomizeView = EditUserDefinitions
+        DefineUserSettingNames = EditUserDefinitions
+        FlashToSettings = CopyRamToFlash
+        Help = LaunchToolHelp
+        ViewHelp = LaunchToolHelp
+        ecmPrintPreview = PrintPreview
 
     End Enum
 

@@ -30,9 +30,9 @@ Public Class TopoSortDialog
                 If blk.InputCount = 0 Then
                     g(blk.BlockName).isSource = True
                 Else
-                    For Each input In DirectCast(blk, ccTool.App.Block).InputList
-                        If input IsNot Nothing AndAlso input.Assignment IsNot Nothing AndAlso input.Assignment.Type = ccTool.App.AssignmentType.Setting Then
-                            dependencyBlocks(input.Assignment.BlockName) = True
+                    For Each blockInput In DirectCast(blk, ccTool.App.Block).InputList
+                        If blockInput IsNot Nothing AndAlso blockInput.Assignment IsNot Nothing AndAlso blockInput.Assignment.Type = ccTool.App.AssignmentType.Setting Then
+                            dependencyBlocks(blockInput.Assignment.BlockName) = True
                             Exit For
                         End If
                     Next

@@ -52,6 +52,9 @@ Public Class TreeViewCollection
     Public Enum TreeViewLoadType
         Settings
         Metering
+        Nodes
+        KeyName
+        Diagram
     End Enum
 
     Private _nodedata As New SortedList(Of String, TreeViewItem)

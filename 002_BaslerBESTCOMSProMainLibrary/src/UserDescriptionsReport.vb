@@ -41,20 +41,20 @@ Public NotInheritable Class UserDescriptionsReport
 
                 For Each blkp In app.BlockList
                     ' Get block user description and write to file
-                    Dim dscp As String = blkp.UserDescription(0)
+                    Dim dscp As String = blkp.get_UserDescription(0)
                     ' Blank descriptions are not written, so an import of this file leaves
                     ' those items unchanged.
                     If Not String.IsNullOrWhiteSpace(dscp) Then sw.WriteLine(String.Format("{0}{1}{2}", blkp.BlockName, DSC_NAME_DELIMITER, dscp))
 
                     ' Get input user descriptions and write to file
-                    For Each bio In DirectCast(blkp, Block).InputList(True)
-                        dscp = bio.UserDescription(0)
+                    For Each bio In DirectCast(blkp, Block).get_InputList(True)
+                        dscp = bio.get_UserDescription(0)
                         If Not String.IsNullOrWhiteSpace(dscp) Then sw.WriteLine(String.Format("{0}{1}{2}", bio.Name, DSC_NAME_DELIMITER, dscp))
                     Next
 
                     ' Get output user descriptions and write to file
                     For Each bio In DirectCast(blkp, Block).OutputList
-                        dscp = bio.UserDescription(0)
+                        dscp = bio.get_UserDescription(0)
                         If Not String.IsNullOrWhiteSpace(dscp) Then sw.WriteLine(String.Format("{0}{1}{2}", bio.Name, DSC_NAME_DELIMITER, dscp))
                     Next
                 Next
@@ -121,16 +121,16 @@ Public NotInheritable Class UserDescriptionsReport
                     dsc = String.Empty
                     ' Only names found in the file are changed; blocks and I/Os with no entry
                     ' keep their current description.
-                    If dscDict.TryGetValue(blkp.BlockName, dsc) Then blkp.UserDescription(0) = dsc
+                    If dscDict.TryGetValue(blkp.BlockName, dsc) Then blkp.set_UserDescription(0, dsc)
 
                     ' Set input user descriptions from file
-                    For Each bio In DirectCast(blkp, Block).InputList(True)
-                        If dscDict.TryGetValue(bio.Name, dsc) Then bio.UserDescription(0) = dsc
+                    For Each bio In DirectCast(blkp, Block).get_InputList(True)
+                        If dscDict.TryGetValue(bio.Name, dsc) Then bio.set_UserDescription(0, dsc)
                     Next
 
                     ' Set output user descriptions from file
                     For Each bio In DirectCast(blkp, Block).OutputList
-                        If dscDict.TryGetValue(bio.Name, dsc) Then bio.UserDescription(0) = dsc
+                        If dscDict.TryGetValue(bio.Name, dsc) Then bio.set_UserDescription(0, dsc)
                     Next
                 Next
 

@@ -4,4 +4,5 @@
 Friend Enum WorkspaceAction As Integer
     LoadWorkspace = 0
     SaveWorkspace = 1
+    Open = LoadWorkspace
 End Enum

@@ -1,0 +1,120 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.ccTool.App
+Imports Basler.BESTCOMSPro.MainLibrary
+Imports Basler.BESTCOMSPro.Utilities
+
+''' <summary>A settings screen as a device plugin makes it: a view and its controller.</summary>
+Public Class SetpointView
+    Inherits BaseSettingsView
+
+    Public Sub New()
+        Controls.Add(New Panel With {.Name = "uiArea"})
+        Controls.Add(New EZTextBoxBasic With {.Name = "uiSetpoint"})
+        Controls.Add(New EZCheckBox With {.Name = "uiEnable"})
+    End Sub
+End Class
+
+Public Class SetpointController
+    Inherits BaseEZSettingsController
+End Class
+
+''' <summary>
+''' The settings screens of part 002: controls bound through the device database to a block of the
+''' stand-in's settings (AVR, SETPOINT = 123), the screen builder, and the binding rules.
+''' </summary>
+Public Class SettingsScreenTests
+
+    Private ReadOnly _app As New TestDomain(StandIn.SettingsFile)
+    Private ReadOnly _avr As IBlock = _app.BlockList(ConfigType.File).GetBlock("AVR")
+    Private _controller As SetpointController
+
+    ''' <summary>
+    ''' Makes the device database binding uiSetpoint to AVR's SETPOINT (plus the given rows) and the
+    ''' screen through its controller.
+    ''' </summary>
+    Private Function OpenScreen(ParamArray extraRows As Object()()) As BaseView
+        Dim rows As New List(Of Object()) From {
+            New Object() {"ObjDefs", "AVR", "1", "AVR", _avr.BlockNumber, CStr(_avr.Version), "SETPOINT", _avr.FindInput("SETPOINT").IONumber, CInt(PortType.Input)},
+            New Object() {"ObjDefsCompatibility", "AVR", "1", "AVR", "1", _avr.BlockNumber, _avr.Version, _avr.Revision},
+            New Object() {"UiBindings", 1, "AVR", "1", "SetpointView", "uiSetpoint"}}
+        rows.AddRange(extraRows)
+        _app.DatabaseFile = TestDomain.MakeDatabase(rows.ToArray())
+        _controller = New SetpointController()
+        Dim view As BaseView = _controller.CreateEZView(_app, "SetpointView", "Setpoint")
+        view.Show()
+        _controller.UpdateScreenThreadSafe()
+        Return view
+    End Function
+
+    Private Shared Function TextOf(view As BaseView, name As String) As TextBox
+        Return view.Controls.Find(name, True).Single().Controls.Find("uiText", True).OfType(Of TextBox)().Single()
+    End Function
+
+    ''' <summary>The user types a value into the box and leaves it.</summary>
+    Private Shared Sub Type(view As BaseView, box As TextBox, text As String)
+        Application.DoEvents()
+        box.Focus()
+        box.Text = text
+        view.Controls.Find("uiEnable", True).Single().Focus()
+    End Sub
+
+    Private ReadOnly Property Setpoint As Single
+        Get
+            Return _avr.FindInput("SETPOINT").get_Value(ConfigType.File).FloatValue
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub SettingShowsTheBlockValueAndWritesAChangedOneBack()
+        Dim view As BaseView = OpenScreen()
+        Dim box As TextBox = TextOf(view, "uiSetpoint")
+        Assert.Equal("123", box.Text)
+
+        Type(view, box, "150")
+        Assert.Equal(150.0F, Setpoint)
+        view.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ScreenIsBuiltFromTheDeviceDatabase()
+        ' A group made in the form's area, holding a text box the form does not have.
+        Dim view As BaseView = OpenScreen(
+            New Object() {"UIScreenDef", 1, "SetpointController", "SetpointView"},
+            New Object() {"UIScreenDefContainers", 1, 1, CInt(EZContainerTypeID.Blank), 0, "uiArea", ""},
+            New Object() {"UIScreenDefContainers", 2, 1, CInt(EZContainerTypeID.EZGroup), 1, "uiBuiltGroup", "uiArea"},
+            New Object() {"UIScreenDefControls", 1, 1, "SetpointView", "uiBuilt", "EZTextBoxBasic", 0, 2})
+
+        Dim group As Control = view.Controls.Find("uiBuiltGroup", True).Single()
+        Assert.IsType(Of EZContainerGroup)(group)
+        Assert.IsType(Of EZTextBoxBasic)(group.Controls.Find("uiBuilt", True).Single())
+        view.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormulaOfTheBindingConvertsTheShownValue()
+        Dim view As BaseView = OpenScreen(
+            New Object() {"UIBindingFormulas", 1, "Scale", "[val]*[param]"},
+            New Object() {"UIBindingProperties", 1, 1, CInt(DXBindingPropertyTypeEnum.BindingFormula), -1, "", "1,10"})
+        Assert.Equal("1230", TextOf(view, "uiSetpoint").Text)
+        view.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ValueOutsideTheNumericRangeIsNotWritten()
+        Dim view As BaseView = OpenScreen(New Object() {"UIBindingProperties", 1, 1, CInt(DXBindingPropertyTypeEnum.NumericRange), -1, "", "0,200"})
+        Type(view, TextOf(view, "uiSetpoint"), "250")
+        Assert.Equal(123.0F, Setpoint)
+        view.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ControlOfABlockVersionTheDeviceLacksIsHidden()
+        ' uiEnable is bound to a later version of the AVR block than the settings hold.
+        Dim view As BaseView = OpenScreen(
+            New Object() {"ObjDefsCompatibility", "AVR", "2", "AVR", "2", _avr.BlockNumber, _avr.Version + 1, _avr.Revision},
+            New Object() {"UiBindings", 2, "AVR", "2", "SetpointView", "uiEnable"})
+        Assert.True(view.Controls.Find("uiSetpoint", True).Single().Visible)
+        Assert.False(view.Controls.Find("uiEnable", True).Single().Visible)
+        view.Close()
+    End Sub
+End Class

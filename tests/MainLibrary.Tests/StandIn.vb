@@ -1,0 +1,98 @@
+Imports System.Diagnostics
+Imports System.Globalization
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.ccTool
+Imports Basler.BESTCOMSPro.ccTool.App
+Imports Basler.BESTCOMSPro.Utilities
+
+''' <summary>
+''' The device stand-in (stubs/DeviceStandIn) on a free port of 127.0.0.1. Its configuration, read
+''' by ccTool and saved to a settings file, is what the tests open.
+''' </summary>
+Friend NotInheritable Class StandIn
+    Implements IDisposable
+
+    Private ReadOnly _process As Process
+    Private ReadOnly _port As Integer
+
+    Private Sub New()
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        _port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(dir, "out", "DeviceStandIn.exe"))
+            dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
+        Loop
+        _process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --port {1} --seconds 120", Path.Combine(dir, "out", "DeviceStandIn.exe"), _port)) With {.UseShellExecute = False, .RedirectStandardInput = True})
+        For i As Integer = 1 To 100
+            Try
+                Using New TcpClient("127.0.0.1", _port)
+                    Return
+                End Using
+            Catch ex As SocketException
+                Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A settings file (.bpf) holding the stand-in's configuration, made once per test run.
+    ''' </summary>
+    Friend Shared ReadOnly Property SettingsFile As String
+        Get
+            SyncLock GetType(StandIn)
+                If _settingsFile Is Nothing Then _settingsFile = SaveDeviceSettings()
+                Return _settingsFile
+            End SyncLock
+        End Get
+    End Property
+    Private Shared _settingsFile As String
+
+    Private Shared Function SaveDeviceSettings() As String
+        Dim fileName As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bpf")
+        Using device As New StandIn()
+            Dim domain As Domain = New Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture).createDomain()
+            domain.Connection = device.Connect()
+            Using manager As New AsyncManager(Of LoaderProgress, LoaderProgress)("load", New TableOfTablesLoader(domain))
+                manager.StartWorker(False)
+            End Using
+            domain.CopyRamToFile()
+            ' The stand-in's logic places none of its blocks; the file's logic places the AVR block,
+            ' with a setpoint of 123.
+            Dim avr As IBlock = domain.BlockList.GetBlock("AVR")
+            avr.set_IsAssigned(ConfigType.File, True)
+            Dim setpoint As IBlockIO = avr.FindInput("SETPOINT")
+            setpoint.UpdateAssignment(New Assignment("123", setpoint.DataType, NumberBaseType.Decimal), ConfigType.File)
+            domain.AssociateFile(fileName)
+            domain.SaveConfigFile()
+        End Using
+        Return fileName
+    End Function
+
+    ''' <summary>
+    ''' A Modbus TCP connection to the stand-in. The host class is internal to Communications, so it is
+    ''' made by reflection and its public members are set late bound.
+    ''' </summary>
+    Private Function Connect() As IConnection
+        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1}
+        Dim host As Object = Activator.CreateInstance(GetType(ConnectionParameters).Assembly.GetType("Basler.BESTCOMSPro.Communications.EthernetHost"), True)
+        host.Description = "stand-in"
+        host.IPAddressText = "127.0.0.1"
+        host.Port = _port
+        host.Protocol = EthernetProtocol.TCP
+        DirectCast(parms, IConnectionParms).ConnectionHost = DirectCast(host, IHost)
+        Dim connection As New ModbusConnection(parms)
+        If Not connection.Connect() Then Throw New InvalidOperationException("no connection to the stand-in")
+        Return connection
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not _process.HasExited Then _process.Kill()
+        _process.Dispose()
+    End Sub
+End Class
