@@ -26,6 +26,15 @@ Public Interface IFindInWindowApp
         Execution_Flash = 5
         Execution_File = 4
         Application_Config_View = 0
+        ' ScreenLibrary (014) names.
+        AppConfigView = Application_Config_View
+        Files = Diagram_File
+        Flash = Diagram_Flash
+        Ram = Diagram_RAM
+        ExecutionFile = Execution_File
+        ExecutionFlash = Execution_Flash
+        ExecutionRAM = Execution_RAM
+        MainlineExecution = Mainline_Execution_View
     End Enum
 
     ''' <summary>   
@@ -41,6 +50,10 @@ Public Interface IFindInWindowApp
         Block
         Input
         Output
+        ' ScreenLibrary (014) names; Unknown is no object.
+        BlockInput = Input
+        BlockOutput = Output
+        Unknown = -1
     End Enum
 
     ''' <summary>   Aggregate class which contains FindDialog information. </summary> 

@@ -10,6 +10,13 @@ Public Interface IPrintable
         ''' </summary>
         Good
         Fail
+        ' ScreenLibrary (014): a report under way, and its failure under other names.
+        InProgress
+        Pending = InProgress
+        Info = InProgress
+        [Error] = Fail
+        Failed = Fail
+        Err = Fail
     End Enum
 
     ''' <summary>   structure used to communicate progress of report creation so that status information can be displayed to the user. </summary> 
