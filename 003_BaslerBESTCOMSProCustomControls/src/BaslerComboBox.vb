@@ -94,6 +94,12 @@ Partial Public Class BaslerComboBox
 #Region "Properties"
 
     ''' <summary>
+    ''' A second tag the designers set (the shell's preferences dialog); only stored.
+    ''' </summary>
+    <Browsable(False)>
+    Public Property Tag1 As Object
+
+    ''' <summary>
     ''' Set true to have the control auto resized based on the length of the description text.
     ''' </summary>
     ''' <exception cref="System.Exception">If assignment fails.</exception>

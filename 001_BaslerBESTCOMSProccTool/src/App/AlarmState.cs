@@ -19,6 +19,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         // ScreenLibrary (014): alarms in alarm (active, repeated) and utility events.
         Active = Alarm,
         Repeated = AckAlarm,
-        Utility = Event
+        Utility = Event,
+        // The shell library (013): alarms and events not yet acknowledged, alarms acknowledged.
+        UNACKNOWLEDGED_ALARM = Alarm,
+        ACKNOWLEDGED_ALARM = AckAlarm,
+        UNACKNOWLEDGED_EVENT = Event
     }
 }
