@@ -111,6 +111,7 @@ Public MustInherit Class BaseDomain
     Protected Sub OnInitializationComplete(ByVal cancel As Boolean, ByVal showView As Boolean)
         If Not cancel Then
             Try
+                Dac.InitializeBaseDac(Me, DatabaseFileNamenPath)
                 _viewController = MainMDIViewController
                 _viewController.Initialize(Me, ProgramData.InBetaMode, ProgramData.DisplayBetaString)
                 Device.OnInitializationComplete()
@@ -138,6 +139,12 @@ Public MustInherit Class BaseDomain
 
 #Region "Members for the derived domains"
     Protected MustOverride ReadOnly Property Device As IDevice
+
+    Private ReadOnly Property ApplicationDevice As IDevice Implements IApplication.Device
+        Get
+            Return Device
+        End Get
+    End Property
 
     Protected Overridable ReadOnly Property MainMDIViewController As IMainMDIViewController
         Get
