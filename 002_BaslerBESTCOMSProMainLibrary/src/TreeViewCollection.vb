@@ -52,9 +52,11 @@ Public Class TreeViewCollection
     Public Enum TreeViewLoadType
         Settings
         Metering
-        Nodes
-        KeyName
-        Diagram
+        ' The device plugins' names for views of the settings side (the navigation nodes, the
+        ' diagram, and the default of their CreateController overrides).
+        Nodes = Settings
+        KeyName = Settings
+        Diagram = Settings
     End Enum
 
     Private _nodedata As New SortedList(Of String, TreeViewItem)
