@@ -55,6 +55,9 @@ namespace Basler.BESTCOMSPro.ccTool
         // compares them by name, so they keep numbers of their own.
         stopped = 8,
         warning = 9,
-        paused = 10
+        paused = 10,
+        // ScreenLibrary (014) monitor view: the live states in which RAM values are shown current.
+        eState_Monitor = ExecutingApplication,
+        eState_Stateless = ExecutingBlocks
     };
 }
