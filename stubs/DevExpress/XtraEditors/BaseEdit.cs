@@ -281,6 +281,9 @@ namespace DevExpress.XtraEditors
     }
 
     /// <summary>A drop-down list editor (a ComboBox) over Properties.Items; EditValue is the chosen item (or the typed text).</summary>
+    /// <summary>The editor of a RepositoryItemCheckedComboBoxEdit (014 AppConfigView's user definitions).</summary>
+    public class CheckedComboBoxEdit : ComboBoxEdit { }
+
     public class ComboBoxEdit : ButtonEdit
     {
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemComboBox();

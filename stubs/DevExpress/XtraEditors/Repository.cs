@@ -194,6 +194,7 @@ namespace DevExpress.XtraEditors.Repository
         public string ValueMember { get; set; } = "";
         public bool SelectAllItemVisible { get; set; } = true;
         public char SeparatorChar { get; set; } = ',';
+        public override BaseEdit CreateEditor() => new CheckedComboBoxEdit();
     }
 
     public class RepositoryItemPopupContainerEdit : RepositoryItemPopupBase
