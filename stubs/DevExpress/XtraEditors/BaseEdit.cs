@@ -1,6 +1,7 @@
 // Stand-in for the DevExpress.XtraEditors value editors (BaseEdit, TextEdit and its kin), written for this project from its callers on plain WinForms controls.
 using System;
 using System.ComponentModel;
+using System.Linq;
 using System.Drawing;
 using System.Windows.Forms;
 using DevExpress.Utils;
@@ -281,9 +282,6 @@ namespace DevExpress.XtraEditors
     }
 
     /// <summary>A drop-down list editor (a ComboBox) over Properties.Items; EditValue is the chosen item (or the typed text).</summary>
-    /// <summary>The editor of a RepositoryItemCheckedComboBoxEdit (014 AppConfigView's user definitions).</summary>
-    public class CheckedComboBoxEdit : ComboBoxEdit { }
-
     public class ComboBoxEdit : ButtonEdit
     {
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemComboBox();
@@ -567,5 +565,88 @@ namespace DevExpress.XtraEditors
         public int Value { get => Bar.Value; set => EditValue = value; }
         protected override void DisplayValue(object value) { int v = value == null || value == DBNull.Value ? Bar.Minimum : Convert.ToInt32(value); Bar.Value = Math.Min(Bar.Maximum, Math.Max(Bar.Minimum, v)); }
         protected override void ApplyProperties() { if (Bar != null) { Bar.Maximum = Math.Max(Properties.Minimum, Properties.Maximum); Bar.Minimum = Properties.Minimum; } }
+    }
+
+    /// <summary>
+    /// A drop-down check list over Properties.DataSource (DisplayMember shown, ValueMember kept); EditValue is the checked values
+    /// joined by the separator and a space. Closing the list raises CloseUp (AcceptValue decides whether the checks become the value) and Closed.
+    /// </summary>
+    public class CheckedComboBoxEdit : ButtonEdit
+    {
+        PopupCloseMode closeMode;
+        protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemCheckedComboBoxEdit();
+        public new RepositoryItemCheckedComboBoxEdit Properties => (RepositoryItemCheckedComboBoxEdit)base.Properties;
+        public CheckedComboBoxEdit()
+        {
+            TextBox.ReadOnly = true;
+            TextBox.DoubleClick += (s, e) => { if (Properties.ShowDropDown == ShowDropDown.DoubleClick) ShowPopup(); };
+            TextBox.Click += (s, e) => { if (Properties.ShowDropDown == ShowDropDown.SingleClick) ShowPopup(); };
+        }
+        protected override bool ShowsButton(EditorButton b) => b.Visible;
+        protected override void OnButtonClick(ButtonPressedEventArgs e) { base.OnButtonClick(e); ShowPopup(); }
+        protected override void ApplyProperties() { base.ApplyProperties(); if (TextBox != null) TextBox.ReadOnly = true; }
+
+        string Separator => Properties.SeparatorChar + " ";
+        /// <summary>(value, text) of each entry of the list.</summary>
+        System.Collections.Generic.List<(object Value, string Text)> Entries()
+        {
+            var p = Properties;
+            var result = new System.Collections.Generic.List<(object, string)>();
+            if (p.DataSource != null && System.Windows.Forms.ListBindingHelper.GetList(p.DataSource) is System.Collections.IList rows)
+                foreach (var row in rows)
+                {
+                    var props = TypeDescriptor.GetProperties(row);
+                    object v = string.IsNullOrEmpty(p.ValueMember) ? row : props[p.ValueMember]?.GetValue(row);
+                    object t = string.IsNullOrEmpty(p.DisplayMember) ? v : props[p.DisplayMember]?.GetValue(row);
+                    result.Add((v, Convert.ToString(t)));
+                }
+            return result;
+        }
+        System.Collections.Generic.HashSet<string> CheckedValues(object value) =>
+            new System.Collections.Generic.HashSet<string>(Convert.ToString(value ?? "").Split(Properties.SeparatorChar).Select(x => x.Trim()).Where(x => x.Length > 0));
+
+        protected override string DisplayText(object value)
+        {
+            var values = CheckedValues(value);
+            return string.Join(Separator, Entries().Where(e => values.Contains(Convert.ToString(e.Value))).Select(e => e.Text));
+        }
+
+        public void ShowPopup()
+        {
+            var q = new CancelEventArgs();
+            Properties.RaiseQueryPopUp(this, q);
+            if (q.Cancel || Properties.ReadOnly) return;
+            Properties.RaiseBeforePopup(this, EventArgs.Empty);
+            var entries = Entries();
+            var values = CheckedValues(EditValue);
+            var list = new CheckedListBox { CheckOnClick = true, IntegralHeight = false, Dock = DockStyle.Fill, BorderStyle = BorderStyle.None };
+            bool all = Properties.SelectAllItemVisible;
+            if (all) list.Items.Add("(Select All)");
+            foreach (var e in entries) list.Items.Add(e.Text, values.Contains(Convert.ToString(e.Value)));
+            if (all) list.ItemCheck += (s, e) => { if (e.Index == 0) for (int i = 1; i < list.Items.Count; i++) list.SetItemChecked(i, e.NewValue == CheckState.Checked); };
+            var ok = new Button { Text = "OK", Dock = DockStyle.Right, Width = 60 };
+            var cancel = new Button { Text = "Cancel", Dock = DockStyle.Right, Width = 60 };
+            var buttons = new Panel { Dock = DockStyle.Bottom, Height = 26 };
+            buttons.Controls.Add(ok); buttons.Controls.Add(cancel);
+            var panel = new Panel { Size = new Size(Math.Max(Width, 160), Math.Min(300, 30 + 18 * Math.Max(3, list.Items.Count))) };
+            panel.Controls.Add(list); panel.Controls.Add(buttons);
+            var popup = new ToolStripDropDown { Padding = Padding.Empty };
+            popup.Items.Add(new ToolStripControlHost(panel) { Margin = Padding.Empty, Padding = Padding.Empty, AutoSize = false, Size = panel.Size });
+            closeMode = PopupCloseMode.Normal;
+            ok.Click += (s, e) => { closeMode = PopupCloseMode.ButtonClick; popup.Close(); };
+            cancel.Click += (s, e) => { closeMode = PopupCloseMode.Cancel; popup.Close(); };
+            popup.Closed += (s, e) =>
+            {
+                var mode = e.CloseReason == ToolStripDropDownCloseReason.Keyboard && closeMode == PopupCloseMode.Normal ? PopupCloseMode.Cancel : closeMode;
+                var chosen = entries.Where((x, i) => list.GetItemChecked(i + (all ? 1 : 0))).Select(x => Convert.ToString(x.Value));
+                var args = new CloseUpEventArgs(string.Join(Separator, chosen), mode != PopupCloseMode.Cancel, mode);
+                Properties.RaiseCloseUp(this, args);
+                if (args.AcceptValue) EditValue = args.Value;
+                Properties.RaiseClosed(this, new ClosedEventArgs(mode));
+                BeginInvoke((Action)popup.Dispose);
+            };
+            popup.Show(this, new Point(0, Height));
+            list.Focus();
+        }
     }
 }
