@@ -35,6 +35,16 @@ Public Class BaseDataController
 	''' <summary>
 	''' Gets if the screen is editable.
 	''' </summary>
+	''' <summary>
+	''' Whether the user may change the screen's values; derived screens narrow it (DECS-2100's
+	''' simulation panel).
+	''' </summary>
+	Protected Overridable ReadOnly Property IsEditable() As Boolean
+		Get
+			Return IsScreenEditable
+		End Get
+	End Property
+
 	Public Overridable ReadOnly Property IsScreenEditable() As Boolean
 		Get
 			' And does not short-circuit, so both properties are read. The screen is editable only

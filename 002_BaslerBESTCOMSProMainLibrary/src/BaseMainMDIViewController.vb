@@ -321,8 +321,8 @@ Public MustInherit Class BaseMainMDIViewController
         SetFormCaption()
 
         _mainMDIView.uiControllerType.Caption = app.ConnectionParms.ToString()
-        View.uiSettingsDockPanel.Extender.FloatWindowFactory = New FloatWindowFactory
-        View.uiMeteringDockPanel.Extender.FloatWindowFactory = New FloatWindowFactory
+        View.uiSettingsDockPanel.Theme.Extender.FloatWindowFactory = New FloatWindowFactory
+        View.uiMeteringDockPanel.Theme.Extender.FloatWindowFactory = New FloatWindowFactory
 
         InitializeBase(app)
         _mainMDIView.ResumeLayout()

@@ -50,6 +50,8 @@ Public MustInherit Class BasePackageController
     Public Enum PackageModes
         Firmware
         StyleUpgrade
+        ' DECS-2100 (016): the package controller's default mode.
+        [Default] = Firmware
     End Enum
 
     ''' <summary>

@@ -34,6 +34,10 @@ Partial Public Class EZSelectBlockNodeBase
   Public Enum SelectBlockNode
     EZList
     Manual
+    ' ECM2 (011) designers: the test injection point picked by block item, the graph parameter
+    ' picked from the list.
+    BlockItem = Manual
+    GenericStatusView = EZList
   End Enum
 
   Protected Sub New()

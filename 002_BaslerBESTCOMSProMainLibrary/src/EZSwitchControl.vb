@@ -16,6 +16,8 @@ Public Class EZSwitchControl : Inherits EZSettingsControl
     Public Enum SwitchState
         Closed = 0
         Open
+        ' DECS-2100 (016) simulation panel designer.
+        SwitchOpen = Open
     End Enum
 
     Public Enum LineOrientation

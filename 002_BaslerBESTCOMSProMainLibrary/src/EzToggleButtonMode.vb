@@ -8,4 +8,6 @@ Public Enum EzToggleButtonMode
     TurningOff
     [On]
     Off
+    ' DECS-2100 (016) simulation panel designer: a plain toggle button.
+    Standard = None
 End Enum
