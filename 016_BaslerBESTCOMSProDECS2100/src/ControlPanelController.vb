@@ -9,11 +9,11 @@ Public Class ControlPanelController
     Inherits BaseEZSettingsMeterController
 
     ''' <summary>
-    ''' The set points are changed only while the screen is enabled.
+    ''' The set points are changed only while the screen may be edited (enabled, not read-only).
     ''' </summary>
-    Friend ReadOnly Property IsEditable As Boolean
+    Friend Shadows ReadOnly Property IsEditable As Boolean
         Get
-            Return Me.IsScreenEnabled
+            Return Me.IsScreenEditable
         End Get
     End Property
 

@@ -112,7 +112,7 @@ Public NotInheritable Class Domain
         MyBase.ClosePlugin()
     End Sub
 
-    Public Overrides Function CreateController(ByVal controllerName As String, Optional ByVal viewType As MainLibrary.TreeViewCollection.TreeViewLoadType = MainLibrary.TreeViewCollection.TreeViewLoadType.Settings) As MainLibrary.BaseController
+    Public Overrides Function CreateController(ByVal controllerName As String, Optional ByVal viewType As MainLibrary.TreeViewCollection.TreeViewLoadType = MainLibrary.TreeViewCollection.TreeViewLoadType.Nodes) As MainLibrary.BaseController
         ' Both factories resolve names through NamespaceSearchList, so plugin types override
         ' base types with the same name.
         Return CreateController(controllerName, NamespaceSearchList, viewType)
