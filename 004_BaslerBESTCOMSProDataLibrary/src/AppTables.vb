@@ -14,11 +14,10 @@ Public NotInheritable Class AppTables
         Public Const Header As String = "Name"
         Public Const device_name As String = "ControllerName"
         Public Const mod_add As String = "ControllerAddress"
-        Public Const cause_effect As String = "EditLock"
+        Public Const cause_effect As String = "RefreshEnabled"
+        Public Const cause_effect_threshold As String = "RefreshInterval"
+        Public Const trigger As String = "EditLock"
         Public Const trigger_length As String = "RefreshIntervalMsec"
-        ' No column of the table as the monitor screens write it holds these two.
-        Public Const cause_effect_threshold As String = "CauseEffectThreshold"
-        Public Const trigger As String = "Trigger"
     End Class
 
     ''' <summary>MonitorElements: the entries of a monitor view.</summary>
