@@ -91,12 +91,12 @@ Public Class AddBlockDialog
         For Each currentBlock As Block In _app.BlockList
             If _mode = AddBlockMode.AddBlock Then
                 'add only blocks not already in the file/settings group
-                If currentBlock.IsAssigned(_config) = False Then
+                If currentBlock.get_IsAssigned(_config) = False Then
                     uiBlockList.Items.Add(currentBlock.BlockName)
                 End If
             ElseIf _mode = AddBlockMode.ConfigureBlock Then
                 'add only blocks in the file/settings group and that don't have a block browser already open
-                If currentBlock.IsAssigned(_config) Then
+                If currentBlock.get_IsAssigned(_config) Then
 
                     ' Blocks for which IsConfigured is true are left out in this mode.
                     If currentBlock.IsConfigured(_config) = False Then

@@ -6,4 +6,7 @@ Public Enum AddBlockMode
     ''' </summary>
     AddBlock
     ConfigureBlock
+    ''' <summary>The names the device plug-ins (016, 017) pass.</summary>
+    Add = AddBlock
+    Configure = ConfigureBlock
 End Enum

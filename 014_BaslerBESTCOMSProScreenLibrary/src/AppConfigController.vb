@@ -16,7 +16,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Public Class AppConfigController
     Inherits BaseDataController
     Implements IFindController
-    Implements IObserver
+    Implements Utilities.IObserver
     Implements IDisposable
 
 #Region "Structures"
@@ -694,6 +694,13 @@ Public Class AppConfigController
 #Region " Methods"
 
     ''' <summary>
+    ''' Shows the help for the named block.
+    ''' </summary>
+    Friend Sub DisplayBlockHelp(ByVal blockName As String)
+        Call New BlockHelpView().Show(_view, _app, blockName)
+    End Sub
+
+    ''' <summary>
     ''' Updates RAM values in place on the UI thread without rebuilding the data set. Selected mode
     ''' covers ports marked for refresh, and Full mode covers the ports of the listed expanded
     ''' blocks.
@@ -851,7 +858,7 @@ Public Class AppConfigController
         End If
     End Sub
 
-    Public Sub FindNext(ByVal searchText As String, ByVal matchCase As Boolean, ByVal selectedColumnOnly As Boolean, ByVal searchOrder As SearchGridDialog.SearchOrderModes) Implements IFindController.FindNext
+    Public Sub FindNext(ByVal searchText As String, ByVal matchCase As Boolean, ByVal selectedColumnOnly As Boolean, ByVal searchOrder As SearchGridDialog.SearchOrderModes)
         _view.Cursor = Cursors.WaitCursor
 
         Dim searchByColumns As Boolean = False
@@ -1889,13 +1896,13 @@ Public Class AppConfigController
 
 #Region "IObserver"
 
-    Public Shadows ReadOnly Property ID As String Implements IObserver.ID
+    Public Shadows ReadOnly Property ID As String Implements Utilities.IObserver.ID
         Get
             Return MyBase.ID
         End Get
     End Property
 
-    Public Sub Notify(ByVal context As Object) Implements IObserver.Notify
+    Public Sub Notify(ByVal context As Object) Implements Utilities.IObserver.Notify
 
     End Sub
 

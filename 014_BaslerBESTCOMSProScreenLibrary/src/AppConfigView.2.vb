@@ -8,7 +8,6 @@ Partial Public Class AppConfigView
     Private WithEvents FlowLayoutPanel5 As System.Windows.Forms.FlowLayoutPanel
 #Region "IPrintable Properties, Methods and Events"
 
-    Friend Event ReportProgress As Basler.BESTCOMSPro.MainLibrary.IPrintable.ReportProgressEventHandler Implements Basler.BESTCOMSPro.MainLibrary.IPrintable.ReportProgress
 
 #End Region ' IPrintable Properties, Methods and Events
 

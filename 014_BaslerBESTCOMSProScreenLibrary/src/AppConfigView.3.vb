@@ -257,7 +257,7 @@ Partial Public Class AppConfigView
                     Dim BlockName As String = view.GetRowCellValue(e.RowHandle, AppConfigController.MainColumns.Block_Name.ToString()).ToString()
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(BlockName)
                     If Not block Is Nothing Then
-                        If Not block.IsAssigned(ConfigType.File) Then
+                        If Not block.get_IsAssigned(ConfigType.File) Then
                             ' Description cells of blocks not assigned to that configuration get
                             ' NON_EDITABLE_COLOR, matching the edit block in ShowingEditor.
                             e.Appearance.BackColor = NON_EDITABLE_COLOR
@@ -267,7 +267,7 @@ Partial Public Class AppConfigView
                     Dim BlockName As String = view.GetRowCellValue(e.RowHandle, AppConfigController.MainColumns.Block_Name.ToString()).ToString()
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(BlockName)
                     If Not block Is Nothing Then
-                        If Not block.IsAssigned(ConfigType.RAM) Then
+                        If Not block.get_IsAssigned(ConfigType.RAM) Then
                             e.Appearance.BackColor = NON_EDITABLE_COLOR
                         End If
                     End If
@@ -311,7 +311,7 @@ Partial Public Class AppConfigView
                     Dim BlockName As String = view.GetRowCellValue(view.FocusedRowHandle, AppConfigController.MainColumns.Block_Name.ToString()).ToString()
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(BlockName)
                     If Not block Is Nothing Then
-                        If Not block.IsAssigned(ConfigType.File) Then
+                        If Not block.get_IsAssigned(ConfigType.File) Then
                             e.Cancel = True
                             Return
                         End If
@@ -320,7 +320,7 @@ Partial Public Class AppConfigView
                     Dim BlockName As String = view.GetRowCellValue(view.FocusedRowHandle, AppConfigController.MainColumns.Block_Name.ToString()).ToString()
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(BlockName)
                     If Not block Is Nothing Then
-                        If Not block.IsAssigned(ConfigType.RAM) Then
+                        If Not block.get_IsAssigned(ConfigType.RAM) Then
                             e.Cancel = True
                         End If
                     End If
@@ -512,14 +512,14 @@ Partial Public Class AppConfigView
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(BlockName)
                     If block Is Nothing Then
                         IsReadOnly = True
-                    ElseIf Not block.IsAssigned(ConfigType.File) Then
+                    ElseIf Not block.get_IsAssigned(ConfigType.File) Then
                         IsReadOnly = True
                     End If
                 Case AppConfigController.IOColumns.RAM_Input.ToString()
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(BlockName)
                     If block Is Nothing Then
                         IsReadOnly = True
-                    ElseIf Not block.IsAssigned(ConfigType.RAM) Then
+                    ElseIf Not block.get_IsAssigned(ConfigType.RAM) Then
                         IsReadOnly = True
                     End If
             End Select

@@ -50,8 +50,8 @@ Partial Public Class AppConfigView
             ' If no block matches the row's block name, both File and RAM input stay non-editable.
             Dim lblock As IBlock = _controller.ACTUtils.GetBlock(lView.GetRowCellValue(e.RowHandle, IOColumns.Main_Block_Name.ToString).ToString)
             If (lblock Is Nothing = False) Then
-                lInputEditable = lblock.IsAssigned(ConfigType.File)
-                lRamEditable = lblock.IsAssigned(ConfigType.RAM)
+                lInputEditable = lblock.get_IsAssigned(ConfigType.File)
+                lRamEditable = lblock.get_IsAssigned(ConfigType.RAM)
             End If
 
             ' AllowEdit is a column-wide setting, so it follows whichever row was styled last.
@@ -239,7 +239,7 @@ Partial Public Class AppConfigView
                     Dim blockName As String = lView.GetRowCellValue(lView.FocusedRowHandle, IOColumns.Main_Block_Name.ToString()).ToString()
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(blockName)
 
-                    If (block Is Nothing) OrElse (block.IsAssigned(ConfigType.File) = False) OrElse (_controller.ConfigurationFileExist = False) Then
+                    If (block Is Nothing) OrElse (block.get_IsAssigned(ConfigType.File) = False) OrElse (_controller.ConfigurationFileExist = False) Then
                         e.Cancel = True
                     End If
 
@@ -249,7 +249,7 @@ Partial Public Class AppConfigView
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(blockName)
                     Dim blockContainsLogicFile As Boolean = False
                     If (block Is Nothing = False) Then
-                        blockContainsLogicFile = block.IsAssigned(ConfigType.File)
+                        blockContainsLogicFile = block.get_IsAssigned(ConfigType.File)
                     End If
                     If (blockContainsLogicFile = False) OrElse (_controller.ConfigurationFileExist = False) Then
                         e.Cancel = True
@@ -263,7 +263,7 @@ Partial Public Class AppConfigView
                     Dim block As IBlock = _controller.ACTUtils.GetBlock(blockName)
                     Dim blockContainsLogic As Boolean = False
                     If (block Is Nothing = False) Then
-                        blockContainsLogic = block.IsAssigned(ConfigType.RAM)
+                        blockContainsLogic = block.get_IsAssigned(ConfigType.RAM)
                     End If
 
                     ' With outputs shown on inputs, input rows are locked even when the block has

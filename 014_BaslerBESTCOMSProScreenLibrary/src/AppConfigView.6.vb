@@ -243,7 +243,7 @@ Partial Public Class AppConfigView
                 bio = _controller.ACTUtils.GetInput(blockName, portNumber)
         End Select
 
-        Dim assign As Assignment = bio.Assignment(config)
+        Dim assign As Assignment = bio.get_Assignment(config)
 
         ' A constant writes the same text into both the short and the long field. An output
         ' assignment copies the source output's short name and full name. Any other assignment
@@ -293,16 +293,16 @@ Partial Public Class AppConfigView
         ' default port number of -1 is never used.
         Select Case portType.ToLower
             Case String.Empty
-                newDescr = _controller.ACTUtils.GetBlock(blockName).UserDescription(config)
+                newDescr = _controller.ACTUtils.GetBlock(blockName).get_UserDescription(config)
 
             Case "parameter"
-                newDescr = _controller.ACTUtils.GetParameter(blockName, portNumber).UserDescription(config)
+                newDescr = _controller.ACTUtils.GetParameter(blockName, portNumber).get_UserDescription(config)
 
             Case "input"
-                newDescr = _controller.ACTUtils.GetInput(blockName, portNumber).UserDescription(config)
+                newDescr = _controller.ACTUtils.GetInput(blockName, portNumber).get_UserDescription(config)
 
             Case "output"
-                newDescr = _controller.ACTUtils.GetOutput(blockName, portNumber).UserDescription(config)
+                newDescr = _controller.ACTUtils.GetOutput(blockName, portNumber).get_UserDescription(config)
         End Select
 
         ' Any port type other than the four listed writes an empty description into the cell.
@@ -544,6 +544,12 @@ Partial Public Class AppConfigView
             End If
             uiDataGridView.EndUpdate()
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Left empty because HasCustomScaling returns False.
+    ''' </summary>
+    Public Sub ApplyCustomScaling(link As DevExpress.XtraPrinting.PrintableComponentLink) Implements IPrintable.ApplyCustomScaling
     End Sub
 
     Public Function HasCustomScaling() As Boolean Implements IPrintable.HasCustomScaling

@@ -34,9 +34,9 @@ Partial Public Class AppConfigView
     Private WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Private WithEvents mnuFindInWindow As System.Windows.Forms.ToolStripMenuItem
     Private WithEvents ControlContainer2 As DevExpress.XtraBars.Docking.ControlContainer
-    Private WithEvents uiDataGridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents uiDataGridView As DevExpress.XtraGrid.Views.Grid.GridView
 
-    Private WithEvents uiData As DevExpress.XtraGrid.GridControl
+    Friend WithEvents uiData As DevExpress.XtraGrid.GridControl
     Private WithEvents uichkSelectedRefresh As DevExpress.XtraEditors.CheckEdit
     Private WithEvents uiBlockGroupFilters As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents BarSubItem1 As DevExpress.XtraBars.BarSubItem

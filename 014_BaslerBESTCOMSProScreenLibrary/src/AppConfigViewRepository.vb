@@ -419,13 +419,13 @@ Friend Class AppConfigViewRepository
                                                         .BlockName = block.BlockName,
                                                         .BlockType = block.BlockType,
                                                         .UserDefinitions = block.UserDefinitions.Value,
-                                                        .RamUserDescription = block.UserDescription(ConfigType.RAM),
-                                                        .FlashUserDescription = block.UserDescription(ConfigType.Flash),
-                                                        .FileUserDescription = block.UserDescription(ConfigType.File),
+                                                        .RamUserDescription = block.get_UserDescription(ConfigType.RAM),
+                                                        .FlashUserDescription = block.get_UserDescription(ConfigType.Flash),
+                                                        .FileUserDescription = block.get_UserDescription(ConfigType.File),
                                                         .RamExecutionStrategy = GetBlockStrategy(block, ConfigType.RAM),
                                                         .FlashExecutionStrategy = GetBlockStrategy(block, ConfigType.Flash),
                                                         .FileExecutionStrategy = GetBlockStrategy(block, ConfigType.File),
-                                                        .IsAssigned = block.IsAssigned(ConfigType.File) Or block.IsAssigned(ConfigType.Flash) Or block.IsAssigned(ConfigType.RAM)
+                                                        .IsAssigned = block.get_IsAssigned(ConfigType.File) Or block.get_IsAssigned(ConfigType.Flash) Or block.get_IsAssigned(ConfigType.RAM)
                                                         }
         For Each blockData In blockRows
             Dim row As DataRow = Me.BlocksTable.NewRow
@@ -454,7 +454,7 @@ Friend Class AppConfigViewRepository
         Try
             For Each block As ccTool.App.Block In _app.BlockList
 
-                Dim blockInputs = From port As ccTool.App.IBlockIO In block.InputList(True) _
+                Dim blockInputs = From port As ccTool.App.IBlockIO In block.get_InputList(True) _
                                      Select New PortsTableRow With {.BlockName = block.BlockName,
                                         .BlockNumber = block.BlockNumber,
                                         .PortNumber = port.IONumber,
@@ -465,20 +465,20 @@ Friend Class AppConfigViewRepository
                                         .Visible = port.IsVisible,
                                         .Port = port}
 
-                For Each input In blockInputs
+                For Each blockInput In blockInputs
                     Dim portRow As DataRow = Me.PortsTable.NewRow
                     With portRow
-                        .Item(IOColumns.Main_Block_Name.ToString) = input.BlockName
-                        .Item(IOColumns.Input_Output_Name.ToString) = input.PortName
-                        If input.Visible Then
-                            .Item(IOColumns.Type.ToString) = input.FormattedType
+                        .Item(IOColumns.Main_Block_Name.ToString) = blockInput.BlockName
+                        .Item(IOColumns.Input_Output_Name.ToString) = blockInput.PortName
+                        If blockInput.Visible Then
+                            .Item(IOColumns.Type.ToString) = blockInput.FormattedType
                         Else
                             ' Only inputs get the localized "Invisible" suffix on their type text.
                             ' Output rows always show the plain formatted type.
-                            .Item(IOColumns.Type.ToString) = String.Format(MLString.ml_string(993, "{0} Invisible"), input.FormattedType)
+                            .Item(IOColumns.Type.ToString) = String.Format(MLString.ml_string(993, "{0} Invisible"), blockInput.FormattedType)
                         End If
-                        .Item(IOColumns.PortNumber.ToString) = input.PortNumber
-                        .Item(IOColumns.PortType.ToString) = input.PortType
+                        .Item(IOColumns.PortNumber.ToString) = blockInput.PortNumber
+                        .Item(IOColumns.PortType.ToString) = blockInput.PortType
                         .Item(IOColumns.RAM_Value_Selected.ToString) = False
                     End With
                     Me.PortsTable.Rows.Add(portRow)
@@ -486,7 +486,7 @@ Friend Class AppConfigViewRepository
 
                 ' Outputs are read with OutputList(False) and null entries are skipped. Inputs use
                 ' InputList(True) and are not null-checked here.
-                Dim blockOutputs = From port As ccTool.App.IBlockIO In block.OutputList(False)
+                Dim blockOutputs = From port As ccTool.App.IBlockIO In block.get_OutputList(False)
                                    Where port IsNot Nothing
                                    Select New PortsTableRow With {.BlockName = block.BlockName,
                                         .BlockNumber = block.BlockNumber,
@@ -518,7 +518,7 @@ Friend Class AppConfigViewRepository
     Private Sub InitialLoadPortAssignments(port As ccTool.App.IBlockIO, config As Utilities.ConfigType, row As DataRow)
         'Get the assignment for the main row column
         If port.IsAssigned(ConfigType.File) Then
-            Dim assignment As ccTool.App.Assignment = port.Assignment(config)
+            Dim assignment As ccTool.App.Assignment = port.get_Assignment(config)
             If assignment IsNot Nothing Then
                 Select Case assignment.Type
                     Case ccTool.App.AssignmentType.Output
@@ -526,7 +526,7 @@ Friend Class AppConfigViewRepository
                         Dim refBlock As ccTool.App.IBlock = Me._controller.ACTUtils.GetBlock(assignment.BlockName)
                         If refBlock IsNot Nothing AndAlso
                             assignment.PortType = Utilities.PortType.Output AndAlso
-                            refBlock.IsAssigned(config) Then
+                            refBlock.get_IsAssigned(config) Then
                             Dim refPort As ccTool.App.IBlockIO = refBlock.GetOutput(assignment.PortNumber)
                             row.Item(IOColumns.ShortRamAsgnName.ToString) = refPort.ShortName
                             row.Item(IOColumns.LongFileAsgnName.ToString) = refPort.Name
@@ -577,9 +577,9 @@ Friend Class AppConfigViewRepository
 
     Private Sub RefreshBlock(block As ccTool.App.Block)
 
-        Dim assigned As Boolean = block.IsAssigned(ConfigType.File) Or
-            block.IsAssigned(ConfigType.Flash) Or
-            block.IsAssigned(ConfigType.RAM)
+        Dim assigned As Boolean = block.get_IsAssigned(ConfigType.File) Or
+            block.get_IsAssigned(ConfigType.Flash) Or
+            block.get_IsAssigned(ConfigType.RAM)
 
 
         ' Blocks are found by name. A block not seen before gets a new row with its name and type
@@ -597,9 +597,9 @@ Friend Class AppConfigViewRepository
             Try
                 ' Update the data row with the refreshed values
                 With row
-                    row(MainColumns.RAM_User_Description.ToString()) = block.UserDescription(ConfigType.RAM)
-                    .Item(MainColumns.Flash_User_Description.ToString()) = block.UserDescription(ConfigType.Flash)
-                    .Item(MainColumns.File_User_Description.ToString()) = block.UserDescription(ConfigType.File)
+                    row(MainColumns.RAM_User_Description.ToString()) = block.get_UserDescription(ConfigType.RAM)
+                    .Item(MainColumns.Flash_User_Description.ToString()) = block.get_UserDescription(ConfigType.Flash)
+                    .Item(MainColumns.File_User_Description.ToString()) = block.get_UserDescription(ConfigType.File)
                     .Item(MainColumns.RAM_Input.ToString()) = GetBlockStrategy(block, ConfigType.RAM)
                     .Item(MainColumns.Flash_Input.ToString()) = GetBlockStrategy(block, ConfigType.Flash)
                     .Item(MainColumns.File_Input.ToString()) = GetBlockStrategy(block, ConfigType.File)
@@ -623,8 +623,8 @@ Friend Class AppConfigViewRepository
         If block.IsMainline Then
             result = String.Empty
         Else
-            If block.IsAssigned(config) Then
-                result = String.Format("Exe=0x{0}", block.ExecutionStrategy(config).ToString("X").PadLeft(4, CChar(0.ToString)))
+            If block.get_IsAssigned(config) Then
+                result = String.Format("Exe=0x{0}", block.get_ExecutionStrategy(config).ToString("X").PadLeft(4, CChar(0.ToString)))
             End If
         End If
         Return result
@@ -640,7 +640,7 @@ Friend Class AppConfigViewRepository
             ' example "(Pump)(Valve)". The result is stored on the block row at the end.
             Dim userdefs As New Text.StringBuilder()
 
-            For Each input As ccTool.App.BlockInput In block.InputList(True)
+            For Each input As ccTool.App.BlockInput In block.get_InputList(True)
                 If input IsNot Nothing Then
                     ' New ports found on the block are added here, so the table can grow after the
                     ' initial load.
@@ -711,9 +711,9 @@ Friend Class AppConfigViewRepository
                             outrow.Item(IOColumns.RAM_Value.ToString) = output.RamValue.StringValue 'Don't use output.GetSingleDescription(ConfigType.RAM).GetValueRefAsString, because of the null handling for the displayString
                             outrow.Item(IOColumns.RAM_Value_Selected.ToString) = output.RamValueRefreshState.ToString
 
-                            outrow.Item(IOColumns.RAM_User_Description.ToString) = output.UserDescription(ConfigType.RAM)
-                            outrow.Item(IOColumns.Flash_User_Description.ToString) = output.UserDescription(ConfigType.Flash)
-                            outrow.Item(IOColumns.File_User_Description.ToString) = output.UserDescription(ConfigType.File)
+                            outrow.Item(IOColumns.RAM_User_Description.ToString) = output.get_UserDescription(ConfigType.RAM)
+                            outrow.Item(IOColumns.Flash_User_Description.ToString) = output.get_UserDescription(ConfigType.Flash)
+                            outrow.Item(IOColumns.File_User_Description.ToString) = output.get_UserDescription(ConfigType.File)
 
                         Catch ex As Exception
                             ex.Data.Add("Block", block.BlockName)
@@ -782,17 +782,17 @@ Friend Class AppConfigViewRepository
         inputColumnLongName = UNCONFIGURED_TEXT
         userDescriptionColumn = String.Empty
         If input.IsAssigned(config) Then
-            Using assignment As ccTool.App.Assignment = input.Assignment(config)
+            Using assignment As ccTool.App.Assignment = input.get_Assignment(config)
                 If assignment IsNot Nothing Then
                     Select Case assignment.Type
                         Case ccTool.App.AssignmentType.Constant
                             inputColumn = assignment.Value.StringValue
-                            userDescriptionColumn = input.UserDescription(config)
+                            userDescriptionColumn = input.get_UserDescription(config)
                             inputColumnLongName = inputColumn
                         Case ccTool.App.AssignmentType.Output
                             'Get a referenced assignment object (couldn't get the ShortNameFromOutput message to work correctly)
                             Dim refBlock As ccTool.App.IBlock = Me._controller.ACTUtils.GetBlock(assignment.BlockName)
-                            If refBlock IsNot Nothing AndAlso assignment.PortType = Utilities.PortType.Output AndAlso refBlock.IsAssigned(config) Then
+                            If refBlock IsNot Nothing AndAlso assignment.PortType = Utilities.PortType.Output AndAlso refBlock.get_IsAssigned(config) Then
                                 Dim refPort As ccTool.App.IBlockIO = refBlock.GetOutput(assignment.PortNumber)
                                 inputColumn = refPort.ShortName
                                 inputColumnLongName = refPort.Name
@@ -800,9 +800,9 @@ Friend Class AppConfigViewRepository
                                 ' setting captured at the last full refresh is on. Otherwise it
                                 ' comes from the input itself.
                                 If Me._propagateUserDescriptionFromOutput Then
-                                    userDescriptionColumn = refPort.UserDescription(config)
+                                    userDescriptionColumn = refPort.get_UserDescription(config)
                                 Else
-                                    userDescriptionColumn = input.UserDescription(config)
+                                    userDescriptionColumn = input.get_UserDescription(config)
                                 End If
                             End If
                         Case ccTool.App.AssignmentType.XML
@@ -813,7 +813,7 @@ Friend Class AppConfigViewRepository
             End Using
         End If
         ' Initials are read whatever the assignment state.
-        modColumn = input.Initials(config)
+        modColumn = input.get_Initials(config)
     End Sub
 
 #End Region ' Private Methods

@@ -398,7 +398,7 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
         ' Don't show assignment if logic is not active in the given configuration
         If port.IsAssigned(config) Then
             ' Show assignment
-            Using inputAssignment As Assignment = port.Assignment(config)
+            Using inputAssignment As Assignment = port.get_Assignment(config)
                 If inputAssignment IsNot Nothing Then
                     Select Case inputAssignment.Type
                         Case AssignmentType.FixedValue
@@ -408,7 +408,7 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
                             Dim b As IBlock = _app.BlockList.GetBlock(inputAssignment.BlockName)
                             ' References to analog outputs, or to blocks missing or inactive
                             ' in this configuration, fall back to "Not assigned".
-                            If b IsNot Nothing AndAlso inputAssignment.PortType = PortType.BinaryOutput AndAlso b.IsAssigned(config) Then
+                            If b IsNot Nothing AndAlso inputAssignment.PortType = PortType.BinaryOutput AndAlso b.get_IsAssigned(config) Then
                                 Dim o As IBlockIO = b.GetOutput(inputAssignment.PortNumber)
                                 If ShowShortAssignmentNames Then
                                     returnVal = o.ShortName
@@ -435,18 +435,18 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
         Dim returnVal As String = String.Empty
         If port.IsAssigned(config) Then
             ' Show user description
-            returnVal = port.UserDescription(config)
+            returnVal = port.get_UserDescription(config)
             ' Only binary inputs take the description of the output they reference. The port's
             ' own description stays if the reference does not resolve.
             If port.Type = PortType.BinaryInput AndAlso ShowOutputUserDescriptions Then
-                Using inputAssignment As Assignment = port.Assignment(config)
+                Using inputAssignment As Assignment = port.get_Assignment(config)
                     If inputAssignment IsNot Nothing Then
                         Select Case inputAssignment.Type
                             Case AssignmentType.PortReference
                                 ' Only show assignment if the referenced block is active in the given config
                                 Dim b As IBlock = _app.BlockList.GetBlock(inputAssignment.BlockName)
-                                If b IsNot Nothing AndAlso inputAssignment.PortType = PortType.BinaryOutput AndAlso b.IsAssigned(config) Then
-                                    returnVal = b.GetOutput(inputAssignment.PortNumber).UserDescription(config)
+                                If b IsNot Nothing AndAlso inputAssignment.PortType = PortType.BinaryOutput AndAlso b.get_IsAssigned(config) Then
+                                    returnVal = b.GetOutput(inputAssignment.PortNumber).get_UserDescription(config)
                                 End If
                         End Select
                     End If
@@ -479,15 +479,15 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
                     If _app.IsConnected Then
                         ' Connected to a device, check for assignment
                         ' in any configuration
-                        If Not b.IsAssigned(ConfigType.Settings) AndAlso
-                            Not b.IsAssigned(ConfigType.Running) AndAlso
-                            Not b.IsAssigned(ConfigType.Default) Then
+                        If Not b.get_IsAssigned(ConfigType.Settings) AndAlso
+                            Not b.get_IsAssigned(ConfigType.Running) AndAlso
+                            Not b.get_IsAssigned(ConfigType.Default) Then
                             Continue For
                         End If
                     Else
                         ' Not connected, only add if assigned
                         ' in the settings file
-                        If Not b.IsAssigned(ConfigType.Settings) Then
+                        If Not b.get_IsAssigned(ConfigType.Settings) Then
                             Continue For
                         End If
                     End If
@@ -507,28 +507,28 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
                         .RamUserDescription = String.Empty
                         .FlashStrategy = String.Empty
                         .FlashUserDescription = String.Empty
-                        If (b.IsAssigned(ConfigType.Settings)) Then
+                        If (b.get_IsAssigned(ConfigType.Settings)) Then
                             ' ExecutionStrategy is shown as at least four uppercase hex
                             ' digits, e.g. 26 becomes "Exe=0x001A". Values above 0xFFFF simply
                             ' get more digits.
-                            .FileStrategy = "Exe=0x" & b.ExecutionStrategy(ConfigType.Settings).ToString("X4")
-                            .FileUserDescription = b.UserDescription(ConfigType.Settings)
+                            .FileStrategy = "Exe=0x" & b.get_ExecutionStrategy(ConfigType.Settings).ToString("X4")
+                            .FileUserDescription = b.get_UserDescription(ConfigType.Settings)
                         End If
                         If _app.IsConnected Then
-                            If (b.IsAssigned(ConfigType.Running)) Then
-                                .RamStrategy = "Exe=0x" & b.ExecutionStrategy(ConfigType.Running).ToString("X4")
-                                .RamUserDescription = b.UserDescription(ConfigType.Running)
+                            If (b.get_IsAssigned(ConfigType.Running)) Then
+                                .RamStrategy = "Exe=0x" & b.get_ExecutionStrategy(ConfigType.Running).ToString("X4")
+                                .RamUserDescription = b.get_UserDescription(ConfigType.Running)
                             End If
-                            If (b.IsAssigned(ConfigType.Default)) Then
-                                .FlashStrategy = "Exe=0x" & b.ExecutionStrategy(ConfigType.Default).ToString("X4")
-                                .FlashUserDescription = b.UserDescription(ConfigType.Default)
+                            If (b.get_IsAssigned(ConfigType.Default)) Then
+                                .FlashStrategy = "Exe=0x" & b.get_ExecutionStrategy(ConfigType.Default).ToString("X4")
+                                .FlashUserDescription = b.get_UserDescription(ConfigType.Default)
                             End If
                         End If
                     End With
                     WorkingData.Block.Rows.Add(blockRow)
 
                     ' Show ports that are assigned to something
-                    For Each port As IBlockIO In (From input In CType(b, Block).InputList(True) Select CType(input, IBlockIO)).Union(From output In CType(b, Block).OutputList(True) Select output)
+                    For Each port As IBlockIO In (From input In CType(b, Block).get_InputList(True) Select CType(input, IBlockIO)).Union(From output In CType(b, Block).get_OutputList(True) Select output)
                         Dim ioRow As AppConfigViewDataSet.PortRow = WorkingData.Port.NewPortRow
                         With ioRow
                             .BlockName = b.BlockName
@@ -555,10 +555,10 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
 
                             ' In the settings file, only inputs get an assignment and
                             ' initials. Outputs still get their user description.
-                            If b.IsAssigned(ConfigType.Settings) Then
+                            If b.get_IsAssigned(ConfigType.Settings) Then
                                 If port.Type = PortType.BinaryInput OrElse port.Type = PortType.AnalogInput Then
                                     .FileAssignment = GetInputAssignment(port, ConfigType.Settings)
-                                    .FileModifiedBy = port.Initials(ConfigType.Settings)
+                                    .FileModifiedBy = port.get_Initials(ConfigType.Settings)
                                 End If
                                 ' This also runs for output ports. GetInputUserDescription
                                 ' accepts any port type, unlike GetInputAssignment.
@@ -576,19 +576,19 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
                                     ' GetInputAssignment itself returns "Not assigned" then.
                                     If port.Type = PortType.BinaryInput OrElse port.Type = PortType.AnalogInput Then
                                         .RamAssignment = GetInputAssignment(port, ConfigType.Running)
-                                        .RamModifiedBy = port.Initials(ConfigType.Running)
+                                        .RamModifiedBy = port.get_Initials(ConfigType.Running)
                                         .FlashAssignment = GetInputAssignment(port, ConfigType.Default)
-                                        .FlashModifiedBy = port.Initials(ConfigType.Default)
+                                        .FlashModifiedBy = port.get_Initials(ConfigType.Default)
                                     End If
                                 End If
-                                If b.IsAssigned(ConfigType.Running) Then
+                                If b.get_IsAssigned(ConfigType.Running) Then
                                     ' Fill out RAM columns if block is in RAM
                                     .RamUserDescription = GetInputUserDescription(port, ConfigType.Running)
                                     ' The live RAM value is read only when the block is in the
                                     ' running configuration.
                                     .RamValue = port.RamValue.StringValue
                                 End If
-                                If b.IsAssigned(ConfigType.Default) Then
+                                If b.get_IsAssigned(ConfigType.Default) Then
                                     ' Fill out Flash columns if block is in Flash
                                     .FlashUserDescription = GetInputUserDescription(port, ConfigType.Default)
                                 End If

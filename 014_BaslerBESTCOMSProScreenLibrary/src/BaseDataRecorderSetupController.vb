@@ -16,7 +16,7 @@ Public MustInherit Class BaseDataRecorderSetupController
     Protected Sub New()
         MyBase.New()
     End Sub
-    Public MustOverride ReadOnly Property DataRecorders() As DataLoggers
+    Public MustOverride ReadOnly Property DataRecorders() As ccTool.App.DataLoggers
     Protected Friend Overridable Property OverRideSampleCountState() As Boolean
         Get
             ' This is read from the DECS_2100 user settings, so it persists between sessions.

@@ -29,9 +29,9 @@ Public Class BlockExecutionOrder
         ' Each call replaces the grid's data source with rows built from the current BlockList, so
         ' RAM and flash positions are re-read.
         uiBlockList.DataSource = _app.BlockList.Select(Function(blk) New BlockData() With {.Name = blk.BlockName,
-                                                                                            .FileExecutionIndex = blk.ExecutionStrategyIndex(Utilities.ConfigType.File),
-                                                                                            .RAMExecutionIndex = blk.ExecutionStrategyIndex(Utilities.ConfigType.RAM),
-                                                                                            .FlashExecutionIndex = blk.ExecutionStrategyIndex(Utilities.ConfigType.Flash)})
+                                                                                            .FileExecutionIndex = CType(blk, Block).get_ExecutionStrategyIndex(Utilities.ConfigType.File),
+                                                                                            .RAMExecutionIndex = CType(blk, Block).get_ExecutionStrategyIndex(Utilities.ConfigType.RAM),
+                                                                                            .FlashExecutionIndex = CType(blk, Block).get_ExecutionStrategyIndex(Utilities.ConfigType.Flash)})
     End Sub
 
     Private Sub uiRefresh_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiRefresh.ItemClick

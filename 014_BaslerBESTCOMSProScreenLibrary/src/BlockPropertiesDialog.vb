@@ -14,11 +14,11 @@ Public Class BlockPropertiesDialog
 
         ' Other item types keep the title from the form's resources.
         Select Case itemType
-            Case App.SelectedItemTypes.Block
+            Case ccTool.App.SelectedItemTypes.Block
                 Me.Text = MLString.ml_string(216, "Block Properties")
-            Case App.SelectedItemTypes.Input
+            Case ccTool.App.SelectedItemTypes.Input
                 Me.Text = MLString.ml_string(987, "Input Properties")
-            Case App.SelectedItemTypes.Output
+            Case ccTool.App.SelectedItemTypes.Output
                 Me.Text = MLString.ml_string(988, "Output Properties")
         End Select
         ' Puts the cancel button behind the properties control; Escape still reaches it through

@@ -118,6 +118,16 @@ Partial Friend Class BlockSettingControl
 #End Region
 
 #Region "Private Methods"
+    ''' <summary>
+    ''' Widens the last visible column of the view so the columns fill the grid's width.
+    ''' </summary>
+    Private Sub ExtendLastColumn(ByVal view As DevExpress.XtraGrid.Views.Grid.GridView)
+        If view.VisibleColumns.Count = 0 Then Return
+        Dim used As Integer = view.VisibleColumns.Take(view.VisibleColumns.Count - 1).Sum(Function(c) c.Width)
+        Dim last As DevExpress.XtraGrid.Columns.GridColumn = view.VisibleColumns(view.VisibleColumns.Count - 1)
+        last.Width = Math.Max(last.Width, view.GridControl.ClientSize.Width - used)
+    End Sub
+
 
     ''' <summary>
     ''' Show input output tabs

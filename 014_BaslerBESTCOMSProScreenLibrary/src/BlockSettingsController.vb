@@ -243,7 +243,7 @@ Partial Public Class BlockSettingsController
 
     Select Case cfgio.BlockIOType
       Case PortType.INPUT
-        For Each port As ccTool.App.BlockInput In Me._ccblock.InputList(cfgio.ConfigType, False)
+        For Each port As ccTool.App.BlockInput In Me._ccblock.get_InputList(cfgio.ConfigType, False)
           ' Null entries in the port lists are skipped, so the table can have fewer rows than
           ' the list.
           If port Is Nothing Then Continue For
@@ -259,16 +259,16 @@ Partial Public Class BlockSettingsController
             ' Invisible ports are still listed, and their type cell marks them.
             dr(2) = String.Format(MLString.ml_string(993, "{0} Invisible"), port.DataTypeString)
           End If
-          dr(3) = port.Assignment(cfgio.ConfigType).ToString
-          dr(4) = port.Value(cfgio.ConfigType).StringValue
-          dr(5) = port.UserDescription(cfgio.ConfigType)
+          dr(3) = port.get_Assignment(cfgio.ConfigType).ToString
+          dr(4) = port.get_Value(cfgio.ConfigType).StringValue
+          dr(5) = port.get_UserDescription(cfgio.ConfigType)
           ' Column 0 is the primary key, so IONumber must be unique within one port list.
           dr(0) = port.IONumber    'Hidden column
           dr(6) = port.Type      'Hidden column
           dtbl.Rows.Add(dr)
         Next
       Case PortType.PARAMETER
-        For Each param As ccTool.App.BlockInput In Me._ccblock.ParameterList(cfgio.ConfigType)
+        For Each param As ccTool.App.BlockInput In Me._ccblock.get_ParameterList(cfgio.ConfigType)
           If param Is Nothing Then Continue For
           Dim dr As DataRow = dtbl.NewRow()
           If Me.ShowFullPortNames(cfgio.ConfigType) Then
@@ -281,15 +281,15 @@ Partial Public Class BlockSettingsController
           Else
             dr(2) = String.Format(MLString.ml_string(993, "{0} Invisible"), param.DataTypeString)
           End If
-          dr(3) = param.Assignment(cfgio.ConfigType).ToString
-          dr(4) = param.Value(cfgio.ConfigType).StringValue
-          dr(5) = param.UserDescription(cfgio.ConfigType)
+          dr(3) = param.get_Assignment(cfgio.ConfigType).ToString
+          dr(4) = param.get_Value(cfgio.ConfigType).StringValue
+          dr(5) = param.get_UserDescription(cfgio.ConfigType)
           dr(0) = param.IONumber   'Hidden column
           dr(6) = param.Type  'Hidden column
           dtbl.Rows.Add(dr)
         Next
       Case PortType.OUTPUT
-        For Each port As ccTool.App.BlockOutput In Me._ccblock.OutputList(cfgio.ConfigType)
+        For Each port As ccTool.App.BlockOutput In Me._ccblock.get_OutputList(cfgio.ConfigType)
           If port Is Nothing Then Continue For
           Dim dr As DataRow = dtbl.NewRow()
           If Me.ShowFullPortNames(cfgio.ConfigType) Then
@@ -305,11 +305,11 @@ Partial Public Class BlockSettingsController
 
 
           ' For an unassigned block, the output Value and Assignment cells stay DBNull.
-          If Me._ccblock.IsAssigned(cfgio.ConfigType) Then
-            dr(4) = port.Value(cfgio.ConfigType).StringValue
+          If Me._ccblock.get_IsAssigned(cfgio.ConfigType) Then
+            dr(4) = port.get_Value(cfgio.ConfigType).StringValue
             dr(3) = String.Empty 'blank for outputs in block settings page
           End If
-          dr(5) = port.UserDescription(cfgio.ConfigType)
+          dr(5) = port.get_UserDescription(cfgio.ConfigType)
           dr(0) = port.IONumber   'Hidden column
           dr(6) = port.Type      'Hidden column
           dtbl.Rows.Add(dr)
@@ -349,7 +349,7 @@ Partial Public Class BlockSettingsController
         Dim portNumber As Integer = row.Field(Of Integer)(CInt(BSColumn.PortNumber))
         Dim blockIoType As PortType = CType(row.Field(Of Integer)(CInt(BSColumn.PortType)), PortType)
         Dim port As ccTool.App.IBlockIO = Me._ccblock.GetPort(portNumber, blockIoType)
-        row(CInt(BSColumn.Value)) = port.Value(cfgio.ConfigType).StringValue
+        row(CInt(BSColumn.Value)) = port.get_Value(cfgio.ConfigType).StringValue
       Next
 
     End If
@@ -382,7 +382,7 @@ Partial Public Class BlockSettingsController
     ' When the screen is read-only, the block is unassigned for this config, or the config is
     ' FLASH, every visible column is locked. Otherwise only Assignment and UserDescription stay
     ' editable.
-    If Me.IsScreenReadOnly OrElse Not Me._ccblock.IsAssigned(cfgio.ConfigType) OrElse cfgio.ConfigType = ConfigType.FLASH Then
+    If Me.IsScreenReadOnly OrElse Not Me._ccblock.get_IsAssigned(cfgio.ConfigType) OrElse cfgio.ConfigType = ConfigType.FLASH Then
       toReadOnly = New Integer() {CInt(BSColumn.PortName), CInt(BSColumn.DataType), CInt(BSColumn.Assignment), CInt(BSColumn.Value), CInt(BSColumn.UserDescription)}
     Else
       toReadOnly = New Integer() {CInt(BSColumn.PortName), CInt(BSColumn.DataType), CInt(BSColumn.Value)}
@@ -497,7 +497,7 @@ Partial Public Class BlockSettingsController
   Private Sub UpdatePortUserDescription(userDescr As String, portNumber As Integer, cfgio As BlockConfigIO)
     Dim port As ccTool.App.IBlockIO = Me._ccblock.GetPort(portNumber, cfgio.BlockIOType)
     If port IsNot Nothing Then
-      port.UserDescription(cfgio.ConfigType) = userDescr
+      port.set_UserDescription(cfgio.ConfigType, userDescr)
     End If
   End Sub
 
@@ -530,7 +530,7 @@ Partial Public Class BlockSettingsController
 #Region "Block Info"
 
   Private Sub SaveBlockInfo_Description(userDescription As String, cfg As ConfigType)
-    Me._ccblock.UserDescription(cfg) = userDescription
+    Me._ccblock.set_UserDescription(cfg, userDescription)
   End Sub
 
   Private Sub SaveBlockInfo_IsAvailable(val As Boolean, cfg As ConfigType)
@@ -541,9 +541,9 @@ Partial Public Class BlockSettingsController
 
   Private Sub UpdateSummaryData(cfg As ConfigType)
     Dim ctrl As BlockSettingControl = Me.GetBlockSettingsControl(cfg)
-    ctrl.uiDescription.Text = Me._ccblock.UserDescription(cfg)
+    ctrl.uiDescription.Text = Me._ccblock.get_UserDescription(cfg)
     ctrl.uiVisible.Checked = Me._ccblock.IsVisible(cfg)
-    ctrl.uiAssigned.Checked = Me._ccblock.IsAssigned(cfg)
+    ctrl.uiAssigned.Checked = Me._ccblock.get_IsAssigned(cfg)
 
     ' These checkboxes only display state. Their save methods have no effect.
     ctrl.uiVisible.Enabled = False
@@ -590,9 +590,9 @@ Partial Public Class BlockSettingsController
   Private Sub InitializeExecutionControl(cfg As ConfigType)
 
     Dim ctrl As BlockSettingControl = Me.GetBlockSettingsControl(cfg)
-    ctrl.uiDescription.Text = Me._ccblock.UserDescription(cfg)
+    ctrl.uiDescription.Text = Me._ccblock.get_UserDescription(cfg)
     ctrl.uiVisible.Checked = Me._ccblock.IsVisible(cfg)
-    ctrl.uiAssigned.Checked = Me._ccblock.IsAssigned(cfg)
+    ctrl.uiAssigned.Checked = Me._ccblock.get_IsAssigned(cfg)
 
     ctrl.uiExecutionStrategyControl.Initialize(Me.App, cfg, Me._ccblock.BlockName, True, False)
   End Sub
@@ -604,9 +604,9 @@ Partial Public Class BlockSettingsController
   Private Sub UpdateExecutionData(cfg As ConfigType)
 
     Dim ctrl As BlockSettingControl = Me.GetBlockSettingsControl(cfg)
-    ctrl.uiDescription.Text = Me._ccblock.UserDescription(cfg)
+    ctrl.uiDescription.Text = Me._ccblock.get_UserDescription(cfg)
     ctrl.uiVisible.Checked = Me._ccblock.IsVisible(cfg)
-    ctrl.uiAssigned.Checked = Me._ccblock.IsAssigned(cfg)
+    ctrl.uiAssigned.Checked = Me._ccblock.get_IsAssigned(cfg)
 
     ctrl.uiExecutionStrategyControl.UpdateControls()
     ctrl.uiExecutionStrategyControl.UpdateData()
@@ -726,6 +726,12 @@ Partial Public Class BlockSettingsController
 
   Private Function GetConfigList() As System.Collections.IEnumerable
     Return New ConfigType() {ConfigType.RAM, ConfigType.FLASH, ConfigType.FILE}
+  End Function
+  ''' <summary>
+  ''' The port kinds each configuration shows, one grid each.
+  ''' </summary>
+  Private Function GetBlockIOList() As System.Collections.IEnumerable
+    Return New PortType() {PortType.INPUT, PortType.PARAMETER, PortType.OUTPUT}
   End Function
   ''' <summary>
   ''' In file-only mode only FILE is visited. Otherwise RAM, FLASH and FILE are visited in that
@@ -889,7 +895,7 @@ Partial Public Class BlockSettingsController
   ''' refresh stops.
   ''' </summary>
   Private Sub SetupRefreshTask(addPorts As Boolean)
-    For Each p In Me._ccblock.InputList(True)
+    For Each p In Me._ccblock.get_InputList(True)
       If addPorts Then
         DirectCast(Me.App.RealTimeTask, ReadSelectedPortsJob).AddPort(Me._ccblock.BlockNumber, p.IONumber, p.Type)
       Else

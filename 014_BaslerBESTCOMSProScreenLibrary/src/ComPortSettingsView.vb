@@ -147,7 +147,7 @@ Public Class ComPortSettingsView
         cboCommMode.DataSource = New BindingSource(comboBoxSource, Nothing)
 
         ' Create a list of items for the parity
-        cboParity.DataSource = [Enum].GetValues(GetType(Parity))
+        cboParity.DataSource = [Enum].GetValues(GetType(IO.Ports.Parity))
 
         ' Stays hidden until BindComPortSettings supplies _entry and _config, which the update
         ' button relies on.

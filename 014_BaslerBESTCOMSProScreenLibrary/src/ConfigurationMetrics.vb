@@ -72,12 +72,12 @@ Public Class ConfigurationMetrics
 
         For Each blk In Me._app.BlockList.Select(Function(b) b)
 
-            NumInputs += CType(blk, Block).InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input).Select(Function(port) port).Count()
+            NumInputs += CType(blk, Block).get_InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input).Select(Function(port) port).Count()
             ' Outside a device configuration, an input counts as constant when its File assignment
             ' is Direct.
-            NumDefInputs += CType(blk, Block).InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input AndAlso port.Assignment(ConfigType.File).Type = ccTool.App.AssignmentType.Direct).Select(Function(port) port).Count()
+            NumDefInputs += CType(blk, Block).get_InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input AndAlso port.get_Assignment(ConfigType.File).Type = ccTool.App.AssignmentType.Direct).Select(Function(port) port).Count()
             NumParameters += CType(blk, Block).ParameterList.Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Constant).Select(Function(port) port).Count()
-            NumOutputs += CType(blk, Block).OutputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Output).Select(Function(port) port).Count()
+            NumOutputs += CType(blk, Block).get_OutputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Output).Select(Function(port) port).Count()
 
         Next
 
@@ -108,7 +108,7 @@ Public Class ConfigurationMetrics
 
         ' Only blocks assigned to this configuration are counted, so these totals can be lower
         ' than those under All.
-        Me.metrics.Add(New ConfigData With {.ParentID = parentID, .ID = nextID, .Name = "Block Count", .Description = Me._app.BlockList.Where(Function(blk) blk.IsAssigned(config)).Select(Function(blk) blk).Count()})
+        Me.metrics.Add(New ConfigData With {.ParentID = parentID, .ID = nextID, .Name = "Block Count", .Description = Me._app.BlockList.Where(Function(blk) blk.get_IsAssigned(config)).Select(Function(blk) blk).Count()})
         nextID += 1
 
         Dim NumInputs As Integer = 0
@@ -116,12 +116,12 @@ Public Class ConfigurationMetrics
         Dim NumOutputs As Integer = 0
         Dim NumParameters As Integer = 0
 
-        For Each blk In Me._app.BlockList.Where(Function(b) b.IsAssigned(config)).Select(Function(b) b)
+        For Each blk In Me._app.BlockList.Where(Function(b) b.get_IsAssigned(config)).Select(Function(b) b)
 
-            NumInputs += CType(blk, Block).InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input).Select(Function(port) port).Count()
-            NumDefInputs += CType(blk, Block).InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input AndAlso port.Assignment(config).Type = ccTool.App.AssignmentType.Direct).Select(Function(port) port).Count()
+            NumInputs += CType(blk, Block).get_InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input).Select(Function(port) port).Count()
+            NumDefInputs += CType(blk, Block).get_InputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Input AndAlso port.get_Assignment(config).Type = ccTool.App.AssignmentType.Direct).Select(Function(port) port).Count()
             NumParameters += CType(blk, Block).ParameterList.Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Constant).Select(Function(port) port).Count()
-            NumOutputs += CType(blk, Block).OutputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Output).Select(Function(port) port).Count()
+            NumOutputs += CType(blk, Block).get_OutputList(True).Where(Function(port) port IsNot Nothing AndAlso port.Type = PortType.Output).Select(Function(port) port).Count()
 
         Next
 

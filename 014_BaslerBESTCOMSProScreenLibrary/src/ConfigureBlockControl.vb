@@ -162,7 +162,7 @@ Public Class ConfigureBlockControl
         ' Load inputs
         Dim block As Block = _app.BlockList.GetBlock(_blockName)
         If block IsNot Nothing Then
-            For Each dataField In block.InputList(True)
+            For Each dataField In block.get_InputList(True)
                 ' Value order here must follow TreeColumn: Name, Type, PortNumber, PortType.
                 Dim newNode = uiInputList.AppendNode(New Object() {dataField.Name, dataField.FormattedDataType, _
                                                dataField.IONumber, dataField.Type}, -1)
@@ -320,7 +320,7 @@ Public Class ConfigureBlockControl
             Next
             UpdateExecutionStrategy(_blockName, GetExecutionStrategy())
             ' Set after the assignments and strategy have been written.
-            addedBlock.IsAssigned(_config) = True
+            addedBlock.set_IsAssigned(_config, True)
         End If
     End Sub
 

@@ -93,7 +93,7 @@ Public Class DataRecorderSetupView
             End Select
 
             ' Editing also requires a block that is assigned in the current configuration.
-            If Not editable OrElse _block Is Nothing OrElse Not _block.IsAssigned(_configType) Then
+            If Not editable OrElse _block Is Nothing OrElse Not _block.get_IsAssigned(_configType) Then
                 editable = False
             End If
 
@@ -347,7 +347,7 @@ Public Class DataRecorderSetupView
         EventRecorderDataSet.BlockList.Clear()
 
         ' The tables are cleared first, so an unassigned block leaves an empty grid.
-        If _block.IsAssigned(_configType) Then
+        If _block.get_IsAssigned(_configType) Then
             Dim blockRow As EventRecorderDataSet.BlockListRow = EventRecorderDataSet.BlockList.NewBlockListRow
             blockRow.BlockNumber = _block.BlockNumber
             blockRow.BlockName = _block.BlockName
@@ -367,7 +367,7 @@ Public Class DataRecorderSetupView
                     .PortName = port.ShortName
                     .UserDescription = String.Empty
 
-                    Dim asgn As Assignment = port.Assignment(_configType)
+                    Dim asgn As Assignment = port.get_Assignment(_configType)
 
                     If asgn IsNot Nothing Then
                         Select Case asgn.Type
@@ -387,7 +387,7 @@ Public Class DataRecorderSetupView
                                         If Not String.IsNullOrEmpty(sourcePort.EZName) Then
                                             .Assignment = sourcePort.EZName
                                         End If
-                                        .UserDescription = sourcePort.UserDescription(_configType)
+                                        .UserDescription = sourcePort.get_UserDescription(_configType)
                                     End If
                                 End If
                             Case AssignmentType.Relay
@@ -470,7 +470,7 @@ Public Class DataRecorderSetupView
         uiSampleRate.Enabled = enableParams
 
         uiAssignBlock.Enabled = IsAssignable
-        uiAssignBlock.Checked = _block.IsAssigned(_configType)
+        uiAssignBlock.Checked = _block.get_IsAssigned(_configType)
     End Sub
 
     ''' <summary>
@@ -486,7 +486,7 @@ Public Class DataRecorderSetupView
         uiLogicTrigger.ChangeViewOnUpdate = True
         uiLogicTrigger.DXSetBinding(evtBlock.LogicTrigger)
 
-        Dim asgn As Assignment = evtBlock.FloatTrigger.Assignment(_configType)
+        Dim asgn As Assignment = evtBlock.FloatTrigger.get_Assignment(_configType)
 
         If asgn IsNot Nothing Then
             Select Case asgn.Type
@@ -758,7 +758,7 @@ Public Class DataRecorderSetupView
     ''' <summary>
     ''' Event handler for the samplecount value changing by the numeric spin control.  Checks for the buffer overflow size.
     ''' </summary>
-    Private Sub uiSampleCount_EditValueChanged(sender As Object, e As EventArgs) Handles uiSampleCount.Properties.EditValueChanged
+    Private Sub uiSampleCount_EditValueChanged(sender As Object, e As EventArgs) Handles uiSampleCount.EditValueChanged
         If _block Is Nothing Then
             Exit Sub
         End If
@@ -799,7 +799,7 @@ Public Class DataRecorderSetupView
     ''' Event handler for the samplecount value changing by the numeric spin control.  Checks for the buffer overflow size.
     ''' Prevent the user from entering an invalid value
     ''' </summary>
-    Private Sub uiSampleCount_EditValueChanging(sender As Object, e As ChangingEventArgs) Handles uiSampleCount.Properties.EditValueChanging
+    Private Sub uiSampleCount_EditValueChanging(sender As Object, e As ChangingEventArgs) Handles uiSampleCount.EditValueChanging
         Dim newValue = Convert.ToDecimal(e.NewValue)
 
         ' Prevent the user from enetering an invalid value

@@ -38,18 +38,18 @@ Public Class DiagramSymbols
         _displaySymbol = symbol
 
         Select Case itemType
-            Case App.SelectedItemTypes.Block
+            Case ccTool.App.SelectedItemTypes.Block
                 lblObject.Text = BLOCK
                 uiName.Text = itemName
                 ' Only a block offers applying the symbol to all of its inputs or outputs.
                 uiAssignAllInputs.Visible = True
                 uiAssignAllOutputs.Visible = True
-            Case App.SelectedItemTypes.Input
+            Case ccTool.App.SelectedItemTypes.Input
                 lblObject.Text = INPUT
                 uiName.Text = itemName
                 uiAssignAllInputs.Visible = False
                 uiAssignAllOutputs.Visible = False
-            Case App.SelectedItemTypes.Output
+            Case ccTool.App.SelectedItemTypes.Output
                 lblObject.Text = OUTPUT
                 uiName.Text = itemName
                 uiAssignAllInputs.Visible = False

@@ -4,8 +4,6 @@ Partial Class DiagramView
     Inherits Basler.BESTCOMSPro.MainLibrary.BaseSettingsView
     Implements Basler.BESTCOMSPro.MainLibrary.IPrintable
 
-    Friend Event ReportProgress As Basler.BESTCOMSPro.MainLibrary.IPrintable.ReportProgressEventHandler Implements Basler.BESTCOMSPro.MainLibrary.IPrintable.ReportProgress
-
     Private WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Private WithEvents chkViewPageBreaks As System.Windows.Forms.CheckBox
     Private WithEvents chkShowBlockProperties As System.Windows.Forms.CheckBox

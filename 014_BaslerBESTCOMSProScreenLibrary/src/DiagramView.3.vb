@@ -314,9 +314,6 @@ Partial Class DiagramView
     End Sub
 
 #Region "PrintingRegion"
-    ' EventHandler for a report status has changed.
-    Private Event ReportProgress As MainLibrary.IPrintable.ReportProgressEventHandler Implements MainLibrary.IPrintable.ReportProgress
-
     ''' <summary>
     ''' Create and save the PrintableDiagramView component to the link.
     ''' </summary>
@@ -380,7 +377,7 @@ Partial Class DiagramView
     ''' to avoid the negative performance impact of multiple calls per page.
     ''' </remarks>
     Private Class PrintableDiagramView : Implements DevExpress.XtraPrinting.IPrintable
-        Friend Event Progress(ByVal sender As Object, ByVal progress As MainLibrary.IPrintable.Progress)
+        Friend Event Progress As ProgressEventHandler
 
         Private Const DEFAULT_DPI As Integer = 96
         Private ReadOnly _imageList As New List(Of Image)

@@ -17,6 +17,7 @@ Public Class DiagramViewController
     Inherits BaseDataController
     Implements IFindController
     Implements Utilities.IObserver
+    Implements IDisposable
 
 #Region " Fields "
     ''' <summary>
@@ -263,7 +264,7 @@ Public Class DiagramViewController
                     Dim block = _app.BlockList.GetBlock(blockName)
                     'Unhide the block
                     If block IsNot Nothing Then
-                        block.Visible(_configurationType) = True
+                        block.set_Visible(_configurationType, True)
                     End If
                     _diagramView.ShowBlock(blockName)
                     LoadBlockPropertyList()
@@ -666,11 +667,11 @@ Public Class DiagramViewController
                 Select Case _currentItem.SelectedItemType
                     Case SelectedItemTypes.Block
 
-                        For Each BlkInput As BlockInput In DirectCast(_currentItem.Block, Block).InputList(_configurationType, False)
+                        For Each BlkInput As BlockInput In DirectCast(_currentItem.Block, Block).get_InputList(_configurationType, False)
                             ' Only inputs that have at least one link are redrawn, using the
                             ' first link's visibility. Nothing entries in the input list are
                             ' skipped.
-                            If BlkInput IsNot Nothing AndAlso BlkInput.Links(_configurationType).Count > 0 Then RedrawConnection(BlkInput, BlkInput.Links(_configurationType).Item(0).Visible)
+                            If BlkInput IsNot Nothing AndAlso BlkInput.get_Links(_configurationType).Count > 0 Then RedrawConnection(BlkInput, BlkInput.get_Links(_configurationType).Item(0).Visible)
                         Next
 
                     Case Else
@@ -737,7 +738,7 @@ Public Class DiagramViewController
         If _currentItem IsNot Nothing AndAlso _currentItem.SelectedItemType = SelectedItemTypes.Block Then
 
             Using SBP As New DiagramSymbols()
-                If SBP.ShowDialog(_app, _currentItem.Block.BlockName, _currentItem.SelectedItemType, DisplaySymbolType.Hardware) = DialogResult.OK Then
+                If SBP.ShowDialog(_app, _currentItem.Block.BlockName, _currentItem.SelectedItemType, Utilities.DisplaySymbolType.Hardware) = DialogResult.OK Then
                     _diagramView.AssignHardwareSymbol(SBP.DisplaySymbol, SBP.AssignAllInputs, SBP.AssignAllOutputs)
                 End If
             End Using
@@ -810,6 +811,16 @@ Public Class DiagramViewController
 
         Me.DisplayHelp()
 
+    End Sub
+
+
+    ''' <summary>
+    ''' Shows the help for the block of the selected block, input or output.
+    ''' </summary>
+    Private Sub DisplayHelp()
+        If _currentItem IsNot Nothing AndAlso _currentItem.Block IsNot Nothing Then
+            Call New BlockHelpView().Show(Me.View, _app, _currentItem.Block.BlockName)
+        End If
     End Sub
 
 
@@ -1048,7 +1059,7 @@ Public Class DiagramViewController
             ' as a default route. A hidden link only loses its points and stays hidden.
             If port.Type = Utilities.PortType.Undefined Then
                 If isVisible Then port.HideLink(_configurationType)
-                If port.Links(_configurationType).Count > 0 Then port.Links(_configurationType).Item(0).RemoveAllPoints()
+                If port.get_Links(_configurationType).Count > 0 Then port.get_Links(_configurationType).Item(0).RemoveAllPoints()
                 If isVisible Then port.ShowLink(_configurationType)
             End If
 
@@ -1311,11 +1322,11 @@ Public Class DiagramViewController
                     Case SelectedItemTypes.BlockInput
 
                         _view.InputContextMenu.Show(coords)
-                        Dim Links As List(Of ILink) = _currentItem.Input.Links(_configurationType)
+                        Dim Links As List(Of ILink) = _currentItem.Input.get_Links(_configurationType)
                         If (Links.Count > 0) Then
 
                             'Same as Show/Hide Link dialog.
-                            If Links(0).EndPoint.Block.Visible(_configurationType) = True Then
+                            If Links(0).EndPoint.Block.get_Visible(_configurationType) = True Then
                                 _view.tsDisplayInputConnection.Checked = Links.Item(0).Visible
                                 _view.tsDisplayInputConnection.Enabled = True And _isEditable And AllowDynamicEdit = True
                                 _view.tsRedrawInputConnection.Enabled = _view.tsDisplayInputConnection.Checked And _view.tsDisplayInputConnection.Enabled
@@ -1356,7 +1367,7 @@ Public Class DiagramViewController
                         ' Bug 25126  - Link to Multiple Outputs Not Supported.
                         Debug.Assert(_currentItem.Output IsNot Nothing, "CurrentItem.Output is Nonthing!")
 
-                        Dim blkOutputLink = _currentItem.Output.Links(_configurationType).Count
+                        Dim blkOutputLink = _currentItem.Output.get_Links(_configurationType).Count
                         ' With more than one link the item reads "Display Connections...",
                         ' stays unchecked, and opens the show/hide dialog through
                         ' DisplayConnection. With exactly one link it mirrors that link's
@@ -1367,7 +1378,7 @@ Public Class DiagramViewController
                             _view.tsDisplayOutputConnection.Enabled = True And _isEditable And AllowDynamicEdit = True
                         ElseIf blkOutputLink > 0 Then
                             _view.tsDisplayOutputConnection.Text = DISPLAY_CONNECTION '"Display Connection"
-                            _view.tsDisplayOutputConnection.Checked = _currentItem.Output.Links(_configurationType).Item(0).Visible
+                            _view.tsDisplayOutputConnection.Checked = _currentItem.Output.get_Links(_configurationType).Item(0).Visible
                             _view.tsDisplayOutputConnection.Enabled = True And _isEditable And AllowDynamicEdit = True
                         Else        ' No Links
                             _view.tsDisplayOutputConnection.Text = DISPLAY_CONNECTION '"Display Connection"
@@ -1465,20 +1476,20 @@ Public Class DiagramViewController
                 ' A missing setting defaults to "True", so descriptions are shown unless the
                 ' user has turned them off.
                 If System.Convert.ToBoolean(AppDatabase.ReadSettingShared(AppSettingsEnum.ShowHideDescriptionToolTip, Boolean.TrueString)) Then
-                    blockdes = _currentItem.Block.UserDescription(_configurationType)
+                    blockdes = _currentItem.Block.get_UserDescription(_configurationType)
                 End If
                 _view.uiStatusBlockDescription.Caption = blockdes
 
             ElseIf _currentItem.SelectedItemType = SelectedItemTypes.BlockInput Then
                 Dim inputdes As String = String.Empty
                 If System.Convert.ToBoolean(AppDatabase.ReadSettingShared(AppSettingsEnum.ShowHideDescriptionToolTip, Boolean.TrueString)) Then
-                    inputdes = _currentItem.Input.UserDescription(_configurationType)
+                    inputdes = _currentItem.Input.get_UserDescription(_configurationType)
                 End If
                 _view.uiStatusBlockDescription.Caption = inputdes
             ElseIf _currentItem.SelectedItemType = SelectedItemTypes.BlockOutput Then
                 Dim outputdes As String = String.Empty
                 If System.Convert.ToBoolean(AppDatabase.ReadSettingShared(AppSettingsEnum.ShowHideDescriptionToolTip, Boolean.TrueString)) Then
-                    outputdes = _currentItem.Output.UserDescription(_configurationType)
+                    outputdes = _currentItem.Output.get_UserDescription(_configurationType)
                 End If
                 ' An output with no user description, or with descriptions switched off, falls
                 ' back to "BlockName - OutputName".
@@ -1491,9 +1502,9 @@ Public Class DiagramViewController
                 Dim blkdes As String = String.Empty
                 ' A link shows the description of its start point, and only when the block at
                 ' its end point is visible in this configuration.
-                If _currentItem.Link.EndPoint.Block.Visible(_configurationType) Then
+                If _currentItem.Link.EndPoint.Block.get_Visible(_configurationType) Then
                     If System.Convert.ToBoolean(AppDatabase.ReadSettingShared(AppSettingsEnum.ShowHideDescriptionToolTip, Boolean.TrueString)) Then
-                        blkdes = _currentItem.Link.StartPoint.IOPoint.UserDescription(_configurationType)
+                        blkdes = _currentItem.Link.StartPoint.IOPoint.get_UserDescription(_configurationType)
                     End If
                 End If
                 _view.uiStatusBlockDescription.Caption = blkdes
@@ -1754,7 +1765,7 @@ Public Class DiagramViewController
     ''' Disposes of all Agui objects and references
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overloads Sub Dispose() Implements Utilities.IObserver.Dispose
+    Public Overloads Sub Dispose() Implements IDisposable.Dispose
         ' Do not change this code.  Put cleanup code in Dispose(ByVal disposing As Boolean) above
         Dispose(True)
         GC.SuppressFinalize(Me)

@@ -10,7 +10,7 @@ Friend Class EditHexWord
         Logger.GetLogger("Basler.BESTCOMSPro.ScreenLibrary.EditHexWord")
 
     'Memory View Controller class.
-    Private _memViewController As MemoryViewController
+    Private _memViewController As ccTool.App.MemoryViewController
 
     'Parent control that owns the dialog and converts the values.
     Private _memViewControl As MemoryViewControl
@@ -25,7 +25,7 @@ Friend Class EditHexWord
         InitializeComponent()
     End Sub
 
-    Public Sub Initialize(ByVal memViewController As MemoryViewController, _
+    Public Sub Initialize(ByVal memViewController As ccTool.App.MemoryViewController, _
                           ByVal memViewControl As MemoryViewControl, _
                           ByVal value As String, _
                           ByVal address As UInteger)

@@ -86,9 +86,9 @@ Public Class EngineeringUnitsDialog
 
         ' Units mode comes from the per-config display base, while the radio is set from the
         ' port's default base.
-        chkDisplayUnits.Checked = (_port.DisplayBase(_config) = NumberBaseType.Unit)
+        chkDisplayUnits.Checked = (_port.get_DisplayBase(_config) = NumberBaseType.Unit)
 
-        InitializeDisplay(_port.DefaultDisplayBase, _port.EngineerUnits(_config))
+        InitializeDisplay(_port.DefaultDisplayBase, _port.get_EngineerUnits(_config))
 
         Return MyBase.ShowDialog()
     End Function
@@ -166,12 +166,12 @@ Public Class EngineeringUnitsDialog
         _port.DefaultDisplayBase = CShort(uiDefaultDisplay.SelectedIndex + 1)
 
         If chkDisplayUnits.Checked Then
-            _port.DisplayBase(_config) = NumberBaseType.Unit
+            _port.set_DisplayBase(_config, NumberBaseType.Unit)
         Else
-            _port.DisplayBase(_config) = _port.DefaultDisplayBase
+            _port.set_DisplayBase(_config, _port.DefaultDisplayBase)
         End If
 
-        With _port.EngineerUnits(_config)
+        With _port.get_EngineerUnits(_config)
             .Offset = CInt(txtOffset.Text)
             .Precision = CByte(txtPrecision.Text)
             .ScaleFactor = CSng(txtScaleFactor.Text)

@@ -322,6 +322,17 @@ Partial Class EvntView
     ''' Skipped while the graph itself is driving the combo, and when the chosen height equals the
     ''' last one the graph reported.
     ''' </summary>
+    ''' <summary>
+    ''' The window-size and grid-height combos of the options menu send their choice to the graph.
+    ''' </summary>
+    Private Sub uiWindowSizeRepository_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        UpdateWinSize(TryCast(CType(sender, DevExpress.XtraEditors.ComboBoxEdit).SelectedItem, WindowSize))
+    End Sub
+
+    Private Sub uiGridHeightRepository_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        UpdateGridHeight(CStr(CType(sender, DevExpress.XtraEditors.ComboBoxEdit).SelectedItem))
+    End Sub
+
     Private Sub UpdateGridHeight(ByVal gridHeight As String)
         If _ignoreEvents OrElse _curGridHeight = gridHeight Then Exit Sub
         _gcuc.SetOption(GphChannelUCOptionEnum.GridHeight, gridHeight, True)

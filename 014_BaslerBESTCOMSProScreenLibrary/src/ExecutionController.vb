@@ -342,10 +342,10 @@ Public Class ExecutionController
             End If
 
             If rowSelectedBlock IsNot Nothing Then
-                Dim _iDeviceExecutionStrategy As Short = rowSelectedBlock.ExecutionStrategy(_configurationType).Value
+                Dim _iDeviceExecutionStrategy As Short = rowSelectedBlock.get_ExecutionStrategy(_configurationType).Value
                 Dim _iExecutionStrategy As New BitArray(BitConverter.GetBytes(_iDeviceExecutionStrategy))
 
-                _iDeviceExecutionStrategy = rowSelectedBlock.ExecutionStrategy(_referencedConfigType).Value
+                _iDeviceExecutionStrategy = rowSelectedBlock.get_ExecutionStrategy(_referencedConfigType).Value
                 Dim _iConfigExecutionStrategy As New BitArray(BitConverter.GetBytes(_iDeviceExecutionStrategy))
 
                 ' Slot column field names are the bare numbers "1" to "16" from
@@ -510,11 +510,11 @@ Public Class ExecutionController
                 Dim rowValues([Enum].GetValues(GetType(MainColumns)).Length - 1) As String
                 rowValues(0) = ExeViewUtils.GetBlockRowIndex(_configurationType, currentBlock.BlockName).ToString()
                 rowValues(2) = currentBlock.BlockName
-                rowValues(3) = currentBlock.Initials(_configurationType)
+                rowValues(3) = currentBlock.get_Initials(_configurationType)
                 ' The hidden Editable column is "True" only when the block's strategy is editable
                 ' in this configuration and the view itself is editable.
                 rowValues(1) = (currentBlock.IsExecutionStrategyEditable(_configurationType) AndAlso _view.IsEditable).ToString()
-                Dim _iDeviceExecutionStrategy As Short = currentBlock.ExecutionStrategy(_configurationType).Value
+                Dim _iDeviceExecutionStrategy As Short = currentBlock.get_ExecutionStrategy(_configurationType).Value
                 ' GetBytes on a Short gives 2 bytes, so the BitArray has 16 bits, one per slot
                 ' column. Bit 0 is Slot1. For example, a strategy value of 5 (binary 101) marks
                 ' slots 1 and 3 with "X".
@@ -574,13 +574,13 @@ Public Class ExecutionController
 
             ' Any "Configuration" text in the enum name is removed before it is shown.
             rowValues(0) = rowConfigType.ToString().Replace("Configuration", String.Empty)
-            rowValues(1) = selectedBlock.Initials(rowConfigType)
+            rowValues(1) = selectedBlock.get_Initials(rowConfigType)
 
-            Dim _iDeviceExecutionStrategy As Short = selectedBlock.ExecutionStrategy(rowConfigType).Value
+            Dim _iDeviceExecutionStrategy As Short = selectedBlock.get_ExecutionStrategy(rowConfigType).Value
 
             ' A block not assigned in a configuration shows "-" in every slot for that row,
             ' whatever its stored strategy value.
-            If Not selectedBlock.IsAssigned(rowConfigType) Then
+            If Not selectedBlock.get_IsAssigned(rowConfigType) Then
                 _iDeviceExecutionStrategy = 0
             End If
             Dim _iExecutionStrategy As New BitArray(BitConverter.GetBytes(_iDeviceExecutionStrategy))

@@ -68,7 +68,7 @@ Public Class ExecutionStrategyControl
             _isFileOnly = True
         End If
 
-        _isAssigned = _block.IsAssigned(_config)
+        _isAssigned = _block.get_IsAssigned(_config)
 
         ' For a mainline block nothing is loaded and no handlers are attached, so the panel stays
         ' blank.
@@ -109,7 +109,7 @@ Public Class ExecutionStrategyControl
         ' not editable in online mode or Non Volatile locked comguard
         Dim enable = _app.SecurityLevel >= SecurityLevel.DirectAccess _
              AndAlso _block.IsExecutionStrategyEditable(_config) _
-             AndAlso (_block.IsAssigned(_config) OrElse _ignoreIsAssigned)
+             AndAlso (_block.get_IsAssigned(_config) OrElse _ignoreIsAssigned)
 
         For index = 1 To 16
             CType(Me.GetValueControl(index), TextBox).Enabled = enable
@@ -219,10 +219,10 @@ Public Class ExecutionStrategyControl
             Next
         End If
 
-        Dim curExecutions = _block.ExecutionStrategy(_config).CurrentExecutionsPerCycle
+        Dim curExecutions = _block.get_ExecutionStrategy(_config).CurrentExecutionsPerCycle
         ' An assigned block with no count set is given the maximum, and that count is written back
         ' to the block.
-        If curExecutions = 0 AndAlso _block.IsAssigned(_config) Then
+        If curExecutions = 0 AndAlso _block.get_IsAssigned(_config) Then
             curExecutions = maxExecutions
             _block.SetExecutionsPerCycle(_config, maxExecutions)
         End If
@@ -250,7 +250,7 @@ Public Class ExecutionStrategyControl
 
         ' Bit i of the stored value marks box i + 1. For example, a value of &H0101 marks boxes 1
         ' and 9.
-        Dim bits = New BitArray(BitConverter.GetBytes(_block.ExecutionStrategy(_config).Value))
+        Dim bits = New BitArray(BitConverter.GetBytes(_block.get_ExecutionStrategy(_config).Value))
 
         For index = 0 To bits.Count - 1
             If bits(index) = True Then
@@ -311,7 +311,7 @@ Public Class ExecutionStrategyControl
             Return
         End If
 
-        If _commitOnChange AndAlso _block.IsAssigned(_config) Then
+        If _commitOnChange AndAlso _block.get_IsAssigned(_config) Then
             _block.SetExecutionsPerCycle(_config, GetExecutionsPerCycle)
         End If
 

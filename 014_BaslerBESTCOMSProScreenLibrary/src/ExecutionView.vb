@@ -429,6 +429,16 @@ Public Class ExecutionView
     End Sub
 
     ''' <summary>
+    ''' Shows the help for the block of the clicked row.
+    ''' </summary>
+    Private Sub cmHelpOnBlock_Click(sender As Object, e As EventArgs) Handles cmHelpOnBlock.Click
+        Dim blockName As String = GetBlockName(_currentHitInfo)
+        If Not String.IsNullOrEmpty(blockName) Then
+            Call New BlockHelpView().Show(Me, _app, blockName)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Opens the reorder dialog with the current block order.
     ''' </summary>
     Private Sub cmReorder_Click(sender As Object, e As EventArgs) Handles cmReorder.Click, uiToolsReorder.ItemClick
@@ -832,6 +842,12 @@ Public Class ExecutionView
             Dim errorMessage As String = String.Format(ml_string(1347, "An error occurred generating the {0} report."), reportName)
             RaiseEvent ReportProgress(Me, New IPrintable.Progress With {.State = IPrintable.Status.Failed, .Message = errorMessage})
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Left empty because HasCustomScaling returns False.
+    ''' </summary>
+    Public Sub ApplyCustomScaling(link As DevExpress.XtraPrinting.PrintableComponentLink) Implements IPrintable.ApplyCustomScaling
     End Sub
 
     Public Function HasCustomScaling() As Boolean Implements IPrintable.HasCustomScaling

@@ -15,7 +15,7 @@ Friend Class ExecutionsPerCycleDialog
 		Dim i As Integer = 1
 		Do While i <= block.MaxExecutionsPerCycle
 			cboExecutionsPerCycle.Items.Add(i)
-			If i = block.ExecutionStrategy(controller.ConfigurationType).CurrentExecutionsPerCycle Then cboExecutionsPerCycle.SelectedItem = i
+			If i = block.get_ExecutionStrategy(controller.ConfigurationType).CurrentExecutionsPerCycle Then cboExecutionsPerCycle.SelectedItem = i
 			i = i * 2
 		Loop
 

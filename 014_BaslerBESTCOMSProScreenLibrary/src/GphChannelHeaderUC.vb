@@ -124,7 +124,7 @@ Partial Friend Class GphChannelHeaderUC
 
 	Private Sub uiSelectChannel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiSelectChannel.Click
 		Dim ptHeading As System.Drawing.Point, LnInfoLst As GphChannelUC.LineInfoListClass
-		Dim SelectedLineId As Integer, sedt As SelEdit, SelDataSrc As SelEditDataSource
+		Dim SelectedLineId As Integer, sedt As SelEdit, SelDataSrc As SelEditChannelController
 
 		ptHeading = Me.uiSelChannelPanel.PointToScreen(Me.txtSelectedChannelID.Location)
 

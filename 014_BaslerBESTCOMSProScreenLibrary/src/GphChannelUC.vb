@@ -1,4 +1,5 @@
 Imports Basler.BESTCOMSPro.Utilities
+Imports Basler.BESTCOMSPro.Utilities.ZGphUtils
 Imports ZedGraph
 Imports DevExpress.Export
 Imports DevExpress.Printing.Core
@@ -1649,7 +1650,7 @@ Friend Class GphChannelUC
     End Sub
 
     Private Sub uibtnC1Sel_Click(sender As Object, e As EventArgs) Handles uibtnC1Sel.Click
-        Using sel As New SelectListItem()
+        Using sel As New DataLoggers.SelectListItem()
             Dim selitem As String = String.Empty
             Dim lineid As Integer = LnInfoLst.GetCursor1Id
             If lineid <> -1 Then
@@ -1673,7 +1674,7 @@ Friend Class GphChannelUC
     End Sub
 
     Private Sub uibtnC2Sel_Click(sender As Object, e As EventArgs) Handles uibtnC2Sel.Click
-        Using sel As New SelectListItem()
+        Using sel As New DataLoggers.SelectListItem()
             Dim selitem As String = String.Empty
             Dim lineid As Integer = LnInfoLst.GetCursor2Id
             If lineid <> -1 Then

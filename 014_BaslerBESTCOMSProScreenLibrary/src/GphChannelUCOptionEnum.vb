@@ -30,4 +30,22 @@ Friend Enum GphChannelUCOptionEnum
     ShowDataPoints = 1003
     ConnectingLineType = 1004
     ShowDataPointsOnMouseOver = 1005
+    ' The same options under the names the graph control reads them by.
+    ShowDates = XAxisShowDates
+    HighLightSelected = BoldSelected
+    AutoScaleAllChannels = ScaleLinesIndependently
+    GridLines = ShowGridLines
+    StartOfSession = StartDate
+    ShowSlChColor = SetTrackBarToSelectedLineColor
+    ShowCustomCursorColor = SetTrackBarToCursorColors
+    ShowLineName = DisplayLineNames
+    MaxHistoricalWindowSize = XAxisMaxSize
+    HorizontalTimeAxisFormatMode = XCoordFormat
+    DefaultZGphBackColor = BackgroundColor
+    InitialZGphBackColor = BackgroundColor
+    TriggerPosition = PreTriggerSampleCount
+    SnapToPointOnLine = SnapCursor
+    ShowPoints = ShowDataPoints
+    RandomLineColors = AutoGenColors
+    LineType = ConnectingLineType
 End Enum

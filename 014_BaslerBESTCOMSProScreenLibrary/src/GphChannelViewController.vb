@@ -151,7 +151,7 @@ Public Class GphChannelViewController
                Return _doc.GetChannelCount
            End Function
 
-           Public Sub OpenDocument(ByVal fileNameAndPath As String, Optional ByVal type As LoggerType = -1) Implements IEventDocument.Open
+           Public Sub OpenDocument(ByVal fileNameAndPath As String, Optional ByVal type As LoggerType = -1) Implements IEventDocument.OpenDocument
                Throw New NotImplementedException
            End Sub
 

@@ -44,7 +44,7 @@ Public Class LEDController
 
       ' A block number with no entry in the block list leaves its controls disabled.
       If block IsNot Nothing Then
-        assigned = block.IsAssigned(ConfigType.Setup)
+        assigned = block.get_IsAssigned(ConfigType.Setup)
       End If
 
       For Each cItem As ControlData In ctl

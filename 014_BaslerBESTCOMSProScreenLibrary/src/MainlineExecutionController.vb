@@ -100,7 +100,7 @@ Public Class MainlineExecutionController
         s(MainColumns.Flash) = GetExecutionStrategyDisplay(b, ConfigType.Logic)
         ' Stored as text. It is "True" only when the user can edit and the file configuration's
         ' mainline execution is not locked.
-        s(MainColumns.FileEditable) = (_isEditable And Not b.ExecutionStrategy(ConfigType.Settings).IsMainLineExecuteLocked).ToString
+        s(MainColumns.FileEditable) = (_isEditable And Not b.get_ExecutionStrategy(ConfigType.Settings).IsMainLineExecuteLocked).ToString
 
         dt.Rows.Add(s)
       End If
@@ -111,7 +111,7 @@ Public Class MainlineExecutionController
     _view.HideColumnFromUsers(MainColumns.FileEditable)
   End Sub
 
-  Friend Sub Find(view As BaseView, info As IFindInWindowApp.FindInfo) Implements IFindController.Find
+  Friend Sub Find(view As MainLibrary.BaseView, info As IFindInWindowApp.FindInfo) Implements IFindController.Find
     If TypeOf view Is MainlineExecutionView Then
       ' A canceled search leaves the view untouched.
       If info.FindCanceled Then Exit Sub
@@ -138,7 +138,7 @@ Public Class MainlineExecutionController
   End Function
 
   Friend Function GetExecutionStrategyDisplay(ByVal block As IBlock, ByVal configType As ConfigType) As String
-    Dim ex As ExecutionStrategy = block.ExecutionStrategy(configType)
+    Dim ex As ExecutionStrategy = block.get_ExecutionStrategy(configType)
 
     ' Locked mainline execution also shows "X", so the grid does not tell locked from unlocked.
     If ex.IsMainLineExecute Or ex.IsMainLineExecuteLocked Then

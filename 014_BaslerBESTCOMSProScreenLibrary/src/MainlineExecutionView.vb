@@ -305,6 +305,17 @@ Public Class MainlineExecutionView
     End Sub
 
     ''' <summary>
+    ''' Shows the help for the block of the clicked row.
+    ''' </summary>
+    Private Sub mnuHelpOnBlock_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If Not (_currentHitInfo Is Nothing) Then
+            Dim blockName As String = TryCast(uiDataGrid.FocusedView, GridView). _
+                GetRowCellValue(_currentHitInfo.RowHandle, _controller.GetColumnHeaderText(MainlineExecutionController.MainColumns.Block_Name.ToString(), False)).ToString()
+            Call New BlockHelpView().Show(Me, _app, blockName)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Handles the "Find In Window/Find" click on the Edit menu.
     ''' </summary>
     ''' <param name="sender"></param>
@@ -372,7 +383,7 @@ Public Class MainlineExecutionView
             If e.CellValue IsNot Nothing AndAlso (e.CellValue.ToString() <> view.GetRowCellDisplayText(e.RowHandle, view.Columns(CInt(_controller.ReferenceColumn))).ToString()) Then
                 If ((e.Column.FieldName = _controller.GetColumnHeaderText(MainlineExecutionController.MainColumns.RAM.ToString(), False) AndAlso _controller.ReferenceColumn <> MainlineExecutionController.MainColumns.RAM) _
                           Or (e.Column.FieldName = _controller.GetColumnHeaderText(MainlineExecutionController.MainColumns.Flash.ToString(), False) AndAlso _controller.ReferenceColumn <> MainlineExecutionController.MainColumns.Flash) _
-                       Or (e.Column.FieldName = _controller.GetColumnHeaderText(MainlineExecutionController.MainColumns.File.ToString(), False) AndAlso _controller.ReferenceColumn <> ExecutionController.MainColumns.File)) Then
+                       Or (e.Column.FieldName = _controller.GetColumnHeaderText(MainlineExecutionController.MainColumns.File.ToString(), False) AndAlso _controller.ReferenceColumn <> MainlineExecutionController.MainColumns.File)) Then
 
                     e.Appearance.ForeColor = Color.Red
                 End If

@@ -180,7 +180,7 @@ Friend Class ManageReportsDialog
         End If
 
         ' A rejected entry is only logged, and the pane closes either way.
-        If entryArgs.ErrorType <> SettingsReportModel.ReportEntryEventArgs.ErrorTypes.None Then
+        If entryArgs.ErrorType <> SettingsReportModel.ReportEntryError.None Then
             log.WarnFormat("{0} - {1}", _mode, entryArgs.ErrorType)
         End If
         EndEdit()

@@ -18,7 +18,7 @@ Friend Class MemoryViewControl
    Private _timer As New System.Timers.Timer
    Private _tickCount As Integer = 0
    Private _refreshCount As Integer = 0
-   Private _memViewController As MemoryViewController
+   Private _memViewController As ccTool.App.MemoryViewController
    Public DEFAULT_ERROR_TEXT As String = MLString.ml_string(185, "Not A Valid Entry")
 
 #End Region
@@ -611,7 +611,7 @@ Friend Class MemoryViewControl
                Select Case dataType
                   Case IODataType.Float32
                      ' Padding to 8 digits turns short hex into a full four-byte float.
-                     Dim byteArray() As Byte = BinaryUtils.HexToByteArray(hexValue.PadLeft(8, "0"))
+                     Dim byteArray() As Byte = BinaryUtils.HexToByteArray(hexValue.PadLeft(8, "0"), 0)
                      Array.Reverse(byteArray)
                      Return BinaryUtils.ByteArrayToSingle(byteArray).ToString
                   Case Else
@@ -619,7 +619,7 @@ Friend Class MemoryViewControl
                End Select
             Case NumberBaseType.EngineeringUnits
                'Basically Hex= (((Decimal_Value / engr_scalefactor) - (engr_offset)) SCALE FACTOR
-               Dim byteArray() As Byte = BinaryUtils.HexToByteArray(hexValue)
+               Dim byteArray() As Byte = BinaryUtils.HexToByteArray(hexValue, 0)
                Array.Reverse(byteArray)
 
                ' Hex 42200000 is 40.0. With offset 10 and scale 0.5 this shows (40 + 10) * 0.5 =

@@ -114,7 +114,7 @@ Friend Class MeterInputOutputView
             'Sort keys by BlockNumber, then
             '              by PortType, then
             '              by PortNumber
-            For Each data In (From x In _controlData.Values
+            For Each data As ControlData In (From x In _controlData.Values
                               Order By x.BlockNumber, x.PortType, x.PortNumber
                               Select x)
 
@@ -174,18 +174,18 @@ Friend Class MeterInputOutputView
     Private Function GetUserDescription(block As IBlock, port As IBlockIO, config As ConfigType) As String
         Dim strUserDesc As String = String.Empty
         'Check is block assigned in curruent config
-        If block.IsAssigned(config) Then
-            strUserDesc = port.UserDescription(config)
+        If block.get_IsAssigned(config) Then
+            strUserDesc = port.get_UserDescription(config)
             ' An input or output wired to another block's port shows that port's description when
             ' it is not empty. Otherwise it keeps its own.
             If port.Type = PortType.Input OrElse port.Type = PortType.Output Then
-                Dim portAssignment As Assignment = port.Assignment(config)
+                Dim portAssignment As Assignment = port.get_Assignment(config)
                 If portAssignment IsNot Nothing AndAlso portAssignment.Type = AssignmentType.Port Then
                     Dim linked_block As IBlock = _app.BlockList.GetBlock(portAssignment.BlockNumber)
                     If linked_block IsNot Nothing Then
                         Dim linked_port As IBlockIO = linked_block.GetPort(portAssignment.PortNumber, portAssignment.PortType)
                         If linked_port IsNot Nothing Then
-                            Dim linked_port_desc As String = linked_port.UserDescription(config)
+                            Dim linked_port_desc As String = linked_port.get_UserDescription(config)
                             If Not String.IsNullOrEmpty(linked_port_desc) Then
                                 strUserDesc = linked_port_desc
                             End If
@@ -269,7 +269,7 @@ Friend Class MeterInputOutputView
 
             If foundBlock IsNot Nothing Then
                 If foundBlock.IsAssigned Then
-                    For Each data In group
+                    For Each data As ControlData In group
                         data.IsAssigned = True
 
                         Dim port As IBlockIO = foundBlock.GetPort(data.PortNumber, data.PortType)
@@ -280,7 +280,7 @@ Friend Class MeterInputOutputView
                         End If
                     Next
                 Else
-                    For Each data In group
+                    For Each data As ControlData In group
                         data.IsAssigned = False
                     Next
                 End If
@@ -318,7 +318,7 @@ Friend Class MeterInputOutputView
                         If Not ledControl.Caption.Equals(data.UserDescription) Then
                             ledControl.Caption = data.UserDescription
                         End If
-                        ledControl.DXSetValue(data.Value.ToString, "")
+                        ledControl.SetValue(data.Value.ToString, "")
                     End If
 
                     ledControl.ResumeLayout()

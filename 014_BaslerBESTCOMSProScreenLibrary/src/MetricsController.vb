@@ -12,6 +12,8 @@ Imports Basler.BESTCOMSPro.Utilities
 Public Class MetricsController : Inherits BaseDataController
 
 #Region " Class Variables "
+    ''' <summary>The auto-refresh period while connected, in milliseconds.</summary>
+    Private Const MILLISECS_750 As Integer = 750
     Private _txBytes As Long
     Private _txPackets As Long
     Private _rxBytes As Long

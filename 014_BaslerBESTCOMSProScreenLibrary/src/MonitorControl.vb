@@ -207,7 +207,7 @@ Friend Class MonitorControl
 
         'Setting inputs to the Block.InputList
         Dim BlockIOList As New List(Of BlockIO)
-        BlockIOList.AddRange(block.InputList(True).ToArray)
+        BlockIOList.AddRange(block.get_InputList(True).ToArray)
         BlockIOList.AddRange(block.OutputList.ToArray)
 
         'Set the ValueMember
@@ -925,8 +925,8 @@ Friend Class MonitorControl
 
                         Me.uiControllerNumber.Enabled = False
 
-                        ' ElementID 1 selects controller 1; any other value selects controller 2.
-                        If CInt(monRow(AppTables.MonitorElements.ElementID)) = 1 Then
+                        ' ControllerID 1 selects controller 1; any other value selects controller 2.
+                        If CInt(monRow(AppTables.MonitorElements.ControllerId)) = 1 Then
 
                             Me.uiControllerNumber.SelectedIndex = 0
 
@@ -1080,21 +1080,21 @@ Friend Class MonitorControl
                         End If
 
                         ' The controller selector is hidden on legacy devices (see Initialize).
-                        ' Those rows get ElementID 0 and no controller suffix.
+                        ' Those rows get ControllerID 0 and no controller suffix.
                         If uiControllerNumber.Visible Then
 
                             If Me.uiControllerNumber.SelectedIndex = 0 Then
-                                definitionRow(AppTables.MonitorElements.ElementID) = ControllerID.Controller1
+                                definitionRow(AppTables.MonitorElements.ControllerId) = ControllerID.Controller1
                                 ' The suffix is added to custom names as well as generated ones.
                                 definitionRow(AppTables.MonitorElements.ElementName) = String.Format("{0} (Ctrlr 1)", definitionRow(AppTables.MonitorElements.ElementName))
                             Else
-                                definitionRow(AppTables.MonitorElements.ElementID) = ControllerID.Controller2
+                                definitionRow(AppTables.MonitorElements.ControllerId) = ControllerID.Controller2
                                 definitionRow(AppTables.MonitorElements.ElementName) = String.Format("{0} (Ctrlr 2)", definitionRow(AppTables.MonitorElements.ElementName))
                             End If
 
                         Else
 
-                            definitionRow(AppTables.MonitorElements.ElementID) = 0
+                            definitionRow(AppTables.MonitorElements.ControllerId) = 0
 
                         End If
 
@@ -1150,7 +1150,7 @@ Friend Class MonitorControl
                         ' If both boxes are checked, all inputs are added first, then all outputs.
                         If cbAllInputs.Checked Then
 
-                            For Each p As BlockInput In blk.InputList(True)
+                            For Each p As BlockInput In blk.get_InputList(True)
 
                                 definitionRow = CreateNewLocationRow(ElementType.Input)
 

@@ -38,7 +38,7 @@ Public Class RangeCheckController
         For Each sortedBlock As String In sortedBlocks
             ' The block is looked up again by name because only the names were sorted.
             Dim block As ccTool.App.IBlock = Me.App.BlockList.GetBlock(sortedBlock)
-            If block IsNot Nothing AndAlso block.IsAssigned(cfgType) Then
+            If block IsNot Nothing AndAlso block.get_IsAssigned(cfgType) Then
                 uiInputData = DirectCast(block, ccTool.App.Block)
                 ' we need to look at the inputs that have values
                 For Each input As ccTool.App.IBlockIO In uiInputData.ParameterList
@@ -53,9 +53,9 @@ Public Class RangeCheckController
                             ' compared against the same Single bounds.
                             Case BESTCOMSPro.Utilities.IODataType.UnsignedByte, BESTCOMSPro.Utilities.IODataType.signedShort,
                                 BESTCOMSPro.Utilities.IODataType.unsignedShort, BESTCOMSPro.Utilities.IODataType.signedLong
-                                inputValue = input.Assignment(cfgType).Value.IntegerValue
+                                inputValue = input.get_Assignment(cfgType).Value.IntegerValue
                             Case BESTCOMSPro.Utilities.IODataType.floatType
-                                inputValue = input.Assignment(cfgType).Value.FloatValue
+                                inputValue = input.get_Assignment(cfgType).Value.FloatValue
                             ' Any other data type never produces a report row.
                             Case Else
                                 stringData = True
@@ -87,7 +87,7 @@ Public Class RangeCheckController
                                 ' Input Short Name
                                 newRow(1) = input.ShortName
                                 ' Value
-                                newRow(2) = input.Assignment(cfgType).Value.StringValue
+                                newRow(2) = input.get_Assignment(cfgType).Value.StringValue
 
                                 portsDataTable.Rows.Add(newRow)
 

@@ -72,7 +72,7 @@ Public Class SelectPortDialog
         _lastUsedID = 1
         _parentID = 0
 
-        For Each link In _ioPort.Links(_configType)
+        For Each link In _ioPort.get_Links(_configType)
             ProcessLink(link, _configType)
         Next
 
@@ -87,7 +87,7 @@ Public Class SelectPortDialog
 
         If _showAllBlocks Then
             add = True
-        ElseIf link.EndPoint.Block.Visible(config) Then
+        ElseIf link.EndPoint.Block.get_Visible(config) Then
             add = True
         End If
 
@@ -103,8 +103,8 @@ Public Class SelectPortDialog
             ' and the next link starts at 4.
             If _showFanOut AndAlso link.StartPoint.PortType = Utilities.PortType.Output Then
                 _parentID = _lastUsedID
-                For Each fanout In link.EndPoint.IOPoint.Links(_configType)
-                    If _showAllBlocks OrElse fanout.EndPoint.Block.Visible(config) Then
+                For Each fanout In link.EndPoint.IOPoint.get_Links(_configType)
+                    If _showAllBlocks OrElse fanout.EndPoint.Block.get_Visible(config) Then
                         _lastUsedID += 1
                         _portInfoList.Add(New PortInfo With {.ID = _lastUsedID,
                                                  .ParentID = _parentID,

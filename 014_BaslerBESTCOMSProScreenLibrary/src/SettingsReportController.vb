@@ -195,7 +195,7 @@ Public Class SettingsReportController
 					End If
 
 					' Extract Inputs
-					For Each iO As IBlockIO In CType(currentBlock, Block).InputList(Configuration, True)
+					For Each iO As IBlockIO In CType(currentBlock, Block).get_InputList(Configuration, True)
 						If Not iO Is Nothing Then
 							' A failing port is logged with its name and skipped, so the other
 							' rows are still added.
@@ -219,11 +219,11 @@ Public Class SettingsReportController
 								row.PortName = iO.ShortName
 								' The port's own description is the default; an output
 								' assignment may replace it below.
-								row.Description = iO.UserDescription(Configuration)
+								row.Description = iO.get_UserDescription(Configuration)
 
 								' get assignment
 								If iO.IsAssigned(Configuration) Then
-									Using assignment = iO.Assignment(Configuration)
+									Using assignment = iO.get_Assignment(Configuration)
 										Select Case assignment.Type
 											Case AssignmentType.Input
 												' input assignment
@@ -233,7 +233,7 @@ Public Class SettingsReportController
 												' otherwise the row keeps no assignment.
 												If block1 IsNot Nothing AndAlso
 													assignment.PortType = PortType.Output AndAlso
-													block1.IsAssigned(Configuration) Then
+													block1.get_IsAssigned(Configuration) Then
 													Dim blockIO = block1.GetOutput(assignment.PortNumber)
 
 													' output of a block
@@ -241,7 +241,7 @@ Public Class SettingsReportController
 
 													' set description
 													If UseOutputUserDescription Then
-														row.Description = blockIO.UserDescription(Configuration)
+														row.Description = blockIO.get_UserDescription(Configuration)
 													End If
 												End If
 

@@ -74,7 +74,7 @@ Public Class TableOfTablesView
     Private Sub ShowTableOfTables()
 
         For Each item In _app.TableOfTables
-            uiTableList.Rows.Add(item.TableName, String.Format("0x{0}", item.StartAddress.ToString("X")), String.Format("0x{0}", item.EndAddress.ToString("X")), item.ByteCount)
+            uiTableList.Rows.Add(item.Name, String.Format("0x{0}", item.StartAddress.ToString("X")), String.Format("0x{0}", item.EndAddress.ToString("X")), item.ByteCount)
         Next
 
         MyBase.Show()

@@ -4,4 +4,6 @@ Friend Enum ValidationReportFormat
     ''' </summary>
     Compact
     Verbose
+    ''' <summary>The verbose report is the HTML one.</summary>
+    html = Verbose
 End Enum
