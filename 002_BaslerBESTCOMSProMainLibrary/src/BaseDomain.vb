@@ -140,6 +140,12 @@ Public MustInherit Class BaseDomain
 #Region "Members for the derived domains"
     Protected MustOverride ReadOnly Property Device As IDevice
 
+    Private ReadOnly Property ApplicationDevice As IDevice Implements IApplication.Device
+        Get
+            Return Device
+        End Get
+    End Property
+
     Protected Overridable ReadOnly Property MainMDIViewController As IMainMDIViewController
         Get
             If _mainMDIViewController Is Nothing Then
@@ -152,12 +158,6 @@ Public MustInherit Class BaseDomain
     Private ReadOnly Property MainViewController As IMainMDIViewController Implements IApplication.MainMDIViewController
         Get
             Return MainMDIViewController
-        End Get
-    End Property
-
-    Private ReadOnly Property DomainDevice As IDevice Implements IApplication.Device
-        Get
-            Return Device
         End Get
     End Property
 

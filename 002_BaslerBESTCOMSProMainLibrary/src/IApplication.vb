@@ -54,6 +54,8 @@ Public Interface IApplication
     ReadOnly Property BlockList(ByVal configuration As ConfigType) As Basler.BESTCOMSPro.ccTool.App.BlockList
     ReadOnly Property BlockList() As Basler.BESTCOMSPro.ccTool.App.BlockList
     ReadOnly Property ProductInfo As Basler.BESTCOMSPro.ccTool.App.ProductInfo
+    ''' <summary>The device the screens read directly (detail report, user area, byte order).</summary>
+    ReadOnly Property Device As IDevice
     ReadOnly Property ProductType() As ProductTypes
     ReadOnly Property DatabaseFileNamenPath As String
     ReadOnly Property Connection As Communications.IConnection
@@ -78,7 +80,6 @@ Public Interface IApplication
     ReadOnly Property Dac As BaseDac
     ReadOnly Property MainView As MainMDIView
     ReadOnly Property MainMDIViewController As IMainMDIViewController
-    ReadOnly Property Device As IDevice
     ReadOnly Property DeviceState As Basler.BESTCOMSPro.ccTool.App.ControllerState
     Property ID As String
     ReadOnly Property ControllerTitle As String
