@@ -19,6 +19,9 @@ namespace Basler.BESTCOMSPro.ccTool
         // DECS-2100 (016): graph (data logger) and monitor event files.
         GPH                 = DataLogger,
         MTP                 = MonitorData,
+        // ScreenLibrary (014): fault waveform and sequence-of-events records ('FW', 'SO').
+        FaultWaveform       = 0x4657,
+        SequenceOfEvents    = 0x534F,
     }
 }
 

@@ -275,7 +275,7 @@ public enum ViewUserDscMode { None = 0 }
 public enum AlarmStatus { Clear = 0, Alarm = 1, ClearAfterAlarm = 2 }
 
 /// <summary>Kinds of data an event document holds; the same numbers as App.EventType.</summary>
-public enum EventDataType { }
+public enum EventDataType { POST_EVNT_HD = 0x5345 /* an SSE (frequency response) record, as ScreenLibrary (014) reads it */ }
 
 [StructLayout(LayoutKind.Sequential)] public unsafe struct CAddressList
 {

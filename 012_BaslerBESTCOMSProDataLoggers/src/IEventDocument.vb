@@ -37,6 +37,8 @@ Public Interface IEventDocument
       SSEBlockEvent = &H5345
       FaultWaveform = &H4657
       SequenceOfEvents = &H534F
+      ' ScreenLibrary (014): the frequency response (SSE) record under the device's name.
+      POST_EVNT_HD = SSEBlockEvent
    End Enum
 
 End Interface

@@ -11,7 +11,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Summary description for ACTViewUtils
     /// </summary>
-    public class ACTViewUtils : Utilities.IObserver, IDisposable
+    public partial class ACTViewUtils : Utilities.IObserver, IDisposable
     {
         #region Private Data
 

@@ -1096,7 +1096,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Managed interface to device memory
     /// </summary>
-    public class MemoryViewController : IDisposable
+    public partial class MemoryViewController : IDisposable
     {
         private IDomain _domain;
         private DisplayMode _displayMode;

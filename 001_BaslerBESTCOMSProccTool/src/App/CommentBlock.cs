@@ -5,7 +5,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Summary description for CommentBlock.
     /// </summary>
-    public class CommentBlock
+    public partial class CommentBlock
     {
         #region Private Data
 

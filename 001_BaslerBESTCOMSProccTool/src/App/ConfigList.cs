@@ -7,7 +7,7 @@ using wholeNumber = System.Int32;
 
 namespace Basler.BESTCOMSPro.ccTool.App
 {
-	public class ConfigEntry
+	public partial class ConfigEntry
 	{
 		IDomain _domain;
 		unsafe CConfigListEntry* pInner;

@@ -68,7 +68,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Contains methods for creating a Cross Reference Report.
     /// </summary>
-    public class CrossReferenceReport
+    public partial class CrossReferenceReport
     {
         private IDomain _domain;
 

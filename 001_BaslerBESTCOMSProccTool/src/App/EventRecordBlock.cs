@@ -11,7 +11,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     ///  Event Record data source
     /// </summary>
-    public sealed class EventRecordBlock : BaseLoggerBlock
+    public sealed partial class EventRecordBlock : BaseLoggerBlock
     {
         /// <summary>
         /// This field hides the base field of the same name (if there is one); SampleRate reads

@@ -14,7 +14,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// Holds one shared BlockList and one ContextFlags for the controller document. The active
     /// configuration is a mutable flag on that context, not a separate list per configuration.
     /// </summary>
-    public class ExeViewUtils : IDisposable
+    public partial class ExeViewUtils : IDisposable
     {
         #region Public functions and properties
 

@@ -3,7 +3,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>
     /// Holds no members; the private constructor prevents any instance from being created.
     /// </summary>
-    public sealed class HardwareSymbols
+    public sealed partial class HardwareSymbols
     {
         #region private methods
         //==============================================================================================

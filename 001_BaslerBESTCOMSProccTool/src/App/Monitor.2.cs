@@ -12,6 +12,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private unsafe void Import(string filename)
         {
             pMonitor = Engine.NativeHeap.New<CViewLayout>(new List<MonitorEntry>());
+            SetTitle(filename);
         }
     }
 }

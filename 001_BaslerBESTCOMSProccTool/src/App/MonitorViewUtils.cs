@@ -986,7 +986,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     #endregion                         
   }
 
-    public class MonitorDocument
+    public partial class MonitorDocument
     {
       internal MonitorDocument (IDomain domain, string monitorName)
       {

@@ -9,7 +9,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     /// Wraps the UserDefinition (a.k.a User Defined Data) entries used by the 
     /// BESTCOMSPro Logic Engine.
     /// </summary>
-    public class UserDefinition : IDisposable {
+    public partial class UserDefinition : IDisposable {
         #region Ctors, Dtors ===============================================================
 
         /// <summary>
@@ -39,10 +39,12 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// </summary>
         public unsafe string Name {
             get { return new string(pInner->name); }
+            set { SetName(value); }
         }
 
         public unsafe string Description {
             get { return new string(pInner->description); }
+            set { SetDescription(value); }
         }
 
         public unsafe bool IsSelected {
