@@ -10,6 +10,7 @@ Imports Basler.ConfigSettings
 Imports Basler.BESTCOMSPro.Utilities
 Imports Basler.BESTCOMSPro.ShellLibrary
 Imports Basler.BESTCOMSPro.ShellLibrary.ShellUtils
+Imports EventType = Basler.BESTCOMSPro.ShellLibrary.ShellUtils.EventType
 Imports Basler.BESTCOMSPro.MainLibrary
 Imports Basler.BESTCOMSPro.Communications
 Imports Basler.BESTCOMSPro.ccTool
@@ -130,6 +131,16 @@ Partial Friend Class MainShell
         Get
             ' Valid only after Load has created the MRU menu; before that _mruMenu is Nothing.
             Return _mruMenu.LastFilePath
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The shell's security level (ShellUtils.SecurityLevel), named here because the imported
+    ''' Utilities namespace also has a SecurityLevel.
+    ''' </summary>
+    Private Shared ReadOnly Property SecurityLevel As Byte
+        Get
+            Return ShellUtils.SecurityLevel
         End Get
     End Property
 
@@ -743,7 +754,7 @@ Partial Friend Class MainShell
                     'initialize the waitview dialog
                     Dim caption As String = MLString.ml_string(184, "Connecting...")
                     Dim message As String = String.Format(MLString.ml_string(185, "Connecting to {0}..."), connectionParms.ToString)
-                    waitDialog.Initialize(caption, message, "*EMPTY*", False, 100, 1, True, AddressOf DoConnectBackground, args)
+                    waitDialog.InitializeStatus(caption, message, "*EMPTY*", False, 100, 1, True, AddressOf DoConnectBackground, args)
                     waitDialog.UseWaitCursor = True
                     ' Reading Handle forces the wait dialog's window handle to exist before
                     ' ShowDialog is called.
@@ -1071,7 +1082,7 @@ Partial Friend Class MainShell
         uiControllerType.Caption = String.Format(MLString.ml_string(115, "(Level: {0})"), SecurityLevel)
     End Sub
 
-    Public Sub ChildFormActivated(ByVal childIdentifier As String, ByVal connectionState As Boolean) Implements IMainShellHost.ChildFormActived
+    Public Sub ChildFormActivated(ByVal childIdentifier As String, ByVal connectionState As Boolean) Implements IMainShellHost.ChildFormActivated
         ActivePlugins.ActivePluginIdentifier = childIdentifier
         ' The identifier must be registered and its plugin must implement IBaseDevicePlugin;
         ' otherwise this throws.

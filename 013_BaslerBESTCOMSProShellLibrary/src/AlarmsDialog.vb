@@ -254,7 +254,7 @@ Friend Class AlarmsDialog
                         ' one are left out.
                         If itm.ActiveAlarmsCount > 0 AndAlso itm.SecurityLevel <= plugIn.Domain.SecurityLevel Then
                             For Each alEntry In itm.AlarmEntryList
-                                Dim statusDescription As String = alEntry.GetStatusDescription
+                                Dim statusDescription As String = alEntry.GetStatusDescription(alEntry.Status)
                                 If alEntry.Status = AlarmState.UNACKNOWLEDGED_ALARM Then
                                     Try
                                         Dim dtrow As DataRow = table.NewRow

@@ -3,6 +3,8 @@ Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports Basler
 
+Namespace Interfaces
+
 ''' <summary>
 ''' External plugins are a simple class that simply overrides the functions
 ''' 
@@ -29,3 +31,5 @@ Public Interface IVersionCheck
 #End Region
 
 End Interface
+
+End Namespace

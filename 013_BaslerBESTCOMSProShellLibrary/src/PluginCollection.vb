@@ -150,9 +150,9 @@ Public Class PluginCollection
 
         Public Function GetLanguageDetails(languageID As String) As LanguageDetails
             Dim result = New LanguageDetails()
-            ' English and "en-JM" always report supported and installed, without consulting
-            ' SupportedLanguages.
-            If languageID = "en" OrElse languageID = "en-JM" Then
+            ' English ("en" and every "en-*" culture, such as "en-US" or "en-JM") always reports
+            ' supported and installed, without consulting SupportedLanguages.
+            If languageID = "en" OrElse languageID.StartsWith("en-") Then
                 result.IsSupported = True
                 result.IsInstalled = True
                 Return result

@@ -465,7 +465,7 @@ Public NotInheritable Class ShellUtils
                 Case ShellUtils.EventType.SSEBlockEvent
                     docType = IEventDocument.EventDataType.SSEBlockEvent
                 Case Else
-                    docType = IEventDocument.EventDataType.Undefined
+                    docType = IEventDocument.EventDataType.UndefinedEvent
             End Select
             ' The folder of the chosen file is remembered as the starting folder for the next
             ' open.

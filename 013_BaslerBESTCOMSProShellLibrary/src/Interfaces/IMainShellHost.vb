@@ -1,5 +1,6 @@
 #Region " Imports "
 
+Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
 #End Region
@@ -100,6 +101,12 @@ Namespace Interfaces
         ''' setting and never reads it back.
         ''' </summary>
         Sub ShowDebugMenu()
+
+        ''' <summary>
+        ''' Carries out a command line (-forceml, -f file), such as one a later start of the
+        ''' program hands on to the running one.
+        ''' </summary>
+        Sub ProcessCommandLine(ByVal commands As ReadOnlyCollection(Of String))
 
     End Interface
 

@@ -1,0 +1,83 @@
+Imports System.Collections.ObjectModel
+Imports System.Threading
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.ShellLibrary
+Imports Basler.BESTCOMSPro.Utilities
+Imports Microsoft.Win32
+
+''' <summary>
+''' The start of the shell: its plug-ins found in its folder, its command line, one running copy.
+''' </summary>
+Public Class StartTests
+
+    <Theory>
+    <InlineData(1, ShellVersionCheckType.Match)>
+    <InlineData(2, ShellVersionCheckType.PluginOlder)>
+    Public Sub PluginsAreFoundInTheProgramFolder(shellVersion As Integer, expected As ShellVersionCheckType)
+        Dim folder As String = Path.GetDirectoryName(GetType(TestStartup).Assembly.Location)
+
+        Using plugins As PluginCollection = ShellPlugins.FindPlugins(folder, shellVersion)
+            Dim plugin As PluginCollection.PluginItem = Assert.Single(plugins.PluginItems)
+            Assert.Equal("Test Device", plugin.DeviceName)
+            Assert.Equal(GetType(TestStartup).FullName, plugin.DevicePluginClassName)
+            Assert.Equal(ConnectionMethod.Ethernet, plugin.ConnList)
+            Assert.True(plugin.IsDefaultPlugin)
+            Assert.Equal(expected, plugin.ShellVersionCheck)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CommandLineSetsDeveloperModeAndNamesTheFileToOpen()
+        Dim args As New ReadOnlyCollection(Of String)({"-developer", "-f", "C:\Configurations\unit 1.bpf"})
+
+        ShellUtils.ParseCommandLine(args)
+        Dim commandLine As New CommandLineParser(args)
+
+        Assert.True(ShellUtils.ShellData.InDeveloperMode)
+        Assert.Equal("C:\Configurations\unit 1.bpf", commandLine("f"))
+    End Sub
+
+    <Fact>
+    Public Sub SecondStartHandsItsCommandLineToTheRunningOne()
+        Dim key As String = "Software\BESTCOMSPro Tests\" & Guid.NewGuid().ToString()
+        Dim id As String = Guid.NewGuid().ToString()
+        Dim starts As New List(Of StartUpEventArgs)
+        Dim handedOn As New ManualResetEvent(False)
+
+        Using first As New SingleInstanceHandler With {.RegistryKey = key, .UniqueIdentifier = id},
+              second As New SingleInstanceHandler With {.RegistryKey = key, .UniqueIdentifier = id}
+            AddHandler first.StartUpEvent, Sub(sender, e)
+                                               starts.Add(e)
+                                               If Not e.NewInstance Then handedOn.Set()
+                                           End Sub
+            AddHandler second.StartUpEvent, Sub(sender, e) starts.Add(e)
+
+            first.Run(New ReadOnlyCollection(Of String)({}))
+            first.Initialized = True
+            second.Run(New ReadOnlyCollection(Of String)({"-f", "unit 1.bpf"}))
+
+            Assert.True(handedOn.WaitOne(10000))
+        End Using
+        Registry.CurrentUser.DeleteSubKeyTree(key)
+
+        Assert.Equal(2, starts.Count)
+        Assert.True(starts(0).NewInstance)
+        Assert.False(starts(1).NewInstance)
+        Assert.Equal({"-f", "unit 1.bpf"}, starts(1).Args)
+    End Sub
+
+    <Fact>
+    Public Sub EnglishIsAlwaysAvailableOtherLanguagesOnlyWhenInstalled()
+        Dim plugin As New PluginCollection.PluginItem()
+        plugin.SupportedLanguages.Add(New PluginCollection.SupportedLanguageItem("fr", False))
+
+        For Each english As String In {"en", "en-US", "en-JM"}
+            Dim details = plugin.GetLanguageDetails(english)
+            Assert.True(details.IsSupported AndAlso details.IsInstalled, english)
+        Next
+        Assert.False(plugin.GetLanguageDetails("de").IsSupported)
+        Assert.True(plugin.GetLanguageDetails("fr").IsSupported)
+        Assert.False(plugin.GetLanguageDetails("fr").IsInstalled)
+    End Sub
+
+End Class
