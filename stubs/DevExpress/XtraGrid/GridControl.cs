@@ -79,7 +79,20 @@ namespace DevExpress.XtraGrid
         public object DataSource
         {
             get => dataSource;
-            set { dataSource = value; mainView?.SetDataSource(value, DataMember); }
+            set
+            {
+                if (dataSource is BindingSource oldSource) oldSource.ListChanged -= BindingSourceListChanged;
+                dataSource = value;
+                // A binding source that resolves its list later (after its EndInit, or when its
+                // data source or member changes) resets its list; the grid then rebinds.
+                if (value is BindingSource source) source.ListChanged += BindingSourceListChanged;
+                mainView?.SetDataSource(value, DataMember);
+            }
+        }
+
+        private void BindingSourceListChanged(object sender, System.ComponentModel.ListChangedEventArgs e)
+        {
+            if (e.ListChangedType == System.ComponentModel.ListChangedType.Reset || e.ListChangedType == System.ComponentModel.ListChangedType.PropertyDescriptorChanged) RefreshDataSource();
         }
 
         public void RefreshDataSource() => mainView?.SetDataSource(dataSource, DataMember);
