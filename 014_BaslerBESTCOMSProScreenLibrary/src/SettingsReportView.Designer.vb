@@ -82,8 +82,8 @@ Partial Class SettingsReportView
         '
         'BlockPortBindingSource
         '
-        Me.BlockPortBindingSource.DataMember = "BlockPort"
         Me.BlockPortBindingSource.DataSource = Me.ReportDataSetBindingSource
+        Me.BlockPortBindingSource.DataMember = "BlockPort"
         '
         'GridView1
         '

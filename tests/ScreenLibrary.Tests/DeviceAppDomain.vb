@@ -11,7 +11,8 @@ Friend Class DeviceAppDomain
     Implements IDeviceApp
 
     Friend Sub New(ByVal ParamArray databaseRows As Object()())
-        MyBase.New(StandIn.SettingsFile, MakeDatabase(databaseRows))
+        MyBase.New(StandIn.SettingsFile)
+        DatabaseFile = MakeDatabase(databaseRows)
     End Sub
 
     Public Function GetACTViewUtils() As App.ACTViewUtils Implements IDeviceApp.GetACTViewUtils
