@@ -3,6 +3,7 @@ Imports System.Windows.Forms
 Imports Basler.BESTCOMSPro.MainLibrary
 Imports Basler.BESTCOMSPro.MainLibrary.TreeViewCollection
 Imports Basler.BESTCOMSPro.ScreenLibrary
+Imports Basler.BESTCOMSPro.DataLibrary
 
 ''' <summary>
 ''' The screens the device plug-ins open, each over the stand-in's settings file as a plug-in's
@@ -67,5 +68,41 @@ Public Class ScreenTests
 
         Assert.Empty(app.Purchased)
         Assert.Contains("Unable to purchase block", message)
+    End Sub
+    ''' <summary>
+    ''' A monitor view kept in the application database (BestcomsPro.dat in the Data folder beside
+    ''' the program, here the test host), holding one input port of the settings file's AVR block.
+    ''' </summary>
+    Private Shared Function SaveMonitor(app As DeviceAppDomain, entryName As String) As String
+        Dim dataFolder As String = Path.GetDirectoryName(Application.ExecutablePath) & "\Data"
+        Directory.CreateDirectory(dataFolder)
+        Try
+            File.Open(dataFolder & "\BestcomsPro.dat", FileMode.CreateNew).Dispose()
+        Catch ex As IOException
+        End Try
+        Dim setpoint = app.BlockList.GetBlock("AVR").FindInput("SETPOINT")
+        Dim viewID As String = Guid.NewGuid().ToString()
+        Using db As New AppDatabase()
+            db.ExecuteQuery("CREATE TABLE IF NOT EXISTS MonitorViews (ViewID nvarchar(40) PRIMARY KEY, Name nvarchar(100), ControllerName nvarchar(100), ControllerAddress nvarchar(10), RefreshEnabled bit, RefreshInterval int, EditLock bit, RefreshIntervalMsec int)")
+            db.ExecuteQuery("CREATE TABLE IF NOT EXISTS MonitorElements (ViewID nvarchar(40), ElementID nvarchar(40) PRIMARY KEY, EntryIndex int, Name nvarchar(100), ElementTypeID int, Address nvarchar(10), DataType int, DisplayType int, BlockNumber int, PortNumber int, EngUnitID nvarchar(50), ControllerID int, RegSize int, SizeInBytes int, SwapRegisters int)")
+            db.ExecuteQuery("CREATE TABLE IF NOT EXISTS EngineeringUnits (EngUnitID nvarchar(40) PRIMARY KEY, StringUnits nvarchar(20), Offset int, ScaleFactor real, Precision int)")
+            db.ExecuteQuery(String.Format("INSERT INTO MonitorViews VALUES ('{0}', 'Test', '', '1', 0, 10, 0, 10000)", viewID))
+            db.ExecuteQuery(String.Format("INSERT INTO MonitorElements VALUES ('{0}', '{1}', 0, '{2}', 1, '0', 0, 1, {3}, {4}, '', 0, 1, 2, 0)",
+                                          viewID, Guid.NewGuid(), entryName, setpoint.ParentBlock.BlockNumber, setpoint.IONumber))
+        End Using
+        Return viewID
+    End Function
+
+    <Fact>
+    Public Sub MonitorViewListsItsEntriesWithTheirPorts()
+        Dim app As New DeviceAppDomain()
+        Dim viewID As String = SaveMonitor(app, "Setpoint entry")
+        Dim controller As MonitorViewController = CType(app.CreateController("MonitorViewController"), MonitorViewController)
+        controller.Initialize(app, New TreeViewItem With {.ControllerName = "MonitorViewController", .ViewName = "MonitorView",
+                                                          .TreeNodeName = "Test", .ViewNameSuffix = viewID})
+
+        Dim grid As DataGridView = CType(controller.View.Controls.Find("uiDataGrid", True).Single(), DataGridView)
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) Not r.IsNewRow)
+        Assert.Equal({"Setpoint entry", app.BlockList.GetBlock("AVR").FindInput("SETPOINT").Name}, {CStr(row.Cells(0).Value), CStr(row.Cells(1).Value)})
     End Sub
 End Class
