@@ -105,4 +105,12 @@ Public Class ScreenTests
         Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) Not r.IsNewRow)
         Assert.Equal({"Setpoint entry", app.BlockList.GetBlock("AVR").FindInput("SETPOINT").Name}, {CStr(row.Cells(0).Value), CStr(row.Cells(1).Value)})
     End Sub
+    <Fact>
+    Public Sub SecuritySettingsOfferOnlyThePasswordsUpToTheUsersLevel()
+        ' The test domain's user is logged on at the Change level.
+        Dim controller As SecuritySettingsController = OpenScreen(Of SecuritySettingsController)(New DeviceAppDomain(), "SecuritySettingsView")
+
+        Dim levels As ListBox = CType(controller.View.Controls.Find("uiPasswordLevels", True).Single(), ListBox)
+        Assert.Equal({"Tune Configuration", "Change Configuration"}, levels.Items.Cast(Of Object)().Select(Function(i) levels.GetItemText(i)))
+    End Sub
 End Class
