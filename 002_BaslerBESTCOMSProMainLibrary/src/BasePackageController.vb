@@ -52,6 +52,8 @@ Public MustInherit Class BasePackageController
         StyleUpgrade
         ' DECS-2100 (016): the package controller's default mode.
         [Default] = Firmware
+        ' ECS-2100 (017): the package controller's default mode, a package that applies a settings file.
+        ApplySettingsFile = 2
     End Enum
 
     ''' <summary>
