@@ -22,6 +22,10 @@ namespace Basler.BESTCOMSPro.ccTool
         // ScreenLibrary (014): fault waveform and sequence-of-events records ('FW', 'SO').
         FaultWaveform       = 0x4657,
         SequenceOfEvents    = 0x534F,
+        // ECS-2100 (017): graph and monitor records open the graph channel view, SSE records the SSE view.
+        GPHSensitivity      = DataLogger,
+        LTCMaxMinLimits     = MonitorData,
+        SSECCP              = SSEBlockEvent,
     }
 }
 

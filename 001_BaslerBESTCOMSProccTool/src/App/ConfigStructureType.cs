@@ -16,6 +16,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         ComPort = CnfgComm,
         UnitInformation = CnfgAddress,
         // ECM2 (011): the connection setup (Ethernet) entries its Ethernet screen lists.
-        ConnectionSetup = CnfgEthernet
+        ConnectionSetup = CnfgEthernet,
+        // ECS-2100 (017): the Ethernet settings entry.
+        EthernetConfig = CnfgEthernet
     };
 }

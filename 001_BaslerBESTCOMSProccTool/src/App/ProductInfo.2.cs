@@ -41,6 +41,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>Parts of a second the device counts event times in (1000: milliseconds).</summary>
         public int TimeFraction { get { return Document.TimeFraction; } }
 
+        /// <summary>The size of the device's user area and the bytes of it in use (Device model).</summary>
+        public int UserAreaSize { get { return Document.Device.ProductInfo.UserAreaSize; } }
+
+        public int UserAreaUsedBytes { get { return Document.Device.ProductInfo.UserAreaUsedBytes; } }
+
         /// <summary>
         /// The controller's clock (ECS-2100 clock setup). The device model keeps it as its distance
         /// from the PC's clock, so once set it runs on with the PC's.
@@ -54,6 +59,19 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
     public partial class FlashInfo
     {
+        /// <summary>The last save to Flash as the Device model read it: who, where, which file, when.</summary>
+        private unsafe Basler.BESTCOMSPro.Device.IFlashInfo Saved { get { return NativeDoc.Of(_doc).Device.ProductInfo.LastFlashSaveInfo; } }
+
+        public string UserInitials { get { return Saved.UserInitials; } }
+
+        public string ComputerName { get { return Saved.ComputerName; } }
+
+        public string Username { get { return Saved.Username; } }
+
+        public string FilePath { get { return Saved.FilePath; } }
+
+        public string FlashSaveTime { get { return Saved.FlashSaveTime; } }
+
         private static unsafe CFlashSaveInfo* CFCAdminDoc_Get_LastFlashSaveInfo(CFCAdminDoc* doc)
         {
             return NativeDoc.Of(doc).FlashSaveInfo;
