@@ -9,7 +9,7 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' Gets the application name space.
     ''' </summary>
-    Friend ReadOnly Property AppNamespace() As String
+    Friend ReadOnly Property AppNamespace() As String Implements IProgramData.AppNamespace
         Get
             Return APP_NAME_SPACE
         End Get
@@ -19,7 +19,7 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' Name of the database file.
     ''' </summary>
-    Friend ReadOnly Property DatabaseFileName() As String
+    Friend ReadOnly Property DatabaseFileName() As String Implements IProgramData.DatabaseFileName
         Get
             Return DATABASE_FILENAME
         End Get
@@ -41,7 +41,7 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' Set to true if this device supports more than one language for the Human Machine Interface.
     ''' </summary>
-    Friend ReadOnly Property DeviceLanguageIsEnabled() As Boolean
+    Friend ReadOnly Property DeviceLanguageIsEnabled() As Boolean Implements IProgramData.DeviceLanguageIsEnabled
         Get
             ' Constant True with no setter, so nothing can switch it off at run time.
             Return True
@@ -74,7 +74,7 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' The package file version for this project.
     ''' </summary>
-    Friend ReadOnly Property PackageFileCC() As Integer
+    Friend ReadOnly Property PackageFileCC() As Integer Implements IProgramData.PackageFileCC
         Get
             Return PACKAGEFILEVERSION
         End Get
@@ -84,7 +84,7 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' The ProgramData version for this project.
     ''' </summary>
-    Friend ReadOnly Property ProgramCC() As Integer
+    Friend ReadOnly Property ProgramCC() As Integer Implements IProgramData.ProgramCC
         Get
             Return PROGRAMVERSION
         End Get
@@ -94,7 +94,7 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' Gets the root namespace of this project.
     ''' </summary>
-    Friend ReadOnly Property RootNamespace() As String
+    Friend ReadOnly Property RootNamespace() As String Implements IProgramData.RootNamespace
         Get
             Return ROOT_NAME_SPACE
         End Get
@@ -116,51 +116,51 @@ Public NotInheritable Class ProgramData : Implements IProgramData
     ''' <summary>
     ''' Set to True if focused/screen design mode is selected under options.
     ''' </summary>
-    Friend Property InDeveloperMode() As Boolean = False
+    Friend Property InDeveloperMode() As Boolean = False Implements IProgramData.InDeveloperMode
 
 
     ''' <summary>
     ''' Set to True if Basler Hardware has been selected.
     ''' </summary>
-    Friend Property InEmulationMode() As Boolean = False
+    Friend Property InEmulationMode() As Boolean = False Implements IProgramData.InEmulationMode
 
 
     ''' <summary>
     ''' Gets or sets the version number used to control compatibility between the program and upgrade data files.
     ''' </summary>
-    Friend Property InternalVersion As Integer = 1
+    Friend Property InternalVersion As Integer = 1 Implements IProgramData.InternalVersion
 
     ''' <summary>
     ''' Gets or sets the version number that identifies the upgrade data file that was used to create the data files.
     ''' </summary>
-    Friend Property UpgradeDataFileVersion As String
+    Friend Property UpgradeDataFileVersion As String Implements IProgramData.UpgradeDataFileVersion
     ''' <summary>
     ''' Gets or sets the program data to know if the upgrade file exists.
     ''' </summary>
-    Friend Property UpgradeFileExists As Boolean = False
+    Friend Property UpgradeFileExists As Boolean = False Implements IProgramData.UpgradeFileExists
     ''' <summary>
     ''' Gets or sets the program data to have the upgrade file name.
     ''' </summary>
-    Friend Property UpgradeFileName As String = String.Empty
+    Friend Property UpgradeFileName As String = String.Empty Implements IProgramData.UpgradeFileName
 
     ''' <summary>
     ''' Defaults to True and is not tied to InBetaMode, which is always False here.
     ''' </summary>
-    Friend Property DisplayBetaString() As Boolean = True
+    Friend Property DisplayBetaString() As Boolean = True Implements IProgramData.DisplayBetaString
     ''' <summary>
     ''' Set to True if BESTCOMSPro is in Edit Mode.
     ''' </summary>
-    Friend Property InEditMode() As Boolean = True
+    Friend Property InEditMode() As Boolean = True Implements IProgramData.InEditMode
 
 
     ''' <summary>
     ''' Set to True if BESTCOMSPro is in Test Mode.
     ''' </summary>
-    Friend Property InTestMode() As Boolean = True
+    Friend Property InTestMode() As Boolean = True Implements IProgramData.InTestMode
     ''' <summary>
     ''' Gets the list of connections
     ''' </summary>
-    Friend ReadOnly Property ConnList As ConnectionMethod
+    Friend ReadOnly Property ConnList As ConnectionMethod Implements IProgramData.ConnList
         Get
             ' The three methods are joined with Or into one value, so this reports a set of
             ' supported connections rather than a single one; another method must be Or-ed in

@@ -82,7 +82,7 @@ Public Class DataRecorderSetupController
     ''' </summary>
     Public Overrides ReadOnly Property DataRecorders As ccTool.App.DataLoggers
         Get
-            Return _plugin.DataLoggers(ConfigurationType)
+            Return _plugin.DataRecorders(ConfigurationType)
         End Get
     End Property
 

@@ -90,7 +90,7 @@ Partial Public NotInheritable Class Domain
     ''' Helper property that returns the DeviceName from ProgramData
     ''' </summary>
     ''' <value>The name of the device.</value>
-    Public Overrides ReadOnly Property DeviceName As String Implements IDeviceApp.DeviceName
+    Public Overrides ReadOnly Property DeviceName As String
         Get
             Return Me.ProgramData.DeviceTypeName
         End Get
@@ -130,7 +130,7 @@ Partial Public NotInheritable Class Domain
     ''' Gets the type of the product.
     ''' </summary>
     ''' <value>The type of the product.</value>
-    Public Overrides ReadOnly Property ProductType As IApplication.ProductTypes Implements IApplication.ProductType
+    Public Overrides ReadOnly Property ProductType As IApplication.ProductTypes
         Get
             Return IApplication.ProductTypes.ECS
         End Get
@@ -140,7 +140,7 @@ Partial Public NotInheritable Class Domain
     ''' Gets the program data.
     ''' </summary>
     ''' <value>The program data.</value>
-    Public Overrides ReadOnly Property ProgramData As IProgramData Implements IApplication.ProgramData
+    Public Overrides ReadOnly Property ProgramData As IProgramData
         Get
             Return Me._programData
         End Get
@@ -161,7 +161,7 @@ Partial Public NotInheritable Class Domain
 
     Public Overrides Function CreateController(
         ByVal controllerName As String,
-        Optional ByVal viewType As TreeViewCollection.TreeViewLoadType = TreeViewCollection.TreeViewLoadType.KeyName) As BaseController
+        Optional ByVal viewType As TreeViewCollection.TreeViewLoadType = TreeViewCollection.TreeViewLoadType.Settings) As BaseController
 
 
         ' Controllers are resolved with the plugin-first namespace list, so a plugin class
@@ -311,10 +311,10 @@ Partial Public NotInheritable Class Domain
     Public Function GetAttentionViewController(eventDoc As ccTool.App.IEventsDocument) As IAttentionController Implements IDeviceApp.GetAttentionViewController
         Dim viewControl As IAttentionController = Nothing
         Select Case eventDoc.EventType
-            Case ccTool.EventType.GPHSensitivity,
-                  ccTool.EventType.LTCMaxMinLimits
+            Case Global.Basler.BESTCOMSPro.ccTool.EventType.GPHSensitivity,
+                  Global.Basler.BESTCOMSPro.ccTool.EventType.LTCMaxMinLimits
                 viewControl = New ScreenLibrary.GPHChannelViewController
-            Case ccTool.EventType.SSECCP
+            Case Global.Basler.BESTCOMSPro.ccTool.EventType.SSECCP
                 viewControl = New ScreenLibrary.SSEViewController(New ScreenLibrary.DefaultPhaseCompensationApp(Me))
         End Select
 
@@ -400,6 +400,14 @@ Partial Public NotInheritable Class Domain
         MyBase.OnInitializationComplete(e.Cancel, True)
     End Sub
 
+
+    Private Sub AddBlock()
+        Using screen As New ScreenLibrary.AddBlockDialog
+            ' Blocks are added to the Setpoint configuration, as ConfigureBlocks configures them.
+            screen.ShowDialog(Me, Utilities.ConfigType.Setpoint, ScreenLibrary.AddBlockMode.Add)
+            screen.Close()
+        End Using
+    End Sub
 
     Private Sub ConfigureBlocks()
         Using screen As New ScreenLibrary.AddBlockDialog

@@ -144,7 +144,7 @@ Friend Class EthernetSettingsController : Inherits BaseDataController
                 End If
 
             Catch ex As Exception
-                AddExceptionToEventLog(ex, True)
+                EventUtils.AddExceptionToEventLog(ex, True)
             Finally
                 ' This runs on success, on a False result and on an exception, so
                 ' communications are always resumed.

@@ -14,6 +14,9 @@ Partial Class GooseTripRow
         End Try
     End Sub
 
+    'Required by the Component Designer
+    Private components As System.ComponentModel.IContainer
+
     'NOTE: The following procedure is required by the component designer
     'It can be modified using the component designer.
     'Do not modify it using the code editor.

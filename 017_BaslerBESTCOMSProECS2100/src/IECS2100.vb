@@ -7,6 +7,6 @@ Public Interface IECS2100
     ''' Default property, so an implementer indexed by a ConfigType returns that configuration's
     ''' loggers.
     ''' </summary>
-    Default ReadOnly Property DataRecorders(ByVal configuration As ConfigType) As DataLoggers
+    Default ReadOnly Property DataRecorders(ByVal configuration As ConfigType) As ccTool.App.DataLoggers
 
 End Interface

@@ -77,7 +77,7 @@ Public NotInheritable Class Startup
         Return ret
     End Function
 
-    Public Overloads Function IsSelectedPlugin(ByVal ccTool As IccTool, ByVal connectionParms As IConnectionParms) As Boolean
+    Public Overloads Function IsSelectedPlugin(ByVal ccTool As IccTool, ByVal connectionParms As IConnectionParms) As Boolean Implements IDevicePlugin.IsSelectedPlugin
         Trace.WriteLine("Checking ECS-2100 plugin")
         Dim ret As Boolean = False
         ' An offline file is judged by the controller type stored in the file, without contacting
