@@ -137,7 +137,7 @@ namespace DevExpress.XtraEditors.Repository
     public class RepositoryItemCheckEdit : RepositoryItem
     {
         string caption = "";
-        public string Caption { get => caption; set { caption = value; OnChanged(); } }
+        public string Caption { get => caption; set { caption = value ?? ""; OnChanged(); } }
         public event EventHandler CheckedChanged;
         protected internal void RaiseCheckedChanged(object sender, EventArgs e) => CheckedChanged?.Invoke(sender, e);
         public override BaseEdit CreateEditor() => new CheckEdit();
