@@ -21,7 +21,7 @@ Imports Basler.ConfigSettings
 ''' the main view, shows it as an MDI child of the shell form and raises DomainInitialized.
 ''' </remarks>
 Public MustInherit Class BaseDomain
-    Implements IApplication, IDisposable
+    Implements IApplication, IDisposable, IFindInWindowApp
 
 #Region "Fields"
     Private ReadOnly _ccTool As Basler.BESTCOMSPro.ccTool.Shell.IccTool
@@ -145,6 +145,28 @@ Public MustInherit Class BaseDomain
             Return Device
         End Get
     End Property
+
+    ''' <summary>Asks what to find and where (the Find dialog); FindCanceled when the user cancels.</summary>
+    Public Function FindDialog(ByVal selectedWindow As IFindInWindowApp.AvailableWindows) As IFindInWindowApp.FindInfo Implements IFindInWindowApp.FindDialog
+        Using dlg As New FindDialog()
+            If dlg.ShowDialog(Me, selectedWindow) <> DialogResult.OK Then Return New IFindInWindowApp.FindInfo With {.FindCanceled = True}
+            Return New IFindInWindowApp.FindInfo With {.BlockName = dlg.BlockName, .PortNumber = dlg.PortNumber, .PortType = dlg.PortType,
+                                                       .FindObjectType = dlg.FindObjectType, .ControllerNameAndType = dlg.ControllerNameAndType}
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Opens the window named "Controller;suffix" (e.g. "DiagramViewController;RAM") and lets its
+    ''' controller show the found block or port.
+    ''' </summary>
+    Public Sub FindInWindow(ByVal info As IFindInWindowApp.FindInfo) Implements IFindInWindowApp.FindInWindow
+        If info.FindCanceled OrElse String.IsNullOrEmpty(info.ControllerNameAndType) OrElse MainMDIViewController Is Nothing Then Return
+        Dim parts() As String = info.ControllerNameAndType.Split(";"c)
+        Dim suffix As String = If(parts.Length > 1, parts(1), String.Empty)
+        OpenView(parts(0), suffix)
+        Dim finder As IFindController = TryCast(MainMDIViewController.GetController(parts(0), TreeViewCollection.TreeViewLoadType.Settings, suffix), IFindController)
+        If finder IsNot Nothing Then finder.Find(CType(finder, BaseController).View, info)
+    End Sub
 
     Protected Overridable ReadOnly Property MainMDIViewController As IMainMDIViewController
         Get

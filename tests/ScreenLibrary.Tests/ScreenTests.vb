@@ -12,10 +12,10 @@ Imports Basler.BESTCOMSPro.DataLibrary
 Public Class ScreenTests
 
     ''' <summary>Opens a screen the way the main view opens a tree node: controller, then view.</summary>
-    Private Shared Function OpenScreen(Of T As BaseDataController)(app As DeviceAppDomain, viewName As String) As T
+    Private Shared Function OpenScreen(Of T As BaseDataController)(app As DeviceAppDomain, viewName As String, Optional suffix As String = "") As T
         Dim controller As T = CType(app.CreateController(GetType(T).Name), T)
         controller.Initialize(app, New TreeViewItem With {.ControllerName = GetType(T).Name, .ViewName = viewName,
-                                                          .TreeNodeName = viewName, .ViewNameSuffix = String.Empty})
+                                                          .TreeNodeName = viewName, .ViewNameSuffix = suffix})
         Return controller
     End Function
 
@@ -112,5 +112,12 @@ Public Class ScreenTests
 
         Dim levels As ListBox = CType(controller.View.Controls.Find("uiPasswordLevels", True).Single(), ListBox)
         Assert.Equal({"Tune Configuration", "Change Configuration"}, levels.Items.Cast(Of Object)().Select(Function(i) levels.GetItemText(i)))
+    End Sub
+    <Fact>
+    Public Sub DiagramListsTheBlocksOfTheSettingsFile()
+        Dim controller As DiagramViewController = OpenScreen(Of DiagramViewController)(New DeviceAppDomain(), "DiagramView", "File")
+
+        Dim blocks As DataGridView = CType(controller.View.Controls.Find("uiBlockList", True).Single(), DataGridView)
+        Assert.Contains("AVR", blocks.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
     End Sub
 End Class
