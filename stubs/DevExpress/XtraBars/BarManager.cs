@@ -71,10 +71,13 @@ namespace DevExpress.XtraBars
         }
         public void UnMerge() { merged = null; Rebuild(); }
 
-        static string Key(BarItem i) => (string.IsNullOrEmpty(i.Caption) ? i.Name ?? "" : i.Caption).Replace("&", "").Trim().ToUpperInvariant();
+        static string Plain(string s) => (s ?? "").Replace("&", "").Trim().ToUpperInvariant();
+        /// <summary>Items match by caption; where a caption is missing (not in the resources) by name.</summary>
+        static bool Same(BarItem a, BarItem b) =>
+            a.Caption.Length > 0 && b.Caption.Length > 0 ? Plain(a.Caption) == Plain(b.Caption) : Plain(a.Name).Length > 0 && Plain(a.Name) == Plain(b.Name);
 
         /// <summary>
-        /// The links of a parent list with a child list merged in: Remove items drop out; a child sub-menu whose caption matches a parent sub-menu
+        /// The links of a parent list with a child list merged in: Remove items drop out; a child sub-menu that matches a parent sub-menu
         /// (either marked MergeItems) merges its links into it; Replace takes the place of the parent item of the same caption; others are added;
         /// the result is ordered by MergeOrder.
         /// </summary>
@@ -84,8 +87,7 @@ namespace DevExpress.XtraBars
             foreach (var c in child)
             {
                 if (c.Item.MergeType == BarMenuMerge.Remove) continue;
-                string key = Key(c.Item);
-                int i = key.Length == 0 ? -1 : result.FindIndex(p => Key(p.Item) == key);
+                int i = result.FindIndex(p => Same(p.Item, c.Item));
                 if (i >= 0 && c.Item is BarSubItem cs && result[i].Item is BarSubItem ps && (cs.MergeType == BarMenuMerge.MergeItems || ps.MergeType == BarMenuMerge.MergeItems))
                     result[i] = new BarItemLink(ps, result[i].BeginGroup) { MergedLinks = MergeLinks(result[i].MergedLinks ?? ps.ItemLinks, cs.ItemLinks), MergedFrom = cs };
                 else if (i >= 0 && c.Item.MergeType == BarMenuMerge.Replace) result[i] = c;
