@@ -43,7 +43,7 @@ namespace DevExpress.XtraTab
         public XtraTabControl() { LookAndFeel = new UserLookAndFeel(this); }
         public object Images { get => ImageList; set => ImageList = value as ImageList; }
         public bool MultiLine { get => Multiline; set => Multiline = value; }
-        public XtraTabPage SelectedTabPage { get => SelectedTab as XtraTabPage; set => SelectedTab = value; }
+        public XtraTabPage SelectedTabPage { get => SelectedTab as XtraTabPage; set { if (value != null && TabPages.Contains(value)) SelectedTab = value; } }
         public int SelectedTabPageIndex { get => SelectedIndex; set => SelectedIndex = value; }
 
         internal void HidePage(XtraTabPage page)
