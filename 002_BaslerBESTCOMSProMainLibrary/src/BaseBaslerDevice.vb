@@ -754,8 +754,8 @@ Public MustInherit Class BaseBaslerDevice
     Private Sub OpenDocument()
         ' A FileName already present in the parms skips the dialog and the MRU update. With no
         ' name, only ShowConfigurationFileDialog is accepted; any other command throws
-        ' NotImplementedException. With a name and any other command, the final Select opens
-        ' nothing.
+        ' NotImplementedException. With a name, the dialog's command, the shell's Open and the
+        ' offline file command open the file.
         Dim filter As String = String.Empty
         Dim dialogTitle As String = String.Empty
         Dim defaultFolder As String = String.Empty
@@ -817,7 +817,7 @@ Public MustInherit Class BaseBaslerDevice
             Connection.ConnectionParms.FileName = fileName
             'Open the file
             Select Case Connection.ConnectionParms.ConnectionCommand
-                Case ConnectionCommand.ShowConfigurationFileDialog
+                Case ConnectionCommand.ShowConfigurationFileDialog, ConnectionCommand.Open, ConnectionCommand.OpenOfflineFile
                     log.InfoFormat("OpenConfigurationFile - {0}", ConnectionParms.FileName)
                     OpenConfigurationFile()
             End Select

@@ -274,10 +274,13 @@ Public MustInherit Class BaseDomain
 
     Public MustOverride ReadOnly Property ProgramData As IProgramData Implements IApplication.ProgramData
 
-    ''' <summary>The device database: ProgramData.DatabaseFileName in the Data folder beside the program.</summary>
+    ''' <summary>
+    ''' The device database: ProgramData.DatabaseFileName in the Data folder beside the program (the
+    ''' application base folder, which is also the test's folder under a test host).
+    ''' </summary>
     Public Overridable ReadOnly Property DatabaseFileNamenPath As String Implements IApplication.DatabaseFileNamenPath
         Get
-            Return Path.Combine(Application.StartupPath, "Data", ProgramData.DatabaseFileName)
+            Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", ProgramData.DatabaseFileName)
         End Get
     End Property
 
