@@ -161,7 +161,7 @@ Partial Public NotInheritable Class Domain
 
     Public Overrides Function CreateController(
         ByVal controllerName As String,
-        Optional ByVal viewType As TreeViewCollection.TreeViewLoadType = TreeViewCollection.TreeViewLoadType.Settings) As BaseController
+        Optional ByVal viewType As TreeViewCollection.TreeViewLoadType = TreeViewCollection.TreeViewLoadType.KeyName) As BaseController
 
 
         ' Controllers are resolved with the plugin-first namespace list, so a plugin class

@@ -1,0 +1,35 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.ECS_2100
+Imports Basler.BESTCOMSPro.MainLibrary
+
+''' <summary>
+''' The ECS-2100 plug-in's domain over the stand-in's settings file, opened as the shell opens a
+''' file, and its screens opened as the main view opens a node of its tree.
+''' </summary>
+Friend Module EcsSettingsFile
+
+    Friend Function Open(ByVal shell As Form) As Domain
+        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
+        tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
+        tool.SetSecurityLevel()
+        Dim app As New Domain(tool, shell)
+        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}
+        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Application.DoEvents()
+        Return app
+    End Function
+
+    Friend Function OpenScreen(ByVal app As Domain, ByVal controllerName As String, ByVal viewName As String) As BaseDataController
+        Dim controller As BaseDataController = CType(app.CreateController(controllerName), BaseDataController)
+        controller.Initialize(app, New TreeViewCollection.TreeViewItem With {.ControllerName = controllerName, .ViewName = viewName, .TreeNodeName = viewName, .ViewNameSuffix = String.Empty, .IsValidScreen = True, .IsScreenReady = True, .ViewType = TreeViewCollection.TreeViewLoadType.Settings})
+        controller.View.Show()
+        controller.UpdateScreenThreadSafe()
+        Return controller
+    End Function
+
+    Friend Function Find(Of T As Control)(ByVal view As Control, ByVal name As String) As T
+        Return CType(view.Controls.Find(name, True).Single(), T)
+    End Function
+
+End Module

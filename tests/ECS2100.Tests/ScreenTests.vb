@@ -1,0 +1,105 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.ECS_2100
+Imports Basler.BESTCOMSPro.MainLibrary
+Imports IBlockIO = Basler.BESTCOMSPro.ccTool.App.IBlockIO
+Imports Basler.BESTCOMSPro.Utilities
+
+''' <summary>
+''' The ECS-2100 window and its screens over a settings file.
+''' </summary>
+Public Class ScreenTests
+
+    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild As Control In AllControls(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    <Fact>
+    Public Sub SettingsFileOpensTheWindowWithTheEcsScreensInItsTree()
+        Using shell As New Form With {.IsMdiContainer = True}
+            shell.Show()
+            EcsSettingsFile.Open(shell)
+
+            Dim window As Form = shell.MdiChildren.Single()
+            Dim nodes As IEnumerable(Of String) = AllControls(window).OfType(Of TreeView)().SelectMany(Function(tree) tree.Nodes.Cast(Of TreeNode)()).Select(Function(node) node.Text)
+            Assert.Contains("Clock Setup", nodes)
+            Assert.Contains("Product Information", nodes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BlockHelpCommandKeepsOneHelpWindowUntilItIsClosed()
+        Dim app As Domain = EcsSettingsFile.Open(Nothing)
+        app.ProcessShellCommand(ShellCommands.Command.BlockHelp)
+        app.ProcessShellCommand(ShellCommands.Command.BlockHelp)
+        Dim help As Form = Application.OpenForms.OfType(Of Basler.BESTCOMSPro.ScreenLibrary.BlockHelpDialog)().Single()
+
+        help.Close()
+        app.ProcessShellCommand(ShellCommands.Command.BlockHelp)
+
+        Assert.NotSame(help, Application.OpenForms.OfType(Of Basler.BESTCOMSPro.ScreenLibrary.BlockHelpDialog)().Single())
+        app.ClosePlugin()
+    End Sub
+
+    <Fact>
+    Public Sub ClockSetupSetsTheControllerClockToTheChosenZonesTime()
+        Dim app As Domain = EcsSettingsFile.Open(Nothing)
+        Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ClockSetupController", "ClockSetupView")
+        Dim zones As ComboBox = EcsSettingsFile.Find(Of ComboBox)(screen.View, "uiControllerTimeZone")
+        Dim zone As TimeZoneInfo = zones.Items.Cast(Of TimeZoneInfo)().First(Function(z) z.BaseUtcOffset <> TimeZoneInfo.Local.BaseUtcOffset)
+        zones.SelectedItem = zone
+
+        EcsSettingsFile.Find(Of Button)(screen.View, "uiSetTime").PerformClick()
+
+        Dim expected As DateTime = TimeZoneInfo.ConvertTime(DateTimeOffset.Now, zone).DateTime
+        Assert.InRange(app.ProductInfo.ControllerTime, expected.AddSeconds(-5), expected.AddSeconds(5))
+        Assert.NotEqual(String.Empty, EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerTime").Text)
+        screen.View.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProductInformationShowsTheControllerOfTheFile()
+        Dim app As Domain = EcsSettingsFile.Open(Nothing)
+        Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ProductInfoController", "ProductInfoView")
+
+        Assert.Equal("ECM", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerName").Text)
+        Assert.Equal(app.ProductInfo.ExciterName, EcsSettingsFile.Find(Of Control)(screen.View, "uiExciterName").Text)
+        screen.View.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PssScreenShowsTheFileSettingAndWritesAChangeBack()
+        Dim app As Domain = EcsSettingsFile.Open(Nothing)
+        Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "PSSController", "PSSView")
+        EcsSettingsFile.Find(Of RadioButton)(screen.View, "uiRBFile").PerformClick()
+        EcsSettingsFile.Find(Of TabControl)(screen.View, "uiPssTabs").SelectedTab = EcsSettingsFile.Find(Of TabPage)(screen.View, "uiPssDualTab")
+        Dim box As TextBox = EcsSettingsFile.Find(Of Control)(screen.View, "uiTw1_Sg0").Controls.Find("uiText", True).OfType(Of TextBox)().Single()
+        Assert.Equal("5", box.Text)
+
+        Application.DoEvents()
+        box.Focus()
+        box.Text = "7"
+        EcsSettingsFile.Find(Of Control)(screen.View, "uiTw2_Sg0").Focus()
+
+        Dim tw1 As IBlockIO = app.BlockList(ConfigType.File).GetBlock("PSSTYPE2").FindInput("TW1")
+        Assert.Equal(7.0F, tw1.get_Value(ConfigType.File).FloatValue)
+        screen.View.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GooseTripRowButtonsFollowTheRow()
+        Dim row As Basler.BESTCOMSPro.CustomControls.BasMultiRowControl = CType(Activator.CreateInstance(GetType(Domain).Assembly.GetType("Basler.BESTCOMSPro.ECS_2100.GooseTripRow"), True), Basler.BESTCOMSPro.CustomControls.BasMultiRowControl)
+        Dim trip As New Button()
+        row.Controls.Add(trip)
+        row.Enabled = False
+
+        row.UpdateUI()
+
+        Assert.False(trip.Enabled)
+    End Sub
+
+End Class
