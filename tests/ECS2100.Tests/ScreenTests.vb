@@ -32,6 +32,14 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ShellGivesTheOfflineEcsSettingsFileToThePlugin()
+        Dim plugin As Basler.BESTCOMSPro.ShellLibrary.Interfaces.IDevicePlugin = New Startup()
+        Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}
+
+        Assert.True(plugin.IsSelectedPlugin(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), parms))
+    End Sub
+
+    <Fact>
     Public Sub BlockHelpCommandKeepsOneHelpWindowUntilItIsClosed()
         Dim app As Domain = EcsSettingsFile.Open(Nothing)
         app.ProcessShellCommand(ShellCommands.Command.BlockHelp)
