@@ -4,6 +4,9 @@ Imports System.Net.Sockets
 Imports System.Threading
 Imports Basler.BESTCOMSPro.Communications
 
+' The connections of this assembly's tests share the communications settings: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' ModbusConnection over an Ethernet TCP host against the device stand-in (stubs/DeviceStandIn),
 ''' started as the README starts it.
