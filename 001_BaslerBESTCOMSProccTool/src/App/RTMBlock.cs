@@ -95,6 +95,22 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 				}
 				return val;
 			}
+			set {
+				// Written like NumberSignals: the rate input's assignment (milliseconds), only when
+				// the block is assigned and the value differs (ECM2's real-time monitor sets it).
+				if (get_IsAssigned(ConfigType.Default) && _rateInput != null) {
+					try {
+						Assignment asg = _rateInput.get_Assignment(ConfigType.Default);
+						int milliseconds = (int)((TimeSpan)value).TotalMilliseconds;
+						if (asg != null && asg.Value.IntegerValue != milliseconds) {
+							asg.Update(milliseconds.ToString(), _rateInput.DisplayBase);
+							_rateInput.UpdateAssignment(asg, ConfigType.Default);
+						}
+					} catch (AssignmentException ae) {
+						Utils.AddExceptionToEventsLog(ae, true);
+					}
+				}
+			}
 		}
 
 		public List<RTMChannel> Channels {
