@@ -109,7 +109,7 @@ Public Class ProductInfo
         End Get
     End Property
 
-    Private ReadOnly Property CommBoardVersion As Byte
+    Public ReadOnly Property CommBoardVersion As Byte
         Get
             Return _comVersion
         End Get

@@ -14,6 +14,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public string ControllerType { get { return Document.ControllerType; } }
 
+        /// <summary>
+        /// The compatibility number of the device's communication firmware (DECS-2100's firmware
+        /// upload compares a package's ProgramCC with it).
+        /// </summary>
+        public int CommCC { get { return Document.CommCC; } }
+
         /// <summary>The communication (application) firmware version; on a legacy device its boot version.</summary>
         public string get_FormattedComVersion(bool includeSvnVersion)
         {

@@ -297,6 +297,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
     {
         internal string ControllerType { get { return _device.ProductInfo.ControllerType; } }
 
+        /// <summary>The compatibility number of the device's communication firmware: its version.</summary>
+        internal int CommCC { get { return _device.ProductInfo.CommBoardVersion; } }
+
         internal string AppVersion(bool includeSvnVersion) { return _device.ProductInfo.FormattedAppVersion(includeSvnVersion); }
 
         internal string BootVersion(bool includeSvnVersion) { return _device.ProductInfo.FormattedBootVersion(includeSvnVersion); }
