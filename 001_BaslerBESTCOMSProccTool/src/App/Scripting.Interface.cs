@@ -17,5 +17,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public DeviceState State => _state;
 
+        // The shell's status bar shows the state as this object's text.
+        public override string ToString() => _state.ToString();
+
     }
 }
