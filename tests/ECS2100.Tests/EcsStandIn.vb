@@ -26,7 +26,10 @@ Friend NotInheritable Class EcsStandIn
         End Get
     End Property
 
-    Private Shared Function SaveDeviceSettings() As String
+    ''' <summary>
+    ''' A Modbus TCP connection to a stand-in started for it; the stand-in ends by itself after a minute.
+    ''' </summary>
+    Friend Shared Function Connect() As IConnection
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -35,35 +38,38 @@ Friend NotInheritable Class EcsStandIn
         Do Until File.Exists(Path.Combine(dir, "out", "DeviceStandIn.exe"))
             dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
         Loop
+        Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --device ECS-2100 --port {1} --seconds 60", Path.Combine(dir, "out", "DeviceStandIn.exe"), port)) With {.UseShellExecute = False, .RedirectStandardInput = True}).Dispose()
+        ' Valid, as the connect dialog leaves the parameters it hands on.
+        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1, .Valid = True}
+        Dim host As Object = Activator.CreateInstance(GetType(ConnectionParameters).Assembly.GetType("Basler.BESTCOMSPro.Communications.EthernetHost"), True)
+        host.IPAddressText = "127.0.0.1"
+        host.Port = port
+        host.Protocol = EthernetProtocol.TCP
+        DirectCast(parms, IConnectionParms).ConnectionHost = DirectCast(host, IHost)
+        Dim connection As New ModbusConnection(parms)
+        For i As Integer = 1 To 50
+            If connection.Connect() Then Exit For
+            Thread.Sleep(100)
+        Next
+        Return connection
+    End Function
+
+    Private Shared Function SaveDeviceSettings() As String
         Dim fileName As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bpf")
-        Using device As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --device ECS-2100 --port {1} --seconds 60", Path.Combine(dir, "out", "DeviceStandIn.exe"), port)) With {.UseShellExecute = False, .RedirectStandardInput = True})
-            Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1}
-            Dim host As Object = Activator.CreateInstance(GetType(ConnectionParameters).Assembly.GetType("Basler.BESTCOMSPro.Communications.EthernetHost"), True)
-            host.IPAddressText = "127.0.0.1"
-            host.Port = port
-            host.Protocol = EthernetProtocol.TCP
-            DirectCast(parms, IConnectionParms).ConnectionHost = DirectCast(host, IHost)
-            Dim connection As New ModbusConnection(parms)
-            For i As Integer = 1 To 50
-                If connection.Connect() Then Exit For
-                Thread.Sleep(100)
-            Next
-            Dim domain As Domain = New Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture).createDomain()
-            domain.Connection = connection
-            Using manager As New AsyncManager(Of LoaderProgress, LoaderProgress)("load", New TableOfTablesLoader(domain))
-                manager.StartWorker(False)
-            End Using
-            domain.CopyRamToFile()
-            ' The stand-in's logic places none of its blocks; the file's places the PSS block, its washout
-            ' time constant TW1 set to 5.
-            Dim pss As IBlock = domain.BlockList.GetBlock("PSSTYPE2")
-            pss.set_IsAssigned(ConfigType.File, True)
-            Dim tw1 As IBlockIO = pss.FindInput("TW1")
-            tw1.UpdateAssignment(New Assignment("5", tw1.DataType, NumberBaseType.Decimal), ConfigType.File)
-            domain.AssociateFile(fileName)
-            domain.SaveConfigFile()
-            device.Kill()
+        Dim domain As Domain = New Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture).createDomain()
+        domain.Connection = Connect()
+        Using manager As New AsyncManager(Of LoaderProgress, LoaderProgress)("load", New TableOfTablesLoader(domain))
+            manager.StartWorker(False)
         End Using
+        domain.CopyRamToFile()
+        ' The stand-in's logic places none of its blocks; the file's places the PSS block, its washout
+        ' time constant TW1 set to 5.
+        Dim pss As IBlock = domain.BlockList.GetBlock("PSSTYPE2")
+        pss.set_IsAssigned(ConfigType.File, True)
+        Dim tw1 As IBlockIO = pss.FindInput("TW1")
+        tw1.UpdateAssignment(New Assignment("5", tw1.DataType, NumberBaseType.Decimal), ConfigType.File)
+        domain.AssociateFile(fileName)
+        domain.SaveConfigFile()
         Return fileName
     End Function
 

@@ -32,6 +32,22 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ConnectionToTheEcsStandInOpensTheWindowWithTheDevicesProductInformation()
+        Using shell As New Form With {.IsMdiContainer = True}
+            shell.Show()
+            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = EcsStandIn.Connect()
+            Assert.True(New Startup().IsSelectedPlugin(connection))
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
+            app.ProcessShellCommand(ShellCommands.Command.Initialize)
+            Application.DoEvents()
+
+            Assert.Single(shell.MdiChildren)
+            Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ProductInfoController", "ProductInfoView")
+            Assert.Equal("ECM", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerName").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ShellGivesTheOfflineEcsSettingsFileToThePlugin()
         Dim plugin As Basler.BESTCOMSPro.ShellLibrary.Interfaces.IDevicePlugin = New Startup()
         Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}
