@@ -18,4 +18,7 @@ Imports System.Runtime.CompilerServices
 'The CLSCompliant attribute specifies that the assembly is CLS compliant.  
 <Assembly: CLSCompliant(True)> 
 
+' ccTool (001) lists the device's CONFIG table entries (DeviceInfo.ConfigTable) for the settings screens.
+<Assembly: InternalsVisibleTo("Basler.BESTCOMSPro.ccTool")>
+
 <Assembly: AssemblyVersionAttribute("2.3.1.0")> 

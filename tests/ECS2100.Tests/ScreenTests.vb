@@ -48,6 +48,18 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub EthernetScreenShowsTheDevicesEthernetSettings()
+        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, EcsStandIn.Connect())
+        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Application.DoEvents()
+
+        Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "EthernetSettingsController", "EthernetSettingsView")
+
+        Assert.Equal("Ethernet", EcsSettingsFile.Find(Of Control)(screen.View, "lblStaticDesc").Text)
+        Assert.Equal("127.0.0.1", EcsSettingsFile.Find(Of Basler.BESTCOMSPro.CustomControls.IpAddressControl)(screen.View, "uiIpAddress").IP_Address.ToString())
+    End Sub
+
+    <Fact>
     Public Sub ShellGivesTheOfflineEcsSettingsFileToThePlugin()
         Dim plugin As Basler.BESTCOMSPro.ShellLibrary.Interfaces.IDevicePlugin = New Startup()
         Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}

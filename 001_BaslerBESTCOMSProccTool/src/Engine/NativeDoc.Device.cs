@@ -105,11 +105,31 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
 
             _device = device;
             LoadBlocks(ConfigType.RAM, ConfigType.FLASH);
+            LoadConfigEntries();
             SetConfigName(ConfigType.RAM, device.get_ConfigName(ConfigType.RAM));
             SetConfigName(ConfigType.FLASH, device.get_ConfigName(ConfigType.FLASH));
             State = DeviceState.ExecutingApplication;
             progress(LoaderAction.Complete);
             return true;
+        }
+
+        /// <summary>
+        /// The entries of the device's CONFIG table (Modbus addresses, time, COM port, Ethernet), as
+        /// the document's configuration list gives them to the settings screens.
+        /// </summary>
+        private void LoadConfigEntries()
+        {
+            ConfigEntries.Clear();
+            foreach (Dev.ConfigEntry entry in _device.DeviceInfo.ConfigTable)
+            {
+                CConfigListEntry* native = NativeHeap.New<CConfigListEntry>(entry);
+                native->eStructureType = (short)entry.Type;
+                native->iFixed = entry.IsFixed ? 1 : 0;
+                native->ulCommandCode = entry.CommandCode;
+                new App.ConfigEntry(null, native).Description = entry.Description;
+                ConfigEntries.Add((IntPtr)native);
+            }
+            Ptr->configListLength = ConfigEntries.Count;
         }
 
         private static LoaderAction ActionOf(Dev.LoaderState state)
