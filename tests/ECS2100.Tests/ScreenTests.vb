@@ -60,6 +60,15 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ShellFindsThePluginInItsFolder()
+        Using plugins As Basler.BESTCOMSPro.ShellLibrary.PluginCollection = Basler.BESTCOMSPro.ShellLibrary.ShellPlugins.FindPlugins(AppDomain.CurrentDomain.BaseDirectory, 1)
+            Dim plugin As Basler.BESTCOMSPro.ShellLibrary.PluginCollection.PluginItem = plugins.PluginItems.Single(Function(item) item.DeviceName = "ECS-2100")
+            Assert.Equal(GetType(Startup).FullName, plugin.DevicePluginClassName)
+            Assert.Equal(Basler.BESTCOMSPro.Communications.ConnectionMethod.EthernetDevice, plugin.ConnList)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ShellGivesTheOfflineEcsSettingsFileToThePlugin()
         Dim plugin As Basler.BESTCOMSPro.ShellLibrary.Interfaces.IDevicePlugin = New Startup()
         Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}
