@@ -2,6 +2,7 @@ using System;
 using System.Drawing;
 using System.Globalization;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using Basler.BESTCOMSPro.ccTool.App;
 using Basler.BESTCOMSPro.Utilities;
@@ -55,6 +56,7 @@ namespace ccTool.Tests
                 Assert.Null(view.GetObjectAtPosition(300, 250));
                 SelectedItem input = view.GetObjectAtPosition(365, 115);
                 Assert.Equal(SelectedItemTypes.BlockInput, input.SelectedItemType);
+                Assert.Equal("SOURCE_OUT", input.Input.get_Links(ConfigType.File).Single().EndPoint.IOPoint.Name);
                 // As the assign input dialog applies a constant picked for the port.
                 Assert.True(input.Input.UpdateAssignment(new Assignment("1", input.Input.DataType, NumberBaseType.Decimal), ConfigType.File, false, false));
                 Assert.True(domain.SaveConfigFile());

@@ -59,7 +59,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return new EngineeringUnits((CEngineerUnits*)((byte*)this.pInner + 128));
         }
 
-        public virtual List<ILink> get_Links(ConfigType type) { return this._links; }
+        public virtual List<ILink> get_Links(ConfigType type) { return AssignmentLinks(type); }
 
         /// <summary>Finds the port by the start of its name, then as by number.</summary>
         internal BlockIO(IDomain domain, IBlock block, PortType type, string partialPortName)

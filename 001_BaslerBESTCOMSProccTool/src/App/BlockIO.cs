@@ -624,8 +624,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         virtual public List<ILink> this[ConfigType type]
         {
-            // The same list is returned whatever the configuration.
-            get { return this._links; }
+            get { return get_Links(type); }
         }
 
         /// <summary>

@@ -366,3 +366,47 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
     }
 }
+
+namespace Basler.BESTCOMSPro.ccTool.App
+{
+    public partial class BlockIO
+    {
+        /// <summary>
+        /// The port's links in a configuration, made from the assignments: an input has one to the
+        /// output it is assigned to, an output one to each input assigned to it. A link starts at
+        /// this port and ends at the other.
+        /// </summary>
+        private unsafe List<ILink> AssignmentLinks(ConfigType config)
+        {
+            List<ILink> links = new List<ILink>();
+            NativePort port = Model;
+            NativeDoc doc = port.Block.Doc;
+            BlockList blocks = new BlockList(_domain, config);
+            if (port.Type == PortType.Output)
+            {
+                foreach (NativeBlock block in doc.Blocks)
+                    foreach (NativePort input in block.Inputs)
+                    {
+                        PortState state = input.State(config);
+                        if (state.Assigned && state.SourceBlock == port.Block.Number && state.SourcePort == port.Number)
+                            links.Add(NewLink(blocks, block, input, input, config));
+                    }
+            }
+            else
+            {
+                PortState state = port.State(config);
+                NativeBlock source = state.Assigned && state.SourceBlock >= 0 ? doc.FindBlock(state.SourceBlock) : null;
+                NativePort output = source == null ? null : source.Port(state.SourcePort, PortType.Output);
+                if (output != null) links.Add(NewLink(blocks, source, output, port, config));
+            }
+            return links;
+        }
+
+        private unsafe Link NewLink(BlockList blocks, NativeBlock endBlock, NativePort end, NativePort input, ConfigType config)
+        {
+            IBlock other = blocks.FindBlock(endBlock.Number);
+            return new Link(new Port(_block, this), new ConnectionPointsList(_domain, (CProgramBlockInput*)input.Ptr, null, config),
+                            new Port(other, other.GetPort(end.Number, end.Type)), _domain, config);
+        }
+    }
+}
