@@ -2,6 +2,9 @@ Imports Basler.BESTCOMSPro.DataLibrary
 Imports Basler.BESTCOMSPro.DECS_2100
 Imports Basler.BESTCOMSPro.MainLibrary
 
+' The screens of this assembly's tests draw through GDI+, which under Mono crashes when two draw at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The navigation trees of the DECS-2100 device database: each screen they name is made by the
 ''' plug-in's domain from its controller and view names, as the main view does when a node is
