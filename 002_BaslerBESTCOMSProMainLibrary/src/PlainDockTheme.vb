@@ -225,6 +225,12 @@ Public Class PlainDockTheme
             Return Font.Height + 6
         End Function
 
+        ' The strip spans the whole panel: it stays behind the docked windows, or it hides them.
+        Protected Overrides Sub OnLayout(levent As LayoutEventArgs)
+            MyBase.OnLayout(levent)
+            If Parent IsNot Nothing AndAlso Parent.Controls.GetChildIndex(Me) <> Parent.Controls.Count - 1 Then SendToBack()
+        End Sub
+
         Protected Overrides Function GetTabBounds(tab As Tab) As Rectangle
             Return Rectangle.Empty
         End Function
