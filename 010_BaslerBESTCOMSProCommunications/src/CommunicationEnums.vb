@@ -32,9 +32,11 @@ Public Enum ConnectionCommand
     None = 0
     Connect
     Open
-    FromFile
-    OpenOfflineFile
-    OpenViewInCfc
+    ' The shell opens a settings file with Open; the plug-ins read it as FromFile (016) and
+    ' OpenOfflineFile (017).
+    FromFile = Open
+    OpenOfflineFile = Open
+    OpenViewInCfc = Open + 1
     ShowConfigurationFileDialog
 End Enum
 
