@@ -39,6 +39,7 @@ End Class
 ''' </summary>
 Friend Class CurveCollection
     Inherits List(Of Curve)
+    Implements IGphLines
 
     Public Sub AddLine(id As Integer, name As String, clr As Color, visible As Boolean)
         Add(New Curve With {.Id = id, .Name = name, .LineColor = clr, .IsVisible = visible})
@@ -60,6 +61,10 @@ Friend Class CurveCollection
 
     Public Function GetItem(id As Integer) As Curve
         Return Item(id)
+    End Function
+
+    Public Function GetZoomVal(id As Integer) As String Implements IGphLines.GetZoomVal
+        Return GetItem(id).ZoomVal
     End Function
 
     Public Function GetIdNames() As List(Of String)
@@ -90,7 +95,7 @@ Friend Class CurveCollection
     ''' <summary>
     ''' One row per line (ID, Name, Visible, Color as ARGB, C1, C2), the ID shifted by idInc.
     ''' </summary>
-    Public Function ExportTable(Optional idInc As Integer = 0) As DataTable
+    Public Function ExportTable(Optional idInc As Integer = 0) As DataTable Implements IGphLines.ExportTable
         Dim tblOut As New DataTable
         tblOut.Columns.Add("ID", GetType(String))
         tblOut.Columns.Add("Name", GetType(String))
@@ -108,7 +113,7 @@ Friend Class CurveCollection
     ''' Reads back a table written by ExportTable; pass the negated idInc. A row marked for a
     ''' cursor takes it from the other lines.
     ''' </summary>
-    Public Sub ImportTable(tbl As DataTable, Optional idInc As Integer = 0)
+    Public Sub ImportTable(tbl As DataTable, Optional idInc As Integer = 0) Implements IGphLines.ImportTable
         For Each r As DataRow In tbl.Rows
             Dim crv As Curve = GetItem(CInt(r("ID")) + idInc)
             crv.Name = CStr(r("Name"))
@@ -132,7 +137,7 @@ Friend Class CurveCollection
         Return Find(Function(crv) crv.IsSelected)
     End Function
 
-    Public Function GetSelectedLineId() As Integer
+    Public Function GetSelectedLineId() As Integer Implements IGphLines.GetSelectedLineId
         Dim crv As Curve = GetSelectedLine()
         Return If(crv Is Nothing, -1, crv.Id)
     End Function
@@ -141,7 +146,7 @@ Friend Class CurveCollection
         Return GetSelectedLineId.ToString
     End Function
 
-    Public Function HasSelectedItem() As Boolean
+    Public Function HasSelectedItem() As Boolean Implements IGphLines.HasSelectedItem
         Return GetSelectedLineId() >= 0
     End Function
 

@@ -14,7 +14,7 @@ Partial Friend Class GphChannelHeaderUC
 		InitializeComponent()
 	End Sub
 
-	Public Sub Initialize(ByVal gcuc As GphChannelUC)
+	Public Sub Initialize(ByVal gcuc As IGphChannel)
 		_gcuc = gcuc
 
 		' _gcuc must be set before this call, because selecting the default factor raises
@@ -41,7 +41,7 @@ Partial Friend Class GphChannelHeaderUC
 			Exit Sub
 		End If
 
-		Dim li As Curve = _gcuc.CurveList.GetItem(id)
+		Dim zoomVal As String = _gcuc.Lines.GetZoomVal(id)
 
 		' Line IDs are zero-based and shown one-based, so ID 0 displays as "1".
 		txtSelectedChannelID.Text = (id + 1).ToString()
@@ -49,7 +49,7 @@ Partial Friend Class GphChannelHeaderUC
 		' Suppresses the ValueChanged handler so loading the stored zoom into the track bar does
 		' not send a Zoom action back to the graph.
 		_ignoreEvents = True
-		uiTBSelChannelZoom.Value = CInt(li.ZoomVal)
+		uiTBSelChannelZoom.Value = CInt(zoomVal)
 		_ignoreEvents = False
 		uiZoomFactor.Enabled = True
 	End Sub
@@ -123,14 +123,14 @@ Partial Friend Class GphChannelHeaderUC
 #Region " Command Box Events "
 
 	Private Sub uiSelectChannel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiSelectChannel.Click
-		Dim ptHeading As System.Drawing.Point, LnInfoLst As CurveCollection
+		Dim ptHeading As System.Drawing.Point, LnInfoLst As IGphLines
 		Dim SelectedLineId As Integer, sedt As SelEdit, SelDataSrc As SelEditChannelController
 
 		ptHeading = Me.uiSelChannelPanel.PointToScreen(Me.txtSelectedChannelID.Location)
 
 		sedt = New SelEdit
 		Try
-			LnInfoLst = _gcuc.CurveList
+			LnInfoLst = _gcuc.Lines
 			sedt.Left = ptHeading.X
 			sedt.Top = ptHeading.Y + Me.txtSelectedChannel.Height
 			Dim ds As DataTable = LnInfoLst.ExportTable(1)
@@ -190,7 +190,7 @@ Partial Friend Class GphChannelHeaderUC
 
 #Region " Properties "
 
-	Private WithEvents _gcuc As GphChannelUC
+	Private WithEvents _gcuc As IGphChannel
 
 #End Region
 End Class

@@ -5,6 +5,7 @@ Imports DevExpress.XtraEditors
 
 Partial Friend Class GphChannelUC
     Inherits System.Windows.Forms.UserControl
+    Implements IGphChannel
 
 #Region "Local Declarations"
 
@@ -274,6 +275,10 @@ Partial Friend Class GphChannelUC
             Return _curveList
         End Get
     End Property
+
+    Private Function Lines() As IGphLines Implements IGphChannel.Lines
+        Return CurveList
+    End Function
 
 #Region "Properties"
     Public Property RealTimeMode() As Boolean
@@ -2301,7 +2306,7 @@ Partial Friend Class GphChannelUC
         Options.ProcessAllItems(uiGph)
     End Sub
 
-    Public Sub SetOption(ByVal id As GraphOption, ByVal val As Object, Optional ByVal processImmediately As Boolean = False)
+    Public Sub SetOption(ByVal id As GraphOption, ByVal val As Object, Optional ByVal processImmediately As Boolean = False) Implements IGphChannel.SetOption
         _options.SetOption(id, val)
         ' The value is always stored; the graph is changed at once only with processImmediately.
         If processImmediately Then Options.ProcessItem(uiGph, CType(id, Integer))
@@ -2313,7 +2318,7 @@ Partial Friend Class GphChannelUC
         Options.ProcessChangedItems(uiGph)
     End Sub
 
-    Public Sub ProcessAction(ByVal id As GphChannelUCActionEnum, Optional ByVal val As Object = Nothing)
+    Public Sub ProcessAction(ByVal id As GphChannelUCActionEnum, Optional ByVal val As Object = Nothing) Implements IGphChannel.ProcessAction
         Select Case id
             Case GphChannelUCActionEnum.GotoCursor1
                 GotoCursor1()

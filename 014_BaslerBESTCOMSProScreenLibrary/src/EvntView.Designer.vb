@@ -28,7 +28,7 @@ Partial Class EvntView
         Me.uiGphPanel = New System.Windows.Forms.Panel()
         Me.uiGphChannelUC = New Basler.BESTCOMSPro.ScreenLibrary.GphChannelUC()
         Me.uiToolTip = New System.Windows.Forms.ToolTip(Me.components)
-        Me.uiHeaderUC = New Basler.BESTCOMSPro.ScreenLibrary.GphChannelHeaderUC()
+        Me.uiHeaderUC = New Basler.BESTCOMSPro.DataLoggers.GphChannelHeaderUC()
         Me.uiGphHeaderPanel = New System.Windows.Forms.Panel()
         Me.MenuImageList = New System.Windows.Forms.ImageList(Me.components)
         Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)

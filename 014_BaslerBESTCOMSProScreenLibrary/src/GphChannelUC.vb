@@ -7,6 +7,7 @@ Imports System.Drawing.Imaging
 Imports System.ComponentModel
 
 Friend Class GphChannelUC
+    Implements DataLoggers.IGphChannel
 
 #Region "Events"
 
@@ -69,6 +70,7 @@ Friend Class GphChannelUC
     ''' </summary>
     Class LineInfoListClass
         Inherits List(Of LineInfo)
+        Implements DataLoggers.IGphLines
 
         ''' <summary>
         ''' Lines must be added in id order starting at 0, because lookups by id index the list by
@@ -123,7 +125,7 @@ Friend Class GphChannelUC
             Return False
         End Function
 
-        Public Function ExportTable(Optional idInc As Integer = 0) As DataTable
+        Public Function ExportTable(Optional idInc As Integer = 0) As DataTable Implements DataLoggers.IGphLines.ExportTable
             Dim tblOut As New DataTable
             Dim li As LineInfo
 
@@ -219,6 +221,10 @@ Friend Class GphChannelUC
             Return Item(id)
         End Function
 
+        Public Function GetZoomVal(id As Integer) As String Implements DataLoggers.IGphLines.GetZoomVal
+            Return Item(id).ZoomVal
+        End Function
+
         Public Function GetNames() As List(Of String)
             Return ConvertAll(AddressOf ToName)
         End Function
@@ -240,7 +246,7 @@ Friend Class GphChannelUC
             Return Nothing
         End Function
 
-        Public Function GetSelectedLineId() As Integer
+        Public Function GetSelectedLineId() As Integer Implements DataLoggers.IGphLines.GetSelectedLineId
             For Each li In Me
                 If li.IsSelected Then Return li.Id
             Next
@@ -274,11 +280,11 @@ Friend Class GphChannelUC
             Return False
         End Function
 
-        Public Function HasSelectedItem() As Boolean
+        Public Function HasSelectedItem() As Boolean Implements DataLoggers.IGphLines.HasSelectedItem
             Return GetSelectedLineId() >= 0
         End Function
 
-        Public Sub ImportTable(tbl As DataTable, Optional idInc As Integer = 0)
+        Public Sub ImportTable(tbl As DataTable, Optional idInc As Integer = 0) Implements DataLoggers.IGphLines.ImportTable
             Dim ln As LineInfo
 
             For Each r As DataRow In tbl.Rows
@@ -715,6 +721,19 @@ Friend Class GphChannelUC
             Return _lnInfoLst
         End Get
     End Property
+
+    ' The header (DataLoggers' GphChannelHeaderUC) reaches the lines, actions and options here.
+    Private Function Lines() As DataLoggers.IGphLines Implements DataLoggers.IGphChannel.Lines
+        Return LnInfoLst
+    End Function
+
+    Private Sub HeaderAction(id As DataLoggers.GphChannelUCActionEnum, Optional val As Object = Nothing) Implements DataLoggers.IGphChannel.ProcessAction
+        ProcessAction(CType(id, GphChannelUCActionEnum), val)
+    End Sub
+
+    Private Sub HeaderOption(id As DataLoggers.GraphOption, val As Object, Optional processImmediately As Boolean = False) Implements DataLoggers.IGphChannel.SetOption
+        SetOption(CType(id, GphChannelUCOptionEnum), val, processImmediately)
+    End Sub
 
     Public Property RealTimeMode() As Boolean = False
     Public Property RealTimeSampleSize() As Integer = 1
