@@ -8,8 +8,10 @@ Imports Basler.BESTCOMSPro.DataLibrary
 ''' </summary>
 Public Class HostListTests
 
-    <Fact>
-    Public Sub SavedHostsAreLoadedIntoHostList()
+    ''' <summary>
+    ''' The host and settings tables of the test host's BestcomsPro.dat, with no Ethernet hosts.
+    ''' </summary>
+    Friend Shared Sub EmptyHostTables()
         Dim dataFolder As String = Path.GetDirectoryName(Application.ExecutablePath) & "\Data"
         Directory.CreateDirectory(dataFolder)
         ' The file may be shared with other test runs: created only when missing.
@@ -30,7 +32,11 @@ Public Class HostListTests
             db.ExecuteQuery("DELETE FROM EthernetHosts")
             db.ExecuteQuery("DELETE FROM EthernetHostDevices")
         End Using
+    End Sub
 
+    <Fact>
+    Public Sub SavedHostsAreLoadedIntoHostList()
+        EmptyHostTables()
         Dim ethernet As New EthernetHost With {.Description = "Bay 'A'", .IPAddressText = "127.0.0.1", .Protocol = EthernetProtocol.TCP}
         Assert.True(ethernet.Save())
         ethernet.ModBusList.Add(New ModBusAddressEntry With {.Address = 7, .Description = "Exciter", .SelectedAsAlternatePath = True})

@@ -1,0 +1,28 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.DataLibrary
+
+''' <summary>
+''' The connect dialog as the shell shows it (security level 1): an Ethernet host on 127.0.0.1, the
+''' port from the application's Port setting and a typed Modbus address give a connection to the device.
+''' </summary>
+Public Class ConnectDialogTests
+
+    <Fact>
+    Public Sub OkGivesAConnectionToTheHostAtThePortSetting()
+        HostListTests.EmptyHostTables()
+        Using device As New FakeDevice(False), dlg As New ConnectDialog()
+            AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.Port, device.Port.ToString())
+            Dim hosts As IList(Of IHost) = New List(Of IHost) From {New EthernetHost With {.Description = "device", .IPAddressText = "127.0.0.1", .Protocol = EthernetProtocol.TCP}}
+            AddHandler dlg.Shown, Sub()
+                                      dlg.uiAddress.Text = "1"
+                                      dlg.uiOK.PerformClick()
+                                  End Sub
+
+            Assert.Equal(DialogResult.OK, dlg.ShowDialog(Nothing, False, 1, ConnectionMethod.Ethernet, False, hosts))
+            Assert.True(dlg.Connection.Connect())
+            Assert.Equal("ECM2", dlg.Connection.ControllerType)
+        End Using
+    End Sub
+
+End Class
