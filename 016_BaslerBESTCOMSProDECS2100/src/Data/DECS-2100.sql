@@ -47,6 +47,10 @@ INSERT INTO SettingsTreeSetup VALUES ('5.3', -1, 'COM Port', 'ComPortSettingsCon
 INSERT INTO SettingsTreeSetup VALUES ('6', -1, 'Logon / Password', 'LogonPasswordController', NULL, 'LogonPasswordView', '', 1, 1, '', 0, '', 1, 24, '');
 INSERT INTO SettingsTreeSetup VALUES ('7', -1, 'Data Recorder', 'DataRecorderSetupController', NULL, 'DataRecorderSetupView', '', 1, 1, '', 0, '', 1, 25, '');
 INSERT INTO SettingsTreeSetup VALUES ('8', -1, 'Product Information', 'ProductInfoController', NULL, 'ProductInfoView', '', 1, 1, '', 0, '', 1, 26, '');
+-- The logic diagram of the file's configuration under the view names DatabaseStrings gives codes 38, 39 and 42.
+INSERT INTO SettingsTreeSetup VALUES ('9', 38, 'System Views', '', NULL, '', '', 0, 0, '', 0, '', 0, 27, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.1', 39, 'Diagram View', '', NULL, '', '', 0, 0, '', 0, '', 0, 28, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.1.1', 42, 'Dgm File', 'DiagramViewController', NULL, 'DiagramView', 'File', 1, 1, '', 0, '', 0, 29, '');
 -- MeteringTreeSetup: TreeAddress, TreeNodeNameID (-1: the name as written), TreeNodeName, ControllerName, TemplateName, ViewName, ViewNameSuffix, ValidScreen, ScreenReady, ApplicationField, SecurityLevel, Parameters, PrintScreen, PrintOrder, VsnChkRule
 INSERT INTO MeteringTreeSetup VALUES ('1', -1, 'Real Time Monitor', 'RTViewController', NULL, 'RTView', '', 1, 1, '', 0, '', 1, 1, '');
 INSERT INTO MeteringTreeSetup VALUES ('2', -1, 'Analysis', '', NULL, '', '', 0, 0, '', 0, '', 0, 2, '');
