@@ -69,3 +69,17 @@ INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Control Panel', 'ControlPanelCon
 INSERT INTO ObjDefs VALUES ('AVR', '1', 'AVR', 2, '1', 'SETPOINT', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('AVR', '1', 'AVR', '1', 2, 1, 0);
 INSERT INTO UiBindings VALUES (1, 'AVR', '1', 'ControlPanelView', 'uiAvrSetpoint');
+-- The UVL screen's limiter pickup and delay of settings groups 1 and 2, bound to the stand-in's UVL_P block
+-- (number 3, version 1, revision 0), its inputs numbered from 1 in this order.
+INSERT INTO ObjDefs VALUES ('UVL', '1', 'UVL_P', 3, '1', 'PICKUP1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UVL', '1', 'UVL', '1', 3, 1, 0);
+INSERT INTO UiBindings VALUES (2, 'UVL', '1', 'UVL_View', 'uiLimiterPickupSG0');
+INSERT INTO ObjDefs VALUES ('UVL', '2', 'UVL_P', 3, '1', 'DELAY1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UVL', '2', 'UVL', '2', 3, 1, 0);
+INSERT INTO UiBindings VALUES (3, 'UVL', '2', 'UVL_View', 'uiLimiterDelaySG0');
+INSERT INTO ObjDefs VALUES ('UVL', '3', 'UVL_P', 3, '1', 'PICKUP2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UVL', '3', 'UVL', '3', 3, 1, 0);
+INSERT INTO UiBindings VALUES (4, 'UVL', '3', 'UVL_View', 'uiLimiterPickupSG1');
+INSERT INTO ObjDefs VALUES ('UVL', '4', 'UVL_P', 3, '1', 'DELAY2', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UVL', '4', 'UVL', '4', 3, 1, 0);
+INSERT INTO UiBindings VALUES (5, 'UVL', '4', 'UVL_View', 'uiLimiterDelaySG1');
