@@ -14,7 +14,7 @@ Friend Module EcsSettingsFile
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
         tool.SetSecurityLevel()
         Dim app As New Domain(tool, shell)
-        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}
+        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.OpenOfflineFile, .FileName = StandIn.SettingsFile("ECS-2100", "PSSTYPE2", "TW1", "5")}
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Application.DoEvents()
         Return app

@@ -35,7 +35,7 @@ Public Class ScreenTests
     Public Sub ConnectionToTheEcsStandInOpensTheWindowWithTheDevicesProductInformation()
         Using shell As New Form With {.IsMdiContainer = True}
             shell.Show()
-            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = EcsStandIn.Connect()
+            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = New StandIn("ECS-2100").Connect()
             Assert.True(New Startup().IsSelectedPlugin(connection))
             Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
             app.ProcessShellCommand(ShellCommands.Command.Initialize)
@@ -49,7 +49,7 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub EthernetScreenShowsTheDevicesEthernetSettings()
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, EcsStandIn.Connect())
+        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, New StandIn("ECS-2100").Connect())
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Application.DoEvents()
 
@@ -71,7 +71,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub ShellGivesTheOfflineEcsSettingsFileToThePlugin()
         Dim plugin As Basler.BESTCOMSPro.ShellLibrary.Interfaces.IDevicePlugin = New Startup()
-        Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = EcsStandIn.SettingsFile}
+        Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = StandIn.SettingsFile("ECS-2100", "PSSTYPE2", "TW1", "5")}
 
         Assert.True(plugin.IsSelectedPlugin(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), parms))
     End Sub
@@ -117,7 +117,7 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
-    Public Sub PssScreenShowsTheFileSettingAndWritesAChangeBack()
+    Public Sub PssScreenShowsTheFileSettingAndAChangeIsSavedToTheFile()
         Dim app As Domain = EcsSettingsFile.Open(Nothing)
         Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "PSSController", "PSSView")
         EcsSettingsFile.Find(Of RadioButton)(screen.View, "uiRBFile").PerformClick()
@@ -130,9 +130,11 @@ Public Class ScreenTests
         box.Text = "7"
         EcsSettingsFile.Find(Of Control)(screen.View, "uiTw2_Sg0").Focus()
 
-        Dim tw1 As IBlockIO = app.BlockList(ConfigType.File).GetBlock("PSSTYPE2").FindInput("TW1")
-        Assert.Equal(7.0F, tw1.get_Value(ConfigType.File).FloatValue)
+        app.ProcessShellCommand(ShellCommands.Command.SaveFile)
         screen.View.Close()
+
+        Dim tw1 As IBlockIO = EcsSettingsFile.Open(Nothing).BlockList(ConfigType.File).GetBlock("PSSTYPE2").FindInput("TW1")
+        Assert.Equal(7.0F, tw1.get_Value(ConfigType.File).FloatValue)
     End Sub
 
     <Fact>

@@ -9,8 +9,8 @@ Imports Basler.BESTCOMSPro.ccTool.App
 Imports Basler.BESTCOMSPro.Utilities
 
 ''' <summary>
-''' The device stand-in (stubs/DeviceStandIn) on a free port of 127.0.0.1. Its configuration, read
-''' by ccTool and saved to a settings file, is what the tests open.
+''' The device stand-in (stubs/DeviceStandIn), set to a DECS-2100 or ECS-2100, on a free port of
+''' 127.0.0.1. Its configuration, read by ccTool and saved to a settings file, is what the tests open.
 ''' </summary>
 Friend NotInheritable Class StandIn
     Implements IDisposable
@@ -18,7 +18,8 @@ Friend NotInheritable Class StandIn
     Private ReadOnly _process As Process
     Private ReadOnly _port As Integer
 
-    Private Sub New()
+    ''' <summary>A stand-in that ends by itself after two minutes, if not disposed before.</summary>
+    Friend Sub New(ByVal device As String)
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         _port = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -28,7 +29,7 @@ Friend NotInheritable Class StandIn
         Do Until File.Exists(Path.Combine(dir, "out", "DeviceStandIn.exe"))
             dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
         Loop
-        _process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --port {1} --seconds 120", Path.Combine(dir, "out", "DeviceStandIn.exe"), _port)) With {.UseShellExecute = False, .RedirectStandardInput = True})
+        _process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --device {1} --port {2} --seconds 120", Path.Combine(dir, "out", "DeviceStandIn.exe"), device, _port)) With {.UseShellExecute = False, .RedirectStandardInput = True})
         For i As Integer = 1 To 100
             Try
                 Using New TcpClient("127.0.0.1", _port)
@@ -41,33 +42,33 @@ Friend NotInheritable Class StandIn
     End Sub
 
     ''' <summary>
-    ''' A settings file (.bpf) holding the stand-in's configuration, made once per test run.
+    ''' A settings file (.bpf) holding the stand-in's configuration, made once per test run. The
+    ''' stand-in's logic places none of its blocks; the file's places the given block, one input set:
+    ''' by default a DECS-2100's AVR block with a setpoint of 123.
     ''' </summary>
-    Friend Shared ReadOnly Property SettingsFile As String
+    Friend Shared ReadOnly Property SettingsFile(Optional ByVal device As String = "DECS-2100", Optional ByVal block As String = "AVR", Optional ByVal input As String = "SETPOINT", Optional ByVal setting As String = "123") As String
         Get
-            SyncLock GetType(StandIn)
-                If _settingsFile Is Nothing Then _settingsFile = SaveDeviceSettings()
-                Return _settingsFile
+            SyncLock _settingsFiles
+                If Not _settingsFiles.ContainsKey(device) Then _settingsFiles(device) = SaveDeviceSettings(device, block, input, setting)
+                Return _settingsFiles(device)
             End SyncLock
         End Get
     End Property
-    Private Shared _settingsFile As String
+    Private Shared ReadOnly _settingsFiles As New Dictionary(Of String, String)
 
-    Private Shared Function SaveDeviceSettings() As String
+    Private Shared Function SaveDeviceSettings(ByVal deviceName As String, ByVal blockName As String, ByVal inputName As String, ByVal value As String) As String
         Dim fileName As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bpf")
-        Using device As New StandIn()
+        Using device As New StandIn(deviceName)
             Dim domain As Domain = New Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture).createDomain()
             domain.Connection = device.Connect()
             Using manager As New AsyncManager(Of LoaderProgress, LoaderProgress)("load", New TableOfTablesLoader(domain))
                 manager.StartWorker(False)
             End Using
             domain.CopyRamToFile()
-            ' The stand-in's logic places none of its blocks; the file's logic places the AVR block,
-            ' with a setpoint of 123.
-            Dim avr As IBlock = domain.BlockList.GetBlock("AVR")
-            avr.set_IsAssigned(ConfigType.File, True)
-            Dim setpoint As IBlockIO = avr.FindInput("SETPOINT")
-            setpoint.UpdateAssignment(New Assignment("123", setpoint.DataType, NumberBaseType.Decimal), ConfigType.File)
+            Dim block As IBlock = domain.BlockList.GetBlock(blockName)
+            block.set_IsAssigned(ConfigType.File, True)
+            Dim input As IBlockIO = block.FindInput(inputName)
+            input.UpdateAssignment(New Assignment(value, input.DataType, NumberBaseType.Decimal), ConfigType.File)
             domain.AssociateFile(fileName)
             domain.SaveConfigFile()
         End Using
@@ -75,11 +76,11 @@ Friend NotInheritable Class StandIn
     End Function
 
     ''' <summary>
-    ''' A Modbus TCP connection to the stand-in. The host class is internal to Communications, so it is
-    ''' made by reflection and its public members are set late bound.
+    ''' A Modbus TCP connection to the stand-in, valid as the connect dialog hands it on. The host class
+    ''' is internal to Communications, so it is made by reflection and its public members are set late bound.
     ''' </summary>
-    Private Function Connect() As IConnection
-        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1}
+    Friend Function Connect() As IConnection
+        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1, .Valid = True}
         Dim host As Object = Activator.CreateInstance(GetType(ConnectionParameters).Assembly.GetType("Basler.BESTCOMSPro.Communications.EthernetHost"), True)
         host.Description = "stand-in"
         host.IPAddressText = "127.0.0.1"
