@@ -42,7 +42,7 @@ Friend NotInheritable Class StandIn
     End Sub
 
     ''' <summary>
-    ''' A settings file (.bpf) holding the stand-in's configuration, made once per test run. The
+    ''' A settings file (.bpf) holding the stand-in's configuration, made once per device and test run. The
     ''' stand-in's logic places none of its blocks; the file's places the given block, one input set:
     ''' by default a DECS-2100's AVR block with a setpoint of 123.
     ''' </summary>
