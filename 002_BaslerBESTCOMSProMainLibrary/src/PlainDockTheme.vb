@@ -144,6 +144,10 @@ Public Class PlainDockTheme
             Return Font.Height + 6
         End Function
 
+        Protected Overrides Sub OnRefreshChanges()
+            Invalidate()
+        End Sub
+
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             e.Graphics.Clear(SystemColors.Control)
@@ -164,6 +168,11 @@ Public Class PlainDockTheme
         Protected Overrides Function MeasureHeight() As Integer
             Return Font.Height + 8
         End Function
+
+        ' The library reports a content added, removed, activated or renamed here; the base does nothing.
+        Protected Overrides Sub OnRefreshChanges()
+            Invalidate()
+        End Sub
 
         Protected Overrides Sub EnsureTabVisible(content As IDockContent)
         End Sub

@@ -355,7 +355,7 @@ Partial Class VARLConfigurationView
         Me.Controls.Add(Me.uiHelp)
         Me.Controls.Add(Me.FlowLayoutPanel7)
         Me.Controls.Add(Me.uiFileRamFlash)
-        Me.DockAreas = CType(((((WeifenLuo.WinFormsUI.Docking.DockAreas.Float Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockLeft) _
+        Me.DockAreas = CType(((((WeifenLuo.WinFormsUI.Docking.DockAreas.Float Or WeifenLuo.WinFormsUI.Docking.DockAreas.Document) _
             Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockRight) _
             Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockTop) _
             Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockBottom), WeifenLuo.WinFormsUI.Docking.DockAreas)
