@@ -344,8 +344,8 @@ Partial Public Class MainMDIView
 
 #Region "Metering Dock Panel Events"
 
-    Private Sub uiMeteringDockPanel_ActiveContentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiMeteringDockPanel.ActiveContentChanged
-        Dim activeDocument As WeifenLuo.WinFormsUI.Docking.IDockContent = TryCast(sender, WeifenLuo.WinFormsUI.Docking.DockPanel).ActiveContent
+    Private Sub uiMeteringDockPanel_ActiveContentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiMeteringDockPanel.ActiveContentChanged, uiMeteringDockPanel.ActiveDocumentChanged
+        Dim activeDocument As WeifenLuo.WinFormsUI.Docking.IDockContent = If(TryCast(sender, WeifenLuo.WinFormsUI.Docking.DockPanel).ActiveContent, TryCast(sender, WeifenLuo.WinFormsUI.Docking.DockPanel).ActiveDocument)
 
         ' Only BaseView documents are tracked. Activating the explorer tree or other content
         ' leaves the active view unchanged.
@@ -443,8 +443,8 @@ Partial Public Class MainMDIView
     ''' This mirrors the metering handler; see the notes there for the validation and re-activation
     ''' order.
     ''' </summary>
-    Private Sub uiSettingsDockPanel_ActiveContentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiSettingsDockPanel.ActiveContentChanged
-        Dim activeDocument As WeifenLuo.WinFormsUI.Docking.IDockContent = TryCast(sender, WeifenLuo.WinFormsUI.Docking.DockPanel).ActiveContent
+    Private Sub uiSettingsDockPanel_ActiveContentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiSettingsDockPanel.ActiveContentChanged, uiSettingsDockPanel.ActiveDocumentChanged
+        Dim activeDocument As WeifenLuo.WinFormsUI.Docking.IDockContent = If(TryCast(sender, WeifenLuo.WinFormsUI.Docking.DockPanel).ActiveContent, TryCast(sender, WeifenLuo.WinFormsUI.Docking.DockPanel).ActiveDocument)
 
         If activeDocument IsNot Nothing AndAlso TypeOf activeDocument Is BaseView Then
             If Not activeDocument.Equals(_activeSettingsView) Then

@@ -120,6 +120,24 @@ Public Class PlainDockTheme
         Public Sub New(content As IDockContent, floatWindowBounds As Rectangle, show As Boolean)
             MyBase.New(content, floatWindowBounds, show)
         End Sub
+
+        ''' <summary>
+        ''' The docking library finds the active window through Windows focus hooks, which it leaves out
+        ''' under Mono; resuming the panel's layout makes it look again, so ActiveDocumentChanged follows
+        ''' the tab shown.
+        ''' </summary>
+        Public Overrides Property ActiveContent As IDockContent
+            Get
+                Return MyBase.ActiveContent
+            End Get
+            Set(value As IDockContent)
+                MyBase.ActiveContent = value
+                If DockPanel IsNot Nothing Then
+                    DockPanel.SuspendLayout(False)
+                    DockPanel.ResumeLayout(False, False)
+                End If
+            End Set
+        End Property
     End Class
 
     Private Class PlainDockWindow
