@@ -28,6 +28,19 @@ Public Class ScreenTests
             Dim nodes As IEnumerable(Of String) = AllControls(window).OfType(Of TreeView)().SelectMany(Function(tree) tree.Nodes.Cast(Of TreeNode)()).Select(Function(node) node.Text)
             Assert.Contains("Clock Setup", nodes)
             Assert.Contains("Product Information", nodes)
+
+            ' The user chooses Product Information (Enter on the node); the screen opened shows the file's controller.
+            Dim settingsTree As TreeView = AllControls(window).OfType(Of TreeView)().First(Function(t) t.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "Product Information"))
+            settingsTree.SelectedNode = settingsTree.Nodes.Cast(Of TreeNode)().First(Function(node) node.Text = "Product Information")
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settingsTree, {New KeyEventArgs(Keys.Enter)})
+            Dim until As Date = Now.AddSeconds(5)
+            Dim controllerName As Control = Nothing
+            While controllerName Is Nothing AndAlso Now < until
+                Application.DoEvents()
+                controllerName = window.Controls.Find("uiControllerName", True).FirstOrDefault()
+            End While
+            Application.DoEvents()
+            Assert.Equal("ECM", controllerName.Text)
         End Using
     End Sub
 
