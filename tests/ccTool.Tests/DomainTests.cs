@@ -87,6 +87,28 @@ namespace ccTool.Tests
         }
 
         [Fact]
+        public void SendsSettingsToTheDeviceAndReadsThemBack()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Block avr = (Block)domain.BlockList.GetBlock("AVR");
+                avr.FindInput("SETPOINT").UpdateAssignment(new Assignment("123.5", IODataType.Float, NumberBaseType.Decimal), ConfigType.File);
+                Assert.True(domain.CopyFileToRam());
+                Assert.True(avr.FindInput("ENABLE").UpdateAssignment(new Assignment("1", IODataType.Float, NumberBaseType.Decimal), ConfigType.RAM));
+
+                Domain reread = NewDomain();
+                reread.Connection = device.Connect();
+                ReadDevice(reread);
+                Block sent = (Block)reread.BlockList.GetBlock("AVR");
+                Assert.Equal("123.5", sent.FindInput("SETPOINT").get_Assignment(ConfigType.RAM).StringValue);
+                Assert.Equal("1", sent.FindInput("ENABLE").get_Assignment(ConfigType.RAM).StringValue);
+            }
+        }
+
+        [Fact]
         public void CopiesOneConfigurationOntoAnotherAndReportsTheirDifferences()
         {
             Domain domain = NewDomain();

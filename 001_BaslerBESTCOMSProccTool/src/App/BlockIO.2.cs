@@ -104,7 +104,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         /// <summary>
         /// Assigns the input in a configuration: to another block's output, to a constant, or to
-        /// nothing. A change of the File configuration marks the document modified.
+        /// nothing. A change of the File configuration marks the document modified; one of the RAM
+        /// or Flash configuration is sent to the connected device.
         /// </summary>
         public virtual unsafe bool UpdateAssignment(Assignment assignment, ConfigType config, bool ignoreWarnings, bool sendNotification, bool ignoreDynamicAssgnmtWarning)
         {
@@ -137,6 +138,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     break;
             }
             if (config == ConfigType.File) Module1.dqr(this._domain.GetDocument(), 1);
+            else if (!Model.Block.Doc.Send(config)) return false;
             if (sendNotification) ((Domain)this._domain).NotifyPortAssignmentChanged(Model.Block.Name, Name);
             return true;
         }

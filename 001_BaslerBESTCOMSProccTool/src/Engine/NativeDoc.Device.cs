@@ -114,6 +114,39 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         }
 
         /// <summary>
+        /// Writes the input settings of the RAM or Flash configuration to the connected device, where
+        /// LoadFromDevice reads them: the Application Configuration Table (ACT RAM or ACT FL), one
+        /// 14-byte record per assigned input (block, port, source block or 0 for a constant, the
+        /// output's number or the value, initials), then an empty record that ends the table.
+        /// Nothing is sent for the File configuration or without a device.
+        /// </summary>
+        internal bool Send(ConfigType config)
+        {
+            if (config == ConfigType.File || State == DeviceState.NotConnected || _device.Connection == null) return true;
+            Dev.ITableEntry table = _device.TablesList.GetEntry(config == ConfigType.RAM ? "ACT RAM" : "ACT FL");
+            if (table == null) return false;
+            DeviceWriteData data = new DeviceWriteData();
+            int records = 1;
+            foreach (NativeBlock block in Blocks)
+            {
+                foreach (NativePort port in block.Inputs)
+                {
+                    PortState state = port.State(config);
+                    if (!state.Assigned) continue;
+                    bool isFloat = *(int*)((byte*)port.Ptr + 36) == (int)IODataType.Float;
+                    data.AddInt16(block.Number);
+                    data.AddInt16((short)port.Number);
+                    data.AddInt16((short)Math.Max(0, state.SourceBlock));
+                    data.AddInt32(state.SourceBlock >= 0 ? state.SourcePort : isFloat ? BitConverter.ToInt32(BitConverter.GetBytes(state.FloatValue), 0) : state.IntValue);
+                    data.AddString(state.Initials, 4, true);
+                    records++;
+                }
+            }
+            data.AddByteArray(new byte[14]);
+            return records * 14 <= table.ByteCount && _device.Connection.WriteMemory(table.StartAddress, data);
+        }
+
+        /// <summary>
         /// The entries of the device's CONFIG table (Modbus addresses, time, COM port, Ethernet), as
         /// the document's configuration list gives them to the settings screens.
         /// </summary>

@@ -40,13 +40,16 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             _configNames[(int)config] = name ?? string.Empty;
         }
 
-        /// <summary>Copies one configuration onto another; a copy onto File marks the document modified.</summary>
+        /// <summary>
+        /// Copies one configuration onto another; a copy onto File marks the document modified, one
+        /// onto RAM or Flash is sent to the connected device.
+        /// </summary>
         internal bool Copy(ConfigType from, ConfigType to)
         {
             CopyConfiguration(from, to);
             SetConfigName(to, ConfigName(from));
             if (to == ConfigType.File) Modified = true;
-            return true;
+            return Send(to);
         }
 
         /// <summary>Lists each assigned block of the File configuration with inputs left unassigned.</summary>
