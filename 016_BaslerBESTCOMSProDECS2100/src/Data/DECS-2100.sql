@@ -69,17 +69,29 @@ INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Control Panel', 'ControlPanelCon
 INSERT INTO ObjDefs VALUES ('AVR', '1', 'AVR', 2, '1', 'SETPOINT', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('AVR', '1', 'AVR', '1', 2, 1, 0);
 INSERT INTO UiBindings VALUES (1, 'AVR', '1', 'ControlPanelView', 'uiAvrSetpoint');
--- The UVL screen's limiter pickup and delay of settings groups 1 and 2, bound to the stand-in's UVL_P block
--- (number 3, version 1, revision 0), its inputs numbered from 1 in this order.
-INSERT INTO ObjDefs VALUES ('UVL', '1', 'UVL_P', 3, '1', 'PICKUP1', 1, 0);
+-- The UVL and OVL screens' limiter pickup and delay of settings groups 1 and 2, bound to the stand-in's UVL_P and
+-- OVL_P blocks (numbers 3 and 4, version 1, revision 0), their inputs numbered from 1 in this order.
+INSERT INTO ObjDefs VALUES ('UVL', '1', 'UVL_P', 3, '1', 'UVL_PICKUP1', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('UVL', '1', 'UVL', '1', 3, 1, 0);
 INSERT INTO UiBindings VALUES (2, 'UVL', '1', 'UVL_View', 'uiLimiterPickupSG0');
-INSERT INTO ObjDefs VALUES ('UVL', '2', 'UVL_P', 3, '1', 'DELAY1', 2, 0);
+INSERT INTO ObjDefs VALUES ('UVL', '2', 'UVL_P', 3, '1', 'UVL_DELAY1', 2, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('UVL', '2', 'UVL', '2', 3, 1, 0);
 INSERT INTO UiBindings VALUES (3, 'UVL', '2', 'UVL_View', 'uiLimiterDelaySG0');
-INSERT INTO ObjDefs VALUES ('UVL', '3', 'UVL_P', 3, '1', 'PICKUP2', 3, 0);
+INSERT INTO ObjDefs VALUES ('UVL', '3', 'UVL_P', 3, '1', 'UVL_PICKUP2', 3, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('UVL', '3', 'UVL', '3', 3, 1, 0);
 INSERT INTO UiBindings VALUES (4, 'UVL', '3', 'UVL_View', 'uiLimiterPickupSG1');
-INSERT INTO ObjDefs VALUES ('UVL', '4', 'UVL_P', 3, '1', 'DELAY2', 4, 0);
+INSERT INTO ObjDefs VALUES ('UVL', '4', 'UVL_P', 3, '1', 'UVL_DELAY2', 4, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('UVL', '4', 'UVL', '4', 3, 1, 0);
 INSERT INTO UiBindings VALUES (5, 'UVL', '4', 'UVL_View', 'uiLimiterDelaySG1');
+INSERT INTO ObjDefs VALUES ('OVL', '1', 'OVL_P', 4, '1', 'OVL_PICKUP1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('OVL', '1', 'OVL', '1', 4, 1, 0);
+INSERT INTO UiBindings VALUES (6, 'OVL', '1', 'OVL_View', 'uiLimiterPickupSG0');
+INSERT INTO ObjDefs VALUES ('OVL', '2', 'OVL_P', 4, '1', 'OVL_DELAY1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('OVL', '2', 'OVL', '2', 4, 1, 0);
+INSERT INTO UiBindings VALUES (7, 'OVL', '2', 'OVL_View', 'uiLimiterDelaySG0');
+INSERT INTO ObjDefs VALUES ('OVL', '3', 'OVL_P', 4, '1', 'OVL_PICKUP2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('OVL', '3', 'OVL', '3', 4, 1, 0);
+INSERT INTO UiBindings VALUES (8, 'OVL', '3', 'OVL_View', 'uiLimiterPickupSG1');
+INSERT INTO ObjDefs VALUES ('OVL', '4', 'OVL_P', 4, '1', 'OVL_DELAY2', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('OVL', '4', 'OVL', '4', 4, 1, 0);
+INSERT INTO UiBindings VALUES (9, 'OVL', '4', 'OVL_View', 'uiLimiterDelaySG1');
