@@ -69,8 +69,9 @@ INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Control Panel', 'ControlPanelCon
 INSERT INTO ObjDefs VALUES ('AVR', '1', 'AVR', 2, '1', 'SETPOINT', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('AVR', '1', 'AVR', '1', 2, 1, 0);
 INSERT INTO UiBindings VALUES (1, 'AVR', '1', 'ControlPanelView', 'uiAvrSetpoint');
--- The UVL and OVL screens' limiter pickup and delay of settings groups 1 and 2, bound to the stand-in's UVL_P and
--- OVL_P blocks (numbers 3 and 4, version 1, revision 0), their inputs numbered from 1 in this order.
+-- Two settings of settings groups 1 and 2 on each limiter screen (UVL, OVL, MEL, MFEL, UEL, VARL), bound to the
+-- stand-in's limiter blocks UVL_P, OVL_P, MEL_P, MFEL_P, UEL_P and VARL_P (numbers 3 to 8, version 1, revision 0),
+-- their inputs numbered from 1 in this order.
 INSERT INTO ObjDefs VALUES ('UVL', '1', 'UVL_P', 3, '1', 'UVL_PICKUP1', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('UVL', '1', 'UVL', '1', 3, 1, 0);
 INSERT INTO UiBindings VALUES (2, 'UVL', '1', 'UVL_View', 'uiLimiterPickupSG0');
@@ -95,3 +96,51 @@ INSERT INTO UiBindings VALUES (8, 'OVL', '3', 'OVL_View', 'uiLimiterPickupSG1');
 INSERT INTO ObjDefs VALUES ('OVL', '4', 'OVL_P', 4, '1', 'OVL_DELAY2', 4, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('OVL', '4', 'OVL', '4', 4, 1, 0);
 INSERT INTO UiBindings VALUES (9, 'OVL', '4', 'OVL_View', 'uiLimiterDelaySG1');
+INSERT INTO ObjDefs VALUES ('MEL', '1', 'MEL_P', 5, '1', 'MEL_DELAY1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL', '1', 'MEL', '1', 5, 1, 0);
+INSERT INTO UiBindings VALUES (10, 'MEL', '1', 'MELConfigureView', 'uiLimiterDelaySG0');
+INSERT INTO ObjDefs VALUES ('MEL', '2', 'MEL_P', 5, '1', 'MEL_PROTPU1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL', '2', 'MEL', '2', 5, 1, 0);
+INSERT INTO UiBindings VALUES (11, 'MEL', '2', 'MELConfigureView', 'uiProtectionPickupSG0');
+INSERT INTO ObjDefs VALUES ('MEL', '3', 'MEL_P', 5, '1', 'MEL_DELAY2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL', '3', 'MEL', '3', 5, 1, 0);
+INSERT INTO UiBindings VALUES (12, 'MEL', '3', 'MELConfigureView', 'uiLimiterDelaySG1');
+INSERT INTO ObjDefs VALUES ('MEL', '4', 'MEL_P', 5, '1', 'MEL_PROTPU2', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL', '4', 'MEL', '4', 5, 1, 0);
+INSERT INTO UiBindings VALUES (13, 'MEL', '4', 'MELConfigureView', 'uiProtectionPickupSG1');
+INSERT INTO ObjDefs VALUES ('MFEL', '1', 'MFEL_P', 6, '1', 'MFEL_PICKUP1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MFEL', '1', 'MFEL', '1', 6, 1, 0);
+INSERT INTO UiBindings VALUES (14, 'MFEL', '1', 'MFELConfigureView', 'uiLimiterPickupSG0');
+INSERT INTO ObjDefs VALUES ('MFEL', '2', 'MFEL_P', 6, '1', 'MFEL_DELAY1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MFEL', '2', 'MFEL', '2', 6, 1, 0);
+INSERT INTO UiBindings VALUES (15, 'MFEL', '2', 'MFELConfigureView', 'uiLimiterDelaySG0');
+INSERT INTO ObjDefs VALUES ('MFEL', '3', 'MFEL_P', 6, '1', 'MFEL_PICKUP2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MFEL', '3', 'MFEL', '3', 6, 1, 0);
+INSERT INTO UiBindings VALUES (16, 'MFEL', '3', 'MFELConfigureView', 'uiLimiterPickupSG1');
+INSERT INTO ObjDefs VALUES ('MFEL', '4', 'MFEL_P', 6, '1', 'MFEL_DELAY2', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MFEL', '4', 'MFEL', '4', 6, 1, 0);
+INSERT INTO UiBindings VALUES (17, 'MFEL', '4', 'MFELConfigureView', 'uiLimiterDelaySG1');
+INSERT INTO ObjDefs VALUES ('UEL', '1', 'UEL_P', 7, '1', 'UEL_DELAY1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL', '1', 'UEL', '1', 7, 1, 0);
+INSERT INTO UiBindings VALUES (18, 'UEL', '1', 'UELConfigureView', 'uiLimiterDelaySG0');
+INSERT INTO ObjDefs VALUES ('UEL', '2', 'UEL_P', 7, '1', 'UEL_PROTPU1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL', '2', 'UEL', '2', 7, 1, 0);
+INSERT INTO UiBindings VALUES (19, 'UEL', '2', 'UELConfigureView', 'uiProtectionPickupSG0');
+INSERT INTO ObjDefs VALUES ('UEL', '3', 'UEL_P', 7, '1', 'UEL_DELAY2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL', '3', 'UEL', '3', 7, 1, 0);
+INSERT INTO UiBindings VALUES (20, 'UEL', '3', 'UELConfigureView', 'uiLimiterDelaySG1');
+INSERT INTO ObjDefs VALUES ('UEL', '4', 'UEL_P', 7, '1', 'UEL_PROTPU2', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL', '4', 'UEL', '4', 7, 1, 0);
+INSERT INTO UiBindings VALUES (21, 'UEL', '4', 'UELConfigureView', 'uiProtectionPickupSG1');
+INSERT INTO ObjDefs VALUES ('VARL', '1', 'VARL_P', 8, '1', 'VARL_PICKUP1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('VARL', '1', 'VARL', '1', 8, 1, 0);
+INSERT INTO UiBindings VALUES (22, 'VARL', '1', 'VARLConfigurationView', 'uiLimiterPickupSG0');
+INSERT INTO ObjDefs VALUES ('VARL', '2', 'VARL_P', 8, '1', 'VARL_DELAY1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('VARL', '2', 'VARL', '2', 8, 1, 0);
+INSERT INTO UiBindings VALUES (23, 'VARL', '2', 'VARLConfigurationView', 'uiLimiterDelaySG0');
+INSERT INTO ObjDefs VALUES ('VARL', '3', 'VARL_P', 8, '1', 'VARL_PICKUP2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('VARL', '3', 'VARL', '3', 8, 1, 0);
+INSERT INTO UiBindings VALUES (24, 'VARL', '3', 'VARLConfigurationView', 'uiLimiterPickupSG1');
+INSERT INTO ObjDefs VALUES ('VARL', '4', 'VARL_P', 8, '1', 'VARL_DELAY2', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('VARL', '4', 'VARL', '4', 8, 1, 0);
+INSERT INTO UiBindings VALUES (25, 'VARL', '4', 'VARLConfigurationView', 'uiLimiterDelaySG1');
