@@ -265,6 +265,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             CloseEditor(); CollapseAllDetails();
             IList l = null;
             var src = source is DataSet ds && string.IsNullOrEmpty(member) && ds.Tables.Count > 0 ? ds.Tables[0] : source;
+            // A member of a binding source over a whole data set names one of the set's tables.
+            if (src is BindingSource b && b.DataSource is DataSet && string.IsNullOrEmpty(b.DataMember) && !string.IsNullOrEmpty(member)) src = b.DataSource;
             if (src != null) try { l = ListBindingHelper.GetList(src, member ?? "") as IList; } catch (ArgumentException) { }
             if (l is BindingSource bs) l = bs.List;
             dataView = null; baseFilter = "";
@@ -640,7 +642,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (e.RowIndex == -1 && e.ColumnIndex >= 0 && Surface.Columns[e.ColumnIndex].Tag is GridColumn hc) { PaintHeader(e, hc); return; }
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || !(Surface.Columns[e.ColumnIndex].Tag is GridColumn c)) return;
             if (GetCellEdit(e.RowIndex, c) is RepositoryItemButtonEdit be && !(be is RepositoryItemHyperLinkEdit) && !(be is RepositoryItemPopupBase) && !(be is RepositoryItemSpinEdit)
-                && (c.ShowButtonMode == ShowButtonModeEnum.ShowAlways || be.TextEditStyle == DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor))
+                && (c.ShowButtonMode == ShowButtonModeEnum.ShowAlways || be.TextEditStyle == DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor) && be.Buttons.Any(b => b.Visible))
             { PaintButtons(e, be); return; }
             if (V.CustomDrawCell == null) return;
             bool selected = (e.State & DataGridViewElementStates.Selected) != 0;
