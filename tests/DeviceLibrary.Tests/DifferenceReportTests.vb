@@ -60,6 +60,24 @@ Public Class DifferenceReportTests
         End Try
     End Sub
 
+    ''' <summary>The report window's grid lists the compared blocks, each side's values in its row.</summary>
+    <Fact>
+    Public Sub ReportGridListsTheBlocksOfBothFiles()
+        Dim file As String = ChangedCopy(Sub(device) device.GetBlock("GATE").UserDescription(ConfigType.File) = "Spare gate")
+        Try
+            Using view As New DifferenceReportView With {.LeftFilename = Fixture, .RightFilename = file}
+                Dim controller As New DifferenceReportController()
+                controller.Initialize(view)
+                controller.LoadDifferences()
+                Dim grid = view.uiReportData
+                Dim gate As Integer = Enumerable.Range(0, grid.RowCount).Single(Function(row) "GATE".Equals(grid.GetRowCellValue(row, "LeftBlockName")))
+                Assert.Equal({"Main gate", "Spare gate"}, {grid.GetRowCellValue(gate, "LeftUserDescription"), grid.GetRowCellValue(gate, "RightUserDescription")})
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The Ignore options of the user's compare settings leave assignment, execution strategy
     ''' and user description differences out of the report and say so at its top.
