@@ -455,3 +455,11 @@ INSERT INTO UiBindings VALUES (66, 'SIMCON', '22', 'SimulationViewII', 'ui52G');
 INSERT INTO UiBindings VALUES (67, 'SIMCON', '23', 'SimulationViewII', 'ui52B');
 INSERT INTO UiBindings VALUES (68, 'SIMCON', '24', 'SimulationViewII', 'uiClosePF');
 INSERT INTO UiBindings VALUES (69, 'SIMCON', '25', 'SimulationViewII', 'uiCloseMotor');
+-- The frequency response screen's magnitude and two frequency ranges (low, high, steps) on the SSE block.
+INSERT INTO UiBindings VALUES (70, 'SSE', '11', 'FreqRespView', 'uiMagnitude');
+INSERT INTO UiBindings VALUES (71, 'SSE', '9', 'FreqRespView', 'uiRange1Low');
+INSERT INTO UiBindings VALUES (72, 'SSE', '10', 'FreqRespView', 'uiRange1High');
+INSERT INTO UiBindings VALUES (73, 'SSE', '13', 'FreqRespView', 'uiRange1Steps');
+INSERT INTO UiBindings VALUES (74, 'SSE', '14', 'FreqRespView', 'uiRange2Low');
+INSERT INTO UiBindings VALUES (75, 'SSE', '15', 'FreqRespView', 'uiRange2High');
+INSERT INTO UiBindings VALUES (76, 'SSE', '18', 'FreqRespView', 'uiRange2Steps');
