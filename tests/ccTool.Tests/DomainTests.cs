@@ -4,6 +4,7 @@ using System.IO;
 using System.Linq;
 using Basler.BESTCOMSPro.ccTool;
 using Basler.BESTCOMSPro.ccTool.App;
+using Basler.BESTCOMSPro.Communications;
 using Basler.BESTCOMSPro.Utilities;
 using Xunit;
 
@@ -84,6 +85,25 @@ namespace ccTool.Tests
                 Assert.True(domain.SaveConfigFile());
             }
             Assert.True(File.Exists(file));
+        }
+
+        /// <summary>The refresh the shell starts on connecting reads the running values of the device's logic.</summary>
+        [Fact]
+        public void RefreshesTheRunningValuesOfTheDevicesLogic()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                IBlockIO done = domain.BlockList.GetBlock("SSE").FindOutput(1);
+                DeviceWriteData value = new DeviceWriteData();
+                value.AddSingle(2.5f);
+                Assert.True(domain.Connection.WriteMemory(done.RamValueAddress, value));
+
+                domain.RamRefreshTask.RunOnceAndWait();
+                Assert.Equal(2.5f, done.RamValue.FloatValue);
+            }
         }
 
         [Fact]

@@ -465,7 +465,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                     {
                         foreach (BlockInput input in block.get_InputList(true))
                         {
-                            if (input != null)
+                            // As in the other port reads, an input without a RAM address (one
+                            // the device holds no assignment for) is left out of the read.
+                            if (input != null && (int)input.RamValueAddress > 0)
                             {
                                 int thisRamAddress = (int)input.RamValueAddress;
                                 AddressEntry addrEntry = _arguments.GetEntry(thisRamAddress);
