@@ -463,3 +463,82 @@ INSERT INTO UiBindings VALUES (73, 'SSE', '13', 'FreqRespView', 'uiRange1Steps')
 INSERT INTO UiBindings VALUES (74, 'SSE', '14', 'FreqRespView', 'uiRange2Low');
 INSERT INTO UiBindings VALUES (75, 'SSE', '15', 'FreqRespView', 'uiRange2High');
 INSERT INTO UiBindings VALUES (76, 'SSE', '18', 'FreqRespView', 'uiRange2Steps');
+-- The HXL curve screen's upper (second pickup, second delay) and lower (first pickup, first delay) points of
+-- settings groups 1 and 2, on the HXL_P keys above.
+INSERT INTO UiBindings VALUES (77, 'HXL_P', '31', 'HXLCurveView', 'uiUpperPtXSG0');
+INSERT INTO UiBindings VALUES (78, 'HXL_P', '21', 'HXLCurveView', 'uiUpperPtYSG0');
+INSERT INTO UiBindings VALUES (79, 'HXL_P', '30', 'HXLCurveView', 'uiLowerPtXSG0');
+INSERT INTO UiBindings VALUES (80, 'HXL_P', '20', 'HXLCurveView', 'uiLowerPtYSG0');
+INSERT INTO UiBindings VALUES (81, 'HXL_P', '53', 'HXLCurveView', 'uiUpperPtXSG1');
+INSERT INTO UiBindings VALUES (82, 'HXL_P', '43', 'HXLCurveView', 'uiUpperPtYSG1');
+INSERT INTO UiBindings VALUES (83, 'HXL_P', '52', 'HXLCurveView', 'uiLowerPtXSG1');
+INSERT INTO UiBindings VALUES (84, 'HXL_P', '42', 'HXLCurveView', 'uiLowerPtYSG1');
+-- The MEL and UEL curve screens (one view, BaseCapabilityCurveView): MEL_LogicBlock's and UEL_LogicBlock's
+-- settings group 1 curve points (Q1, P2 to P5 with Q2 to Q5, P6) on the MEL_P and UEL_P blocks' inputs 5 to 14,
+-- each block's first point bound to the curve graph, which the screens' block rules check.
+INSERT INTO ObjDefs VALUES ('MEL_P', '30', 'MEL_P', 5, '1', 'MEL_Q1_SG0', 5, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '30', 'MEL_P', '30', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '25', 'MEL_P', 5, '1', 'MEL_P2_SG0', 6, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '25', 'MEL_P', '25', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '31', 'MEL_P', 5, '1', 'MEL_Q2_SG0', 7, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '31', 'MEL_P', '31', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '26', 'MEL_P', 5, '1', 'MEL_P3_SG0', 8, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '26', 'MEL_P', '26', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '32', 'MEL_P', 5, '1', 'MEL_Q3_SG0', 9, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '32', 'MEL_P', '32', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '27', 'MEL_P', 5, '1', 'MEL_P4_SG0', 10, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '27', 'MEL_P', '27', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '33', 'MEL_P', 5, '1', 'MEL_Q4_SG0', 11, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '33', 'MEL_P', '33', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '28', 'MEL_P', 5, '1', 'MEL_P5_SG0', 12, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '28', 'MEL_P', '28', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '34', 'MEL_P', 5, '1', 'MEL_Q5_SG0', 13, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '34', 'MEL_P', '34', 5, 1, 0);
+INSERT INTO ObjDefs VALUES ('MEL_P', '29', 'MEL_P', 5, '1', 'MEL_P6_SG0', 14, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('MEL_P', '29', 'MEL_P', '29', 5, 1, 0);
+INSERT INTO UiBindings VALUES (85, 'MEL_P', '30', 'BaseCapabilityCurveView', 'uiZedGraphControl');
+INSERT INTO ObjDefs VALUES ('UEL_P', '39', 'UEL_P', 7, '1', 'UEL_Q1_SG0', 5, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '39', 'UEL_P', '39', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '34', 'UEL_P', 7, '1', 'UEL_P2_SG0', 6, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '34', 'UEL_P', '34', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '40', 'UEL_P', 7, '1', 'UEL_Q2_SG0', 7, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '40', 'UEL_P', '40', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '35', 'UEL_P', 7, '1', 'UEL_P3_SG0', 8, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '35', 'UEL_P', '35', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '41', 'UEL_P', 7, '1', 'UEL_Q3_SG0', 9, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '41', 'UEL_P', '41', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '36', 'UEL_P', 7, '1', 'UEL_P4_SG0', 10, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '36', 'UEL_P', '36', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '42', 'UEL_P', 7, '1', 'UEL_Q4_SG0', 11, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '42', 'UEL_P', '42', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '37', 'UEL_P', 7, '1', 'UEL_P5_SG0', 12, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '37', 'UEL_P', '37', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '43', 'UEL_P', 7, '1', 'UEL_Q5_SG0', 13, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '43', 'UEL_P', '43', 7, 1, 0);
+INSERT INTO ObjDefs VALUES ('UEL_P', '38', 'UEL_P', 7, '1', 'UEL_P6_SG0', 14, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('UEL_P', '38', 'UEL_P', '38', 7, 1, 0);
+INSERT INTO UiBindings VALUES (86, 'UEL_P', '39', 'BaseCapabilityCurveView', 'uiZedGraphControl');
+-- The OEL 3 step curve screen (view name suffix 0): its graph bound to the first OEL 3 step block's low level.
+INSERT INTO UiBindings VALUES (87, 'OEL_3STP#00', '23', 'OEL3StepCurveView0', 'uiZedGraphControl');
+-- The PSS screen (key PSS; subkey 7 is the configuration word PSSLogicBlock reads) on the stand-in's PSSTYPE2 block
+-- (number 19, version 1, revision 0), its inputs numbered from 1 in this order: the first configuration bit, the
+-- first two washout time constants, the gain and the first lead-lag time constants bound to them.
+INSERT INTO ObjDefs VALUES ('PSS', '7', 'PSSTYPE2', 19, '1', 'PSS_CONFIG', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('PSS', '7', 'PSS', '7', 19, 1, 0);
+INSERT INTO UiBindings VALUES (88, 'PSS', '7', 'PSSView', 'uiConfigBit0_SG0');
+INSERT INTO UIBindingProperties VALUES (3, 88, 13, -1, NULL, '1,0');
+INSERT INTO ObjDefs VALUES ('PSS', '12', 'PSSTYPE2', 19, '1', 'PSS_TW1', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('PSS', '12', 'PSS', '12', 19, 1, 0);
+INSERT INTO UiBindings VALUES (89, 'PSS', '12', 'PSSView', 'uiTw1_Sg0');
+INSERT INTO ObjDefs VALUES ('PSS', '13', 'PSSTYPE2', 19, '1', 'PSS_TW2', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('PSS', '13', 'PSS', '13', 19, 1, 0);
+INSERT INTO UiBindings VALUES (90, 'PSS', '13', 'PSSView', 'uiTw2_Sg0');
+INSERT INTO ObjDefs VALUES ('PSS', '18', 'PSSTYPE2', 19, '1', 'PSS_K1', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('PSS', '18', 'PSS', '18', 19, 1, 0);
+INSERT INTO UiBindings VALUES (91, 'PSS', '18', 'PSSView', 'uiK1_Sg0');
+INSERT INTO ObjDefs VALUES ('PSS', '29', 'PSSTYPE2', 19, '1', 'PSS_T1', 5, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('PSS', '29', 'PSS', '29', 19, 1, 0);
+INSERT INTO UiBindings VALUES (92, 'PSS', '29', 'PSSView', 'uiT1_Sg0');
+INSERT INTO ObjDefs VALUES ('PSS', '30', 'PSSTYPE2', 19, '1', 'PSS_T2', 6, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('PSS', '30', 'PSS', '30', 19, 1, 0);
+INSERT INTO UiBindings VALUES (93, 'PSS', '30', 'PSSView', 'uiT2_Sg0');
