@@ -15,15 +15,15 @@ Public Class FreqRespView
     Friend Event StopTest()
 
     Private WithEvents uiTestSignalLocation As New TestInjectionControl
-    Friend WithEvents uiMagnitude As New EZTextBoxBasic With {.Name = "uiMagnitude"}
-    Friend WithEvents uiRange1Low As New EZTextBoxBasic With {.Name = "uiRange1Low"}
-    Friend WithEvents uiRange1High As New EZTextBoxBasic With {.Name = "uiRange1High"}
-    Friend WithEvents uiRange1Steps As New EZTextBoxBasic With {.Name = "uiRange1Steps"}
-    Friend WithEvents uiRange2Low As New EZTextBoxBasic With {.Name = "uiRange2Low"}
-    Friend WithEvents uiRange2High As New EZTextBoxBasic With {.Name = "uiRange2High"}
-    Friend WithEvents uiRange2Steps As New EZTextBoxBasic With {.Name = "uiRange2Steps"}
-    Private WithEvents uiTwoRanges As New EZCheckBox With {.Name = "uiTwoRanges"}
-    Private WithEvents uiTwoTransferFunctions As New EZCheckBox With {.Name = "uiTwoTransferFunctions"}
+    Friend WithEvents uiMagnitude As New EZTextBoxBasic With {.Name = "uiMagnitude", .Caption = "Magnitude"}
+    Friend WithEvents uiRange1Low As New EZTextBoxBasic With {.Name = "uiRange1Low", .Caption = "Low 1 (Hz)"}
+    Friend WithEvents uiRange1High As New EZTextBoxBasic With {.Name = "uiRange1High", .Caption = "High 1 (Hz)"}
+    Friend WithEvents uiRange1Steps As New EZTextBoxBasic With {.Name = "uiRange1Steps", .Caption = "Steps 1"}
+    Friend WithEvents uiRange2Low As New EZTextBoxBasic With {.Name = "uiRange2Low", .Caption = "Low 2 (Hz)"}
+    Friend WithEvents uiRange2High As New EZTextBoxBasic With {.Name = "uiRange2High", .Caption = "High 2 (Hz)"}
+    Friend WithEvents uiRange2Steps As New EZTextBoxBasic With {.Name = "uiRange2Steps", .Caption = "Steps 2"}
+    Private WithEvents uiTwoRanges As New EZCheckBox With {.Name = "uiTwoRanges", .Caption = "Two Ranges"}
+    Private WithEvents uiTwoTransferFunctions As New EZCheckBox With {.Name = "uiTwoTransferFunctions", .Caption = "Two Transfer Functions"}
     Friend WithEvents uiTestFreq As New Label With {.Name = "uiTestFreq", .AutoSize = True}
     Private ReadOnly uiStatus As New Label With {.AutoSize = True}
     Private ReadOnly uiProgress As New ProgressBar With {.Width = 200}

@@ -14,7 +14,7 @@ Public Class WhiteNoiseResponseView
     Friend Event StopTest As EventHandler
 
     Private WithEvents uiTestSignalLocation As New TestInjectionControl
-    Private WithEvents uiTwoTransferFunctions As New EZCheckBox With {.Name = "uiTwoTransferFunctions"}
+    Private WithEvents uiTwoTransferFunctions As New EZCheckBox With {.Name = "uiTwoTransferFunctions", .Caption = "Two Transfer Functions"}
     Private ReadOnly uiCutoffFrequency As New Label With {.AutoSize = True}
     Private ReadOnly uiHoldTime As New Label With {.AutoSize = True}
     Private ReadOnly uiSampleTimes As New Label With {.AutoSize = True}
