@@ -37,6 +37,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             *(ushort*)(p + 156) = (ushort)executionTime;
             *(ushort*)(p + 158) = (ushort)maxExecutions;
             *(ushort*)(p + 216) = (ushort)specialFunction;
+            ((CProgramBlock*)Ptr)->m_iBlockType = (ushort)specialFunction;
         }
 
         internal short Number { get { return (short)*(ushort*)((byte*)Ptr + 148); } }
