@@ -80,6 +80,8 @@ namespace ccTool.Tests
                 Assert.Equal(LoaderState.Success, progress.State);
                 string[] names = domain.BlockList.Cast<IBlock>().Select(b => b.BlockName).ToArray();
                 Assert.Contains("AVR", names);
+                // The data recorder screens list the device's loggers, found by their special function.
+                Assert.Equal(new[] { "DATA_LOGGER" }, domain.get_DataLoggerBlocks(ConfigType.RAM).BlockList.Select(b => b.BlockName));
                 Assert.True(domain.CopyRamToFile());
                 domain.AssociateFile(file);
                 Assert.True(domain.SaveConfigFile());
