@@ -14,10 +14,15 @@ Friend Module EcsSettingsFile
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
         tool.SetSecurityLevel()
         Dim app As New Domain(tool, shell)
-        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.OpenOfflineFile, .FileName = StandIn.SettingsFile("ECS-2100", "PSSTYPE2", "TW1", "5")}
+        app.ConnectionParms = Parms()
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Application.DoEvents()
         Return app
+    End Function
+
+    ''' <summary>The stand-in's settings file (PSSTYPE2 placed, TW1 = 5) as the shell hands an offline file on.</summary>
+    Friend Function Parms() As ConnectionParameters
+        Return New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.OpenOfflineFile, .FileName = StandIn.SettingsFile("ECS-2100", "PSSTYPE2", "TW1", "5")}
     End Function
 
     Friend Function OpenScreen(ByVal app As Domain, ByVal controllerName As String, ByVal viewName As String) As BaseDataController

@@ -84,9 +84,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub ShellGivesTheOfflineEcsSettingsFileToThePlugin()
         Dim plugin As Basler.BESTCOMSPro.ShellLibrary.Interfaces.IDevicePlugin = New Startup()
-        Dim parms As New Basler.BESTCOMSPro.Communications.ConnectionParameters With {.ConnectionMethod = Basler.BESTCOMSPro.Communications.ConnectionMethod.File, .ConnectionCommand = Basler.BESTCOMSPro.Communications.ConnectionCommand.OpenOfflineFile, .FileName = StandIn.SettingsFile("ECS-2100", "PSSTYPE2", "TW1", "5")}
-
-        Assert.True(plugin.IsSelectedPlugin(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), parms))
+        Assert.True(plugin.IsSelectedPlugin(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), EcsSettingsFile.Parms()))
     End Sub
 
     <Fact>

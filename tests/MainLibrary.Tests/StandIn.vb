@@ -42,15 +42,16 @@ Friend NotInheritable Class StandIn
     End Sub
 
     ''' <summary>
-    ''' A settings file (.bpf) holding the stand-in's configuration, made once per device and test run. The
+    ''' A settings file (.bpf) holding the stand-in's configuration, made once per device, block and setting in a test run. The
     ''' stand-in's logic places none of its blocks; the file's places the given block, one input set:
     ''' by default a DECS-2100's AVR block with a setpoint of 123.
     ''' </summary>
     Friend Shared ReadOnly Property SettingsFile(Optional ByVal device As String = "DECS-2100", Optional ByVal block As String = "AVR", Optional ByVal input As String = "SETPOINT", Optional ByVal setting As String = "123") As String
         Get
+            Dim key As String = String.Join("|", device, block, input, setting)
             SyncLock _settingsFiles
-                If Not _settingsFiles.ContainsKey(device) Then _settingsFiles(device) = SaveDeviceSettings(device, block, input, setting)
-                Return _settingsFiles(device)
+                If Not _settingsFiles.ContainsKey(key) Then _settingsFiles(key) = SaveDeviceSettings(device, block, input, setting)
+                Return _settingsFiles(key)
             End SyncLock
         End Get
     End Property
