@@ -12,9 +12,7 @@ Friend NotInheritable Class Ecm2Domain
     Private ReadOnly _programData As New TestProgramData()
 
     Friend Sub New(ByVal settingsFile As String)
-        MyBase.New(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing)
-        ccTool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        ccTool.SetSecurityLevel()
+        MyBase.New(TestDomain.LoggedOnTool(), Nothing)
         ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = settingsFile}
         ProcessShellCommand(ShellCommands.Command.Initialize)
     End Sub

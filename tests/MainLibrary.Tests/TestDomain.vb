@@ -24,7 +24,7 @@ Friend Class TestDomain
     End Sub
 
     ''' <summary>ccTool with a user logged on at a level that may change settings.</summary>
-    Private Shared Function LoggedOnTool() As Basler.BESTCOMSPro.ccTool.Shell.IccTool
+    Friend Shared Function LoggedOnTool() As Basler.BESTCOMSPro.ccTool.Shell.IccTool
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
         tool.SetSecurityLevel()
