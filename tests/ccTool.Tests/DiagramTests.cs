@@ -66,5 +66,17 @@ namespace ccTool.Tests
             Assert.Equal(AssignmentType.Constant, saved.Type);
             Assert.Equal("1", saved.StringValue);
         }
+
+        [Fact]
+        public void ABlockPickedOnTheDiagramHasItsPropertiesFilled()
+        {
+            Domain domain = OpenDomain(PlacedSettings());
+            using (Panel area = new Panel { Size = new Size(600, 300) })
+            {
+                string properties = domain.GetDiagramView(ConfigType.File, area.Handle).GetObjectAtPosition(420, 95).Block.Properties;
+                Assert.Contains("Name: GATE", properties);
+                Assert.Contains("Name: GATE_IN", properties);
+            }
+        }
     }
 }

@@ -192,6 +192,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                 NativeBlock block = new NativeBlock(this, source.BlockNumber, source.BlockName, source.BlockVersion, source.BlockRevision,
                     source.BlockDate, (byte)source.BlockType, source.ExecutionTime, source.MaxExecutions, source.SpecialFunction);
                 block.TypeName = source.BlockTypeString;
+                block.Properties = ((Dev.Block)source).GetPropertiesString();
                 block.Source = source;
                 *((byte*)block.Ptr + 244) = source.BlockGroup;
                 *(int*)((byte*)block.Ptr + 336) = source.IsPurchased() ? 1 : 0;
