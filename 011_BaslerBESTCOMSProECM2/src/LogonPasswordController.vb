@@ -27,6 +27,16 @@ Public Class LogonPasswordController
 
 
     ''' <summary>
+    ''' Adds the screen's own security rule (level 3 or more) to the base rules; below it the screen
+    ''' is disabled with the security message.
+    ''' </summary>
+    Protected Overrides Sub InitScreenRules()
+        MyBase.InitScreenRules()
+        _rules.ScreenRules.AddRule("LogonPasswordDoesScreenMeetSecurityLevel", AddressOf CheckRule_LogonPasswordDoesScreenMeetSecurityLevel, AddressOf _rules.ProcessRule_ScreenAvailable, False, True)
+        _rules.SetRuleMessage("LogonPasswordDoesScreenMeetSecurityLevel", ml_string(50, "This function is not available for the current security level."))
+    End Sub
+
+    ''' <summary>
     ''' Read the password from ram and verify that it is correct.
     ''' </summary>
     ''' <remarks></remarks>

@@ -11,8 +11,8 @@ Friend NotInheritable Class Ecm2Domain
     Private _device As IDevice
     Private ReadOnly _programData As New TestProgramData()
 
-    Friend Sub New(ByVal settingsFile As String)
-        MyBase.New(TestDomain.LoggedOnTool(), Nothing)
+    Friend Sub New(ByVal settingsFile As String, Optional ByVal tool As Basler.BESTCOMSPro.ccTool.Shell.IccTool = Nothing)
+        MyBase.New(If(tool, TestDomain.LoggedOnTool()), Nothing)
         ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = settingsFile}
         ProcessShellCommand(ShellCommands.Command.Initialize)
     End Sub
