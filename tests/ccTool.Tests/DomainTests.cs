@@ -108,6 +108,24 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>The refresh job made on connecting survives the SSE block adding its settings to a new application database.</summary>
+        [Fact]
+        public void StartsTheRefreshWhileTheSseBlockAddsItsSettings()
+        {
+            using (Basler.BESTCOMSPro.DataLibrary.AppDatabase db = new Basler.BESTCOMSPro.DataLibrary.AppDatabase())
+                db.ExecuteQuery("DELETE FROM AppSettings WHERE SettingName = 'SseHeaderRefreshMS'");
+            Basler.BESTCOMSPro.DataLibrary.AppDatabase.Cleanup();
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+
+                domain.CompleteInitialization();
+                Assert.NotNull(domain.RamRefreshTask);
+            }
+        }
+
         [Fact]
         public void SendsSettingsToTheDeviceAndReadsThemBack()
         {

@@ -43,6 +43,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 // Settings are read before the address list and worker exist, so Interval and
                 // Enabled are set before any Run call can use them.
                 GetAppSettings();
+                _syncRoot = new object();
                 AppDatabase.SubscribeToAppSettingsChanges(this);
 
                 // The arguments object is shared with the worker, so LoadAddressList fills the
@@ -64,9 +65,6 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 // from a repeated notification.
                 _currentState = ((Domain)_domain).CurrentControllerState.State;
 
-                // The lock object is created after the event subscription, so a state change
-                // raised before this line runs Pause or Restart without it.
-                _syncRoot = new object();
                 // A paused job is skipped by Run until Attach sees the first observer.
                 this.State = JobState.Paused;          // Start off paused
 
