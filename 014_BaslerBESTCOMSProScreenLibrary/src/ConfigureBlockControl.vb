@@ -124,11 +124,11 @@ Public Class ConfigureBlockControl
         ' Clear list of assignments
         _assignments.Clear()
 
-        ' Load inputs which populates the input tree list
-        LoadInputs()
-
         ' Initialize configuration control
         uiConfigureInputControl.Initialize(_app)
+
+        ' Load inputs which populates the input tree list
+        LoadInputs()
 
         ' Initializes executions per cycle control
         uiExecutionStrategyControl.Initialize(_app, _config, _blockName, False, True)

@@ -120,4 +120,17 @@ Public Class ScreenTests
         Dim blocks As DataGridView = CType(controller.View.Controls.Find("uiBlockList", True).Single(), DataGridView)
         Assert.Contains("AVR", blocks.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
     End Sub
+
+    <Fact>
+    Public Sub ConfigureBlockListsEveryInputOfTheBlock()
+        Dim app As New DeviceAppDomain()
+        Dim control As New ConfigureBlockControl()
+        Using dialog As New Form()
+            dialog.Controls.Add(control)
+            dialog.Show()
+            control.Initialize(app, Basler.BESTCOMSPro.Utilities.ConfigType.File, "AVR")
+            Dim inputs As DevExpress.XtraTreeList.TreeList = CType(control.Controls.Find("uiInputList", True).Single(), DevExpress.XtraTreeList.TreeList)
+            Assert.Equal({"SETPOINT", "ENABLE"}, inputs.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Select(Function(n) CStr(n(0))))
+        End Using
+    End Sub
 End Class

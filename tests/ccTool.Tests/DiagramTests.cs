@@ -78,5 +78,15 @@ namespace ccTool.Tests
                 Assert.Contains("Name: GATE_IN", properties);
             }
         }
+
+        [Fact]
+        public void ARemovedBlockIsLeftOutOfTheSavedFile()
+        {
+            string file = PlacedSettings();
+            Domain domain = OpenDomain(file);
+            domain.RemoveBlock("GATE");
+            Assert.True(domain.SaveConfigFile());
+            Assert.False(OpenDomain(file).BlockList.GetBlock("GATE").get_IsAssigned(ConfigType.File));
+        }
     }
 }

@@ -124,8 +124,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
 
         internal bool RemoveBlock(NativeBlock block)
         {
-            if (block == null || !Blocks.Remove(block)) return false;
-            UpdateCount();
+            if (block == null || !Blocks.Contains(block)) return false;
+            block.State(ConfigType.File).Assigned = false;
+            block.State(ConfigType.File).Visible = false;
             Modified = true;
             return true;
         }
