@@ -4,6 +4,8 @@ Imports Basler.BESTCOMSPro.MainLibrary
 Imports Basler.BESTCOMSPro.MainLibrary.TreeViewCollection
 Imports Basler.BESTCOMSPro.ScreenLibrary
 Imports Basler.BESTCOMSPro.DataLibrary
+Imports Basler.BESTCOMSPro.ccTool.App
+Imports Basler.BESTCOMSPro.Utilities
 
 ''' <summary>
 ''' The screens the device plug-ins open, each over the stand-in's settings file as a plug-in's
@@ -132,5 +134,24 @@ Public Class ScreenTests
             Dim inputs As DevExpress.XtraTreeList.TreeList = CType(control.Controls.Find("uiInputList", True).Single(), DevExpress.XtraTreeList.TreeList)
             Assert.Equal({"SETPOINT", "ENABLE"}, inputs.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Select(Function(n) CStr(n(0))))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnUnassignedInputShowsAConstantOfZero()
+        Dim app As New DeviceAppDomain()
+        Dim enable As IBlockIO = app.BlockList.GetBlock("AVR").FindInput("ENABLE")
+        Assert.False(enable.IsAssigned(ConfigType.File))
+        Dim control As New HexValueControl()
+        control.Initialize(enable, ConfigType.File)
+        Assert.Equal("0", control.Controls.Find("uiValue", True).Single().Text)
+    End Sub
+
+    <Fact>
+    Public Sub TheExecutionStrategyListsTheBlocksExecutionsPerCycle()
+        Dim app As New DeviceAppDomain()
+        Dim control As New ExecutionStrategyControl()
+        control.Initialize(app, ConfigType.File, "AVR", False, True)
+        Dim cycles As ComboBox = CType(control.Controls.Find("uiExecutionCycles", True).Single(), ComboBox)
+        Assert.NotEmpty(cycles.Items)
     End Sub
 End Class

@@ -22,6 +22,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _dataType = (IODataType)(short)*(int*)((byte*)input + 36);
             _displayType = (NumberBaseType)(short)*(int*)((byte*)input + 56);
 
+            // Every input's assignment carries a value (0 until a constant is set), which the
+            // editors read and Update sets.
+            _numericValue = new NumericValue();
+            _numericValue.DataType = _dataType;
+
             NativePort port = NativeHeap.Get<NativePort>(input);
             PortState state = port.State(context.Configuration);
             if (!state.Assigned)
@@ -52,14 +57,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 _value = _dataType == IODataType.Float
                     ? state.FloatValue.ToString(CultureInfo.InvariantCulture)
                     : state.IntValue.ToString(CultureInfo.InvariantCulture);
-                _numericValue = new NumericValue();
-                _numericValue.DataType = _dataType;
                 _numericValue.SetValue(_value, NumberBaseType.Decimal);
             }
             _dirtyFlag = false;
         }
 
-        /// <summary>The value of a constant assignment; null for a port or no assignment.</summary>
+        /// <summary>The value of a constant assignment; 0 for a port or no assignment.</summary>
         public NumericValue Value
         {
             get { return _numericValue; }

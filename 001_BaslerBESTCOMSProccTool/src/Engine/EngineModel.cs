@@ -38,6 +38,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             *(ushort*)(p + 158) = (ushort)maxExecutions;
             *(ushort*)(p + 216) = (ushort)specialFunction;
             ((CProgramBlock*)Ptr)->m_iBlockType = (ushort)specialFunction;
+            ((CProgramBlock*)Ptr)->nMaxEsPerCycle = maxExecutions;
         }
 
         internal short Number { get { return (short)*(ushort*)((byte*)Ptr + 148); } }
