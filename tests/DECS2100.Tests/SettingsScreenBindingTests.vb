@@ -1,0 +1,57 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.DataLibrary
+Imports Basler.BESTCOMSPro.DECS_2100
+Imports Basler.BESTCOMSPro.MainLibrary
+
+''' <summary>
+''' Each screen of the DECS-2100 Settings Explorer, opened by the plug-in's main view as a node of the
+''' tree opens it over a settings file read from the stand-in: every settings control of the screen is
+''' bound through the device database (an unbound one is left uninitialized, with its error border).
+''' </summary>
+Public Class SettingsScreenBindingTests
+
+    ''' <summary>The controls of a form, not those inside a settings control (its own parts).</summary>
+    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            If TypeOf child Is IEZSettingsControl Then Continue For
+            For Each grandChild As Control In AllControls(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    <Fact>
+    Public Sub EverySettingsControlOfEveryScreenIsBound()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell)
+        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
+        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Application.DoEvents()
+
+        Dim screens As New List(Of String())
+        Using db As New MainDatabase(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "DECS-2100.dat"))
+            Using reader As IDataReader = db.ReadData(db.ReadAllDataFromTableCommand("SettingsTreeSetup"))
+                While reader.Read()
+                    If CBool(reader("ValidScreen").ToString()) Then screens.Add({reader("ControllerName").ToString(), reader("ViewNameSuffix").ToString()})
+                End While
+            End Using
+        End Using
+
+        Dim unbound As New List(Of String)
+        Dim main As IMainMDIViewController = CType(app, IApplication).MainMDIViewController
+        For Each screen As String() In screens
+            main.OpenNewView(screen(0), TreeViewCollection.TreeViewLoadType.Settings, screen(1))
+            Application.DoEvents()
+            Dim view As Form = main.GetController(screen(0), TreeViewCollection.TreeViewLoadType.Settings, screen(1)).View
+            unbound.AddRange(From control In AllControls(view).OfType(Of IEZSettingsControl)()
+                             Where Not control.DXInitialized() AndAlso Not TypeOf control Is EZSelectBlockNodeBase
+                             Select view.Name & "." & CType(control, Control).Name)
+        Next
+        shell.Close()
+        Assert.True(unbound.Count = 0, String.Join(" ", unbound))
+    End Sub
+
+End Class
