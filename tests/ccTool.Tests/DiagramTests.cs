@@ -17,7 +17,7 @@ namespace ccTool.Tests
         /// A copy of DeviceLibrary.Tests' Settings.bpf (SOURCE's output SOURCE_OUT feeds GATE's input GATE_IN) with the
         /// blocks placed at (90, 90) and (360, 90).
         /// </summary>
-        private static string PlacedSettings()
+        internal static string PlacedSettings()
         {
             string dir = AppDomain.CurrentDomain.BaseDirectory, fixture;
             while (!File.Exists(fixture = Path.Combine(dir, "tests", "DeviceLibrary.Tests", "Settings.bpf"))) dir = Path.GetDirectoryName(dir.TrimEnd('/'));
@@ -32,7 +32,7 @@ namespace ccTool.Tests
             return file;
         }
 
-        private static Domain OpenDomain(string file)
+        internal static Domain OpenDomain(string file)
         {
             Domain domain = new Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture).createDomain();
             Assert.True(domain.OpenConfigFile(file));

@@ -4,7 +4,8 @@
 // assignments. Each block shown in the configuration is a labelled box at its place in the settings
 // file (blocks with no place are set in rows under the placed ones), its inputs on the left and its
 // outputs on the right; each input assigned to a shown block's output is a line, any other assignment
-// is written beside the input. A click selects the block or port under it; a drag in pan mode pans.
+// is written beside the input, through the link's connection points. A click selects the block, port,
+// link or connection point under it; a drag in pan mode pans, one after Zoom to Box zooms to the box.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -27,6 +28,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private NativeBlock _selectedBlock;
         private NativePort _selectedPort;
         private Point _mouse, _dragFrom;
+        private int _selectedBend = -1;           // the selected connection point of the selected input's link
+        private bool _zoomToBox;                  // the next drag zooms to the box it draws
 
         /// <summary>A shown block: its box in diagram units and the ports drawn on it.</summary>
         private sealed class Shape
@@ -64,7 +67,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _control.Paint += OnControlPaint;
             _control.MouseDown += OnControlMouseDown;
             _control.MouseMove += OnControlMouseMove;
-            _control.MouseUp += OnMouseUp;
+            _control.MouseUp += OnControlMouseUp;
         }
 
         private void DetachControl()
@@ -73,7 +76,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _control.Paint -= OnControlPaint;
             _control.MouseDown -= OnControlMouseDown;
             _control.MouseMove -= OnControlMouseMove;
-            _control.MouseUp -= OnMouseUp;
+            _control.MouseUp -= OnControlMouseUp;
             _control = null;
         }
 
@@ -101,7 +104,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private unsafe void OnControlMouseMove(object sender, MouseEventArgs e)
         {
             _mouse = e.Location;
-            if (e.Button == MouseButtons.Left && _mode == DrawingViewMode.DiagramView && _drawView->BPanMode != 0)
+            if (e.Button == MouseButtons.Left && _mode == DrawingViewMode.DiagramView && _drawView->BPanMode != 0 && !_zoomToBox)
             {
                 _drawView->ScrollX -= e.X - _dragFrom.X;
                 _drawView->ScrollY -= e.Y - _dragFrom.Y;
@@ -109,6 +112,31 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 Repaint();
             }
             OnMouseMove(sender, e);
+        }
+
+        /// <summary>After Zoom to Box, the box dragged from the mouse-down point is zoomed to fill the control.</summary>
+        private unsafe void OnControlMouseUp(object sender, MouseEventArgs e)
+        {
+            if (_zoomToBox && e.Button == MouseButtons.Left)
+            {
+                _zoomToBox = false;
+                PointF a = ToDiagram(_dragFrom), b = ToDiagram(e.Location);
+                RectangleF box = RectangleF.FromLTRB(Math.Min(a.X, b.X), Math.Min(a.Y, b.Y), Math.Max(a.X, b.X), Math.Max(a.Y, b.Y));
+                if (box.Width >= 1 && box.Height >= 1 && _control != null)
+                {
+                    Size size = _control.ClientSize;
+                    _drawView->FZoomFactor = Math.Max(0.05f, Math.Min(size.Width / box.Width, size.Height / box.Height));
+                    _drawView->ScrollX = (int)(box.X * Zoom);
+                    _drawView->ScrollY = (int)(box.Y * Zoom);
+                    Repaint();
+                }
+            }
+            OnMouseUp(sender, e);
+        }
+
+        internal void StartZoomToBox()
+        {
+            _zoomToBox = true;
         }
 
         private unsafe float Zoom
@@ -220,7 +248,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     if (state.SourceBlock >= 0 && byNumber.TryGetValue(state.SourceBlock, out source)
                         && (output = source.Outputs.FindIndex(p => p.Number == state.SourcePort)) >= 0)
                     {
-                        g.DrawLine(Pens.Blue, source.Anchor(output, true), to);
+                        g.DrawLines(Pens.Blue, LinkLine(source.Anchor(output, true), state, to));
+                        for (int b = 0; b < state.Bends.Count; b++)
+                            g.FillRectangle(shape.Inputs[i] == _selectedPort && b == _selectedBend ? Brushes.Red : Brushes.Blue, state.Bends[b].X - 2, state.Bends[b].Y - 2, 5, 5);
                     }
                     else
                     {
@@ -239,6 +269,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 g.FillRectangle(shape.Block == _selectedBlock && _selectedPort == null ? Brushes.LightSkyBlue : Brushes.LightYellow, box);
                 g.DrawRectangle(Pens.Black, box);
                 g.DrawString(shape.Block.Name, NameFont, Brushes.Black, new RectangleF(box.X, box.Y, box.Width, HeaderHeight), center);
+                DisplaySymbolType symbol = shape.Block.State(_config).Symbol;
+                if (symbol != DisplaySymbolType.NoSymbol && symbol != DisplaySymbolType.Hardware)
+                    g.DrawString(symbol.ToString(), LabelFont, Brushes.Gray, new RectangleF(box.X, box.Bottom, box.Width, RowHeight), center);
                 g.DrawLine(Pens.Black, box.X, box.Y + HeaderHeight, box.Right, box.Y + HeaderHeight);
                 DrawPorts(g, shape, shape.Inputs, false, left);
                 DrawPorts(g, shape, shape.Outputs, true, right);
@@ -284,11 +317,57 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return false;
         }
 
+        private static Point[] LinkLine(Point from, PortState state, Point to)
+        {
+            List<Point> line = new List<Point> { from };
+            line.AddRange(state.Bends);
+            line.Add(to);
+            return line.ToArray();
+        }
+
+        /// <summary>The shown input whose link passes a point of the control, and the connection point there (-1 for none).</summary>
+        private NativePort LinkAt(Point client, out int bend)
+        {
+            PointF at = ToDiagram(client);
+            List<Shape> shapes = Layout();
+            foreach (Shape shape in shapes)
+                for (int i = 0; i < shape.Inputs.Count; i++)
+                {
+                    PortState state = shape.Inputs[i].State(_config);
+                    Shape source = state.Assigned ? shapes.Find(s => s.Block.Number == state.SourceBlock) : null;
+                    int output = source == null ? -1 : source.Outputs.FindIndex(p => p.Number == state.SourcePort);
+                    if (output < 0) continue;
+                    bend = state.Bends.FindIndex(p => Math.Abs(p.X - at.X) <= 4 && Math.Abs(p.Y - at.Y) <= 4);
+                    Point[] line = LinkLine(source.Anchor(output, true), state, shape.Anchor(i, false));
+                    for (int s = 0; s < line.Length - 1 && bend < 0; s++)
+                        if (Distance(at, line[s], line[s + 1]) <= 3) return shape.Inputs[i];
+                    if (bend >= 0) return shape.Inputs[i];
+                }
+            bend = -1;
+            return null;
+        }
+
+        private static double Distance(PointF p, Point a, Point b)
+        {
+            double dx = b.X - a.X, dy = b.Y - a.Y, length = dx * dx + dy * dy;
+            double t = length == 0 ? 0 : Math.Max(0, Math.Min(1, ((p.X - a.X) * dx + (p.Y - a.Y) * dy) / length));
+            double x = a.X + t * dx - p.X, y = a.Y + t * dy - p.Y;
+            return Math.Sqrt(x * x + y * y);
+        }
+
         private SelectedItem ItemAt(Point client)
         {
             NativeBlock block;
             NativePort port;
-            if (!HitTest(client, out block, out port)) return null;
+            int bend;
+            if (!HitTest(client, out block, out port))
+            {
+                NativePort input = LinkAt(client, out bend);
+                if (input == null) return null;
+                Link link = (Link)BlockList.FindBlock(input.Block.Number).GetPort(input.Number, PortType.Input).get_Links(_config)[0];
+                link.ConnectionPointSelected = bend >= 0;
+                return new SelectedItem(SelectedItemTypes.Link, link);
+            }
             IBlock wrapped = BlockList.FindBlock(block.Number);
             if (port == null) return new SelectedItem(SelectedItemTypes.Block, wrapped);
             return new SelectedItem(port.Type == PortType.Output ? SelectedItemTypes.BlockOutput : SelectedItemTypes.BlockInput,
@@ -298,6 +377,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private unsafe void Select(Point client)
         {
             bool hit = HitTest(client, out _selectedBlock, out _selectedPort);
+            _selectedBend = -1;
+            if (!hit && (_selectedPort = LinkAt(client, out _selectedBend)) != null)
+            {
+                _selectedBlock = _selectedPort.Block;
+                hit = true;
+            }
             _drawView->iSelectedCount = hit ? 1 : 0;
             Repaint();
         }
@@ -343,6 +428,85 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 Rectangle extent = Extent(Layout());
                 return new Size(Math.Max(_drawView->CanvasWidth, extent.Right), Math.Max(_drawView->CanvasHeight, extent.Bottom));
+            }
+        }
+
+        /// <summary>Adds count connection points to the selected link, evenly between its last point and its input.</summary>
+        internal unsafe int AddConnectionPoints(int count)
+        {
+            int bend;
+            Shape shape = _selectedPort == null ? null : Layout().Find(s => s.Block == _selectedPort.Block);
+            if (shape == null || _selectedPort.Type != PortType.Input) return 0;
+            List<Point> bends = _selectedPort.State(_config).Bends;
+            Point to = shape.Anchor(shape.Inputs.IndexOf(_selectedPort), false);
+            Point from = bends.Count > 0 ? bends[bends.Count - 1] : to;
+            if (bends.Count == 0)
+            {
+                PortState state = _selectedPort.State(_config);
+                Shape source = Layout().Find(s => s.Block.Number == state.SourceBlock);
+                if (source == null || (bend = source.Outputs.FindIndex(p => p.Number == state.SourcePort)) < 0) return 0;
+                from = source.Anchor(bend, true);
+            }
+            for (int i = 1; i <= count; i++)
+                bends.Add(new Point(from.X + (to.X - from.X) * i / (count + 1), from.Y + (to.Y - from.Y) * i / (count + 1)));
+            NativeDoc.Of(_doc).Modified = true;
+            Repaint();
+            return 1;
+        }
+
+        /// <summary>Removes the selected link's connection points, or only its selected one.</summary>
+        internal unsafe void RemoveConnectionPoints(bool all)
+        {
+            if (_selectedPort == null || _selectedPort.Type != PortType.Input) return;
+            List<Point> bends = _selectedPort.State(_config).Bends;
+            if (all) bends.Clear();
+            else if (_selectedBend >= 0 && _selectedBend < bends.Count) bends.RemoveAt(_selectedBend);
+            else return;
+            _selectedBend = -1;
+            NativeDoc.Of(_doc).Modified = true;
+            Repaint();
+        }
+
+        /// <summary>Gives the selected port, or the selected block (and all its inputs or outputs if asked), a hardware symbol.</summary>
+        internal unsafe void AssignSymbol(DisplaySymbolType symbol, bool allInputs, bool allOutputs)
+        {
+            List<NativePort> ports = new List<NativePort>();
+            if (_selectedPort != null) ports.Add(_selectedPort);
+            else if (_selectedBlock != null)
+            {
+                _selectedBlock.State(_config).Symbol = symbol;
+                if (allInputs) ports.AddRange(_selectedBlock.Inputs);
+                if (allOutputs) ports.AddRange(_selectedBlock.Outputs);
+            }
+            else return;
+            foreach (NativePort port in ports)
+            {
+                *(int*)((byte*)port.Ptr + 196) = (int)symbol;
+                Dev.IBlockIO io = port.Source as Dev.IBlockIO;
+                if (io != null) io.set_SymbolType(_config, symbol);
+            }
+            NativeDoc.Of(_doc).Modified = true;
+            Repaint();
+        }
+
+        /// <summary>
+        /// Writes the whole diagram at zoom 1 to a file the user names. Mono's System.Drawing records no
+        /// metafiles, so the picture is written as a PNG image, which it can.
+        /// </summary>
+        internal unsafe void ExportImage()
+        {
+            NativeDoc doc = NativeDoc.Of(_doc);
+            string fileName = doc.AskFile == null ? null : doc.AskFile(true, "PNG images (*.png)|*.png", "Export Diagram");
+            if (string.IsNullOrEmpty(fileName)) return;
+            Size size = DrawingSize;
+            using (Bitmap image = new Bitmap(Math.Max(1, size.Width), Math.Max(1, size.Height)))
+            {
+                using (Graphics g = Graphics.FromImage(image))
+                {
+                    g.Clear(Color.White);
+                    DrawShapes(g, Layout());
+                }
+                image.Save(fileName, ImageFormat.Png);
             }
         }
 
@@ -405,7 +569,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private unsafe Link NewLink(BlockList blocks, NativeBlock endBlock, NativePort end, NativePort input, ConfigType config)
         {
             IBlock other = blocks.FindBlock(endBlock.Number);
-            return new Link(new Port(_block, this), new ConnectionPointsList(_domain, (CProgramBlockInput*)input.Ptr, null, config),
+            List<Point> bends = input.State(config).Bends;
+            CObArray* points = (CObArray*)Module1.@new((uint)sizeof(CObArray));
+            points->pData = (int*)Module1.@new((uint)(8 * bends.Count + 8));
+            points->nUpperBound = bends.Count;
+            for (int i = 0; i < bends.Count; i++)
+            {
+                points->pData[2 * i] = bends[i].X;
+                points->pData[2 * i + 1] = bends[i].Y;
+            }
+            return new Link(new Port(_block, this), new ConnectionPointsList(_domain, (CProgramBlockInput*)input.Ptr, points, config),
                             new Port(other, other.GetPort(end.Number, end.Type)), _domain, config);
         }
     }

@@ -21,6 +21,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _doc = NativeDoc.Create(_app);
             Document.AskFileName = AskSaveFileName;
             Document.AskSaveChanges = AskSaveChanges;
+            Document.AskFile = AskFile;
+            Document.RefreshDisplay = RefreshDisplay;
             _diagramList = new Dictionary<IntPtr, IDiagramViewWrapper>();
             _navigationViewList = new Dictionary<IntPtr, IDiagramViewWrapper>();
         }
@@ -41,6 +43,15 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             FileDialogArgs args = new FileDialogArgs("Settings files (*.bpf)|*.bpf|Legacy settings files (*.ccf)|*.ccf", "Save Settings File");
             ShowSaveFileDialog(args);
+            return args.Result == System.Windows.Forms.DialogResult.OK ? args.FileName : null;
+        }
+
+        /// <summary>Asks the plug-in, through the save or open dialog event, for a file.</summary>
+        private string AskFile(bool save, string filter, string title)
+        {
+            FileDialogArgs args = new FileDialogArgs(filter, title);
+            if (save) ShowSaveFileDialog(args);
+            else ShowOpenFileDialog(args);
             return args.Result == System.Windows.Forms.DialogResult.OK ? args.FileName : null;
         }
 

@@ -76,6 +76,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         internal string UserDescription = string.Empty;
         internal string Initials = string.Empty;
         internal ushort ExecutionStrategy;
+        internal DisplaySymbolType Symbol;
         internal int ExecutionIndex = -1;
         internal int RowIndex = -1;
 
@@ -86,6 +87,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             UserDescription = other.UserDescription;
             Initials = other.Initials;
             ExecutionStrategy = other.ExecutionStrategy;
+            Symbol = other.Symbol;
             ExecutionIndex = other.ExecutionIndex;
             RowIndex = other.RowIndex;
         }
@@ -143,6 +145,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         internal float FloatValue;
         internal string UserDescription = string.Empty;
         internal string Initials = string.Empty;
+        internal readonly List<System.Drawing.Point> Bends = new List<System.Drawing.Point>();   // the link's connection points
 
         internal void CopyFrom(PortState other)
         {
@@ -153,6 +156,8 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             FloatValue = other.FloatValue;
             UserDescription = other.UserDescription;
             Initials = other.Initials;
+            Bends.Clear();
+            Bends.AddRange(other.Bends);
         }
     }
 }

@@ -19,7 +19,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             internal static void OnZoomIn(CDrawView* view) { ZoomIn(view); }
             internal static void ZoomToBase(CDrawView* view) { view->FZoomFactor = 1f; view->ScrollX = view->ScrollY = 0; }
             internal static void ZoomToFit(CDrawView* view, int force) { NativeHeap.Get<DiagramViewWrapper>(view).FitToControl(); }
-            internal static void OnZoomToBox(CDrawView* view) { }
+            internal static void OnZoomToBox(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).StartZoomToBox(); }
             internal static void SetDisplayUserDscMode(CDrawView* view, ViewUserDscMode mode) { view->NDisplayUserDscMode = (int)mode; }
             internal static void SetDisplayRamValues(CDrawView* view, int value) { view->BDisplayedInitValues = value; }
             internal static void SetAutoScroll(CDrawView* view, int value) { view->BAutoScroll = value; }
@@ -36,10 +36,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
             internal static void AlignGridObjects(CDrawView* view) { }
             internal static void AlignObjectsToGrid(CDrawView* view) { }
-            internal static void AssignHardwareSymbol(CDrawView* view, object symbol, int allInputs, int allOutputs) { }
+            internal static void AssignHardwareSymbol(CDrawView* view, object symbol, int allInputs, int allOutputs)
+            {
+                NativeHeap.Get<DiagramViewWrapper>(view).AssignSymbol((Utilities.DisplaySymbolType)symbol, allInputs != 0, allOutputs != 0);
+            }
             internal static void CompactRam(CFCAdminDoc* doc) { }
             internal static void EndPrinting(CDrawView* view) { }
-            internal static void ExportMetafile(CDrawView* view) { }
+            internal static void ExportMetafile(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).ExportImage(); }
             internal static void PanToBlock(CDrawView* view, string blockName) { NativeHeap.Get<DiagramViewWrapper>(view).CenterOnBlock(blockName, false); }
             internal static void PanToBlock(CDrawView* view, CProgramBlock* block) { PanToBlock(view, NativeHeap.Get<NativeBlock>(block).Name); }
             internal static void ShowBlock(CDrawView* view, CProgramBlock* block) { NativeHeap.Get<DiagramViewWrapper>(view).CenterOnBlock(NativeHeap.Get<NativeBlock>(block).Name, true); }
@@ -82,9 +85,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return (int)MessageBox.Show(string.Format("Message {0}", id), Application.ProductName, (MessageBoxButtons)(type & 0xF), MessageBoxIcon.Warning);
         }
 
-        internal static int AddConnectionPoints(CDrawView* view, int count) { return 0; }
-        internal static void RemoveAllConnectionPoints(CDrawView* view) { }
-        internal static void RemoveSelectedConnectionPoint(CDrawView* view) { }
+        internal static int AddConnectionPoints(CDrawView* view, int count) { return NativeHeap.Get<DiagramViewWrapper>(view).AddConnectionPoints(count); }
+        internal static void RemoveAllConnectionPoints(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).RemoveConnectionPoints(true); }
+        internal static void RemoveSelectedConnectionPoint(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).RemoveConnectionPoints(false); }
         internal static int IsInputLinkVisible(CProgramBlockInput* input, ConfigurationTypeLegacy config) { return 1; }
     }
 }

@@ -92,24 +92,27 @@ internal partial class Module1
     internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
 
     // The native engine's device state machine, controller-state upload, RAM user-area
-    // compaction, legacy firmware upload and the export and import of user definitions,
-    // descriptions and input assignments to files are not in the repo, and the managed model
-    // has nothing to do them with: these calls change nothing.
+    // compaction and legacy firmware upload are not in the repo: these calls change nothing.
     internal static unsafe void dte(CFCAdminDoc* doc) { }
     internal static unsafe void dtg(CFCAdminDoc* doc) { }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
-    internal static unsafe void dtu(CFCAdminDoc* doc, ushort blockNumber, int refresh) { }
     internal static unsafe void dpl(CFCAdminDoc* doc) { }
     internal static unsafe void dqm(CFCAdminDoc* doc) { }
     internal static unsafe void dum(CFCAdminDoc* doc) { }
 
-    internal static unsafe void dsc(CFCAdminDoc* doc) { }
-    internal static unsafe void dsd(CFCAdminDoc* doc) { }
-    internal static unsafe void dse(CFCAdminDoc* doc) { }
-    internal static unsafe void dsf(CFCAdminDoc* doc) { }
-    internal static unsafe void duc(CFCAdminDoc* doc) { }
-    internal static unsafe void dty(CFCAdminDoc* doc) { }
-    internal static unsafe void dtz(CFCAdminDoc* doc) { }
+    /// <summary>A block's data changed (the SSE task stopped or lost its block): the views show the document again.</summary>
+    internal static unsafe void dtu(CFCAdminDoc* doc, ushort blockNumber, int refresh)
+    {
+        if (refresh != 0 && Doc(doc).RefreshDisplay != null) Doc(doc).RefreshDisplay();
+    }
+
+    internal static unsafe void dsc(CFCAdminDoc* doc) { Doc(doc).ExportUserDefinitions(); }
+    internal static unsafe void dsd(CFCAdminDoc* doc) { Doc(doc).ImportUserDefinitions(); }
+    internal static unsafe void dse(CFCAdminDoc* doc) { Doc(doc).ImportUserDescriptions(); }
+    internal static unsafe void dsf(CFCAdminDoc* doc) { Doc(doc).ExportUserDescriptions(); }
+    internal static unsafe void duc(CFCAdminDoc* doc) { Doc(doc).SaveInputAssignments(); }
+    internal static unsafe void dty(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(true); }
+    internal static unsafe void dtz(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(false); }
 
     #endregion
 
