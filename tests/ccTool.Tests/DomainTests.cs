@@ -211,5 +211,19 @@ namespace ccTool.Tests
             Assert.Equal(new[] { "FREQUENCY", "AMPLITUDE1", "PHASE1" }, plot.DataChannels.Select(c => c.Name));
             Assert.Equal(new[] { -10f, -45f }, plot.GetChannelData(2).Data);
         }
+
+        /// <summary>The device's RTM block carries its settings, so the window closes once the RTM is in the Flash configuration.</summary>
+        [Fact]
+        public void ClosesOnceTheRamIsSavedToFlash()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.True(domain.CopyRamToFlash());
+                domain.ClosePlugin();
+            }
+        }
     }
 }
