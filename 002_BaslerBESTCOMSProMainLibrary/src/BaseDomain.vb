@@ -102,6 +102,9 @@ Public MustInherit Class BaseDomain
         AddHandler dev.OnClosePlugin, AddressOf ClosePlugin
         AddHandler dev.OnRefreshDisplay, AddressOf RefreshMainView
         AddHandler dev.OnAddEventToLog, AddressOf AddEventToEventQueue
+        AddHandler dev.OnOpenFileDialog, AddressOf Device_OnOpenFileDialog
+        AddHandler dev.OnSaveFileDialog, AddressOf Device_OnSaveFileDialog
+        AddHandler dev.OnShowMessageBox, AddressOf Device_OnShowMessageBox
     End Sub
 
     ''' <summary>
@@ -767,6 +770,31 @@ Public MustInherit Class BaseDomain
 
     Private Sub Device_OnSecurityLevelChanged(ByVal newSecurityLevel As Integer)
         If _viewController IsNot Nothing Then _viewController.OnSecurityLevelChanged(newSecurityLevel)
+    End Sub
+
+    ''' <summary>The device asks for a file to open: the user chooses it.</summary>
+    Private Sub Device_OnOpenFileDialog(ByVal args As ccTool.Events.FileDialogArgs)
+        Using dialog As New OpenFileDialog With {.Filter = args.Filter, .Title = args.Title, .CheckPathExists = args.CheckPathExists, .FileName = args.FileName}
+            ShowFileDialog(dialog, args)
+        End Using
+    End Sub
+
+    ''' <summary>The device asks for a file to save to: the user chooses it.</summary>
+    Private Sub Device_OnSaveFileDialog(ByVal args As ccTool.Events.FileDialogArgs)
+        Using dialog As New SaveFileDialog With {.Filter = args.Filter, .Title = args.Title, .OverwritePrompt = args.OverwritePrompt, .CheckPathExists = args.CheckPathExists, .FileName = args.FileName}
+            ShowFileDialog(dialog, args)
+        End Using
+    End Sub
+
+    Private Sub ShowFileDialog(ByVal dialog As FileDialog, ByVal args As ccTool.Events.FileDialogArgs)
+        args.Result = dialog.ShowDialog(_owner)
+        args.FileName = dialog.FileName
+        args.FilterIndex = dialog.FilterIndex
+    End Sub
+
+    ''' <summary>The device's messages are shown owned by the shell; the user's choice goes back in args.Result.</summary>
+    Private Sub Device_OnShowMessageBox(ByVal args As ccTool.Events.MessageBoxEventArgs)
+        args.Result = CustomMessageBoxController.ShowMessage(_owner, args.Prompt, String.Empty, "BESTCOMS™Pro Message", args.Buttons, args.Icon, False, True)
     End Sub
 
     Private Sub _viewController_MainMDIViewActivated() Handles _viewController.MainMDIViewActivated
