@@ -1057,6 +1057,7 @@ Friend Class Block
         Me._specialFunction = deviceData.ReadInt16(SPECIAL_INFO_OFFSET, False)
         deviceData.Read(Me._specialFunctionString, SPECIAL_INFO_OFFSET, SPECIAL_INFO_LENGTH)
 
+        SetExecutionsPerCycle(ConfigType.File, slotNumber:=0, executionsPerCycle:=_maxExecutions)
         SetExecutionsPerCycle(ConfigType.RAM, slotNumber:=0, executionsPerCycle:=_maxExecutions)
         SetExecutionsPerCycle(ConfigType.Flash, slotNumber:=0, executionsPerCycle:=_maxExecutions)
 

@@ -104,7 +104,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             if (result != Dev.LoaderState.Complete) return false;
 
             _device = device;
-            LoadBlocks(ConfigType.RAM, ConfigType.FLASH);
+            LoadBlocks(ConfigType.File, ConfigType.RAM, ConfigType.FLASH);
             LoadConfigEntries();
             SetConfigName(ConfigType.RAM, device.get_ConfigName(ConfigType.RAM));
             SetConfigName(ConfigType.FLASH, device.get_ConfigName(ConfigType.FLASH));
