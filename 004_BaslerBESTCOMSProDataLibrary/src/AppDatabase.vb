@@ -854,13 +854,13 @@ Public Class AppDatabase
     End Sub
 
     ''' <summary>
-    ''' Observers must not subscribe or unsubscribe from inside NotifyAppSettingsChange, because
-    ''' changing the list during For Each throws InvalidOperationException. The call carries no
-    ''' setting name, so observers reread what they need.
+    ''' The observers are called from a copy of the list, as an observer may subscribe or
+    ''' unsubscribe others while it rereads its settings. The call carries no setting name, so
+    ''' observers reread what they need.
     ''' </summary>
     Private Sub NotifySubscribers()
         'let observers know
-        For Each observer As IDatabaseObserver In ObserverList
+        For Each observer As IDatabaseObserver In ObserverList.ToArray()
             observer.NotifyAppSettingsChange()
         Next
     End Sub

@@ -324,8 +324,9 @@ Partial Friend Class MainShell
 
         Using dlg As New ConnectDialog()
             If DialogResult.OK = dlg.ShowDialog(Me, False, SecurityLevel, _connList, False, HostList) Then
-                ' The clone is kept past the Using block that disposes the dialog.
-                parms = CType(dlg.ConnectionParms.Clone(), IConnectionParms)
+                ' The clone is kept past the Using block that disposes the dialog; an invalid
+                ' address gives no parameters and so no connection.
+                parms = CType(dlg.ConnectionParms?.Clone(), IConnectionParms)
             End If
         End Using
 

@@ -72,6 +72,8 @@ Friend NotInheritable Class StandIn
             input.UpdateAssignment(New Assignment(value, input.DataType, NumberBaseType.Decimal), ConfigType.File)
             domain.AssociateFile(fileName)
             domain.SaveConfigFile()
+            ' The program keeps one connection per IP address; this one goes with its stand-in.
+            domain.Connection.Disconnect()
         End Using
         Return fileName
     End Function

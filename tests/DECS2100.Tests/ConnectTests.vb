@@ -1,0 +1,40 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.DataLibrary
+Imports Basler.BESTCOMSPro.DECS_2100
+Imports Basler.BESTCOMSPro.MainLibrary
+
+''' <summary>
+''' File > Connect as the shell hands the connection to the DECS-2100 plug-in, on an application
+''' database that holds none of the settings the device's jobs store on their first read.
+''' </summary>
+Public Class ConnectTests
+
+    <Fact>
+    Public Sub FirstConnectOnAFreshDatabaseOpensTheWindow()
+        Using db As New AppDatabase()
+            db.ExecuteQuery("DELETE FROM AppSettings WHERE SettingName IN ('SseHeaderRefreshMS', 'SseDataUpdateMS', 'ControllerUpdateInterval', 'ControllerUpdateEnabled')")
+        End Using
+        AppDatabase.Cleanup()
+        Using device As New StandIn("DECS-2100")
+            Dim shell As New Form With {.IsMdiContainer = True}
+            shell.Show()
+            Dim connection As IConnection = device.Connect()
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
+            Dim result As Boolean? = Nothing
+            AddHandler app.DomainInitialized, Sub(cancel) result = Not cancel
+            app.ProcessShellCommand(ShellCommands.Command.Initialize)
+            Dim until As Date = Date.Now.AddSeconds(60)
+            Do While result Is Nothing AndAlso Date.Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+
+            Assert.True(result)
+            Assert.Contains("DECS-2100", shell.MdiChildren.Single().Text)
+            shell.Close()
+            connection.Disconnect()
+        End Using
+    End Sub
+
+End Class
