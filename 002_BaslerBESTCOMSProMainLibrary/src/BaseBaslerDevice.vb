@@ -282,6 +282,13 @@ Public MustInherit Class BaseBaslerDevice
     ''' </summary>
     ''' <value>String used as initials</value>
     Property Initials() As String Implements IDevice.Initials
+        Get
+            Return ccToolDomain.Initials
+        End Get
+        Set(value As String)
+            ccToolDomain.Initials = value
+        End Set
+    End Property
     ''' <summary>
     ''' The base assumes a big-endian device. Subclasses override this for little-endian
     ''' devices.

@@ -117,4 +117,11 @@ Public Class SettingsScreenTests
         Assert.False(view.Controls.Find("uiEnable", True).Single().Visible)
         view.Close()
     End Sub
+
+    <Fact>
+    Public Sub InitialsSetOnTheDeviceAreTheOnesItShows()
+        Dim device As IDevice = CType(_app, IApplication).Device
+        device.SetInitials("XY")
+        Assert.Equal("XY", device.Initials)
+    End Sub
 End Class
