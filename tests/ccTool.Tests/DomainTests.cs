@@ -162,6 +162,19 @@ namespace ccTool.Tests
         }
 
         [Fact]
+        public void UserDefinitionsEditedAndCommittedAreTheDocumentsOnes()
+        {
+            Domain domain = NewDomain();
+            using (UserDefinitionsList edited = domain.UserDefinitions)
+            {
+                edited.BeginTransaction();
+                edited.AddEntry("U1", string.Empty);
+                edited.CommitTransaction();
+            }
+            Assert.Equal(new[] { "U1" }, domain.UserDefinitions.Cast<UserDefinition>().Select(d => d.Name));
+        }
+
+        [Fact]
         public void ANewDomainTakesTheSecurityLevelTheShellSet()
         {
             Basler.BESTCOMSPro.ccTool.Shell.ccTool tool = new Basler.BESTCOMSPro.ccTool.Shell.ccTool(CultureInfo.InvariantCulture);

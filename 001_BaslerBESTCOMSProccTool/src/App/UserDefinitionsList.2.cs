@@ -7,10 +7,18 @@ namespace Basler.BESTCOMSPro.ccTool.App
     /// <summary>The rest of UserDefinitionsList: ending a transaction begun by BeginTransaction.</summary>
     public partial class UserDefinitionsList
     {
-        /// <summary>Keeps the edits and drops the copy taken at the start.</summary>
+        /// <summary>
+        /// Keeps the edits and drops the copy taken at the start; the document's own list (not a
+        /// block's or port's selection) takes the edited definitions.
+        /// </summary>
         public virtual unsafe void CommitTransaction()
         {
             if (!_inTransaction) return;
+            if (_block == null && _blockIO == null)
+            {
+                Module1.dla((CUserDefs*)((byte*)App.GetDocument() + 1160), pUserDefs);
+                Block.CFCAdminDoc_SetModified(App.GetDocument(), 1);
+            }
             Module1.cks(pClone);
             pClone = null;
             _inTransaction = false;
