@@ -294,6 +294,9 @@ Public MustInherit Class BaseDomain
             If _viewController IsNot Nothing Then
                 _viewController.OnNotifyPluginClosing()
                 _viewController.CloseMainMDIView()
+                ' A close that a view cancelled (a setting that doesn't validate) leaves the window open: a later Close runs again.
+                Dim controller As BaseMainMDIViewController = TryCast(_viewController, BaseMainMDIViewController)
+                If controller IsNot Nothing AndAlso controller.View IsNot Nothing AndAlso Not controller.View.IsDisposed Then _isClosing = False
             End If
         Finally
             RaiseEvent PluginClosed()

@@ -18,6 +18,21 @@ Public Class ScreenTests
         Next
     End Function
 
+    ''' <summary>The user chooses a node of the window's Settings Explorer (Enter on the node); returns the named control of the screen opened.</summary>
+    Private Shared Function OpenFromTree(ByVal window As Form, ByVal node As String, ByVal control As String) As Control
+        Dim settingsTree As TreeView = AllControls(window).OfType(Of TreeView)().First(Function(t) t.Nodes.Cast(Of TreeNode)().Any(Function(n) n.Text = node))
+        settingsTree.SelectedNode = settingsTree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = node)
+        GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settingsTree, {New KeyEventArgs(Keys.Enter)})
+        Dim until As Date = Now.AddSeconds(5)
+        Dim found As Control = Nothing
+        While found Is Nothing AndAlso Now < until
+            Application.DoEvents()
+            found = window.Controls.Find(control, True).FirstOrDefault()
+        End While
+        Application.DoEvents()
+        Return found
+    End Function
+
     <Fact>
     Public Sub SettingsFileOpensTheWindowWithTheEcsScreensInItsTree()
         Using shell As New Form With {.IsMdiContainer = True}
@@ -30,17 +45,7 @@ Public Class ScreenTests
             Assert.Contains("Product Information", nodes)
 
             ' The user chooses Product Information (Enter on the node); the screen opened shows the file's controller.
-            Dim settingsTree As TreeView = AllControls(window).OfType(Of TreeView)().First(Function(t) t.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "Product Information"))
-            settingsTree.SelectedNode = settingsTree.Nodes.Cast(Of TreeNode)().First(Function(node) node.Text = "Product Information")
-            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settingsTree, {New KeyEventArgs(Keys.Enter)})
-            Dim until As Date = Now.AddSeconds(5)
-            Dim controllerName As Control = Nothing
-            While controllerName Is Nothing AndAlso Now < until
-                Application.DoEvents()
-                controllerName = window.Controls.Find("uiControllerName", True).FirstOrDefault()
-            End While
-            Application.DoEvents()
-            Assert.Equal("ECM", controllerName.Text)
+            Assert.Equal("ECM", OpenFromTree(window, "Product Information", "uiControllerName").Text)
         End Using
     End Sub
 
@@ -146,6 +151,29 @@ Public Class ScreenTests
 
         Dim tw1 As IBlockIO = EcsSettingsFile.Open(Nothing).BlockList(ConfigType.File).GetBlock("PSSTYPE2").FindInput("TW1")
         Assert.Equal(7.0F, tw1.get_Value(ConfigType.File).FloatValue)
+    End Sub
+
+    <Fact>
+    Public Sub CloseAfterACloseThatAScreenCancelledClosesTheWindow()
+        Using shell As New Form With {.IsMdiContainer = True}
+            shell.Show()
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, New StandIn("ECS-2100").Connect())
+            app.ProcessShellCommand(ShellCommands.Command.Initialize)
+            Dim window As Form = shell.MdiChildren.Single()
+            Dim minimum As TextBox = OpenFromTree(window, "PSS", "uiMwMin_Sg0").Controls.Find("uiText", True).OfType(Of TextBox)().Single()
+            Assert.Equal("1", minimum.Text)
+            minimum.Text = ""
+
+            ' The empty setting doesn't validate: the first close is cancelled.
+            app.ProcessShellCommand(ShellCommands.Command.ClosePlugin)
+            Application.DoEvents()
+            Assert.False(window.IsDisposed)
+
+            minimum.Text = "1"
+            app.ProcessShellCommand(ShellCommands.Command.ClosePlugin)
+            Application.DoEvents()
+            Assert.True(window.IsDisposed)
+        End Using
     End Sub
 
     <Fact>
