@@ -62,6 +62,8 @@ Public Class ScreenTests
             Assert.Single(shell.MdiChildren)
             Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ProductInfoController", "ProductInfoView")
             Assert.Equal("ECM", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerName").Text)
+            ' The controller ID of the device's password table (letter B, number 12345678).
+            Assert.Equal("08BC614E", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerID").Text)
         End Using
     End Sub
 

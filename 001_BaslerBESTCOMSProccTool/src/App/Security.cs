@@ -22,10 +22,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                unsafe
-                {
-                    return pInner->m_nControllerID;
-                }
+                return (int)Document.Device.ProductInfo.Security.ControllerID;
             }
         }
 
