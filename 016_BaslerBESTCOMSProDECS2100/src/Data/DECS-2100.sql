@@ -17,8 +17,8 @@ CREATE TABLE UIAssignmentList (AssignmentID int, Category nvarchar(50), Name nva
 CREATE TABLE UIAssignmentListProperties (PropertyID int, AssignmentID int, PropertyType int, StringID int, ValueString nvarchar(100), Value nvarchar(100));
 CREATE TABLE UIBindingFormulas (FormulaID int, FormulaName nvarchar(50), Definition nvarchar(200));
 -- ECM2 screens: Modbus map (ModbusMapController) and test injection signals (SwitchTestBlock).
-CREATE TABLE ModbusMapping (BlockNumber int, BlockVersion int, PortNumber int, PortType int, ModbusType int);
-CREATE TABLE TestInjectionSignals (BlockName nvarchar(50), BlockNumber int, BlockVersion int, PortName nvarchar(50), PortNumber int, PortType int);
+CREATE TABLE ModbusMapping (BlockNumber int, BlockVersion int, PortNumber int, PortType int, ModbusType int, ModbusAddress int);
+CREATE TABLE TestInjectionSignals (BlockName nvarchar(50), BlockNumber int, BlockVersion int, PortName nvarchar(50), PortNumber int, PortType int, EnableSignal_Key nvarchar(50), EnableSignal_SubKey int, TestSignal_Key nvarchar(50), TestSignal_SubKey int);
 
 -- SettingsTreeSetup: TreeAddress, TreeNodeNameID (-1: the name as written), TreeNodeName, ControllerName, TemplateName, ViewName, ViewNameSuffix, ValidScreen, ScreenReady, ApplicationField, SecurityLevel, Parameters, PrintScreen, PrintOrder, VsnChkRule
 INSERT INTO SettingsTreeSetup VALUES ('1', -1, 'Clock', 'ClockController', NULL, 'ClockView', '', 1, 1, '', 0, '', 1, 1, '');
@@ -1236,6 +1236,34 @@ INSERT INTO ObjDefs VALUES ('GEN_AC', '3', 'METER', 1, '1', 'VARS', 4, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('GEN_AC', '3', 'GEN_AC', '3', 1, 1, 0);
 INSERT INTO ListMappings VALUES ('SettingsGroup', '0', 1, -1, 'Settings Group 1');
 INSERT INTO ListMappings VALUES ('SettingsGroup', '1', 2, -1, 'Settings Group 2');
+-- Test injection (SwitchTestBlock): the test signal input of each limiter block, with the SWITCHTEST enable and
+-- test subkeys (PortKeys) of its function, listed for the test injection screen under the category TestInjectionSignals.
+INSERT INTO TestInjectionSignals VALUES ('OELP#00', 11, 1, 'OEL_TEST', 21, 0, 'SWITCHTEST', 16, 'SWITCHTEST', 113);
+INSERT INTO UIAssignmentList VALUES (2201, 'TestInjectionSignals', 'OEL', NULL, 'OELP#00', 11, 1, 'OEL_TEST', 21, 0);
+INSERT INTO TestInjectionSignals VALUES ('OEL_3STP#00', 12, 1, 'O3S_TEST', 23, 0, 'SWITCHTEST', 18, 'SWITCHTEST', 115);
+INSERT INTO UIAssignmentList VALUES (2202, 'TestInjectionSignals', 'OEL 3 Step', NULL, 'OEL_3STP#00', 12, 1, 'O3S_TEST', 23, 0);
+INSERT INTO TestInjectionSignals VALUES ('HXL_P', 10, 1, 'HXL_TEST', 22, 0, 'SWITCHTEST', 21, 'SWITCHTEST', 118);
+INSERT INTO UIAssignmentList VALUES (2203, 'TestInjectionSignals', 'HXL', NULL, 'HXL_P', 10, 1, 'HXL_TEST', 22, 0);
+INSERT INTO TestInjectionSignals VALUES ('OVL_P', 4, 1, 'OVL_TEST', 14, 0, 'SWITCHTEST', 22, 'SWITCHTEST', 119);
+INSERT INTO UIAssignmentList VALUES (2204, 'TestInjectionSignals', 'OVL', NULL, 'OVL_P', 4, 1, 'OVL_TEST', 14, 0);
+INSERT INTO TestInjectionSignals VALUES ('MEL_P', 5, 1, 'MEL_TEST', 35, 0, 'SWITCHTEST', 23, 'SWITCHTEST', 120);
+INSERT INTO UIAssignmentList VALUES (2205, 'TestInjectionSignals', 'MEL', NULL, 'MEL_P', 5, 1, 'MEL_TEST', 35, 0);
+INSERT INTO TestInjectionSignals VALUES ('UEL_P', 7, 1, 'UEL_TEST', 35, 0, 'SWITCHTEST', 24, 'SWITCHTEST', 121);
+INSERT INTO UIAssignmentList VALUES (2206, 'TestInjectionSignals', 'UEL', NULL, 'UEL_P', 7, 1, 'UEL_TEST', 35, 0);
+INSERT INTO TestInjectionSignals VALUES ('MFEL_P', 6, 1, 'MFEL_TEST', 16, 0, 'SWITCHTEST', 25, 'SWITCHTEST', 122);
+INSERT INTO UIAssignmentList VALUES (2207, 'TestInjectionSignals', 'MFEL', NULL, 'MFEL_P', 6, 1, 'MFEL_TEST', 16, 0);
+INSERT INTO TestInjectionSignals VALUES ('UVL_P', 3, 1, 'UVL_TEST', 14, 0, 'SWITCHTEST', 26, 'SWITCHTEST', 123);
+INSERT INTO UIAssignmentList VALUES (2208, 'TestInjectionSignals', 'UVL', NULL, 'UVL_P', 3, 1, 'UVL_TEST', 14, 0);
+INSERT INTO TestInjectionSignals VALUES ('VARL_P', 8, 1, 'VARL_TEST', 14, 0, 'SWITCHTEST', 27, 'SWITCHTEST', 124);
+INSERT INTO UIAssignmentList VALUES (2209, 'TestInjectionSignals', 'VARL', NULL, 'VARL_P', 8, 1, 'VARL_TEST', 14, 0);
+-- The Modbus map (ModbusType 0: registers): the stand-in serves its METER block's outputs (volts, amps, watts, vars,
+-- frequency, power factor) as floats in two input registers each from register 0, addresses 30001 to 30011.
+INSERT INTO ModbusMapping VALUES (1, 1, 1, 1, 0, 30001);
+INSERT INTO ModbusMapping VALUES (1, 1, 2, 1, 0, 30003);
+INSERT INTO ModbusMapping VALUES (1, 1, 3, 1, 0, 30005);
+INSERT INTO ModbusMapping VALUES (1, 1, 4, 1, 0, 30007);
+INSERT INTO ModbusMapping VALUES (1, 1, 5, 1, 0, 30009);
+INSERT INTO ModbusMapping VALUES (1, 1, 6, 1, 0, 30011);
 -- The Clock screen: ClockLogicBlock's keys (RTC, subkeys as its Clock_LogicBlockKeys) on the stand-in's RTC block
 -- (number 9, version 1, revision 0), its inputs numbered from 1 in this order; the time zone, DST hour and minute and
 -- bias boxes bound to them.
