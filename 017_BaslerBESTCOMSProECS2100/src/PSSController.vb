@@ -110,6 +110,8 @@ Friend Class PSSController
             Dim newConfig As ConfigType = -1
             GetConfigStateFromFileRAMFlashUC(newConfig)
             SetDomainProperty(PropBagId, newConfig)
+            ' The screen shows the configuration selected now, not only from the next activation on.
+            ConfigurationType = newConfig
         End If
 
         Return fileRamUC.AreControlsEditable

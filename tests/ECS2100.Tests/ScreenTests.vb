@@ -135,6 +135,16 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub PssScreenOfAFileShowsTheFileSettingOnFirstDisplay()
+        Using shell As New Form With {.IsMdiContainer = True}
+            shell.Show()
+            EcsSettingsFile.Open(shell)
+
+            Assert.Equal("5", OpenFromTree(shell.MdiChildren.Single(), "PSS", "uiTw1_Sg0").Controls.Find("uiText", True).OfType(Of TextBox)().Single().Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PssScreenShowsTheFileSettingAndAChangeIsSavedToTheFile()
         Dim app As Domain = EcsSettingsFile.Open(Nothing)
         Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "PSSController", "PSSView")
