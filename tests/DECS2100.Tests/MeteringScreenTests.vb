@@ -37,4 +37,40 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    <Fact>
+    Public Sub AutoTuneOpensOnTheDevicesAutoTuneBlock()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "AutoTuneController", "AutoTuneView")
+
+        Dim exciterType As EZComboBox = Find(Of EZComboBox)(screen.View, "uiExciterType")
+        Dim list As ComboBox = exciterType.Controls.Find("uiList", True).OfType(Of ComboBox)().Single()
+        Assert.Equal(New String() {"Rotary", "Static"}, list.Items.Cast(Of Object)().Select(Function(item) list.GetItemText(item)).ToArray())
+        screen.View.Close()
+    End Sub
+
+    ''' <summary>Every meter of the view is bound to a block output of the device, whose value it shows.</summary>
+    <Theory>
+    <InlineData("SyncPanelController", "SyncPanelView")>
+    <InlineData("BridgeStatusController", "BridgeStatusView")>
+    <InlineData("ControlPanelController", "ControlPanelView")>
+    Public Sub EveryMeterShowsABlockOutputOfTheDevice(ByVal controllerName As String, ByVal viewName As String)
+        Dim screen As BaseDataController = OpenScreen(Connected(), controllerName, viewName)
+        Dim errorBorder As Reflection.PropertyInfo = GetType(EZMeterControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        Dim meters As List(Of EZMeterControl) = AllControls(screen.View).OfType(Of EZMeterControl)().ToList()
+        Assert.NotEmpty(meters)
+        For Each meter As EZMeterControl In meters
+            Assert.False(CBool(errorBorder.GetValue(meter)), meter.Name)
+        Next
+        screen.View.Close()
+    End Sub
+
+    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild As Control In AllControls(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
 End Class
