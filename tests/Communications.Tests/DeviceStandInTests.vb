@@ -47,4 +47,40 @@ Public Class DeviceStandInTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' ModbusConnection over a COM port host against the stand-in answering Modbus RTU on the other end of a
+    ''' socat pty pair, as the README connects them; the program's end is named as its port list shows it.
+    ''' </summary>
+    <Fact>
+    Public Sub ConnectsOverASerialLine()
+        Dim comPort As String = "/dev/ttyUSB" & (100 + Process.GetCurrentProcess().Id Mod 800)
+        Dim standInEnd As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(dir, "out", "DeviceStandIn.exe"))
+            dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
+        Loop
+        Using socat As Process = Process.Start(New ProcessStartInfo("socat", String.Format("pty,link={0},raw,echo=0 pty,link={1},raw,echo=0", comPort, standInEnd)) With {.UseShellExecute = False})
+            Do Until File.Exists(comPort) AndAlso File.Exists(standInEnd)
+                Thread.Sleep(50)
+            Loop
+            Using standIn As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" --device DECS-2100 --port 0 --serial {1} --seconds 60", Path.Combine(dir, "out", "DeviceStandIn.exe"), standInEnd)) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+                Try
+                    standIn.StandardOutput.ReadLine()
+                    Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Serial, .ModBusAddress = 1}
+                    DirectCast(parms, IConnectionParms).ConnectionHost = New SerialHost With {.ComPort = comPort, .BaudRate = 9600, .DataBits = 8, .StopBits = IO.Ports.StopBits.One, .Parity = IO.Ports.Parity.None}
+                    Using connection As New ModbusConnection(parms)
+                        Assert.True(connection.Connect())
+                        Assert.Equal("ECM2", connection.ControllerType)
+                        Assert.Contains("PRODUCT INFO", connection.TableOfTables.TableList.Select(Function(t) t.TableName))
+                    End Using
+                Finally
+                    If Not standIn.HasExited Then standIn.Kill()
+                    socat.Kill()
+                    File.Delete(comPort)
+                    File.Delete(standInEnd)
+                End Try
+            End Using
+        End Using
+    End Sub
+
 End Class
