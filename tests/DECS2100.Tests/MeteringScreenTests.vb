@@ -64,6 +64,18 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    <Fact>
+    Public Sub SimulationShowsItsSettingButtonsInTheView()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "SimulationViewController", "SimulationViewII")
+        Dim view As Control = CType(screen.View, Control)
+
+        For Each name As String In {"uiFaults", "uiSystem", "uiGenerator", "uiShowHelp"}
+            Dim button As Control = Find(Of Control)(view, name)
+            Assert.InRange(view.PointToClient(button.PointToScreen(New Drawing.Point(0, button.Height))).Y, 0, view.ClientSize.Height)
+        Next
+        screen.View.Close()
+    End Sub
+
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         For Each child As Control In parent.Controls
             Yield child
