@@ -51,6 +51,31 @@ INSERT INTO SettingsTreeSetup VALUES ('8', -1, 'Product Information', 'ProductIn
 INSERT INTO SettingsTreeSetup VALUES ('9', 38, 'System Views', '', NULL, '', '', 0, 0, '', 0, '', 0, 27, '');
 INSERT INTO SettingsTreeSetup VALUES ('9.1', 39, 'Diagram View', '', NULL, '', '', 0, 0, '', 0, '', 0, 28, '');
 INSERT INTO SettingsTreeSetup VALUES ('9.1.1', 42, 'Dgm File', 'DiagramViewController', NULL, 'DiagramView', 'File', 1, 1, '', 0, '', 0, 29, '');
+-- The views that Find in Window, the attentions command and the reports open by controller name (and
+-- suffix: File, RAM, Flsh), under the names DatabaseStrings gives. [MonitorView] is the hidden template
+-- of the monitor views (one node per MonitorViews row). Addresses sort as text: 91 and 92 follow 9.x.
+INSERT INTO SettingsTreeSetup VALUES ('9.1.2', 41, 'Dgm RAM', 'DiagramViewController', NULL, 'DiagramView', 'RAM', 1, 1, '', 0, '', 0, 30, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.1.3', 40, 'Dgm Flash', 'DiagramViewController', NULL, 'DiagramView', 'Flsh', 1, 1, '', 0, '', 0, 31, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.2', 43, 'Execution View', '', NULL, '', '', 0, 0, '', 0, '', 0, 32, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.2.1', 46, 'Exe File', 'ExecutionController', NULL, 'ExecutionView', 'File', 1, 1, '', 0, '', 0, 33, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.2.2', 45, 'Exe RAM', 'ExecutionController', NULL, 'ExecutionView', 'RAM', 1, 1, '', 0, '', 0, 34, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.2.3', 44, 'Exe Flash', 'ExecutionController', NULL, 'ExecutionView', 'Flsh', 1, 1, '', 0, '', 0, 35, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.3', 47, 'Mainline Execution View', 'MainlineExecutionController', NULL, 'MainlineExecutionView', '', 1, 1, '', 0, '', 0, 36, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.4', 48, 'Application Config View', 'AppConfigController', NULL, 'AppConfigView', '', 1, 1, '', 0, '', 0, 37, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.6', 50, 'Monitor Views', '', NULL, '', '', 0, 0, '', 0, '', 0, 39, '');
+INSERT INTO SettingsTreeSetup VALUES ('9.6.1', -1, '[MonitorView]', 'MonitorViewController', NULL, 'MonitorView', '', 1, 1, '', 0, '', 0, 40, '');
+INSERT INTO SettingsTreeSetup VALUES ('91', 111, 'Reports', '', NULL, '', '', 0, 0, '', 0, '', 0, 41, '');
+INSERT INTO SettingsTreeSetup VALUES ('91.1', -1, 'Attentions', 'AttentionsViewController', NULL, 'AttentionsView', '', 1, 1, '', 0, '', 0, 42, '');
+INSERT INTO SettingsTreeSetup VALUES ('91.2', 114, 'Table States', 'BaseDataController', NULL, 'TableStatesView', '', 1, 1, '', 0, '', 0, 43, '');
+INSERT INTO SettingsTreeSetup VALUES ('91.3', 115, 'Validation', 'ValidationViewController', NULL, 'ValidationView', '', 1, 1, '', 0, '', 0, 44, '');
+INSERT INTO SettingsTreeSetup VALUES ('91.4', 116, 'Verify/Resolve', 'VerifyResolveController', NULL, 'VerifyResolveView', '', 1, 1, '', 0, '', 0, 45, '');
+INSERT INTO SettingsTreeSetup VALUES ('91.5', 118, 'Cross Reference Report', 'CrossReferenceController', NULL, 'CrossReferenceView', '', 1, 1, '', 0, '', 0, 46, '');
+INSERT INTO SettingsTreeSetup VALUES ('91.7', 461, 'Settings Report', 'SettingsReportController', NULL, 'SettingsReportView', '', 1, 1, '', 0, '', 0, 48, '');
+INSERT INTO SettingsTreeSetup VALUES ('92', 121, 'General Settings', '', NULL, '', '', 0, 0, '', 0, '', 0, 49, '');
+INSERT INTO SettingsTreeSetup VALUES ('92.1', 123, 'Modbus Settings', 'ModbusConfigurationController', NULL, 'ModbusConfigurationView', '', 1, 1, '', 0, '', 0, 50, '');
+INSERT INTO SettingsTreeSetup VALUES ('92.2', 127, 'Device Security Settings', 'SecuritySettingsController', NULL, 'SecuritySettingsView', '', 1, 1, '', 0, '', 0, 51, '');
+INSERT INTO SettingsTreeSetup VALUES ('92.3', 130, 'Monitor View Setup', 'MonitorSettingsController', NULL, 'MonitorSettingsView', '', 1, 1, '', 0, '', 0, 52, '');
+INSERT INTO SettingsTreeSetup VALUES ('92.4', 176, 'Alarms Configuration', 'AlarmsConfigurationController', NULL, 'AlarmsConfigurationView', '', 1, 1, '', 0, '', 0, 53, '');
 -- MeteringTreeSetup: TreeAddress, TreeNodeNameID (-1: the name as written), TreeNodeName, ControllerName, TemplateName, ViewName, ViewNameSuffix, ValidScreen, ScreenReady, ApplicationField, SecurityLevel, Parameters, PrintScreen, PrintOrder, VsnChkRule
 INSERT INTO MeteringTreeSetup VALUES ('1', -1, 'Real Time Monitor', 'RTViewController', NULL, 'RTView', '', 1, 1, '', 0, '', 1, 1, '');
 INSERT INTO MeteringTreeSetup VALUES ('2', -1, 'Analysis', '', NULL, '', '', 0, 0, '', 0, '', 0, 2, '');
@@ -63,6 +88,11 @@ INSERT INTO MeteringTreeSetup VALUES ('3', -1, 'Sync Panel', 'SyncPanelControlle
 INSERT INTO MeteringTreeSetup VALUES ('4', -1, 'Bridge Status', 'BridgeStatusController', NULL, 'BridgeStatusView', '', 1, 1, '', 0, '', 1, 9, '');
 INSERT INTO MeteringTreeSetup VALUES ('5', -1, 'Simulation', 'SimulationViewController', NULL, 'SimulationViewII', '', 1, 1, '', 0, '', 1, 10, '');
 INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Control Panel', 'ControlPanelController', NULL, 'ControlPanelView', '', 1, 1, '', 0, '', 1, 11, '');
+-- The status meters (alarms, real-time clock) and the communication metrics, under the names DatabaseStrings gives.
+INSERT INTO MeteringTreeSetup VALUES ('7', 64, 'Status', '', NULL, '', '', 0, 0, '', 0, '', 0, 12, '');
+INSERT INTO MeteringTreeSetup VALUES ('7.1', 66, 'Alarms', 'AlarmsViewController', NULL, 'AlarmsView', '', 1, 1, '', 0, '', 0, 13, '');
+INSERT INTO MeteringTreeSetup VALUES ('7.2', 63, 'Real Time Clock', 'MeterClockController', NULL, 'MeterClock', '', 1, 1, '', 0, '', 0, 14, '');
+INSERT INTO MeteringTreeSetup VALUES ('8', -1, 'Metrics', 'MetricsController', NULL, 'MetricsView', '', 1, 1, '', 0, '', 0, 15, '');
 
 -- Blocks of the device the screens bind to (Key, SubKey -> block and port), as the stand-in device has them:
 -- the AVR block (number 2, version 1, revision 0) and its SETPOINT input (1), shown on the control panel.

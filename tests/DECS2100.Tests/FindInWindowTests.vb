@@ -1,0 +1,30 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.DECS_2100
+Imports Basler.BESTCOMSPro.MainLibrary
+
+''' <summary>
+''' Find in Window of the diagram (Block > Find in Window > Execution (File)) opens the window it names by controller
+''' and suffix, as the DECS-2100 settings tree lists it.
+''' </summary>
+Public Class FindInWindowTests
+
+    <Fact>
+    Public Sub TheExecutionViewOfTheFileOpensByTheNameFindInWindowGives()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell)
+        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
+        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Application.DoEvents()
+
+        ' As BaseDomain.FindInWindow opens the window of "ExecutionController;File" before it finds the block there.
+        Dim windows As IMainMDIViewController = CType(app, IApplication).MainMDIViewController
+        windows.OpenNewView("ExecutionController", TreeViewCollection.TreeViewLoadType.Settings, "File")
+        Dim controller As BaseController = windows.GetController("ExecutionController", TreeViewCollection.TreeViewLoadType.Settings, "File")
+        Assert.NotNull(controller)
+        Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.ExecutionView)(controller.View)
+        shell.Close()
+    End Sub
+
+End Class
