@@ -181,6 +181,8 @@ namespace DevExpress.XtraEditors
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemButtonEdit();
         public new RepositoryItemButtonEdit Properties => (RepositoryItemButtonEdit)base.Properties;
         public event ButtonPressedEventHandler ButtonClick;
+        protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); if (Properties.TextEditStyle == TextEditStyles.HideTextEditor) ApplyProperties(); }
+        protected override void DisplayValue(object value) { base.DisplayValue(value); if (Properties.TextEditStyle == TextEditStyles.HideTextEditor) ApplyProperties(); }
 
         /// <summary>Buttons the inner control doesn't already draw itself.</summary>
         protected virtual bool ShowsButton(EditorButton b) => b.Visible;
@@ -199,7 +201,8 @@ namespace DevExpress.XtraEditors
             foreach (var b in p.Buttons)
             {
                 if (!ShowsButton(b)) continue;
-                var btn = new Button { Text = b.Image == null ? b.Text : "", Image = b.Image, Enabled = b.Enabled && Enabled, Margin = Padding.Empty, Tag = b, Height = Height };
+                // With the text box hidden, the button shows the editor's text (a value the callers set), if any.
+                var btn = new Button { Text = p.TextEditStyle == TextEditStyles.HideTextEditor && Text != "" ? Text : b.Image == null ? b.Text : "", Image = b.Image, Enabled = b.Enabled && Enabled, Margin = Padding.Empty, Tag = b, Height = Height };
                 btn.Width = b.Width > 0 ? b.Width : (p.TextEditStyle == TextEditStyles.HideTextEditor && p.Buttons.Count == 1 ? Width : Math.Max(20, TextRenderer.MeasureText(btn.Text, Font).Width + 8));
                 btn.Click += (s, e) => PerformClick((EditorButton)((Control)s).Tag);
                 buttonPanel.Controls.Add(btn);
