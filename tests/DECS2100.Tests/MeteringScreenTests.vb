@@ -76,6 +76,18 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    <Fact>
+    Public Sub TestInjectionSelectsAmongTheDevicesTestInjectionSignals()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "TestInjectionController", "TestInjectionScreen")
+
+        Dim selector As EZSelectBlockNodeBase = Find(Of EZSelectBlockNodeBase)(screen.View, "uiTestInjection")
+        Dim errorBorder As Reflection.PropertyInfo = GetType(EZSettingsControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.False(CBool(errorBorder.GetValue(selector)))
+        Assert.DoesNotContain(AllControls(selector), Function(c) c.GetType().Name = "ErrorWindow" AndAlso c.Visible)
+        Assert.InRange(selector.GetTextBox().Parent.Bottom, 0, selector.Height)
+        screen.View.Close()
+    End Sub
+
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         For Each child As Control In parent.Controls
             Yield child
