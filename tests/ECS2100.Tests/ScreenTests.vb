@@ -125,6 +125,26 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ClockSetupShowsTheDevicesClockAndSetTimeSetsIt()
+        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
+        tool.AppSecurity.SecurityLevel = CByte(SecurityLevel.Change)
+        tool.SetSecurityLevel()
+        Dim app As New Domain(tool, Nothing, New StandIn("ECS-2100").Connect())
+        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ClockSetupController", "ClockSetupView")
+        ' The stand-in's clock was never set: it runs from 1 January 2000.
+        Assert.Contains("2000", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerTime").Text)
+
+        Dim zone As TimeZoneInfo = TimeZoneInfo.GetSystemTimeZones().First()
+        EcsSettingsFile.Find(Of ComboBox)(screen.View, "uiControllerTimeZone").SelectedItem = zone
+        EcsSettingsFile.Find(Of Button)(screen.View, "uiSetTime").PerformClick()
+
+        Dim expected As DateTime = TimeZoneInfo.ConvertTime(DateTimeOffset.Now, zone).DateTime
+        Assert.InRange(app.ProductInfo.ControllerTime, expected.AddSeconds(-5), expected.AddSeconds(5))
+        screen.View.Close()
+    End Sub
+
+    <Fact>
     Public Sub ProductInformationShowsTheControllerOfTheFile()
         Dim app As Domain = EcsSettingsFile.Open(Nothing)
         Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ProductInfoController", "ProductInfoView")

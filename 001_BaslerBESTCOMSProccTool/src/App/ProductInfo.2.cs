@@ -53,13 +53,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public int UserAreaUsedBytes { get { return Document.Device.ProductInfo.UserAreaUsedBytes; } }
 
         /// <summary>
-        /// The controller's clock (ECS-2100 clock setup). The device model keeps it as its distance
-        /// from the PC's clock, so once set it runs on with the PC's.
+        /// The controller's clock (ECS-2100 clock setup): a connected device's own where it keeps one;
+        /// otherwise its distance from the PC's clock is kept, so once set it runs on with the PC's.
         /// </summary>
         public DateTime ControllerTime
         {
-            get { return DateTime.Now + Document.ClockOffset; }
-            set { Document.ClockOffset = value - DateTime.Now; }
+            get { DateTime time; return Document.ReadClock(out time) ? time : DateTime.Now + Document.ClockOffset; }
+            set { if (!Document.SetClock(value)) Document.ClockOffset = value - DateTime.Now; }
         }
     }
 

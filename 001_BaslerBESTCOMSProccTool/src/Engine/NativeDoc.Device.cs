@@ -368,8 +368,33 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             set { _device.ProductInfo.ExciterName = value; }
         }
 
-        /// <summary>How far the controller's clock is from the PC's.</summary>
+        /// <summary>How far the controller's clock is from the PC's (a settings file has no clock).</summary>
         internal TimeSpan ClockOffset;
+
+        /// <summary>
+        /// The clock of a connected device, where it keeps it: the READ TIME table gives it, a write to the
+        /// SET TIME table sets it (year as 2 bytes, month, day, hour, minute, second). False without one.
+        /// </summary>
+        internal bool ReadClock(out DateTime time)
+        {
+            time = DateTime.MinValue;
+            Dev.ITableEntry table = State == DeviceState.NotConnected || _device.Connection == null ? null : _device.TablesList.GetEntry("READ TIME");
+            if (table == null) return false;
+            DeviceReadData data = _device.Connection.ReadDevice(table.StartAddress, 7);
+            if (data.Count != 7) return false;
+            time = new DateTime(data.ReadUInt16(0), data.ReadByte(2), data.ReadByte(3), data.ReadByte(4), data.ReadByte(5), data.ReadByte(6));
+            return true;
+        }
+
+        internal bool SetClock(DateTime time)
+        {
+            Dev.ITableEntry table = State == DeviceState.NotConnected || _device.Connection == null ? null : _device.TablesList.GetEntry("SET TIME");
+            if (table == null) return false;
+            DeviceWriteData data = new DeviceWriteData();
+            data.AddUInt16((ushort)time.Year);
+            data.AddByteArray(new[] { (byte)time.Month, (byte)time.Day, (byte)time.Hour, (byte)time.Minute, (byte)time.Second });
+            return _device.Connection.WriteMemory(table.StartAddress, data);
+        }
 
         internal string GetPassword(SecurityLevel level) { return _device.ProductInfo.GetPassword(level); }
 
