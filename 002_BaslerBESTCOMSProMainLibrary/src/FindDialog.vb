@@ -148,7 +148,8 @@ Public Class FindDialog
 
     Private Sub InitializeDisplay(ByVal selectedWindow As IFindInWindowApp.AvailableWindows)
         'available controllers
-        For Each availableWindow As IFindInWindowApp.AvailableWindows In [Enum].GetValues(GetType(IFindInWindowApp.AvailableWindows))
+        ' Each window once: the enum also names its values under the ScreenLibrary's names.
+        For Each availableWindow As IFindInWindowApp.AvailableWindows In [Enum].GetValues(GetType(IFindInWindowApp.AvailableWindows)).Cast(Of IFindInWindowApp.AvailableWindows)().Distinct()
             Dim _blockable As Boolean = True
 
             'these windows require a connection

@@ -124,4 +124,20 @@ Public Class SettingsScreenTests
         device.SetInitials("XY")
         Assert.Equal("XY", device.Initials)
     End Sub
+
+    <Fact>
+    Public Sub TheFindDialogListsEachWindowOnce()
+        Dim windows As String() = Nothing
+        Dim shown As EventHandler = Nothing
+        shown = Sub()
+                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is FindDialog AndAlso f.Visible)
+                    If dialog Is Nothing Then Return
+                    RemoveHandler Application.Idle, shown
+                    windows = CType(dialog.Controls.Find("cboWindow", True).Single(), ComboBox).Items.Cast(Of String)().ToArray()
+                    CType(dialog.Controls.Find("btnCancel", True).Single(), Button).PerformClick()
+                End Sub
+        AddHandler Application.Idle, shown
+        CType(_app, IFindInWindowApp).FindDialog(IFindInWindowApp.AvailableWindows.Diagram_File)
+        Assert.Equal(windows.Distinct(), windows)
+    End Sub
 End Class
