@@ -183,7 +183,7 @@ Partial Public Class PreferencesDialog
         _workspaceFiles = New FileTypes(fileName, directory, description)
 
         'only show the Post-Firmware Upgrade option for administrators
-        If CBool(AppDatabase.ReadSystemSettingShared(SystemSettingEnum.PromptRelaySettingsCheck, Boolean.FalseString)) And ShellUtils.SecurityLevel = 1 Then
+        If CBool(AppDatabase.ReadSystemSettingShared(SystemSettingEnum.uiActivationMessageVisibility, Boolean.FalseString)) And ShellUtils.SecurityLevel = 1 Then
             uiResetActivationNotice.Visible = True
         Else
             uiResetActivationNotice.Visible = False
@@ -444,7 +444,7 @@ Partial Public Class PreferencesDialog
         If uiResetActivationNotice.Checked Then
             ' Checking the box sets the shared flag to false. Leaving it unchecked leaves the flag
             ' as it was, and nothing here ever sets it to true.
-            AppDatabase.UpdateOrInsertSystemSettingShared(SystemSettingEnum.PromptRelaySettingsCheck, Boolean.FalseString)
+            AppDatabase.UpdateOrInsertSystemSettingShared(SystemSettingEnum.uiActivationMessageVisibility, Boolean.FalseString)
         End If
 
         ' The text is stored as typed. On load, a value that does not parse falls back to 5.
