@@ -64,4 +64,12 @@ Public Class SettingsAndFilesTests
         Assert.Equal(New String("0"c, 29) & "101", value.StringValue(Globalization.CultureInfo.InvariantCulture))
     End Sub
 
+    ''' <summary>Help > About lists the parts by their company and file version.</summary>
+    <Fact>
+    Public Sub PartsCarryTheCompanyAndVersionAboutLists()
+        Dim info As Diagnostics.FileVersionInfo = Diagnostics.FileVersionInfo.GetVersionInfo(GetType(VersionUtils).Assembly.Location)
+        Assert.Equal("Basler Electric", info.CompanyName)
+        Assert.Equal("1.00.00", VersionUtils.FormatProdVerForBasler(info, False))
+    End Sub
+
 End Class
