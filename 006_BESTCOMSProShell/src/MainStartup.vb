@@ -118,22 +118,24 @@ Friend Module MainStartup
                 End
             End If
         Finally
-            ' Runs once Application.Run returns, after the main window closes, or right after a
-            ' forwarded command line has been handled.
-            If plugins IsNot Nothing Then
-                plugins.Dispose()
-                plugins = Nothing
+            ' Runs once Application.Run returns, after the main window closes; a forwarded command
+            ' line leaves the handler listening for the next start.
+            If event_args.NewInstance Then
+                If plugins IsNot Nothing Then
+                    plugins.Dispose()
+                    plugins = Nothing
+                End If
+                If _handler IsNot Nothing Then
+                    _handler.Dispose()
+                End If
+                ' Verbose logging lasts one session. InitLogging sets this flag when the saved setting
+                ' turned it on, and the setting is cleared here on exit.
+                If _disableVerboseLogging Then
+                    ConfigSettings.UserSettings.Get.Core.VerboseLoggingEnabled = False
+                    log.Info("Verbose logging disabled.")
+                End If
+                log.Info("=================== finish ======================")
             End If
-            If _handler IsNot Nothing Then
-                _handler.Dispose()
-            End If
-            ' Verbose logging lasts one session. InitLogging sets this flag when the saved setting
-            ' turned it on, and the setting is cleared here on exit.
-            If _disableVerboseLogging Then
-                ConfigSettings.UserSettings.Get.Core.VerboseLoggingEnabled = False
-                log.Info("Verbose logging disabled.")
-            End If
-            log.Info("=================== finish ======================")
         End Try
     End Sub
 
