@@ -131,8 +131,9 @@ namespace Basler.TracerX
         }
     }
 
-    /// <summary>The log file all loggers write to (plain text here), capped at MaxSizeMb; once circular
-    /// logging starts, a full file wraps back to where circular logging began.</summary>
+    /// <summary>The log file all loggers write to (plain text here), appended to by every start (a file at
+    /// MaxSizeMb starts over), capped at MaxSizeMb; once circular logging starts, a full file wraps back to
+    /// where circular logging began.</summary>
     public class BinaryFile
     {
         readonly object sync = new object();
@@ -156,7 +157,10 @@ namespace Basler.TracerX
                 try
                 {
                     System.IO.Directory.CreateDirectory(Directory);
-                    writer = new StreamWriter(new FileStream(FullPath, FileMode.Create, FileAccess.Write, FileShare.ReadWrite)) { AutoFlush = true };
+                    var stream = new FileStream(FullPath, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite);
+                    if (stream.Length >= MaxSizeMb * 1024L * 1024L) stream.SetLength(0);
+                    stream.Seek(0, SeekOrigin.End);
+                    writer = new StreamWriter(stream) { AutoFlush = true };
                     openedAt = DateTime.Now;
                     return true;
                 }
@@ -181,6 +185,7 @@ namespace Basler.TracerX
             {
                 if (writer == null) return;
                 var stream = writer.BaseStream;
+                if (circularStart < 0) stream.Seek(0, SeekOrigin.End);
                 if (circularStart < 0 && CircularStartSizeKb > 0 && stream.Position >= CircularStartSizeKb * 1024L
                     && (DateTime.Now - openedAt).TotalSeconds >= CircularStartDelaySeconds)
                     circularStart = stream.Position;
