@@ -1636,7 +1636,9 @@ Public MustInherit Class BaseMainMDIViewController
     End Sub
 
     Private Sub AssociateFile(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
-        _app.ProcessShellCommand(ShellCommands.Command.AssociateFile, Nothing)
+        Using dialog As New SaveFileDialog With {.Filter = "Settings files (*.bpf)|*.bpf", .Title = "Associate File", .OverwritePrompt = False}
+            If dialog.ShowDialog(View) = DialogResult.OK Then _app.ProcessShellCommand(ShellCommands.Command.AssociateFile, dialog.FileName)
+        End Using
     End Sub
 
     Private Sub Print(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
