@@ -8,6 +8,7 @@ Imports Basler.BESTCOMSPro.MainLibrary
 ''' Each screen of the DECS-2100 Settings Explorer, opened by the plug-in's main view as a node of the
 ''' tree opens it over a settings file read from the stand-in: every settings control of the screen is
 ''' bound through the device database (an unbound one is left uninitialized, with its error border).
+''' The assignment selectors (EZSelectBlockNodeBase) of the data recorder are bound by their view instead.
 ''' </summary>
 Public Class SettingsScreenBindingTests
 
