@@ -78,6 +78,30 @@ Public Class DifferenceReportTests
         End Try
     End Sub
 
+    ''' <summary>The Text Report button's window opens at a readable size.</summary>
+    <Fact>
+    Public Sub TextReportOpensAtAReadableSize()
+        Dim size As Drawing.Size
+        Dim closeReport As EventHandler = Sub(sender, e)
+                                              Dim report = Windows.Forms.Application.OpenForms.OfType(Of ConfigDifferencesView)().FirstOrDefault()
+                                              If report Is Nothing Then Return
+                                              size = report.Size
+                                              report.Close()
+                                          End Sub
+        Using view As New DifferenceReportView With {.LeftFilename = Fixture, .RightFilename = Fixture}
+            Dim controller As New DifferenceReportController()
+            controller.Initialize(view)
+            controller.LoadDifferences()
+            AddHandler Windows.Forms.Application.Idle, closeReport
+            Try
+                controller.GenerateTextReport()
+            Finally
+                RemoveHandler Windows.Forms.Application.Idle, closeReport
+            End Try
+        End Using
+        Assert.True(size.Width >= 640 AndAlso size.Height >= 480, size.ToString())
+    End Sub
+
     ''' <summary>
     ''' The Ignore options of the user's compare settings leave assignment, execution strategy
     ''' and user description differences out of the report and say so at its top.
