@@ -11,7 +11,7 @@ Public Class PageSetupDialog
     ''' One dialog instance is shared by all callers and recreated only after it has been disposed.
     ''' </summary>
     Private Shared _dlg As New PageSetupDialog
-    Private Shared ReadOnly _printSettings As New PrinterSettings
+    Private Shared ReadOnly _printSettings As New DialogPrinterSettings
     Private Shared _paperSize As PaperSize
     Private Shared _paperSource As PaperSource
     Private Shared _stdPaperSizes As IEnumerable(Of PaperSize)
@@ -513,5 +513,40 @@ Public Class PageSetupDialog
         ' Enable\Disable adjust to % control.
         uiScalePercentValue.Enabled = val
     End Sub
+
+    ''' <summary>
+    ''' The printer settings as Windows keeps them for a printer that is not installed (the "No
+    ''' printers available." name): the name is kept and there are no paper sizes or sources. Mono
+    ''' throws there instead (NullReferenceException when the name is set, InvalidPrinterException
+    ''' for the lists).
+    ''' </summary>
+    Private Class DialogPrinterSettings
+        Inherits PrinterSettings
+
+        Public Shadows Property PrinterName As String
+            Get
+                Return MyBase.PrinterName
+            End Get
+            Set(value As String)
+                Try
+                    MyBase.PrinterName = value
+                Catch ex As NullReferenceException
+                    ' Mono has kept the name before failing to load the missing printer.
+                End Try
+            End Set
+        End Property
+
+        Public Shadows ReadOnly Property PaperSizes As PaperSizeCollection
+            Get
+                Return If(IsValid, MyBase.PaperSizes, New PaperSizeCollection(New PaperSize() {}))
+            End Get
+        End Property
+
+        Public Shadows ReadOnly Property PaperSources As PaperSourceCollection
+            Get
+                Return If(IsValid, MyBase.PaperSources, New PaperSourceCollection(New PaperSource() {}))
+            End Get
+        End Property
+    End Class
 
 End Class

@@ -22,6 +22,19 @@ Public Class SettingsAndFilesTests
         End Try
     End Sub
 
+    ''' <summary>File > Page Setup, with or without a printer installed, shows a paper size and takes OK.</summary>
+    <Fact>
+    Public Sub PageSetupTakesOkWithThePaperSizeItShows()
+        Using dialog As New PageSetupDialog()
+            dialog.Show()
+            Windows.Forms.Application.DoEvents()
+            Dim paperSize = CType(dialog.Controls.Find("uiPaperSize", True).Single(), Windows.Forms.ComboBox).SelectedItem
+            Assert.NotNull(paperSize)
+            CType(dialog.Controls.Find("uiOK", True).Single(), Windows.Forms.Button).PerformClick()
+            Assert.Equal(CType(paperSize, Drawing.Printing.PaperSize).PaperName, UserSettings.Get().GlobalPrintSettings.PaperSize)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ArchiveReadsBackTheDateAndTextItWrote()
         Dim written As New DateTime(2020, 2, 29, 13, 45, 10, DateTimeKind.Local)
