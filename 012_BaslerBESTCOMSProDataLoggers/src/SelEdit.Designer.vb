@@ -68,6 +68,9 @@ Partial Class SelEdit
         'uiTable
         '
         resources.ApplyResources(Me.uiTable, "uiTable")
+        Me.uiTable.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.uiTable.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.uiTable.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.uiTable.Name = "uiTable"
         '
         'lblLoading
