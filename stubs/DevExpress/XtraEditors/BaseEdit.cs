@@ -181,7 +181,7 @@ namespace DevExpress.XtraEditors
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemButtonEdit();
         public new RepositoryItemButtonEdit Properties => (RepositoryItemButtonEdit)base.Properties;
         public event ButtonPressedEventHandler ButtonClick;
-        protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); if (Properties.TextEditStyle == TextEditStyles.HideTextEditor) ApplyProperties(); }
+        public override string Text { get => base.Text; set { base.Text = value; if (Properties.TextEditStyle == TextEditStyles.HideTextEditor) ApplyProperties(); } }
         protected override void DisplayValue(object value) { base.DisplayValue(value); if (Properties.TextEditStyle == TextEditStyles.HideTextEditor) ApplyProperties(); }
 
         /// <summary>Buttons the inner control doesn't already draw itself.</summary>
@@ -201,8 +201,9 @@ namespace DevExpress.XtraEditors
             foreach (var b in p.Buttons)
             {
                 if (!ShowsButton(b)) continue;
-                // With the text box hidden, the button shows the editor's text (a value the callers set), if any.
-                var btn = new Button { Text = p.TextEditStyle == TextEditStyles.HideTextEditor && Text != "" ? Text : b.Image == null ? b.Text : "", Image = b.Image, Enabled = b.Enabled && Enabled, Margin = Padding.Empty, Tag = b, Height = Height };
+                // With the text box hidden, the button shows the editor's text (a value the callers set), if any. Under
+                // Mono a button lower than 22 pixels draws no text: the editor clips a taller one instead.
+                var btn = new Button { Text = p.TextEditStyle == TextEditStyles.HideTextEditor && Text != "" ? Text : b.Image == null ? b.Text : "", Image = b.Image, Enabled = b.Enabled && Enabled, Margin = Padding.Empty, Tag = b, Height = Math.Max(Height, 22) };
                 btn.Width = b.Width > 0 ? b.Width : (p.TextEditStyle == TextEditStyles.HideTextEditor && p.Buttons.Count == 1 ? Width : Math.Max(20, TextRenderer.MeasureText(btn.Text, Font).Width + 8));
                 btn.Click += (s, e) => PerformClick((EditorButton)((Control)s).Tag);
                 buttonPanel.Controls.Add(btn);
