@@ -17,6 +17,7 @@ Public Class LogonPasswordScreenTests
         controller.UpdateScreenThreadSafe()
         Assert.False(controller.View.Controls.Find("uiPassword", True).Single().Enabled)
         Assert.False(controller.View.Controls.Find("uiClearPassword", True).Single().Enabled)
+        Assert.Equal("This function is not available for the current security level.", controller.View.Controls.OfType(Of ViewMessage)().Single().Message)
         controller.View.Close()
     End Sub
 
