@@ -203,7 +203,12 @@ Public NotInheritable Class ShellUtils
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The security level dialog offers the levels from 1 up to the one in effect, so that is first set
+    ''' to what the stored activation grants (as at the start); Cancel leaves that level.
+    ''' </summary>
     Public Shared Sub SetSecurityLevel()
+        InitializeSecurity()
         ccToolWrapper.SetSecurityLevel()
     End Sub
 

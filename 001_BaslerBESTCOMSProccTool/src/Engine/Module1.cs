@@ -174,8 +174,31 @@ internal partial class Module1
 
     #region Security and locale
 
-    /// <summary>The level is set on the application (AppSecurity); each document takes it when made.</summary>
-    internal static unsafe void heg(ccToolApp* app) { }
+    /// <summary>
+    /// Tools > Set Security Level: the user chooses the level the program works at, from 1 up to the
+    /// level in effect on the application (AppSecurity), which the shell sets to what the stored
+    /// activation grants before it calls this; each document takes the level when made.
+    /// </summary>
+    internal static unsafe void heg(ccToolApp* app)
+    {
+        byte* level = (byte*)app + 200 + 60;
+        byte highest = Math.Max((byte)1, *level);
+        using (var form = new System.Windows.Forms.Form { Text = "Set Security Level", ClientSize = new System.Drawing.Size(260, 90),
+            FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog, MinimizeBox = false, MaximizeBox = false,
+            ShowInTaskbar = false, StartPosition = System.Windows.Forms.FormStartPosition.CenterParent })
+        {
+            var choice = new System.Windows.Forms.NumericUpDown { Name = "uiLevel", Minimum = 1, Maximum = highest, Value = highest,
+                Location = new System.Drawing.Point(130, 12), Width = 60 };
+            var ok = new System.Windows.Forms.Button { Text = "OK", DialogResult = System.Windows.Forms.DialogResult.OK, Location = new System.Drawing.Point(92, 52) };
+            var cancel = new System.Windows.Forms.Button { Text = "Cancel", DialogResult = System.Windows.Forms.DialogResult.Cancel, Location = new System.Drawing.Point(174, 52) };
+            form.Controls.AddRange(new System.Windows.Forms.Control[] {
+                new System.Windows.Forms.Label { Text = "Security level (1 - " + highest + "):", Location = new System.Drawing.Point(12, 15), AutoSize = true },
+                choice, ok, cancel });
+            form.AcceptButton = ok;
+            form.CancelButton = cancel;
+            if (form.ShowDialog() == System.Windows.Forms.DialogResult.OK) *level = (byte)choice.Value;
+        }
+    }
 
     internal static unsafe void hfe(ccToolApp* app, uint lcid)
     {
