@@ -130,8 +130,8 @@ using System.Runtime.InteropServices;
         for (int i = 0; i < items; i++) if (pAlarms[i].structureId == alarmID) return &pAlarms[i];
         return null;
     }
-    public void setAlarm(int alarmID, int bitNumber, CTimeMSec* logTime) { mark(alarmID, bitNumber, logTime, 1, 256); }
-    public void clearAlarm(int alarmID, int bitNumber, CTimeMSec* logTime) { mark(alarmID, bitNumber, logTime, 2, 2304); }
+    public void setAlarm(int alarmID, int bitNumber, CTimeMSec* logTime) { mark(alarmID, bitNumber, logTime, (byte)AlarmStatus.Alarm, 256); }
+    public void clearAlarm(int alarmID, int bitNumber, CTimeMSec* logTime) { mark(alarmID, bitNumber, logTime, (byte)AlarmStatus.ClearAfterAlarm, 2304); }
     private void mark(int alarmID, int bitNumber, CTimeMSec* logTime, byte state, int timeOffset)
     {
         CAlarm* alarm = find(alarmID);
@@ -271,8 +271,8 @@ public enum DlgResult { IDOK = 1, IDCANCEL = 2, IDABORT = 3, IDRETRY = 4, IDIGNO
 /// <summary>How user descriptions show in the diagram.</summary>
 public enum ViewUserDscMode { None = 0 }
 
-/// <summary>State of one alarm bit in the engine's alarm list.</summary>
-public enum AlarmStatus { Clear = 0, Alarm = 1, ClearAfterAlarm = 2 }
+/// <summary>State of one alarm bit in the engine's alarm list, numbered as App.AlarmState (the alarm log's entries take it as their state).</summary>
+public enum AlarmStatus { Clear = 0, ClearAfterAlarm = 1, Alarm = 3 }
 
 /// <summary>Kinds of data an event document holds; the same numbers as App.EventType.</summary>
 public enum EventDataType { POST_EVNT_HD = 0x5345 /* an SSE (frequency response) record, as ScreenLibrary (014) reads it */ }

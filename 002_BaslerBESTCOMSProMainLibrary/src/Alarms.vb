@@ -278,7 +278,7 @@ Public Class Alarms
                                 End If
                                 ' Entries with no English text are never stored. English is
                                 ' the key used to match descriptions and ML strings.
-                                If Not String.IsNullOrEmpty(alarmEntry.Description(DEFAULT_LANGUAGE)) Then
+                                If Not String.IsNullOrEmpty(alarmEntry(DEFAULT_LANGUAGE)) Then
                                     dsWorker.AddAlarmEntry(inputParams.app, ds, alarmStructureID, alarmEntry, newAlarm)
                                 End If
                             Next
@@ -302,7 +302,7 @@ Public Class Alarms
                                 If InterruptionRequested Then
                                     Return False
                                 End If
-                                If Not String.IsNullOrEmpty(alarmEntry.Description(DEFAULT_LANGUAGE)) Then
+                                If Not String.IsNullOrEmpty(alarmEntry(DEFAULT_LANGUAGE)) Then
                                     dsWorker.AddAlarmEntry(inputParams.app, ds, alarmStructureID, alarmEntry, newAlarm)
                                 End If
                             Next
@@ -520,7 +520,7 @@ Public Class Alarms
             Dim returnAlarmStructure As Integer = -1
             Dim returnMLStringID As Integer = -1
 
-            Dim alarmStructureName As String = alarm.Source(DEFAULT_LANGUAGE)
+            Dim alarmStructureName As String = alarm.Source
 
             newAlarm = False
 
@@ -556,7 +556,7 @@ Public Class Alarms
             ' Only the English value is used for lookup and naming. The UI-language text is
             ' stored as a translation under the same ML string ID.
             If Not currentLanguage.Equals(DEFAULT_LANGUAGE) Then
-                UpdateMLString(ds, returnMLStringID, currentLanguage, alarm.Source(currentLanguage))
+                UpdateMLString(ds, returnMLStringID, currentLanguage, alarm.Source)
             End If
 
             Return returnAlarmStructure
@@ -573,7 +573,7 @@ Public Class Alarms
             ' lookup is skipped.
             If Not forceAdd Then
                 Dim query = From alm As AlarmsDataSet.AlarmDescriptionsRow In ds.AlarmDescriptions
-                                 Where alm.AlarmStructureID = alarmID And alm.BitNumber = alarmEntry.BitNumber And alm.Description = alarmEntry.Description(DEFAULT_LANGUAGE)
+                                 Where alm.AlarmStructureID = alarmID And alm.BitNumber = alarmEntry.BitNumber And alm.Description = alarmEntry(DEFAULT_LANGUAGE)
                                  Select alm
 
                 alarmDescription = query.FirstOrDefault()
@@ -584,12 +584,12 @@ Public Class Alarms
             If alarmDescription IsNot Nothing Then
                 returnMLStringID = alarmDescription.MLStringID
             Else
-                returnMLStringID = AddMLString(ds, DEFAULT_LANGUAGE, alarmEntry.Description(DEFAULT_LANGUAGE))
+                returnMLStringID = AddMLString(ds, DEFAULT_LANGUAGE, alarmEntry(DEFAULT_LANGUAGE))
 
                 alarmDescription = ds.AlarmDescriptions.NewAlarmDescriptionsRow
                 alarmDescription.AlarmStructureID = alarmID
                 alarmDescription.BitNumber = alarmEntry.BitNumber
-                alarmDescription.Description = alarmEntry.Description(DEFAULT_LANGUAGE)
+                alarmDescription.Description = alarmEntry(DEFAULT_LANGUAGE)
                 alarmDescription.OverrideNumber = 0
                 ' New descriptions start with notifications on.
                 alarmDescription.DisableNotification = False
@@ -601,7 +601,7 @@ Public Class Alarms
             'Assumption is already default ml string is already in database from above.
             Dim currentLanguage As String = Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName
             If Not currentLanguage.Equals(DEFAULT_LANGUAGE) Then
-                UpdateMLString(ds, returnMLStringID, currentLanguage, alarmEntry.Description(currentLanguage))
+                UpdateMLString(ds, returnMLStringID, currentLanguage, alarmEntry(currentLanguage))
             End If
         End Sub
 

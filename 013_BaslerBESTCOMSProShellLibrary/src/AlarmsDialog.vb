@@ -261,8 +261,8 @@ Friend Class AlarmsDialog
                                         If dtrow IsNot Nothing Then
                                             dtrow.Item(TableColumns.PluginID.ToString) = plugIn.Domain.ProductInfo.ControllerID.ToString("X8", CultureInfo.InvariantCulture)
                                             dtrow.Item(TableColumns.Controller.ToString) = plugIn.ControllerTitle
-                                            dtrow.Item(TableColumns.Source.ToString) = itm.Source(_currentLanguage)
-                                            dtrow.Item(TableColumns.Description.ToString) = alEntry.Description(_currentLanguage)
+                                            dtrow.Item(TableColumns.Source.ToString) = itm.Source
+                                            dtrow.Item(TableColumns.Description.ToString) = alEntry(_currentLanguage)
                                             dtrow.Item(TableColumns.Status.ToString) = statusDescription
 
 

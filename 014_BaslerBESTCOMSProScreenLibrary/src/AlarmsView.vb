@@ -346,8 +346,8 @@ Friend Class AlarmsView
                             If row IsNot Nothing Then
 
                                 row(TableColumns.Controller.ToString) = _app.ControllerTitle
-                                row(TableColumns.Source.ToString) = alarmSource.Source(_currentLanguage)
-                                row(TableColumns.Description.ToString) = alarmEntry.Description(_currentLanguage)
+                                row(TableColumns.Source.ToString) = alarmSource.Source
+                                row(TableColumns.Description.ToString) = alarmEntry(_currentLanguage)
                                 row(TableColumns.Status.ToString) = alarmStatus
 
                                 ' Date.MinValue marks an unset time and is shown as an empty cell.

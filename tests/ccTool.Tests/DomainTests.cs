@@ -126,6 +126,24 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>The alarm task reads the alarm the device logged: the bit's description, in alarm, with its time.</summary>
+        [Fact]
+        public void ReadsTheAlarmTheDeviceLogged()
+        {
+            using (StandIn device = new StandIn("--alarm 4"))
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+
+                AlarmEntry entry = domain.Alarms.List.Cast<Alarm>().Single().GetAlarmEntry(4);
+                for (int i = 0; i < 100 && entry.Status != AlarmState.Alarm; i++) System.Threading.Thread.Sleep(100);
+                Assert.Equal(AlarmState.Alarm, entry.Status);
+                Assert.Equal("Field overcurrent", entry.Description);
+                Assert.True(entry.SetTime > DateTime.Now.AddMinutes(-5));
+            }
+        }
+
         [Fact]
         public void SendsSettingsToTheDeviceAndReadsThemBack()
         {

@@ -17,7 +17,7 @@ namespace ccTool.Tests
         private IConnection _connection;
         internal readonly int Port;
 
-        internal StandIn()
+        internal StandIn(string options = "")
         {
             TcpListener probe = new TcpListener(IPAddress.Loopback, 0);
             probe.Start();
@@ -26,7 +26,7 @@ namespace ccTool.Tests
 
             string dir = AppDomain.CurrentDomain.BaseDirectory;
             while (!File.Exists(Path.Combine(dir, "out", "DeviceStandIn.exe"))) dir = Path.GetDirectoryName(dir.TrimEnd('/'));
-            _process = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --seconds 120", Path.Combine(dir, "out", "DeviceStandIn.exe"), Port))
+            _process = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --seconds 120 {2}", Path.Combine(dir, "out", "DeviceStandIn.exe"), Port, options))
             {
                 UseShellExecute = false,
                 RedirectStandardInput = true

@@ -87,7 +87,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
     /// <summary>
     /// The rest of AlarmControlBuffer: where the device keeps its alarm log, from the ALARM_CTRL
-    /// table (start and end of the buffer, the write pointer, the entry size: 16 bits each).
+    /// table after its command words, as AlarmsWorker reads it: the write pointer, the start and end
+    /// of the buffer (32 bits each) and the entry size (16 bits).
     /// </summary>
     partial class AlarmControlBuffer
     {
@@ -97,13 +98,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
             foreach (TableEntry entry in ((Domain)domain).TablesList)
             {
                 if (entry == null || entry.Name != ALARMS_CONTROL) continue;
-                DeviceReadData data = domain.ReadMemory(entry.StartAddress, ALARM_CMD_SIZE + 2);
-                if (data != null && data.Count >= ALARM_CMD_SIZE + 2)
+                DeviceReadData data = domain.ReadMemory(entry.StartAddress, ALARM_CMD_SIZE + 14);
+                if (data != null && data.Count >= ALARM_CMD_SIZE + 14)
                 {
-                    _bufferStart = (ushort)data.ReadInt16(0);
-                    _bufferEnd = (ushort)data.ReadInt16(2);
-                    _bufferPointer = (ushort)data.ReadInt16(4);
-                    _entrySize = (ushort)data.ReadInt16(6);
+                    _bufferPointer = data.ReadInt32(ALARM_CMD_SIZE);
+                    _bufferStart = data.ReadInt32(ALARM_CMD_SIZE + 4);
+                    _bufferEnd = data.ReadInt32(ALARM_CMD_SIZE + 8);
+                    _entrySize = data.ReadInt16(ALARM_CMD_SIZE + 12);
                     _valid = _bufferEnd > _bufferStart && _entrySize > 0;
                 }
                 break;

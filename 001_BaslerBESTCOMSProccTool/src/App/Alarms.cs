@@ -34,6 +34,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         internal Alarms(IDomain domain)
         {
             _domain = domain;
+            _alarmTask = new AlarmsTask.Task(domain);
+            _alarmTask.OnDataAvailable += OnAlarmDataAvailable;
         }
 
         /// <summary>The text shown for an alarm state.</summary>

@@ -708,6 +708,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // The handler is detached again in Cleanup. Creating a second task here without
             // detaching the first would leave the old handler wired.
             _controllerStateTask.OnNewAlarms += new NewAlarmsHandler(NotifyNewAlarms);
+            // The alarms' task reads the device's alarm log while the device executes.
+            if (_alarms == null) _alarms = new Alarms(this);
 
             if(_scheduler == null)
             {

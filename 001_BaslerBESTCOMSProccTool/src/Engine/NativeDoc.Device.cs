@@ -106,6 +106,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             _device = device;
             LoadBlocks(ConfigType.File, ConfigType.RAM, ConfigType.FLASH);
             LoadConfigEntries();
+            LoadAlarms(connection);
             SetConfigName(ConfigType.RAM, device.get_ConfigName(ConfigType.RAM));
             SetConfigName(ConfigType.FLASH, device.get_ConfigName(ConfigType.FLASH));
             State = DeviceState.ExecutingApplication;
@@ -163,6 +164,45 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                 ConfigEntries.Add((IntPtr)native);
             }
             Ptr->configListLength = ConfigEntries.Count;
+        }
+
+        /// <summary>
+        /// The device's alarm definitions, as the document's alarm structures (numbered in their order, as the
+        /// alarm log names them): the ALARM_STRUCT table's 42-byte entries (source, classification, bit count,
+        /// description size, the address of the bits' descriptions, the current and old bits, security level),
+        /// each with the descriptions of its bits.
+        /// </summary>
+        private void LoadAlarms(IConnection connection)
+        {
+            Dev.ITableEntry table = _device.TablesList.GetEntry("ALARM_STRUCT");
+            DeviceReadData data = table == null ? null : connection.ReadDevice((uint)table.StartAddress, table.ByteCount);
+            if (data == null || data.Count < 42) return;
+            int count = data.Count / 42;
+            CAlarm* alarms = (CAlarm*)System.Runtime.InteropServices.Marshal.AllocHGlobal(sizeof(CAlarm) * count);
+            for (int i = 0; i < count; i++)
+            {
+                CAlarm* alarm = alarms + i;
+                *alarm = default(CAlarm);
+                alarm->structureId = i;
+                alarm->FnumBits = Math.Min((int)data.ReadInt16(42 * i + 24), CAlarm.MAX_BITS);
+                alarm->descriptionSize = data.ReadInt16(42 * i + 26);
+                alarm->descriptionStart = (uint)data.ReadInt32(42 * i + 28);
+                alarm->FSecurityLevel = (byte)data.ReadInt16(42 * i + 40);
+                CopyText(data.ReadString(42 * i, 12), alarm->source, 64);
+                DeviceReadData texts = connection.ReadDevice(alarm->descriptionStart, alarm->FnumBits * alarm->descriptionSize);
+                for (int bit = 0; texts != null && bit < alarm->FnumBits && (bit + 1) * alarm->descriptionSize <= texts.Count; bit++)
+                    CopyText(texts.ReadString(bit * alarm->descriptionSize, alarm->descriptionSize), (char*)((byte*)alarm + 4608 + 112 * bit), 56);
+            }
+            Alarms->pAlarms = alarms;
+            Alarms->items = count;
+        }
+
+        private static void CopyText(string text, char* to, int size)
+        {
+            text = text.TrimEnd('\0');
+            int length = Math.Min(text.Length, size - 1);
+            for (int i = 0; i < length; i++) to[i] = text[i];
+            to[length] = '\0';
         }
 
         private static LoaderAction ActionOf(Dev.LoaderState state)

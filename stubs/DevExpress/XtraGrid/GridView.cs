@@ -269,12 +269,14 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (src is BindingSource b && b.DataSource is DataSet && string.IsNullOrEmpty(b.DataMember) && !string.IsNullOrEmpty(member)) src = b.DataSource;
             if (src != null) try { l = ListBindingHelper.GetList(src, member ?? "") as IList; } catch (ArgumentException) { }
             if (l is BindingSource bs) l = bs.List;
+            if (dataView != null) dataView.ListChanged -= DataViewListChanged;
             dataView = null; baseFilter = "";
             if (l is DataView dv)
             {
                 if (dv.GetType() == typeof(DataView)) { dataView = new DataView(dv.Table, dv.RowFilter, dv.Sort, dv.RowStateFilter); baseFilter = dv.RowFilter ?? ""; }
                 else dataView = dv;
             }
+            if (dataView != null) dataView.ListChanged += DataViewListChanged;
             list = baseList = (IList)dataView ?? l;
             props = list == null ? null : ListBindingHelper.GetListItemProperties(list);
             if (Initializing == 0) PopulateIfEmpty();
@@ -452,6 +454,11 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (list is RowList) ApplySort();
         }
         internal override void OnSortChanged() => ApplySort();
+        /// <summary>Rows in an order of their own follow the rows added to and removed from the table.</summary>
+        void DataViewListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (list is RowList && e.ListChangedType != ListChangedType.ItemChanged) ApplySort();
+        }
 
         /// <summary>Rows in an order of their own (custom or unbound sorting, lists that can't sort), with the columns of the source.</summary>
         class RowList : List<object>, ITypedList

@@ -45,6 +45,30 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
         #region Public methods and properties
 
         /// <summary>
+        /// The task of a device that has an alarm log: its worker reads the log named by the
+        /// ALARM_CTRL table and the alarm count of the MAIN STATES table. It runs while the device
+        /// executes.
+        /// </summary>
+        internal Task(IDomain domain)
+        {
+            _domain = domain;
+            TableEntry control = null, states = null;
+            foreach (TableEntry entry in ((Domain)domain).TablesList)
+            {
+                if (entry != null && entry.Name == ALARMS_CONTROL) control = entry;
+                if (entry != null && entry.Name == MAIN_STATES) states = entry;
+            }
+            _currentState = ((Domain)domain).CurrentControllerState.State;
+            ((Domain)domain).OnStateChange += new StateChangeHandler(OnStateChanged);
+            if (control == null || states == null) return;
+            _arguments = new TaskArguments(domain, control.StartAddress, control.EndAddress, states.StartAddress);
+            _manager = new AsyncManager<TaskProgress, bool>("AlarmsTask", new AlarmsWorker(_arguments));
+            _manager.WorkerProgress += new EventHandler<WorkerProgressEventArgs<TaskProgress>>(WorkerProgress);
+            _manager.WorkerDone += new EventHandler<WorkerDoneEventArgs<bool>>(WorkerComplete);
+            StartTask();
+        }
+
+        /// <summary>
         /// Notification for each time data is read from the device.
         /// </summary>
         internal event DataAvailableHandler OnDataAvailable;
