@@ -315,6 +315,10 @@ namespace DevExpress.XtraBars
             {
                 if (!horizontal) strip.LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow;
                 var size = strip.GetPreferredSize(Size.Empty);
+                // Mono measures a strip by its items' laid-out height, which the last layout stretched to the strip: each layout
+                // would add the strip's padding again. A row takes its items' own heights instead.
+                var items = strip.Items.Cast<ToolStripItem>().Where(i => i.Available).ToList();
+                if (horizontal && items.Count > 0) size.Height = items.Max(i => i.GetPreferredSize(Size.Empty).Height + i.Margin.Vertical) + strip.Padding.Vertical;
                 if (horizontal) { strip.SetBounds(0, pos, Width, size.Height); pos += size.Height; }
                 else { strip.SetBounds(pos, 0, size.Width, Height); pos += size.Width; }
             }
