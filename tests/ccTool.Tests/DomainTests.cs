@@ -256,5 +256,36 @@ namespace ccTool.Tests
                 domain.ClosePlugin();
             }
         }
+    
+        /// <summary>Tools > Compact RAM: the RAM user area's records are written back without the padding between them.</summary>
+        [Fact]
+        public void CompactsTheRamUserArea()
+        {
+            using (StandIn device = new StandIn())
+            {
+                IConnection connection = device.Connect();
+                Domain domain = NewDomain();
+                domain.Connection = connection;
+                ReadDevice(domain);
+                uint start = domain.GetUserAreaInfo(ConfigType.RAM, true).StartAddress;
+                byte[] first = { 0x11, 0, 1, 0, 10, 0, 20, 0 }, second = { 0x11, 0, 2, 0, 30, 0, 40, 0 };
+                DeviceWriteData records = new DeviceWriteData();
+                records.AddByteArray(first.Concat(new byte[] { 0xFF, 0xFF, 0xFF }).Concat(second).Concat(new byte[] { 0 }));
+                Assert.True(connection.WriteMemory(start + 8, records));
+
+                Domain compacted = NewDomain();
+                compacted.Connection = connection;
+                ReadDevice(compacted);
+                Assert.Equal(27u, compacted.GetUserAreaInfo(ConfigType.RAM, true).UsedSize);
+                compacted.CompactRamUserArea();
+                Assert.Equal(24u, compacted.GetUserAreaInfo(ConfigType.RAM, true).UsedSize);
+
+                Domain reread = NewDomain();
+                reread.Connection = connection;
+                ReadDevice(reread);
+                Assert.Equal(24u, reread.GetUserAreaInfo(ConfigType.RAM, true).UsedSize);
+                Assert.Equal(first.Concat(second).Concat(new byte[] { 0 }), reread.ReadMemory((int)start + 8, 17).Buffer);
+            }
+        }
     }
 }

@@ -91,14 +91,14 @@ internal partial class Module1
 
     internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
 
-    // The native engine's device state machine, controller-state upload, RAM user-area
-    // compaction and legacy firmware upload are not in the repo: these calls change nothing.
+    // The native engine's device state machine, controller-state upload and legacy firmware
+    // upload are not in the repo: these calls change nothing.
     internal static unsafe void dte(CFCAdminDoc* doc) { }
     internal static unsafe void dtg(CFCAdminDoc* doc) { }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
     internal static unsafe void dpl(CFCAdminDoc* doc) { }
-    internal static unsafe void dqm(CFCAdminDoc* doc) { }
     internal static unsafe void dum(CFCAdminDoc* doc) { }
+    internal static unsafe void dqm(CFCAdminDoc* doc) { Doc(doc).CompactUserArea(); }
 
     /// <summary>A block's data changed (the SSE task stopped or lost its block): the views show the document again.</summary>
     internal static unsafe void dtu(CFCAdminDoc* doc, ushort blockNumber, int refresh)

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using Basler.BESTCOMSPro.Communications;
 using Basler.BESTCOMSPro.Utilities;
 using Dev = Basler.BESTCOMSPro.Device;
@@ -145,6 +146,37 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             }
             data.AddByteArray(new byte[14]);
             return records * 14 <= table.ByteCount && _device.Connection.WriteMemory(table.StartAddress, data);
+        }
+
+        /// <summary>
+        /// Tools > Compact RAM: the device's RAM user area (DWG AREA RAM) read as the Device model reads it, its
+        /// records (block positions, connections, block, port and comment infos) written back in their order
+        /// after the palette size without the &HFF padding between them, then the byte that ended the area over
+        /// the bytes freed. The product info takes the new used size.
+        /// </summary>
+        internal bool CompactUserArea()
+        {
+            if (State == DeviceState.NotConnected || _device.Connection == null) return false;
+            Dev.UserAreaTable area = new Dev.UserAreaTable();
+            area.Initialize(_device, "DWG AREA RAM");
+            area.Load(System.Threading.CancellationToken.None);
+            if (area.LastAddress <= area.StartAddress) return false;
+            List<KeyValuePair<uint, int>> records = new List<KeyValuePair<uint, int>>();
+            records.AddRange(area.BlockPositionList.Select(r => new KeyValuePair<uint, int>(r.TableAddress, 8)));
+            records.AddRange(area.ConnectionList.Select(r => new KeyValuePair<uint, int>(r.StructureAddress, r.StructureSize)));
+            records.AddRange(area.BlockInfoList.Select(r => new KeyValuePair<uint, int>(r.TableAddress, r.StructureSize)));
+            records.AddRange(area.PortInfoList.Select(r => new KeyValuePair<uint, int>(r.TableAddress, r.RecordSize)));
+            records.AddRange(area.CommentList.Select(r => new KeyValuePair<uint, int>(r.TableAddress, r.RecordSize)));
+            byte[] old = _device.Connection.ReadDevice(area.StartAddress, (int)(area.LastAddress - area.StartAddress) + 1).Buffer.ToArray();
+            List<byte> packed = old.Take(8).ToList();
+            foreach (KeyValuePair<uint, int> record in records.OrderBy(r => r.Key)) packed.AddRange(old.Skip((int)(record.Key - area.StartAddress)).Take(record.Value));
+            uint used = (uint)packed.Count;
+            while (packed.Count < old.Length) packed.Add(old[old.Length - 1]);
+            DeviceWriteData data = new DeviceWriteData();
+            data.AddByteArray(packed);
+            if (!_device.Connection.WriteMemory(area.StartAddress, data)) return false;
+            _device.ProductInfo.SetUserAreaInfo(area.StartAddress, area.EndAddress, area.StartAddress + used);
+            return true;
         }
 
         /// <summary>

@@ -14,7 +14,17 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         private readonly Dictionary<int, string> _configNames = new Dictionary<int, string>();
         private readonly Dictionary<int, IntPtr> _commentTables = new Dictionary<int, IntPtr>();
         internal DeviceTypes DeviceType = DeviceTypes.UnknownDevice;
-        internal UserAreaInfo UserArea;
+        /// <summary>The device's RAM user area (DWG AREA RAM) and the bytes its records use, as read from the device.</summary>
+        internal UserAreaInfo UserArea
+        {
+            get
+            {
+                UserAreaInfo info = new UserAreaInfo { Size = (uint)_device.ProductInfo.UserAreaSize, UsedSize = (uint)_device.ProductInfo.UserAreaUsedBytes };
+                var table = _device.TablesList.GetEntry("DWG AREA RAM");
+                if (table != null) { info.StartAddress = table.StartAddress; info.EndAddress = table.EndAddress; }
+                return info;
+            }
+        }
         internal TimeSpan TintRate = TimeSpan.Zero;
         internal int TimeFraction = 1000;
         private CFlashSaveInfo* _flashSaveInfo;
