@@ -14,13 +14,14 @@ Public Enum JobState
     Paused
     Finished
     Canceled
-    Running
-    ' The states the ccTool jobs (001) go through: ready to run, running, paused, stopped, ended.
+    Executing
+    ' The states the ccTool jobs (001) go through: running (run by the scheduler), not polled (idle),
+    ' settings being changed, a pass executing, paused, stopped, ended.
     Run = Active
-    Idle = Active
-    Modified = Active
-    Executing = Running
-    Processing = Running
+    Running = Active
+    Idle = InActive
+    Modified = Paused
+    Processing = Executing
     Pause = Paused
     Halt = Canceled
     Halted = Canceled

@@ -88,6 +88,22 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    <Fact>
+    Public Sub SyncPanelShowsTheGeneratorVoltageAsItChanges()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim meter As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiVoltageGenerator"), "uiValue")
+
+        Dim first As String = meter.Text
+        Dim until As Date = Now.AddSeconds(10)
+        While meter.Text = first AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.NotEqual(first, meter.Text)
+        Assert.InRange(Double.Parse(meter.Text), 4000, 4300)
+        screen.View.Close()
+    End Sub
+
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         For Each child As Control In parent.Controls
             Yield child
