@@ -24,6 +24,7 @@ Public Class FindInWindowTests
         Dim controller As BaseController = windows.GetController("ExecutionController", TreeViewCollection.TreeViewLoadType.Settings, "File")
         Assert.NotNull(controller)
         Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.ExecutionView)(controller.View)
+        app.ClosePlugin()
         shell.Close()
     End Sub
 
