@@ -8,7 +8,6 @@ Public Class LogonPasswordScreenTests
     Public Sub PasswordScreenTakesNoPasswordBelowLevelThree()
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.ViewOnly)
-        tool.SetSecurityLevel()
         Dim app As New Ecm2Domain(StandIn.SettingsFile, tool) With {.DatabaseFile = TestDomain.MakeDatabase()}
 
         Dim controller As BaseDataController = CType(app.CreateController("LogonPasswordController"), BaseDataController)

@@ -12,7 +12,6 @@ Friend Module EcsSettingsFile
     Friend Function Open(ByVal shell As Form) As Domain
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        tool.SetSecurityLevel()
         Dim app As New Domain(tool, shell)
         app.ConnectionParms = Parms()
         app.ProcessShellCommand(ShellCommands.Command.Initialize)

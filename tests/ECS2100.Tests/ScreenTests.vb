@@ -128,7 +128,6 @@ Public Class ScreenTests
     Public Sub ClockSetupShowsTheDevicesClockAndSetTimeSetsIt()
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(SecurityLevel.Change)
-        tool.SetSecurityLevel()
         Dim app As New Domain(tool, Nothing, New StandIn("ECS-2100").Connect())
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ClockSetupController", "ClockSetupView")

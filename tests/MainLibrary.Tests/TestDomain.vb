@@ -27,7 +27,6 @@ Friend Class TestDomain
     Friend Shared Function LoggedOnTool() As Basler.BESTCOMSPro.ccTool.Shell.IccTool
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        tool.SetSecurityLevel()
         Return tool
     End Function
 
