@@ -104,6 +104,21 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    <Fact>
+    Public Sub BridgeStatusShowsItsStatesInColour()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "BridgeStatusController", "BridgeStatusView")
+        Dim led As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiRunningState"), "uiLED")
+
+        Dim shown As Object = Nothing
+        For Each container As Object In led.Controls
+            For Each shape As Object In container.Shapes
+                If shape.Visible Then shown = shape
+            Next
+        Next
+        Assert.NotEqual(Drawing.Color.Transparent, CType(shown.FillColor, Drawing.Color))
+        screen.View.Close()
+    End Sub
+
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         For Each child As Control In parent.Controls
             Yield child
