@@ -1269,7 +1269,7 @@ Friend Class MonitorControl
     Private Sub uiMonitorTitle_Validating(ByVal sender As Object, _
             ByVal e As CancelEventArgs) Handles uiMonitorTitle.Validating
 
-        If (String.IsNullOrEmpty(uiMonitorTitle.EditValue.ToString)) Then
+        If (uiMonitorTitle.Visible AndAlso String.IsNullOrEmpty(uiMonitorTitle.EditValue.ToString)) Then
 
             uiErr.SetError(uiMonitorTitle, MLString.ml_string(1029, "Monitor Title cannot be blank"))
             ' Cancelling validation keeps focus in the title until it is filled in.

@@ -107,6 +107,18 @@ Public Class ScreenTests
         Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) Not r.IsNewRow)
         Assert.Equal({"Setpoint entry", app.BlockList.GetBlock("AVR").FindInput("SETPOINT").Name}, {CStr(row.Cells(0).Value), CStr(row.Cells(1).Value)})
     End Sub
+    ''' <summary>
+    ''' Closing a window validates its controls, under Mono all of them: with no monitor chosen the monitor's
+    ''' title is hidden and not named, which must not keep the window open.
+    ''' </summary>
+    <Fact>
+    Public Sub MonitorSetupWithNoMonitorChosenValidatesForClosing()
+        Dim controller As MonitorSettingsController = OpenScreen(Of MonitorSettingsController)(New DeviceAppDomain(), "MonitorSettingsView")
+        controller.View.Show()
+
+        Assert.True(controller.View.ValidateChildren())
+        controller.View.Close()
+    End Sub
     <Fact>
     Public Sub SecuritySettingsOfferOnlyThePasswordsUpToTheUsersLevel()
         ' The test domain's user is logged on at the Change level.
