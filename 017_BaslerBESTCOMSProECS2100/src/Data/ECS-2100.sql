@@ -24,6 +24,28 @@ INSERT INTO SettingsTreeSetup VALUES ('3', -1, 'Communications', '', NULL, '', '
 INSERT INTO SettingsTreeSetup VALUES ('3.1', -1, 'Ethernet', 'EthernetSettingsController', NULL, 'EthernetSettingsView', '', 1, 1, '', 0, '', 1, 4, '');
 INSERT INTO SettingsTreeSetup VALUES ('4', -1, 'Data Recorder', 'DataRecorderSetupController', NULL, 'DataRecorderSetupView', '', 1, 1, '', 0, '', 1, 5, '');
 INSERT INTO SettingsTreeSetup VALUES ('5', -1, 'Product Information', 'ProductInfoController', NULL, 'ProductInfoView', '', 1, 1, '', 0, '', 1, 6, '');
+-- The views that Find in Window, the attentions command and the reports open by controller name (and suffix:
+-- File, RAM, Flsh). [MonitorView] is the hidden template of the monitor views (one node per MonitorViews row).
+INSERT INTO SettingsTreeSetup VALUES ('6', -1, 'System Views', '', NULL, '', '', 0, 0, '', 0, '', 0, 7, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.1', -1, 'Diagram View', '', NULL, '', '', 0, 0, '', 0, '', 0, 8, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.1.1', -1, 'Dgm File', 'DiagramViewController', NULL, 'DiagramView', 'File', 1, 1, '', 0, '', 0, 9, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.1.2', -1, 'Dgm RAM', 'DiagramViewController', NULL, 'DiagramView', 'RAM', 1, 1, '', 0, '', 0, 10, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.1.3', -1, 'Dgm Flash', 'DiagramViewController', NULL, 'DiagramView', 'Flsh', 1, 1, '', 0, '', 0, 11, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.2', -1, 'Execution View', '', NULL, '', '', 0, 0, '', 0, '', 0, 12, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.2.1', -1, 'Exe File', 'ExecutionController', NULL, 'ExecutionView', 'File', 1, 1, '', 0, '', 0, 13, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.2.2', -1, 'Exe RAM', 'ExecutionController', NULL, 'ExecutionView', 'RAM', 1, 1, '', 0, '', 0, 14, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.2.3', -1, 'Exe Flash', 'ExecutionController', NULL, 'ExecutionView', 'Flsh', 1, 1, '', 0, '', 0, 15, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.3', -1, 'Mainline Execution View', 'MainlineExecutionController', NULL, 'MainlineExecutionView', '', 1, 1, '', 0, '', 0, 16, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.4', -1, 'Application Config View', 'AppConfigController', NULL, 'AppConfigView', '', 1, 1, '', 0, '', 0, 17, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.5', -1, 'Monitor Views', '', NULL, '', '', 0, 0, '', 0, '', 0, 18, '');
+INSERT INTO SettingsTreeSetup VALUES ('6.5.1', -1, '[MonitorView]', 'MonitorViewController', NULL, 'MonitorView', '', 1, 1, '', 0, '', 0, 19, '');
+INSERT INTO SettingsTreeSetup VALUES ('7', -1, 'Reports', '', NULL, '', '', 0, 0, '', 0, '', 0, 20, '');
+INSERT INTO SettingsTreeSetup VALUES ('7.1', -1, 'Attentions', 'AttentionsViewController', NULL, 'AttentionsView', '', 1, 1, '', 0, '', 0, 21, '');
+INSERT INTO SettingsTreeSetup VALUES ('7.2', -1, 'Table States', 'BaseDataController', NULL, 'TableStatesView', '', 1, 1, '', 0, '', 0, 22, '');
+INSERT INTO SettingsTreeSetup VALUES ('7.3', -1, 'Validation', 'ValidationViewController', NULL, 'ValidationView', '', 1, 1, '', 0, '', 0, 23, '');
+INSERT INTO SettingsTreeSetup VALUES ('7.4', -1, 'Verify/Resolve', 'VerifyResolveController', NULL, 'VerifyResolveView', '', 1, 1, '', 0, '', 0, 24, '');
+INSERT INTO SettingsTreeSetup VALUES ('7.5', -1, 'Cross Reference Report', 'CrossReferenceController', NULL, 'CrossReferenceView', '', 1, 1, '', 0, '', 0, 25, '');
+INSERT INTO SettingsTreeSetup VALUES ('7.6', -1, 'Settings Report', 'SettingsReportController', NULL, 'SettingsReportView', '', 1, 1, '', 0, '', 0, 26, '');
 
 -- The PSS screen (key PSS; subkey 7 is the configuration word PSSLogicBlock reads) bound to the PSSTYPE2 block
 -- (number 3, version 1, revision 0) of the stand-in ECS-2100: its inputs numbered from 1 in this order.
