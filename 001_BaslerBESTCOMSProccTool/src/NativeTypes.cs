@@ -19,7 +19,7 @@ using System.Runtime.InteropServices;
     [FieldOffset(2088)] public CFileInfo m_ledReleaseNotesFetchFileInfo;
     [FieldOffset(2104)] public CAlarmStorage alarmStorage;
     /// <summary>Asks the engine to read the attention states from the device.</summary>
-    public void UpdateAttentionsFromDevice() { }
+    public void UpdateAttentionsFromDevice() { fixed (CFCAdminDoc* doc = &this) Basler.BESTCOMSPro.ccTool.Engine.NativeDoc.Of(doc)?.UpdateAttentions(); }
 }
 [StructLayout(LayoutKind.Explicit, Size = 256)] public unsafe struct CSecurity
 {

@@ -710,6 +710,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             _controllerStateTask.OnNewAlarms += new NewAlarmsHandler(NotifyNewAlarms);
             // The alarms' task reads the device's alarm log while the device executes.
             if (_alarms == null) _alarms = new Alarms(this);
+            // The controller state task's passes tell of the device's attentions through the bridge.
+            GetBridge().OnNewEvents += new NewEventsHandler(NotifyNewEvents);
 
             if(_scheduler == null)
             {

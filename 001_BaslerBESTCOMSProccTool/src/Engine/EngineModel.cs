@@ -38,6 +38,13 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             *(ushort*)(p + 158) = (ushort)maxExecutions;
             *(ushort*)(p + 216) = (ushort)specialFunction;
             ((CProgramBlock*)Ptr)->m_iBlockType = (ushort)specialFunction;
+            // A logger block (data logger, event recorder, frequency response) tells of its records by its attention.
+            if (specialFunction == (short)EventType.DataLogger || specialFunction == (short)EventType.EventRecorder || specialFunction == (short)EventType.SSEBlockEvent)
+            {
+                ((CProgramBlock*)Ptr)->m_usAttentionType = (ushort)specialFunction;
+                ((CProgramBlock*)Ptr)->pAttnBlk = NativeHeap.New<CAttnInfo>(this);
+                ((CProgramBlock*)Ptr)->pAttnBlk->m_usBlockNumber = (ushort)number;
+            }
             ((CProgramBlock*)Ptr)->nMaxEsPerCycle = maxExecutions;
         }
 

@@ -96,7 +96,14 @@ internal partial class Module1
     internal static unsafe void dte(CFCAdminDoc* doc) { }
     internal static unsafe void dtg(CFCAdminDoc* doc) { }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
-    internal static unsafe void dpl(CFCAdminDoc* doc) { }
+
+    /// <summary>The controller state task's pass: the device's attentions are read and how many have records told.</summary>
+    internal static unsafe void dpl(CFCAdminDoc* doc)
+    {
+        NativeDoc d = Doc(doc);
+        int count = d.UpdateAttentions();
+        if (d.NewEvents != null) d.NewEvents(count);
+    }
     internal static unsafe void dum(CFCAdminDoc* doc) { }
     internal static unsafe void dqm(CFCAdminDoc* doc) { Doc(doc).CompactUserArea(); }
 

@@ -229,6 +229,34 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             Alarms->items = count;
         }
 
+        /// <summary>
+        /// The attentions of the connected device's logger blocks, from its ATTENTIONS table: 28-byte records
+        /// (block number, state, header start and end, data start and end, bytes used by the module and in all).
+        /// Returns how many hold records to read.
+        /// </summary>
+        internal int UpdateAttentions()
+        {
+            Dev.ITableEntry table = _device.TablesList.GetEntry("ATTENTIONS");
+            DeviceReadData data = table == null || _device.Connection == null || State == DeviceState.NotConnected ? null
+                : _device.Connection.ReadDevice((uint)table.StartAddress, table.ByteCount);
+            int count = 0;
+            for (int at = 0; data != null && at + 28 <= data.Count; at += 28)
+            {
+                NativeBlock block = FindBlock(data.ReadInt16(at));
+                CAttnInfo* info = block == null ? null : block.Ptr->pAttnBlk;
+                if (info == null) continue;
+                info->m_attentionStatus = data.ReadInt16(at + 2);
+                info->m_nHeaderStart = data.ReadInt32(at + 4);
+                info->m_nHeaderEnd = data.ReadInt32(at + 8);
+                info->m_nDataStart = data.ReadInt32(at + 12);
+                info->m_nDataEnd = data.ReadInt32(at + 16);
+                info->m_nModuleByteUsed = data.ReadInt32(at + 20);
+                info->m_nTotalByteUsed = data.ReadInt32(at + 24);
+                if (info->m_attentionStatus == (int)Basler.BESTCOMSPro.ccTool.App.AttentionState.ValidData) count++;
+            }
+            return count;
+        }
+
         private static void CopyText(string text, char* to, int size)
         {
             text = text.TrimEnd('\0');

@@ -21,6 +21,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         /// <summary>Tells the views to show the document again.</summary>
         internal Action RefreshDisplay;
 
+        /// <summary>Told how many of the device's attentions hold records to read.</summary>
+        internal Action<int> NewEvents;
+
         internal void ExportUserDefinitions()
         {
             List<string> lines = new List<string>();

@@ -188,7 +188,9 @@ namespace DevExpress.XtraBars
             v.Text = caption.Length > 0 ? caption : NameAsCaption(Name);
             v.ToolTipText = hint ?? SuperTip?.ToString();
             v.Enabled = enabled;
-            v.Available = IsVisible && (link == null || link.Visible);
+            bool available = IsVisible && (link == null || link.Visible);
+            // Mono's ToolStrip lays out again only when told: an item shown later gets its place.
+            if (v.Available != available) { v.Available = available; v.Owner?.PerformLayout(); }
             var image = glyph ?? ImageHelper.Get(Manager?.Images, link?.ImageIndex ?? imageIndex);
             v.Image = image;
             v.DisplayStyle = v is ToolStripMenuItem || image == null ? ToolStripItemDisplayStyle.ImageAndText
