@@ -17,7 +17,6 @@ Friend NotInheritable Class StandIn
 
     Private ReadOnly _process As Process
     Private ReadOnly _port As Integer
-    Private _connection As ModbusConnection
 
     ''' <summary>A stand-in that ends by itself after two minutes, if not disposed before.</summary>
     Friend Sub New(ByVal device As String)
@@ -92,17 +91,11 @@ Friend NotInheritable Class StandIn
         host.Protocol = EthernetProtocol.TCP
         DirectCast(parms, IConnectionParms).ConnectionHost = DirectCast(host, IHost)
         Dim connection As New ModbusConnection(parms)
-        _connection = connection
         If Not connection.Connect() Then Throw New InvalidOperationException("no connection to the stand-in")
         Return connection
     End Function
 
-    ''' <summary>Connections to one address share one socket, so the connection is closed with the stand-in.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If _connection IsNot Nothing Then
-            _connection.Disconnect()
-            _connection.Dispose()
-        End If
         If Not _process.HasExited Then _process.Kill()
         _process.Dispose()
     End Sub
