@@ -396,11 +396,9 @@ Public MustInherit Class BaseBaslerDevice
             'Connection using Modem or Comm Port
             If Connection.ConnectionParms.Valid Then
                 If Connection.Valid Then
-                    ' View-memory-only mode skips the table load. Initialize must be processed
-                    ' before OpenStandAloneMemoryView.
+                    ' View-memory-only mode skips the table load (Connect runs within the
+                    ' domain's Initialize already) and opens the memory view.
                     If ConnectionParms.ViewMemoryOnly Then
-                        'Select a StandAlone Interpreter File
-                        App.ProcessShellCommand(ShellCommands.Command.Initialize, Nothing)
                         App.ProcessShellCommand(ShellCommands.Command.OpenStandAloneMemoryView, Nothing)
                     Else
                         ' On failure the plugin is closed first, and then
