@@ -166,6 +166,28 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>After File to RAM and after a RAM change, the refresh reads the RAM values where the device now keeps them.</summary>
+        [Fact]
+        public void ShowsTheDevicesRamValuesAfterSendingTheFileToRam()
+        {
+            using (StandIn device = new StandIn("--device DECS-2100"))
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                domain.RamRefreshTask.RunOnceAndWait();
+                IBlockIO pickup = domain.BlockList.GetBlock("UVL_P").FindInput("UVL_PICKUP1");
+                pickup.UpdateAssignment(new Assignment("84", IODataType.Float, NumberBaseType.Decimal), ConfigType.File);
+
+                Assert.True(domain.CopyFileToRam());
+                domain.RamRefreshTask.RunOnceAndWait();
+                Assert.Equal(84f, pickup.get_Value(ConfigType.RAM).FloatValue);
+                Assert.True(pickup.UpdateAssignment(new Assignment("79", IODataType.Float, NumberBaseType.Decimal), ConfigType.RAM));
+                domain.RamRefreshTask.RunOnceAndWait();
+                Assert.Equal(79f, pickup.get_Value(ConfigType.RAM).FloatValue);
+            }
+        }
+
         [Fact]
         public void CopiesOneConfigurationOntoAnotherAndReportsTheirDifferences()
         {

@@ -23,6 +23,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Document.AskSaveChanges = AskSaveChanges;
             Document.AskFile = AskFile;
             Document.RefreshDisplay = RefreshDisplay;
+            Document.RamSent = () => { if (_ramRefreshJob != null) _ramRefreshJob.Reset(); };
             Document.NewEvents = count => GetBridge().NotifyNewEvents(count);
             _diagramList = new Dictionary<IntPtr, IDiagramViewWrapper>();
             _navigationViewList = new Dictionary<IntPtr, IDiagramViewWrapper>();

@@ -141,12 +141,22 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                     data.AddInt16((short)Math.Max(0, state.SourceBlock));
                     data.AddInt32(state.SourceBlock >= 0 ? state.SourcePort : isFloat ? BitConverter.ToInt32(BitConverter.GetBytes(state.FloatValue), 0) : state.IntValue);
                     data.AddString(state.Initials, 4, true);
+                    if (config == ConfigType.RAM && state.SourceBlock < 0)
+                    {
+                        *(int*)((byte*)port.Ptr + 68) = (int)table.StartAddress + 14 * (records - 1) + 6;
+                        *(CNumberIO*)((byte*)port.Ptr + 72) = isFloat ? new CNumberIO(state.FloatValue) : new CNumberIO(state.IntValue);
+                    }
                     records++;
                 }
             }
             data.AddByteArray(new byte[14]);
-            return records * 14 <= table.ByteCount && _device.Connection.WriteMemory(table.StartAddress, data);
+            if (records * 14 > table.ByteCount || !_device.Connection.WriteMemory(table.StartAddress, data)) return false;
+            if (config == ConfigType.RAM && RamSent != null) RamSent();
+            return true;
         }
+
+        /// <summary>Told when the RAM configuration was sent: its constants' running values moved.</summary>
+        internal Action RamSent;
 
         /// <summary>
         /// Tools > Compact RAM: the device's RAM user area (DWG AREA RAM) read as the Device model reads it, its
