@@ -76,6 +76,25 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>The panel's System pop-up, made as the panel makes it: each of its settings is bound to the device.</summary>
+    <Fact>
+    Public Sub SimulationSystemSettingsAreBoundToTheDevice()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "SimulationViewController", "SimulationViewII")
+        Dim settings As New SimulationSettingsController(CType(screen, SimulationViewController))
+        Dim view As Form = settings.CreateEZView(screen.App, "SystemSettings", "System Settings")
+        view.Show()
+        Application.DoEvents()
+
+        Dim controls As List(Of Control) = AllControls(view).Where(Function(control) TypeOf control Is IEZSettingsControl).ToList()
+        Dim unbound As String() = (From control In controls
+                                   Where Not CType(control, IEZSettingsControl).DXInitialized() AndAlso Not controls.Any(Function(outer) outer.Contains(control))
+                                   Select control.Name).ToArray()
+        view.Close()
+        settings.Destroy()
+        screen.View.Close()
+        Assert.True(unbound.Length = 0, String.Join(" ", unbound))
+    End Sub
+
     <Fact>
     Public Sub TestInjectionSelectsAmongTheDevicesTestInjectionSignals()
         Dim screen As BaseDataController = OpenScreen(Connected(), "TestInjectionController", "TestInjectionScreen")

@@ -1567,6 +1567,45 @@ INSERT INTO ObjDefs VALUES ('GENSIM', '1', 'GENSIM', 18, '1', 'GEN_TM', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '1', 'GENSIM', '1', 18, 1, 0);
 INSERT INTO ObjDefs VALUES ('GENSIM', '2', 'GENSIM', 18, '1', 'GEN_EFD', 2, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '2', 'GENSIM', '2', 18, 1, 0);
+-- The simulation's system settings (SystemSettings, opened from the simulation panel) on GENSIM's inputs 3 to 13:
+-- min and max speed, slew rate, PP 1, line 1 and 2 resistance and reactance, the active line (a list), bus voltage
+-- and the apply PP 1 switch.
+INSERT INTO ObjDefs VALUES ('GENSIM', '3', 'GENSIM', 18, '1', 'GEN_MINSPD', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '3', 'GENSIM', '3', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4620, 'GENSIM', '3', 'SystemSettings', 'uiMinSpeed');
+INSERT INTO ObjDefs VALUES ('GENSIM', '4', 'GENSIM', 18, '1', 'GEN_MAXSPD', 4, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '4', 'GENSIM', '4', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4621, 'GENSIM', '4', 'SystemSettings', 'uiMaxSpeed');
+INSERT INTO ObjDefs VALUES ('GENSIM', '5', 'GENSIM', 18, '1', 'GEN_SLEW', 5, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '5', 'GENSIM', '5', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4622, 'GENSIM', '5', 'SystemSettings', 'uiSlewRate');
+INSERT INTO ObjDefs VALUES ('GENSIM', '6', 'GENSIM', 18, '1', 'GEN_PP1', 6, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '6', 'GENSIM', '6', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4623, 'GENSIM', '6', 'SystemSettings', 'uiPP1');
+INSERT INTO ObjDefs VALUES ('GENSIM', '7', 'GENSIM', 18, '1', 'GEN_RE1', 7, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '7', 'GENSIM', '7', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4624, 'GENSIM', '7', 'SystemSettings', 'uiRe1');
+INSERT INTO ObjDefs VALUES ('GENSIM', '8', 'GENSIM', 18, '1', 'GEN_XT1', 8, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '8', 'GENSIM', '8', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4625, 'GENSIM', '8', 'SystemSettings', 'uiXT1');
+INSERT INTO ObjDefs VALUES ('GENSIM', '9', 'GENSIM', 18, '1', 'GEN_RE2', 9, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '9', 'GENSIM', '9', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4626, 'GENSIM', '9', 'SystemSettings', 'uiRE2');
+INSERT INTO ObjDefs VALUES ('GENSIM', '10', 'GENSIM', 18, '1', 'GEN_XT2', 10, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '10', 'GENSIM', '10', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4627, 'GENSIM', '10', 'SystemSettings', 'uiXT2');
+INSERT INTO ObjDefs VALUES ('GENSIM', '11', 'GENSIM', 18, '1', 'GEN_LINE', 11, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '11', 'GENSIM', '11', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4628, 'GENSIM', '11', 'SystemSettings', 'uiActiveLine');
+INSERT INTO UIBindingProperties VALUES (4620, 4628, 2, -1, NULL, 'SimActiveLine');
+INSERT INTO ListMappings VALUES ('SimActiveLine', '0', 1, -1, 'Line 1');
+INSERT INTO ListMappings VALUES ('SimActiveLine', '1', 2, -1, 'Line 2');
+INSERT INTO ObjDefs VALUES ('GENSIM', '12', 'GENSIM', 18, '1', 'GEN_VBUS', 12, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '12', 'GENSIM', '12', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4629, 'GENSIM', '12', 'SystemSettings', 'uiVBus1');
+INSERT INTO ObjDefs VALUES ('GENSIM', '13', 'GENSIM', 18, '1', 'GEN_APPPP1', 13, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('GENSIM', '13', 'GENSIM', '13', 18, 1, 0);
+INSERT INTO UiBindings VALUES (4630, 'GENSIM', '13', 'SystemSettings', 'uiApplyPP1');
 -- The time response screen's test type list (step, sine, swept sine: TimeResponseType), shown on the SSE mode
 -- and not written back to it.
 INSERT INTO UiBindings VALUES (64, 'SSE', '6', 'TimeRespView', 'uiTIType');
