@@ -201,7 +201,7 @@ Public Class ProductInfo
         End Get
     End Property
 
-    Private ReadOnly Property tintRate As Single
+    Friend ReadOnly Property tintRate As Single
         Get
             Return _tint
         End Get

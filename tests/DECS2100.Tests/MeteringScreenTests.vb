@@ -34,6 +34,7 @@ Public Class MeteringScreenTests
         Dim holdTime As Double
         Dim label As Control = CType(screen.View.GetType().GetField("uiHoldTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(screen.View), Control)
         Assert.True(Double.TryParse(label.Text, holdTime), label.Text)
+        Assert.True(holdTime > 0, label.Text)
         screen.View.Close()
     End Sub
 

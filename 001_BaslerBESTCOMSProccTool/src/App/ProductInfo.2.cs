@@ -41,7 +41,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get { return (IsLegacyDevice() ? Document.AppVersionDate : Document.BootVersionDate).ToShortDateString(); }
         }
 
-        /// <summary>The device's logic time slice; zero when the device did not give one.</summary>
+        /// <summary>The device's logic time slice.</summary>
         public TimeSpan TintRate { get { return Document.TintRate; } }
 
         /// <summary>Parts of a second the device counts event times in (1000: milliseconds).</summary>

@@ -25,7 +25,8 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                 return info;
             }
         }
-        internal TimeSpan TintRate = TimeSpan.Zero;
+        /// <summary>The device's logic time slice (TINT), in milliseconds in its product information.</summary>
+        internal TimeSpan TintRate { get { return TimeSpan.FromTicks((long)Math.Round(_device.ProductInfo.tintRate * TimeSpan.TicksPerMillisecond)); } }
         internal int TimeFraction = 1000;
         private CFlashSaveInfo* _flashSaveInfo;
 
