@@ -633,8 +633,8 @@ Public MustInherit Class BaseDomain
     End Sub
 
     Public Sub OpenAttentionView(ByVal blockName As String, ByVal eventDoc As App.IEventsDocument) Implements IApplication.OpenAttentionView
-        PropertyBag(blockName) = eventDoc
-        OpenView("AttentionsViewController", blockName)
+        Dim controller As IAttentionController = CType(Me, IDeviceApp).GetAttentionViewController(eventDoc)
+        If controller IsNot Nothing Then controller.Show(_owner, Me, eventDoc, blockName)
     End Sub
 
     Public Sub UpdateDeviceMRU(ByVal filename As String, Optional ByVal keyType As MRU_KeyType = MRU_KeyType.UserFolder) Implements IApplication.UpdateDeviceMRU

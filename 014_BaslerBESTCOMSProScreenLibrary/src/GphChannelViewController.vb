@@ -78,9 +78,11 @@ Public Class GphChannelViewController
 
            Public Property EventType As IEventDocument.EventDataType Implements IEventDocument.EventType
                Get
-                   ' Only fault waveform and sequence-of-events records map to a viewer type.
+                   ' Fault waveform, sequence-of-events and data logger records map to a viewer type.
                    ' Reading this property for any other event type throws NotSupportedException.
                    Select Case _doc.EventType
+                       Case ccTool.EventType.DataLogger
+                           Return IEventDocument.EventDataType.DataLogger
                        Case ccTool.EventType.FaultWaveform
                            Return IEventDocument.EventDataType.FaultWaveform
                        Case ccTool.EventType.SequenceOfEvents
