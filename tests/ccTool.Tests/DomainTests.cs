@@ -137,7 +137,8 @@ namespace ccTool.Tests
                 ReadDevice(domain);
 
                 AlarmEntry entry = domain.Alarms.List.Cast<Alarm>().Single().GetAlarmEntry(4);
-                for (int i = 0; i < 100 && entry.Status != AlarmState.Alarm; i++) System.Threading.Thread.Sleep(100);
+                // The log's parse marks the bit in alarm before the alarm list takes its set time: both are waited for.
+                for (int i = 0; i < 100 && (entry.Status != AlarmState.Alarm || entry.SetTime < DateTime.Now.AddMinutes(-5)); i++) System.Threading.Thread.Sleep(100);
                 Assert.Equal(AlarmState.Alarm, entry.Status);
                 Assert.Equal("Field overcurrent", entry.Description);
                 Assert.True(entry.SetTime > DateTime.Now.AddMinutes(-5));
