@@ -1,4 +1,6 @@
+Imports Basler.BESTCOMSPro.ccTool.App
 Imports Basler.BESTCOMSPro.MainLibrary
+Imports Basler.BESTCOMSPro.Utilities
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -9,8 +11,11 @@ Public Class DomainTests
     <Fact>
     Public Sub SaveAsWritesTheFileTheUserChooses()
         Dim app As New TestDomain(StandIn.SettingsFile)
+        Dim setpoint As IBlockIO = app.BlockList(ConfigType.File).GetBlock("AVR").FindInput("SETPOINT")
+        setpoint.UpdateAssignment(New Assignment("77", setpoint.DataType, NumberBaseType.Decimal), ConfigType.File)
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bpf")
         ChoosingFile(file, Sub() app.ProcessShellCommand(ShellCommands.Command.SaveFileAs))
-        Assert.True(IO.File.Exists(file))
+        Dim reopened As New TestDomain(file)
+        Assert.Equal("77", reopened.BlockList(ConfigType.File).GetBlock("AVR").FindInput("SETPOINT").get_Assignment(ConfigType.File).StringValue)
     End Sub
 End Class
