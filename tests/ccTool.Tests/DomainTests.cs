@@ -252,6 +252,21 @@ namespace ccTool.Tests
             Assert.Equal(new[] { 1.5f, 3f, 4.75f }, reopened.GetChannelData(0).Data);
         }
 
+        /// <summary>Viewing or saving an attention waits for its record to be read (AttentionsViewController's SaveEventWorker).</summary>
+        [Fact]
+        public void ReadingTheDataLoggersRecordTellsWhenItIsDone()
+        {
+            Domain domain = NewDomain();
+            domain.OpenConfigFile(SavedFromDevice());
+            IEventsDocument record = domain.Attentions.GetDocument("DATA_LOGGER");
+            string done = null;
+            record.OnDataComplete += (sender, block) => done = block;
+
+            record.GetDataForEvent("DATA_LOGGER", true);
+
+            Assert.Equal("DATA_LOGGER", done);
+        }
+
         [Fact]
         public void ImportsAFrequencyResponsePlot()
         {

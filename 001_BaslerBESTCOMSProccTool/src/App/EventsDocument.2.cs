@@ -45,11 +45,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
             return OpenDocument(filename);
         }
 
-        /// <summary>Takes the named block as this event's source; its data is read by a ReadEventTask.</summary>
-        public virtual bool GetDataForEvent(string blockName, bool waitForData)
+        /// <summary>Takes the named block as this event's source and reads its data with a ReadEventTask (waitForData: on this thread).</summary>
+        public virtual unsafe bool GetDataForEvent(string blockName, bool waitForData)
         {
             _block = ((Domain)_domain).BlockList.GetBlock(blockName);
-            return _block != null;
+            if (_block == null) return false;
+            _task = new Jobs.ReadEventTask(_domain, ((Block)_block).WrappedBlock->pAttnBlk);
+            _task.OnTaskComplete += new Jobs.ReadEventCompletedHandler(OnTaskComplete);
+            _task.OnTaskProgress += new Jobs.ReadEventProgressHandler(OnTaskProgress);
+            _task.Run(!waitForData);
+            return true;
         }
 
         /// <summary>
