@@ -139,6 +139,36 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>
+    ''' Behind the level check (the program's security object at the change level, as a logged-on user's), Start
+    ''' pressed as the screen's Start button does: the device's monitor runs and its running values reach the graphs.
+    ''' </summary>
+    <Fact>
+    Public Sub RealTimeMonitorPlotsTheDevicesRunningValuesOnceStarted()
+        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
+        tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
+        Dim app As New Domain(tool, Nothing, New StandIn("DECS-2100").Connect())
+        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Dim screen As BaseDataController = OpenScreen(app, "RTViewController", "RTView")
+        Dim start As Control = Find(Of Control)(screen.View, "uiStart")
+
+        ' Start is pressed until it takes: it is enabled once the screen has seen the device running.
+        Dim click As Reflection.MethodInfo = screen.View.GetType().GetMethod("uiStart_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim values As New List(Of Double)
+        Dim until As Date = Now.AddSeconds(20)
+        While values.Distinct().Count() < 2 AndAlso Now < until
+            click.Invoke(screen.View, {start, EventArgs.Empty})
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+            Dim graph As ZedGraph.ZedGraphControl = screen.View.Controls.Find("uiGph1", True).SelectMany(Function(g) g.Controls.Find("uiGph", True)).OfType(Of ZedGraph.ZedGraphControl)().FirstOrDefault()
+            Dim curve As ZedGraph.CurveItem = If(graph Is Nothing, Nothing, Basler.BESTCOMSPro.Utilities.ZGphUtils.FindCurve(graph, "curve"))
+            If curve IsNot Nothing Then values = Enumerable.Range(0, curve.Points.Count).Select(Function(i) curve.Points(i).Y).ToList()
+        End While
+        Assert.True(values.Distinct().Count() >= 2, String.Join(" ", values))
+        Assert.All(values, Sub(value) Assert.InRange(value, 4000, 4300))
+        screen.View.Close()
+    End Sub
+
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         For Each child As Control In parent.Controls
             Yield child
