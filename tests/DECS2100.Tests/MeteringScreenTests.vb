@@ -155,17 +155,21 @@ Public Class MeteringScreenTests
         ' Start is pressed until it takes: it is enabled once the screen has seen the device running.
         Dim click As Reflection.MethodInfo = screen.View.GetType().GetMethod("uiStart_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim values As New List(Of Double)
+        Dim graph As ZedGraph.ZedGraphControl = Nothing
         Dim until As Date = Now.AddSeconds(20)
         While values.Distinct().Count() < 2 AndAlso Now < until
             click.Invoke(screen.View, {start, EventArgs.Empty})
             Application.DoEvents()
             Threading.Thread.Sleep(50)
-            Dim graph As ZedGraph.ZedGraphControl = screen.View.Controls.Find("uiGph1", True).SelectMany(Function(g) g.Controls.Find("uiGph", True)).OfType(Of ZedGraph.ZedGraphControl)().FirstOrDefault()
+            graph = screen.View.Controls.Find("uiGph1", True).SelectMany(Function(g) g.Controls.Find("uiGph", True)).OfType(Of ZedGraph.ZedGraphControl)().FirstOrDefault()
             Dim curve As ZedGraph.CurveItem = If(graph Is Nothing, Nothing, Basler.BESTCOMSPro.Utilities.ZGphUtils.FindCurve(graph, "curve"))
             If curve IsNot Nothing Then values = Enumerable.Range(0, curve.Points.Count).Select(Function(i) curve.Points(i).Y).ToList()
         End While
         Assert.True(values.Distinct().Count() >= 2, String.Join(" ", values))
         Assert.All(values, Sub(value) Assert.InRange(value, 4000, 4300))
+        ' The graph is laid out in the view.
+        Dim view As Control = CType(screen.View, Control)
+        Assert.InRange(view.PointToClient(graph.PointToScreen(New Drawing.Point(graph.Width, graph.Height))).X, 1, view.ClientSize.Width)
         screen.View.Close()
     End Sub
 
