@@ -1,6 +1,9 @@
 Imports Basler.BESTCOMSPro.Communications
 Imports Basler.BESTCOMSPro.MainLibrary
 
+' Mono's WinForms is not made for forms on several threads: the test classes run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The ECM2 domain (011) as a device plug-in derives it, over a settings file, with a device
 ''' database the test makes.

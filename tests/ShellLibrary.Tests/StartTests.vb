@@ -5,6 +5,9 @@ Imports Basler.BESTCOMSPro.ShellLibrary
 Imports Basler.BESTCOMSPro.Utilities
 Imports Microsoft.Win32
 
+' Mono's WinForms is not made for forms on several threads: the test classes run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The start of the shell: its plug-ins found in its folder, its command line, one running copy.
 ''' </summary>

@@ -4,6 +4,9 @@ Imports Basler.ConfigSettings
 Imports System.Drawing
 Imports ZedGraph
 
+' Mono's WinForms is not made for forms on several threads: the test classes run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the utilities keep: print settings in the user settings, dates and texts in archive
 ''' (settings) files, graph points in text files.
