@@ -10,9 +10,7 @@ Public Class AttentionViewTests
     Public Sub ViewingTheDataLoggersAttentionOpensItsGraphView()
         Dim shell As New Form With {.IsMdiContainer = True}
         shell.Show()
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell)
-        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
-        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Dim app As Domain = FileWindow.Open(shell)
 
         ' As AttentionsViewController does when the records of the block it views are read.
         CType(app, IApplication).OpenAttentionView("DATA_LOGGER", app.Attentions.GetDocument("DATA_LOGGER"))

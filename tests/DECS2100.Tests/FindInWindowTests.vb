@@ -13,9 +13,7 @@ Public Class FindInWindowTests
     Public Sub TheExecutionViewOfTheFileOpensByTheNameFindInWindowGives()
         Dim shell As New Form With {.IsMdiContainer = True}
         shell.Show()
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell)
-        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
-        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Dim app As Domain = FileWindow.Open(shell)
         Application.DoEvents()
 
         ' As BaseDomain.FindInWindow opens the window of "ExecutionController;File" before it finds the block there.

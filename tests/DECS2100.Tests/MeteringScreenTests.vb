@@ -57,7 +57,7 @@ Public Class MeteringScreenTests
         Dim screen As BaseDataController = OpenScreen(Connected(), controllerName, viewName)
         Dim errorBorder As Reflection.PropertyInfo = GetType(EZMeterControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
-        Dim meters As List(Of EZMeterControl) = AllControls(screen.View).OfType(Of EZMeterControl)().ToList()
+        Dim meters As List(Of EZMeterControl) = FileWindow.AllControls(screen.View).OfType(Of EZMeterControl)().ToList()
         Assert.NotEmpty(meters)
         For Each meter As EZMeterControl In meters
             Assert.False(CBool(errorBorder.GetValue(meter)), meter.Name)
@@ -86,7 +86,7 @@ Public Class MeteringScreenTests
         view.Show()
         Application.DoEvents()
 
-        Dim controls As List(Of Control) = AllControls(view).Where(Function(control) TypeOf control Is IEZSettingsControl).ToList()
+        Dim controls As List(Of Control) = FileWindow.AllControls(view).Where(Function(control) TypeOf control Is IEZSettingsControl).ToList()
         Dim unbound As String() = (From control In controls
                                    Where Not CType(control, IEZSettingsControl).DXInitialized() AndAlso Not controls.Any(Function(outer) outer.Contains(control))
                                    Select control.Name).ToArray()
@@ -103,7 +103,7 @@ Public Class MeteringScreenTests
         Dim selector As EZSelectBlockNodeBase = Find(Of EZSelectBlockNodeBase)(screen.View, "uiTestInjection")
         Dim errorBorder As Reflection.PropertyInfo = GetType(EZSettingsControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Assert.False(CBool(errorBorder.GetValue(selector)))
-        Assert.DoesNotContain(AllControls(selector), Function(c) c.GetType().Name = "ErrorWindow" AndAlso c.Visible)
+        Assert.DoesNotContain(FileWindow.AllControls(selector), Function(c) c.GetType().Name = "ErrorWindow" AndAlso c.Visible)
         Assert.InRange(selector.GetTextBox().Parent.Bottom, 0, selector.Height)
         screen.View.Close()
     End Sub
@@ -173,13 +173,5 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
-    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandChild As Control In AllControls(child)
-                Yield grandChild
-            Next
-        Next
-    End Function
 
 End Class

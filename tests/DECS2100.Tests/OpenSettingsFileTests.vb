@@ -9,14 +9,6 @@ Imports Basler.BESTCOMSPro.MainLibrary
 ''' </summary>
 Public Class OpenSettingsFileTests
 
-    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandChild As Control In AllControls(child)
-                Yield grandChild
-            Next
-        Next
-    End Function
 
     <Fact>
     Public Sub SettingsFileOpensTheWindowWithItsNavigationTrees()
@@ -33,7 +25,7 @@ Public Class OpenSettingsFileTests
         Assert.True(opened)
         Dim window As Form = shell.MdiChildren.Single()
         Assert.Contains("DECS-2100", window.Text)
-        Dim trees As List(Of TreeView) = AllControls(window).OfType(Of TreeView)().ToList()
+        Dim trees As List(Of TreeView) = FileWindow.AllControls(window).OfType(Of TreeView)().ToList()
         Assert.Contains(trees, Function(tree) tree.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "Limiters"))
         Assert.Contains(trees, Function(tree) tree.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = "Control Panel"))
         shell.Close()

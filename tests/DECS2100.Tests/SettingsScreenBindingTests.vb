@@ -27,9 +27,7 @@ Public Class SettingsScreenBindingTests
     Public Sub EverySettingsControlOfEveryScreenIsBound()
         Dim shell As New Form With {.IsMdiContainer = True}
         shell.Show()
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell)
-        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
-        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Dim app As Domain = FileWindow.Open(shell)
         Application.DoEvents()
 
         Dim screens As New List(Of String())

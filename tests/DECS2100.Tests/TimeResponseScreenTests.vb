@@ -13,9 +13,7 @@ Public Class TimeResponseScreenTests
     Public Sub TestTypeListShowsStep()
         Dim shell As New Form With {.IsMdiContainer = True}
         shell.Show()
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell)
-        app.ConnectionParms = New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.File, .ConnectionCommand = ConnectionCommand.ShowConfigurationFileDialog, .FileName = StandIn.SettingsFile}
-        app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Dim app As Domain = FileWindow.Open(shell)
         Application.DoEvents()
 
         Dim view As BaseView = New Basler.BESTCOMSPro.ECM2.TimeRespController().CreateEZView(app, "TimeRespView", "Time Response")
