@@ -167,6 +167,25 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>The settings screens' "Save Current State": what was changed in the device's RAM is kept in its Flash.</summary>
+        [Fact]
+        public void SavesTheControllersRamStateToFlash()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.True(((Block)domain.BlockList.GetBlock("AVR")).FindInput("ENABLE").UpdateAssignment(new Assignment("1", IODataType.Float, NumberBaseType.Decimal), ConfigType.RAM));
+                domain.SaveControllerState();
+
+                Domain reread = NewDomain();
+                reread.Connection = device.Connect();
+                ReadDevice(reread);
+                Assert.Equal("1", ((Block)reread.BlockList.GetBlock("AVR")).FindInput("ENABLE").get_Assignment(ConfigType.FLASH).StringValue);
+            }
+        }
+
         /// <summary>After File to RAM and after a RAM change, the refresh reads the RAM values where the device now keeps them.</summary>
         [Fact]
         public void ShowsTheDevicesRamValuesAfterSendingTheFileToRam()

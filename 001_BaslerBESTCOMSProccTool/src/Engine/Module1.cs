@@ -91,10 +91,11 @@ internal partial class Module1
 
     internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
 
-    // The native engine's device state machine, controller-state upload and legacy firmware
+    // The native engine's Set State dialog (its device state machine) and legacy firmware
     // upload are not in the repo: these calls change nothing.
     internal static unsafe void dte(CFCAdminDoc* doc) { }
-    internal static unsafe void dtg(CFCAdminDoc* doc) { }
+    /// <summary>Save Current State: what the screens wrote to the controller's RAM is saved to its Flash, as Save RAM to Flash does.</summary>
+    internal static unsafe void dtg(CFCAdminDoc* doc) { drn(doc, 0); }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
 
     /// <summary>The controller state task's pass: the device's attentions are read and how many have records told.</summary>
