@@ -54,6 +54,8 @@ Friend Class ClockSetupView
                 uiControllerTimeZone.SelectedItem = zone
             End If
         Next
+        ' The PC's own zone is not always among the system's zones (Mono's list holds no Etc/UTC).
+        If uiControllerTimeZone.SelectedItem Is Nothing Then uiControllerTimeZone.SelectedIndex = uiControllerTimeZone.Items.Add(TimeZoneInfo.Local)
     End Sub
 
     Private Sub uiRefresh_Click(sender As Object, e As EventArgs) Handles uiRefresh.Click

@@ -125,6 +125,15 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ClockSetupStartsWithThePcsOwnZone()
+        Dim app As Domain = EcsSettingsFile.Open(Nothing)
+        Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ClockSetupController", "ClockSetupView")
+
+        Assert.Equal(TimeZoneInfo.Local.Id, CType(EcsSettingsFile.Find(Of ComboBox)(screen.View, "uiControllerTimeZone").SelectedItem, TimeZoneInfo)?.Id)
+        screen.View.Close()
+    End Sub
+
+    <Fact>
     Public Sub ClockSetupShowsTheDevicesClockAndSetTimeSetsIt()
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(SecurityLevel.Change)
