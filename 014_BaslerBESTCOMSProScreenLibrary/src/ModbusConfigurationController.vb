@@ -80,6 +80,14 @@ Public Class ModbusConfigurationController : Inherits BaseDataController
 #Region " Business rule methods "
 
     ''' <summary>
+    ''' Adds the screen's own availability rule (no bridge, an address entry listed) to the base rules.
+    ''' </summary>
+    Protected Overrides Sub InitScreenRules()
+        MyBase.InitScreenRules()
+        _rules.ScreenRules.AddRule("ModbusConfigIsScreenAvailable", AddressOf CheckRule_ModbusConfigIsScreenAvailable, AddressOf _rules.ProcessRule_ScreenAvailable, False, True)
+    End Sub
+
+    ''' <summary>
     ''' The screen is unavailable over a bridge connection, or when the device lists no
     ''' UnitInformation entry.
     ''' </summary>
@@ -191,7 +199,8 @@ Public Class ModbusConfigurationController : Inherits BaseDataController
 
     Private Sub ModbusConfigurationController_EndInitialization() Handles MyBase.EndInitialization
 
-        ' Addresses are read from the device only when the screen is enabled.
+        ' Addresses are read from the device only when the screen is enabled, as its rules find it.
+        RunRules()
         If Me.IsScreenEnabled Then
 
             ' load slave addresses

@@ -166,4 +166,17 @@ Public Class ScreenTests
         Dim cycles As ComboBox = CType(control.Controls.Find("uiExecutionCycles", True).Single(), ComboBox)
         Assert.NotEmpty(cycles.Items)
     End Sub
+
+    <Fact>
+    Public Sub ModbusSettingsOfAFileWithNoAddressEntryAreNotAvailable()
+        Dim controller As New ModbusConfigurationController()
+        controller.Initialize(New DeviceAppDomain(), New TreeViewItem With {.ControllerName = "ModbusConfigurationController", .ViewName = "ModbusConfigurationView",
+                                                                           .TreeNodeName = "Modbus Settings", .ViewNameSuffix = "", .IsValidScreen = True, .IsScreenReady = True})
+        controller.View.Show()
+        controller.UpdateScreenThreadSafe()
+
+        Assert.False(controller.IsScreenEnabled)
+        Assert.Contains("not available", controller.ScreenMessageText)
+        controller.View.Close()
+    End Sub
 End Class
