@@ -21,4 +21,24 @@ Public Class AttentionViewTests
         shell.Close()
     End Sub
 
+    <Fact>
+    Public Sub EachAttentionShowsItsViewLink()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Dim app As Domain = FileWindow.Open(shell)
+        Dim windows As IMainMDIViewController = CType(app, IApplication).MainMDIViewController
+        windows.OpenNewView("AttentionsViewController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty)
+        Dim view As BaseView = windows.GetController("AttentionsViewController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty).View
+        Dim grid As DevExpress.XtraGrid.Views.Grid.GridView = CType(CType(view.Controls.Find("uiData", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim until As Date = Date.Now.AddSeconds(10)
+        While grid.RowCount = 0 AndAlso Date.Now < until
+            Application.DoEvents()
+        End While
+
+        Dim viewLink As DevExpress.XtraGrid.Columns.GridColumn = grid.Columns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Single(Function(c) c.Name = "grdViewAction")
+        Assert.Equal("View", grid.GetRowCellDisplayText(0, viewLink))
+        app.ClosePlugin()
+        shell.Close()
+    End Sub
+
 End Class
