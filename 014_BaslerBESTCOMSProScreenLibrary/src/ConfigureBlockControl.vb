@@ -319,8 +319,10 @@ Public Class ConfigureBlockControl
                 End If
             Next
             UpdateExecutionStrategy(_blockName, GetExecutionStrategy())
-            ' Set after the assignments and strategy have been written.
+            ' Set after the assignments and strategy have been written. An added block is shown on
+            ' the diagram, also when no diagram is open to show it (Configurations > Add Block).
             addedBlock.set_IsAssigned(_config, True)
+            addedBlock.set_Visible(_config, True)
         End If
     End Sub
 

@@ -149,6 +149,22 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ABlockAddedWithNoDiagramOpenIsShownOnTheDiagram()
+        Dim app As New DeviceAppDomain()
+        Assert.False(app.BlockList.GetBlock("METER").get_IsAssigned(ConfigType.File))
+        ' Configurations > Add Block opens the dialog by itself when no diagram is open.
+        WhenShown("AddBlockDialog",
+            Sub(dialog)
+                dialog.Controls.Find("uiBlockList", True).OfType(Of ListBox)().Single().SelectedItem = "METER"
+                CType(dialog.Controls.Find("uiOK", True).Single(), Button).PerformClick()
+            End Sub)
+        Using dialog As New AddBlockDialog()
+            Assert.Equal(DialogResult.OK, dialog.ShowDialog(app, ConfigType.File, AddBlockMode.Add))
+        End Using
+        Assert.True(app.BlockList.GetBlock("METER").get_Visible(ConfigType.File))
+    End Sub
+
+    <Fact>
     Public Sub AnUnassignedInputShowsAConstantOfZero()
         Dim app As New DeviceAppDomain()
         Dim enable As IBlockIO = app.BlockList.GetBlock("AVR").FindInput("ENABLE")
