@@ -286,6 +286,29 @@ namespace ccTool.Tests
             Assert.Equal("DATA_LOGGER", done);
         }
 
+        /// <summary>Viewing the data logger's attention shows the samples of its record on the device.</summary>
+        [Fact]
+        public void ReadsTheSamplesOfTheDataLoggersRecord()
+        {
+            using (StandIn device = new StandIn("--device DECS-2100"))
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                domain.RamRefreshTask.RunOnceAndWait();
+                System.Threading.Thread.Sleep(2500);
+                domain.Attentions.RefreshAttentions();
+                EventsDocument record = (EventsDocument)domain.Attentions.GetDocument("DATA_LOGGER");
+
+                record.GetDataForEvent("DATA_LOGGER", true);
+
+                Assert.Equal(new[] { "VOLTS", "FREQ" }, new[] { 0, 1 }.Select(i => record.GetChannelData(i).AssignedOutputName));
+                Assert.InRange(record.SampleCount, 2, 10);
+                Assert.InRange(record.GetChannelData(0).Data.First(), 4000f, 4300f);
+                Assert.Equal(TimeSpan.FromSeconds(1), record.SampleRate);
+            }
+        }
+
         [Fact]
         public void ImportsAFrequencyResponsePlot()
         {

@@ -288,8 +288,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         #region Events
-        private void ReadEventTaskCompleted()
+        /// <summary>A data logger's record read from the device goes into the document, with the logger's channels in RAM.</summary>
+        private unsafe void ReadEventTaskCompleted()
         {
+            if ( _eventType == EventType.DataLogger && _task.Record != null )
+            {
+                Engine.EventDocuments.Fill( GetDocument(), new DataLogBlock( _domain, _block.BlockNumber, Basler.BESTCOMSPro.Utilities.ConfigType.RAM, System.Drawing.Color.Empty ), _task.Record );
+            }
         }
 
         private void OnTaskProgress( Int32 bytesRead, Int32 bytesToRead )

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using Basler.BESTCOMSPro.Communications;
 using Basler.BESTCOMSPro.Utilities;
 using DL = Basler.BESTCOMSPro.DataLoggers;
 
@@ -76,14 +77,44 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             doc->m_eventTime.m_dt = source.StartTime.ToOADate();
         }
 
+        /// <summary>
+        /// A data logger's record read from the device: whole samples, each the Unix time it was taken (4 bytes)
+        /// and a Single per channel, as the data logs of DataLoggers keep their samples. The channels are the
+        /// logger's first NSIGNALS data inputs, named by the outputs they are linked to; the first sample's time
+        /// starts the record, and the logger's rate (seconds) parts the samples.
+        /// </summary>
+        internal static void Fill(CEventDoc* doc, App.DataLogBlock logger, DeviceReadData record)
+        {
+            int count = logger.ChannelCount, size = 4 + 4 * count, samples = count > 0 ? record.Count / size : 0;
+            CChannelData* data = (CChannelData*)Module1.@new((uint)(Math.Max(1, count) * sizeof(CChannelData)));
+            for (int i = 0; i < count; i++)
+            {
+                App.IBlockIO input = logger.GetChannel(i + 1);
+                App.Assignment link = input.get_Assignment(ConfigType.RAM);
+                float[] values = Enumerable.Range(0, samples).Select(s => record.ReadSingle(s * size + 4 + 4 * i)).ToArray();
+                FillChannel(&data[i], input.Name, link == null ? null : link.BlockName, link == null ? null : link.PortName,
+                    values.DefaultIfEmpty().Min(), values.DefaultIfEmpty().Max(), values);
+            }
+            doc->m_pChannels = data;
+            doc->m_iNumberOfChannels = count;
+            doc->m_iNumberOfSamples = samples;
+            doc->m_iPreTriggerPoints = 0;
+            if (samples > 0) doc->m_eventTime.m_dt = DateTimeUtils.ToCSharpTime(record.ReadUInt32(0)).ToOADate();
+            doc->m_iActiveScale = (int)logger.SampleRate.TotalSeconds;
+        }
+
         private static void FillChannel(CChannelData* channel, DL.IEventChannel source)
         {
-            Copy(source.ChannelName, channel->m_name);
-            Copy(source.AssignedBlockName, channel->m_blockName);
-            Copy(source.AssignedOutputName, channel->m_outputName);
-            *(float*)((byte*)channel + 0x2c) = source.MinValue;
-            *(float*)((byte*)channel + 0x30) = source.MaxValue;
-            float[] samples = source.ChannelData.ToArray();
+            FillChannel(channel, source.ChannelName, source.AssignedBlockName, source.AssignedOutputName, source.MinValue, source.MaxValue, source.ChannelData.ToArray());
+        }
+
+        private static void FillChannel(CChannelData* channel, string name, string blockName, string outputName, float min, float max, float[] samples)
+        {
+            Copy(name, channel->m_name);
+            Copy(blockName, channel->m_blockName);
+            Copy(outputName, channel->m_outputName);
+            *(float*)((byte*)channel + 0x2c) = min;
+            *(float*)((byte*)channel + 0x30) = max;
             channel->m_fData = (float*)Module1.@new((uint)(Math.Max(1, samples.Length) * sizeof(float)));
             for (int s = 0; s < samples.Length; s++) channel->m_fData[s] = samples[s];
             channel->m_iNumberOfSamples = samples.Length;

@@ -30,6 +30,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             return pAttn;
         }
 
+        /// <summary>The record read from the device (AsyncReadEvent).</summary>
+        internal Basler.BESTCOMSPro.Communications.DeviceReadData Record;
+
         #region Dispose Methods
 
         // The bulk of the clean-up code is implemented in Dispose(bool)

@@ -25,6 +25,12 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             _manager.WorkerDone += new EventHandler< WorkerDoneEventArgs< bool > >( WorkerComplete );
         }
 
+        /// <summary>The record read, once the task is complete.</summary>
+        internal Basler.BESTCOMSPro.Communications.DeviceReadData Record
+        {
+            get { return _arguments == null ? null : _arguments.Record; }
+        }
+
         public void Cancel()
         {
             // Only a busy worker is stopped, and StopWorkerAndWait blocks until it ends.
