@@ -249,7 +249,7 @@ namespace DevExpress.XtraBars
             foreach (var l in links.ToList())
             {
                 var views = l.Item.CreateViews(l, inMenu, owner).ToArray();
-                if (l.BeginGroup && items.Count > 0 && views.Length > 0) items.Add(new ToolStripSeparator());
+                if (l.BeginGroup && items.Count > 0 && views.Length > 0) items.Add(new ToolStripSeparator { Font = BarItem.ViewFont });
                 items.AddRange(views);
             }
         }

@@ -160,8 +160,16 @@ namespace DevExpress.XtraBars
             yield return Register(v, link);
         }
 
+        /// <summary>
+        /// The views' font, one for all, as .NET's ToolStripManager keeps its default font. Mono's makes a new font each time an item
+        /// outside a laid-out strip asks for its font (at every change of its text, image or place: tens of thousands in a test run),
+        /// all left to the finalizer thread, where libgdiplus freeing them while the UI thread makes more now and then corrupts its heap.
+        /// </summary>
+        internal static readonly Font ViewFont = SystemFonts.MessageBoxFont;
+
         protected ToolStripItem Register(ToolStripItem v, BarItemLink link)
         {
+            if (!(v is ToolStripControlHost)) v.Font = ViewFont;
             v.Tag = link;
             if (!inMenuAlignment(v) && Alignment == BarItemLinkAlignment.Right) v.Alignment = ToolStripItemAlignment.Right;
             Views.Add(v);
@@ -284,7 +292,7 @@ namespace DevExpress.XtraBars
         internal override IEnumerable<ToolStripItem> CreateViews(BarItemLink link, bool inMenu, ToolStrip owner)
         {
             if (inMenu) return base.CreateViews(link, inMenu, owner);
-            var v = owner is StatusStrip ? new ToolStripStatusLabel { Spring = AutoSize == BarStaticItemSize.Spring } : new ToolStripLabel();
+            var v = owner is StatusStrip ? new ToolStripStatusLabel { Font = ViewFont, Spring = AutoSize == BarStaticItemSize.Spring } : new ToolStripLabel { Font = ViewFont };
             v.TextAlign = TextAlignment == StringAlignment.Far ? ContentAlignment.MiddleRight : TextAlignment == StringAlignment.Center ? ContentAlignment.MiddleCenter : ContentAlignment.MiddleLeft;
             if (AutoSize == BarStaticItemSize.None && Width > 0) { v.AutoSize = false; v.Width = Width; }
             v.MouseDown += (s, e) => OnPress(link);
@@ -320,6 +328,7 @@ namespace DevExpress.XtraBars
                 yield break;
             }
             ToolStripDropDownItem dd = inMenu ? new ToolStripMenuItem() : (ToolStripDropDownItem)new ToolStripDropDownButton();
+            dd.Font = ViewFont;
             dd.DropDownOpening += (s, e) =>
             {
                 OnPopup();
