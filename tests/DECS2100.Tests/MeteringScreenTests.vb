@@ -7,9 +7,22 @@ Imports Basler.BESTCOMSPro.MainLibrary
 ''' device stand-in, made as the main view makes them when their node is chosen.
 ''' </summary>
 Public Class MeteringScreenTests
+    Implements IDisposable
 
-    Private Shared Function Connected() As Domain
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, New StandIn("DECS-2100").Connect())
+    ' Each test's stand-in and connection, ended with the test.
+    Private ReadOnly _device As New StandIn("DECS-2100")
+    Private ReadOnly _connection As Basler.BESTCOMSPro.Communications.IConnection = _device.Connect()
+    Private _app As Domain
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _app.ClosePlugin()
+        _connection.Disconnect()
+        _device.Dispose()
+    End Sub
+
+    Private Function Connected() As Domain
+        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, _connection)
+        _app = app
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Application.DoEvents()
         Return app
@@ -147,7 +160,8 @@ Public Class MeteringScreenTests
     Public Sub RealTimeMonitorPlotsTheDevicesRunningValuesOnceStarted()
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        Dim app As New Domain(tool, Nothing, New StandIn("DECS-2100").Connect())
+        Dim app As New Domain(tool, Nothing, _connection)
+        _app = app
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Dim screen As BaseDataController = OpenScreen(app, "RTViewController", "RTView")
         Dim start As Control = Find(Of Control)(screen.View, "uiStart")

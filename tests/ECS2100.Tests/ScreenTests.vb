@@ -8,6 +8,22 @@ Imports Basler.BESTCOMSPro.Utilities
 ''' The ECS-2100 window and its screens over a settings file.
 ''' </summary>
 Public Class ScreenTests
+    Implements IDisposable
+
+    ' The stand-ins a test connects to and their connections, ended with the test.
+    Private ReadOnly _devices As New List(Of StandIn)
+    Private ReadOnly _connections As New List(Of Basler.BESTCOMSPro.Communications.IConnection)
+
+    Private Function Connect() As Basler.BESTCOMSPro.Communications.IConnection
+        _devices.Add(New StandIn("ECS-2100"))
+        _connections.Add(_devices.Last().Connect())
+        Return _connections.Last()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _connections.ForEach(Sub(connection) connection.Disconnect())
+        _devices.ForEach(Sub(device) device.Dispose())
+    End Sub
 
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         For Each child As Control In parent.Controls
@@ -53,7 +69,7 @@ Public Class ScreenTests
     Public Sub ConnectionToTheEcsStandInOpensTheWindowWithTheDevicesProductInformation()
         Using shell As New Form With {.IsMdiContainer = True}
             shell.Show()
-            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = New StandIn("ECS-2100").Connect()
+            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = Connect()
             Assert.True(New Startup().IsSelectedPlugin(connection))
             Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
             app.ProcessShellCommand(ShellCommands.Command.Initialize)
@@ -69,7 +85,7 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub EthernetScreenShowsTheDevicesEthernetSettings()
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, New StandIn("ECS-2100").Connect())
+        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, Connect())
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Application.DoEvents()
 
@@ -77,6 +93,7 @@ Public Class ScreenTests
 
         Assert.Equal("Ethernet", EcsSettingsFile.Find(Of Control)(screen.View, "lblStaticDesc").Text)
         Assert.Equal("127.0.0.1", EcsSettingsFile.Find(Of Basler.BESTCOMSPro.CustomControls.IpAddressControl)(screen.View, "uiIpAddress").IP_Address.ToString())
+        app.ClosePlugin()
     End Sub
 
     <Fact>
@@ -137,7 +154,7 @@ Public Class ScreenTests
     Public Sub ClockSetupShowsTheDevicesClockAndSetTimeSetsIt()
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         tool.AppSecurity.SecurityLevel = CByte(SecurityLevel.Change)
-        Dim app As New Domain(tool, Nothing, New StandIn("ECS-2100").Connect())
+        Dim app As New Domain(tool, Nothing, Connect())
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ClockSetupController", "ClockSetupView")
         ' The stand-in's clock was never set: it runs from 1 January 2000.
@@ -150,6 +167,7 @@ Public Class ScreenTests
         Dim expected As DateTime = TimeZoneInfo.ConvertTime(DateTimeOffset.Now, zone).DateTime
         Assert.InRange(app.ProductInfo.ControllerTime, expected.AddSeconds(-5), expected.AddSeconds(5))
         screen.View.Close()
+        app.ClosePlugin()
     End Sub
 
     <Fact>
@@ -197,7 +215,7 @@ Public Class ScreenTests
     Public Sub CloseAfterACloseThatAScreenCancelledClosesTheWindow()
         Using shell As New Form With {.IsMdiContainer = True}
             shell.Show()
-            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, New StandIn("ECS-2100").Connect())
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, Connect())
             app.ProcessShellCommand(ShellCommands.Command.Initialize)
             Dim window As Form = shell.MdiChildren.Single()
             Dim minimum As TextBox = OpenFromTree(window, "PSS", "uiMwMin_Sg0").Controls.Find("uiText", True).OfType(Of TextBox)().Single()
