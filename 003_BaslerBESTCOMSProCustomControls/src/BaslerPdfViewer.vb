@@ -5,7 +5,7 @@
 Public Class BaslerPdfViewer
     Inherits UserControl
 
-    Private ReadOnly _link As New LinkLabel With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter}
+    Private ReadOnly _link As New LinkLabel With {.Dock = DockStyle.Fill}
     Private _fileName As String = String.Empty
 
     Public Sub New()

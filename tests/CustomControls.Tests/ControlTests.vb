@@ -1,3 +1,5 @@
+Imports System.Drawing
+Imports System.Windows.Forms
 Imports Basler.BESTCOMSPro.CustomControls
 
 ''' <summary>
@@ -29,6 +31,26 @@ Public Class ControlTests
         Dim baseValue As Double = ControlHelpers.ConvertToBaseUnits("uiValue", 10, settings)
         Assert.Equal(30000, baseValue)
         Assert.Equal(10, ControlHelpers.ConvertFromBaseUnits("uiValue", baseValue, settings))
+    End Sub
+
+    <Fact>
+    Public Sub PdfViewerShowsTheLinkToItsDocument()
+        Dim file As String = Path.GetTempFileName()
+        Using form As New Form With {.ClientSize = New Size(400, 200)}, viewer As New BaslerPdfViewer With {.Dock = DockStyle.Fill}
+            form.Controls.Add(viewer)
+            form.Show()
+            viewer.FileName = file
+            For i As Integer = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Next
+            Using shot As New Bitmap(400, 200), g As Graphics = Graphics.FromImage(shot)
+                g.CopyFromScreen(viewer.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+                Dim linkColor As Integer = CType(viewer.Controls(0), LinkLabel).LinkColor.ToArgb()
+                Assert.Contains(linkColor, From x In Enumerable.Range(0, 400) From y In Enumerable.Range(0, 200) Select shot.GetPixel(x, y).ToArgb())
+            End Using
+        End Using
+        IO.File.Delete(file)
     End Sub
 
 End Class
