@@ -112,13 +112,13 @@ Public Enum ConfigType
     Device = RAMConfiguration
     Expanded = RAMConfiguration
     Unknown = NA
-    ' ECM2 (011): the factory (ROM) configuration; the file the Modbus map and the white noise
-    ' test read (OP, ProjectSettings); the live values of a connected device that the SSE tests,
-    ' the Modbus map and the sync panel use (Edit, Gen6, ConfigActive, Boot); configurations the
-    ' clock and PSS screens test for but none of them sets (BasicSettings, SettingGroup).
+    ' ECM2 (011): the factory (ROM) configuration; the file the Modbus map reads (OP); the live
+    ' values of a connected device that the SSE tests (white noise, frequency and time response),
+    ' the Modbus map and the sync panel use (ProjectSettings, Edit, Gen6, ConfigActive, Boot);
+    ' configurations the clock and PSS screens test for but none of them sets (BasicSettings, SettingGroup).
     ConfigFactory = ROMConfiguration
     OP = FileConfiguration
-    ProjectSettings = FileConfiguration
+    ProjectSettings = RAMConfiguration
     Edit = RAMConfiguration
     Gen6 = RAMConfiguration
     ConfigActive = RAMConfiguration

@@ -51,6 +51,42 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>
+    ''' Behind the level check (the program's security object at the change level), Start pressed as the screen's
+    ''' Start button does runs the test on the device; once its noise buffer is full, Bode Plot shows the response
+    ''' the device recorded. The messages the screen shows on the way (test completed, a download error) are closed.
+    ''' </summary>
+    <Fact>
+    Public Sub WhiteNoiseRunGivesTheBodePlotOfTheDevicesResponse()
+        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
+        tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
+        Dim app As New Domain(tool, Nothing, _connection)
+        _app = app
+        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Dim screen As BaseDataController = OpenScreen(app, "WhiteNoiseResponseController", "WhiteNoiseResponseView")
+        Dim press As Action(Of String) = Sub(button) screen.View.GetType().GetMethod(button & "_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen.View, {Nothing, EventArgs.Empty})
+        Dim bode As Control = CType(screen.View.GetType().GetProperty("uiBodePlot", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(screen.View), Control)
+        Dim plot As Form
+        Using closeMessages As New Timer With {.Interval = 300, .Enabled = True}
+            AddHandler closeMessages.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not TypeOf f Is Basler.BESTCOMSPro.Utilities.WaitView).ToList().ForEach(Sub(f) f.Close())
+            press("uiStart")
+            Dim until As Date = Now.AddSeconds(40)
+            While Not bode.Enabled AndAlso Now < until
+                screen.UpdateScreenThreadSafe()  ' as the main window's auto refresh does
+                Application.DoEvents()
+                Threading.Thread.Sleep(200)
+            End While
+            Assert.True(bode.Enabled)
+            press("uiBodePlot")
+            plot = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot screen.View AndAlso f.Text = "White Noise Response")
+        End Using
+        Assert.NotNull(plot)
+        Dim points As Integer = FileWindow.AllControls(plot).OfType(Of ZedGraph.ZedGraphControl)().SelectMany(Function(g) g.GraphPane.CurveList).Sum(Function(c) c.Points.Count)
+        Assert.True(points > 0)
+        plot.Close()
+        screen.View.Close()
+    End Sub
+
     <Fact>
     Public Sub AutoTuneOpensOnTheDevicesAutoTuneBlock()
         Dim screen As BaseDataController = OpenScreen(Connected(), "AutoTuneController", "AutoTuneView")

@@ -16,7 +16,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
             string name = model.Name;
             if (name == RTM_BLOCK) return new RTMBlock(block, _domain, config);
             if (name == AUTO_TUNE_BLOCK) return new AutoTuneBlock(block, _domain, config);
-            if (name == SSE_BLOCK) return new SseBlock(block, _domain, config);
+            if (name == SSE_BLOCK)
+                // Kept with the special blocks: one SSE block (and its task) per engine block, not one per lookup.
+                lock (_specialBlocks)
+                {
+                    foreach (IBlock special in _specialBlocks)
+                        if (((Block)special).WrappedBlock == block) return special;
+                    IBlock sse = new SseBlock(block, _domain, config);
+                    _specialBlocks.Add(sse);
+                    return sse;
+                }
             if (name == EVNT_BLOCK) return new EventRecordBlock(block, _domain, config);
             if (name == DL_BLOCK) return new DataLogBlock(block, _domain, config);
             return new Block(block, _domain, config);

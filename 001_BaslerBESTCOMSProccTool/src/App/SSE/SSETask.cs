@@ -59,6 +59,8 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
             _currentState = domain.CurrentControllerState.State;
             ((Domain)_domain).OnStateChange += OnStateChanged;
             ((Domain)_domain).OnAssignmentChanged += OnAssignmentChanged;
+            // A block made while the device already runs sees no state change: its worker starts now.
+            StartTask(_currentState);
         }
 
 

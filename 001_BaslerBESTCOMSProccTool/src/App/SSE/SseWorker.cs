@@ -83,20 +83,35 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
             }
         }
         /// <summary>
-        /// Polls until interrupted, signalling at each data interval; the SSE data itself was read
-        /// by the native engine, which is not in the repo.
+        /// Polls until interrupted: at each header interval, while connected, the SSE block's ports
+        /// are read from the device (as a port's GetCurrentValue(Target) reads it), so its trigger
+        /// and done flags and the SSE screens follow the device's test; it signals at each data
+        /// interval.
         /// </summary>
         protected override unsafe bool DoWork(TaskArguments arguments)
         {
-            int waited = 0;
-            while (!InterruptionRequested)
+            int waited = 0, polled = _headerInterval;
+            using (Jobs.ReadPortsTask ports = new Jobs.ReadPortsTask(arguments.GetDomain()))
             {
-                System.Threading.Thread.Sleep(BASE_SLEEP);
-                waited += BASE_SLEEP;
-                if (waited >= _dataInterval)
+                for (int port = 1; port <= arguments.Block.InputCount; port++)
+                    ports.AddPort(arguments.Block.BlockNumber, port, PortType.Input);
+                for (int port = 1; port <= arguments.Block.OutputCount; port++)
+                    ports.AddPort(arguments.Block.BlockNumber, port, PortType.Output);
+                while (!InterruptionRequested)
                 {
-                    waited = 0;
-                    UpdateProgress(false, false, null);
+                    if (polled >= _headerInterval && arguments.GetDomain().Connection.ConnectionState == Communications.ConnectionState.Connected)
+                    {
+                        polled = 0;
+                        ports.Initiate(true);
+                    }
+                    System.Threading.Thread.Sleep(BASE_SLEEP);
+                    waited += BASE_SLEEP;
+                    polled += BASE_SLEEP;
+                    if (waited >= _dataInterval)
+                    {
+                        waited = 0;
+                        UpdateProgress(false, false, null);
+                    }
                 }
             }
             return true;
