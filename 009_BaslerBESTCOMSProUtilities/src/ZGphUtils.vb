@@ -490,6 +490,8 @@ Public NotInheritable Class ZGphUtils
 
         Private Shared Function NewCurve(ByVal gph As ZedGraphControl, ByVal name As String, ByVal label As String, ByVal clr As Color, ByVal symbol As SymbolType) As LineItem
             Dim li As LineItem = gph.GraphPane.AddCurve(label, New PointPairList(), clr, symbol)
+            ' The default symbol is the plain line: points show only when a symbol is asked for.
+            li.Symbol.IsVisible = symbol <> SymbolType.Default
             li.Tag = name
             Return li
         End Function
@@ -502,31 +504,35 @@ Public NotInheritable Class ZGphUtils
             Return li
         End Function
 
-        ''' <summary>Appends points to the curve name, making it first if needed.</summary>
-        Public Shared Sub AddPoints(ByVal gph As ZedGraphControl, ByVal pts As List(Of ZGphPoint), ByVal name As String, ByVal clr As Color, ByVal symbol As SymbolType, ByVal symbolSize As Integer)
+        ''' <summary>
+        ''' Appends points to the curve name, making it first if needed. With maxPoints above 0 the
+        ''' curve keeps its newest maxPoints points only (the real-time monitor's capture buffer).
+        ''' </summary>
+        Public Shared Sub AddPoints(ByVal gph As ZedGraphControl, ByVal pts As List(Of ZGphPoint), ByVal name As String, ByVal clr As Color, ByVal symbol As SymbolType, ByVal maxPoints As Integer)
             If FindCurve(gph, name) Is Nothing Then NewCurve(gph, name, String.Empty, clr, symbol)
             Dim c As LineItem = CType(FindCurve(gph, name), LineItem)
-            If symbolSize > 0 Then c.Symbol.Size = symbolSize
             Dim e As IPointListEdit = CType(c.Points, IPointListEdit)
             For Each p As ZGphPoint In pts
                 e.Add(New PointPair(p.X, p.Y, PointPair.Missing, p.Label))
             Next
+            Dim list As PointPairList = TryCast(c.Points, PointPairList)
+            If maxPoints > 0 AndAlso list IsNot Nothing AndAlso list.Count > maxPoints Then list.RemoveRange(0, list.Count - maxPoints)
         End Sub
 
-        Public Shared Sub AddPoints(ByVal gph As ZedGraphControl, ByVal pts As List(Of ZGphPoint), ByVal name As String, ByVal symbolSize As Integer)
+        Public Shared Sub AddPoints(ByVal gph As ZedGraphControl, ByVal pts As List(Of ZGphPoint), ByVal name As String, ByVal maxPoints As Integer)
             Dim c As CurveItem = FindCurve(gph, name)
-            AddPoints(gph, pts, name, If(c Is Nothing, Color.Black, c.Color), SymbolType.None, symbolSize)
+            AddPoints(gph, pts, name, If(c Is Nothing, Color.Black, c.Color), SymbolType.None, maxPoints)
         End Sub
 
         ''' <summary>Appends values as points from X = xpos on, xstep apart.</summary>
         Public Shared Sub AddPoints(ByVal gph As ZedGraphControl, ByVal values As IEnumerable(Of Single), ByVal xpos As Single, ByVal xstep As Single,
-                                    ByVal name As String, ByVal clr As Color, ByVal symbol As SymbolType, ByVal symbolSize As Integer)
+                                    ByVal name As String, ByVal clr As Color, ByVal symbol As SymbolType, ByVal maxPoints As Integer)
             Dim pts As New List(Of ZGphPoint)
             For Each v As Single In values
                 xpos += xstep
                 pts.Add(New ZGphPoint(xpos, v))
             Next
-            AddPoints(gph, pts, name, clr, symbol, symbolSize)
+            AddPoints(gph, pts, name, clr, symbol, maxPoints)
         End Sub
 
         ''' <summary>Replaces the points of the curve name with pts.</summary>

@@ -200,6 +200,7 @@ Public Class MeteringScreenTests
         _app = app
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Dim screen As BaseDataController = OpenScreen(app, "RTViewController", "RTView")
+        screen.View.Size = New Drawing.Size(1000, 700)
         Dim start As Control = Find(Of Control)(screen.View, "uiStart")
 
         ' Start is pressed until it takes: it is enabled once the screen has seen the device running.
@@ -217,6 +218,14 @@ Public Class MeteringScreenTests
         End While
         Assert.True(values.Distinct().Count() >= 2, String.Join(" ", values))
         Assert.All(values, Sub(value) Assert.InRange(value, 4000, 4300))
+        ' The plot area shows its background about the trace (a grid of 10 by 10 spots in it).
+        Using image As New Drawing.Bitmap(graph.Width, graph.Height)
+            graph.DrawToBitmap(image, graph.ClientRectangle)
+            Dim chart As Drawing.RectangleF = graph.GraphPane.Chart.Rect
+            Dim light As Integer = (From i In Enumerable.Range(0, 10), j In Enumerable.Range(0, 10)
+                                    Where image.GetPixel(CInt(chart.Left + chart.Width * (i + 0.5) / 10), CInt(chart.Top + chart.Height * (j + 0.5) / 10)).GetBrightness() > 0.5).Count()
+            Assert.InRange(light, 95, 100)
+        End Using
         ' The graph is laid out in the view.
         Dim view As Control = CType(screen.View, Control)
         Assert.InRange(view.PointToClient(graph.PointToScreen(New Drawing.Point(graph.Width, graph.Height))).X, 1, view.ClientSize.Width)
