@@ -39,4 +39,35 @@ Public Class ConnectedWindowTests
         End Using
         shell.Close()
     End Sub
+
+    ''' <summary>
+    ''' Real Time Monitor chosen in the View Explorer again after another screen, as the tree reports a click: the
+    ''' open monitor is brought forward and no second one is made.
+    ''' </summary>
+    <Fact>
+    Public Sub RealTimeMonitorChosenAgainIsBroughtForward()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Using device As New StandIn("DECS-2100")
+            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = device.Connect()
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
+            app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+            Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
+            For Each name As String In {"Real Time Monitor", "Metrics", "Real Time Monitor"}
+                GetType(MainMDITreeView).GetField("_node", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(explorer, explorer.uiTreeView.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = name))
+                GetType(MainMDITreeView).GetMethod("clickTimer_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(explorer, {explorer, EventArgs.Empty})
+                ' The screen refreshes its settings from the device before the next choice.
+                Dim until As Date = Now.AddSeconds(3)
+                While Now < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                End While
+            Next
+            Dim monitors As BaseView() = app.MeterControllers.Controllers.Cast(Of BaseController)().Select(Function(c) c.View).Where(Function(v) v.Name = "RTView").ToArray()
+            Dim active As Object = app.MainView.uiMeteringDockPanel.ActiveDocument
+            connection.Disconnect()
+            Assert.Same(monitors.Single(), active)
+        End Using
+        shell.Close()
+    End Sub
 End Class

@@ -1423,6 +1423,12 @@ INSERT INTO ListMappings VALUES ('DSTDayOfWeek', '7', 7, -1, 'Saturday');
 -- each logic block's subkeys on the ports in the order the stand-in numbers them (inputs, then outputs).
 INSERT INTO ObjDefs VALUES ('RTM', '6', 'RTM', 13, '1', 'RTM_RATE', 6, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('RTM', '6', 'RTM', '6', 13, 1, 0);
+INSERT INTO ObjDefs VALUES ('RTM', '1', 'RTM', 13, '1', 'RTM_DATA1', 1, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('RTM', '1', 'RTM', '1', 13, 1, 0);
+INSERT INTO ObjDefs VALUES ('RTM', '2', 'RTM', 13, '1', 'RTM_DATA2', 2, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('RTM', '2', 'RTM', '2', 13, 1, 0);
+INSERT INTO ObjDefs VALUES ('RTM', '3', 'RTM', 13, '1', 'RTM_DATA3', 3, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('RTM', '3', 'RTM', '3', 13, 1, 0);
 INSERT INTO ObjDefs VALUES ('SSE', '4', 'SSE', 14, '1', 'SSE_TRIGGER', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '4', 'SSE', '4', 14, 1, 0);
 INSERT INTO ObjDefs VALUES ('SSE', '5', 'SSE', 14, '1', 'SSE_ABORT', 2, 0);
@@ -1615,8 +1621,12 @@ INSERT INTO ListMappings VALUES ('TimeResponseType', '0', 1, -1, 'Step');
 INSERT INTO ListMappings VALUES ('TimeResponseType', '1', 2, -1, 'Sine');
 INSERT INTO ListMappings VALUES ('TimeResponseType', '2', 3, -1, 'Swept Sine');
 -- The real-time monitor's screen and simulation panel's blocks, checked by their screens' rules through a
--- binding of each: the RTM rate (on the form's Tag), the SIMCON 52G, 52B, close PF and close motor switches.
-INSERT INTO UiBindings VALUES (65, 'RTM', '6', 'RTView', 'Tag');
+-- binding of each: each graph's parameter on the RTM data channel it plots (1 to 3; the form's Tag is the
+-- screen's tree address, by which the main view finds it open), the SIMCON 52G, 52B, close PF and close
+-- motor switches.
+INSERT INTO UiBindings VALUES (65, 'RTM', '1', 'RTView', 'uiGph1.uiParam');
+INSERT INTO UiBindings VALUES (4631, 'RTM', '2', 'RTView', 'uiGph2.uiParam');
+INSERT INTO UiBindings VALUES (4632, 'RTM', '3', 'RTView', 'uiGph3.uiParam');
 INSERT INTO UiBindings VALUES (66, 'SIMCON', '22', 'SimulationViewII', 'ui52G');
 INSERT INTO UiBindings VALUES (67, 'SIMCON', '23', 'SimulationViewII', 'ui52B');
 INSERT INTO UiBindings VALUES (68, 'SIMCON', '24', 'SimulationViewII', 'uiClosePF');
