@@ -310,11 +310,12 @@ Public Class ConfigureInputControl
                 'Change to JSS-102 As a BESTCOMS user, in online mode, I should not get block assignment options
             End If
 
-            ' For an Output port, the shown tab follows the assignment: a block output opens the
-            ' ports tab and a constant opens the constant tab. An explicit newAssignment from drag
+            ' For an Output port or a block input (Input, which the engine links to another block's
+            ' output), the shown tab follows the assignment: a block output opens the ports tab and a
+            ' constant opens the constant tab. An explicit newAssignment from drag
             ' and drop takes precedence over the stored one.
             Select Case port.Type
-                Case PortType.Output 'Outputs may not be assigned any value
+                Case PortType.Output, PortType.Input
                     If newAssignment IsNot Nothing Then
                         If (newAssignment.Type = AssignmentType.BlockOutput) Then
                             'Block port
@@ -359,7 +360,7 @@ Public Class ConfigureInputControl
                             uiBlockList.Focus()
                         End If
                     End If
-                Case Else 'Input / Switch
+                Case Else 'Switch / parameter (Settable)
                     'Outputs OTT-611 client side - Settings Sent to device ability to assign constants.
                     uiTabPages.SelectedIndex = 1
                     uiPortsTab.Enabled = False

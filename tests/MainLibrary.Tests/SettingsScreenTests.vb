@@ -140,4 +140,24 @@ Public Class SettingsScreenTests
         CType(_app, IFindInWindowApp).FindDialog(IFindInWindowApp.AvailableWindows.Diagram_File)
         Assert.Equal(windows.Distinct(), windows)
     End Sub
+
+    <Fact>
+    Public Sub TheAssignDialogLinksAnInputToAnotherBlocksOutput()
+        Dim enable As IBlockIO = _avr.FindInput("ENABLE")
+        Dim shown As EventHandler = Nothing
+        shown = Sub()
+                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is AssignInputDialog AndAlso f.Visible)
+                    If dialog Is Nothing Then Return
+                    RemoveHandler Application.Idle, shown
+                    ' The user opens the Ports tab, picks a block (its first output is selected) and confirms.
+                    CType(dialog.Controls.Find("uiTabPages", True).Single(), TabControl).SelectedIndex = 0
+                    CType(dialog.Controls.Find("uiBlockList", True).Single(), ComboBox).SelectedItem = "GENSIM"
+                    CType(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
+                End Sub
+        AddHandler Application.Idle, shown
+        Using dialog As New AssignInputDialog()
+            dialog.ShowDialog(Nothing, _app, enable, ConfigType.File)
+        End Using
+        Assert.Equal("GENSIM", enable.get_Assignment(ConfigType.File).BlockName)
+    End Sub
 End Class
