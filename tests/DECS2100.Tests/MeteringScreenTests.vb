@@ -87,13 +87,16 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
-    <Fact>
-    Public Sub AutoTuneOpensOnTheDevicesAutoTuneBlock()
+    ''' <summary>Each list of the screen has the entries of the device setting it is bound to.</summary>
+    <Theory>
+    <InlineData("uiExciterType", "Rotary|Static")>
+    <InlineData("uiConfigPowerInputType", "PMG External|Shunt")>
+    Public Sub AutoTuneOpensOnTheDevicesAutoTuneBlock(ByVal name As String, ByVal entries As String)
         Dim screen As BaseDataController = OpenScreen(Connected(), "AutoTuneController", "AutoTuneView")
 
-        Dim exciterType As EZComboBox = Find(Of EZComboBox)(screen.View, "uiExciterType")
-        Dim list As ComboBox = exciterType.Controls.Find("uiList", True).OfType(Of ComboBox)().Single()
-        Assert.Equal(New String() {"Rotary", "Static"}, list.Items.Cast(Of Object)().Select(Function(item) list.GetItemText(item)).ToArray())
+        Dim setting As EZComboBox = Find(Of EZComboBox)(screen.View, name)
+        Dim list As ComboBox = setting.Controls.Find("uiList", True).OfType(Of ComboBox)().Single()
+        Assert.Equal(entries.Split("|"c), list.Items.Cast(Of Object)().Select(Function(item) list.GetItemText(item)).ToArray())
         screen.View.Close()
     End Sub
 

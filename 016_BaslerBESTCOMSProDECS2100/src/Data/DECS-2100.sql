@@ -1625,8 +1625,8 @@ INSERT INTO ListMappings VALUES ('TimeResponseType', '2', 3, -1, 'Swept Sine');
 -- screen's tree address, by which the main view finds it open), the SIMCON 52G, 52B, close PF and close
 -- motor switches.
 INSERT INTO UiBindings VALUES (65, 'RTM', '1', 'RTView', 'uiGph1.uiParam');
-INSERT INTO UiBindings VALUES (4631, 'RTM', '2', 'RTView', 'uiGph2.uiParam');
-INSERT INTO UiBindings VALUES (4632, 'RTM', '3', 'RTView', 'uiGph3.uiParam');
+INSERT INTO UiBindings VALUES (4681, 'RTM', '2', 'RTView', 'uiGph2.uiParam');
+INSERT INTO UiBindings VALUES (4682, 'RTM', '3', 'RTView', 'uiGph3.uiParam');
 INSERT INTO UiBindings VALUES (66, 'SIMCON', '22', 'SimulationViewII', 'ui52G');
 INSERT INTO UiBindings VALUES (67, 'SIMCON', '23', 'SimulationViewII', 'ui52B');
 INSERT INTO UiBindings VALUES (68, 'SIMCON', '24', 'SimulationViewII', 'uiClosePF');
@@ -1686,6 +1686,11 @@ INSERT INTO ListMappings VALUES ('ATExciterType', '0', 1, -1, 'Rotary');
 INSERT INTO ListMappings VALUES ('ATExciterType', '1', 2, -1, 'Static');
 INSERT INTO ListMappings VALUES ('ATDesignMethod', '0', 1, -1, 'Manual Tuning');
 INSERT INTO ListMappings VALUES ('ATDesignMethod', '1', 2, -1, 'Model Reference');
+-- The power input type list on input 1 (AT_PWRIN), its texts the plug-in's DatabaseStrings 29 and 30.
+INSERT INTO UiBindings VALUES (4683, 'AutoTune', '1', 'AutoTuneView', 'uiConfigPowerInputType');
+INSERT INTO UIBindingProperties VALUES (4683, 4683, 2, -1, NULL, 'ATPowerInputType');
+INSERT INTO ListMappings VALUES ('ATPowerInputType', '0', 1, 29, 'PMG External');
+INSERT INTO ListMappings VALUES ('ATPowerInputType', '1', 2, 30, 'Shunt');
 -- Sync Panel: the synchronizer metering MET_SYNC (22): generator and bus voltage and frequency bars, slip and voltage
 -- difference on the sync graph (its FREQ and VOLT values); output 7, the phase angle, is read by the panel's gauge.
 INSERT INTO ObjDefs VALUES ('MET_SYNC', '1', 'MET_SYNC', 22, '1', 'MS_VGEN', 1, 1);
