@@ -404,7 +404,7 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemHyperLinkEdit Properties => (RepositoryItemHyperLinkEdit)base.Properties;
         protected override Control CreateInner()
         {
-            var l = new LinkLabel { AutoSize = false, TextAlign = ContentAlignment.MiddleLeft };
+            var l = new LinkLabel { AutoSize = false };  // Mono's LinkLabel draws no text aligned to the middle
             l.LinkClicked += (s, e) => ShowLink();
             return l;
         }
