@@ -309,6 +309,25 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>Viewing the SSE block's attention shows the frequency response of its record: frequency, gain and phase.</summary>
+        [Fact]
+        public void ReadsTheFrequencyResponseOfTheSseBlocksRecord()
+        {
+            using (StandIn device = new StandIn("--device DECS-2100"))
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                domain.Attentions.RefreshAttentions();
+                BodeEventsDocument record = (BodeEventsDocument)domain.Attentions.GetDocument("SSE");
+
+                record.GetDataForEvent("SSE", true);
+
+                Assert.Equal(new[] { "SSE_FREQ", "SSE_AMP1", "SSE_PHASE1" }, record.DataChannels.Select(channel => channel.Name));
+                Assert.Equal(0.1f, record.GetChannelData(0).Data.First(), 3);
+            }
+        }
+
         [Fact]
         public void ImportsAFrequencyResponsePlot()
         {

@@ -288,12 +288,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         #region Events
-        /// <summary>A data logger's record read from the device goes into the document, with the logger's channels in RAM.</summary>
+        /// <summary>A data logger's record read from the device goes into the document, with the logger's channels in RAM; an SSE's, its frequency response.</summary>
         private unsafe void ReadEventTaskCompleted()
         {
             if ( _eventType == EventType.DataLogger && _task.Record != null )
             {
                 Engine.EventDocuments.Fill( GetDocument(), new DataLogBlock( _domain, _block.BlockNumber, Basler.BESTCOMSPro.Utilities.ConfigType.RAM, System.Drawing.Color.Empty ), _task.Record );
+            }
+            else if ( this is BodeEventsDocument && _task.Record != null )
+            {
+                Engine.EventDocuments.Fill( ( (BodeEventsDocument)this ).GetDocument(), (Block)_block, _task.Record );
             }
         }
 

@@ -103,6 +103,25 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             doc->m_iActiveScale = (int)logger.SampleRate.TotalSeconds;
         }
 
+        /// <summary>
+        /// An SSE's frequency response read from the device: whole steps, each a Single per output of the block after its
+        /// first (done) output, that is the frequency, then each amplitude and phase; the channels are named by those outputs.
+        /// </summary>
+        internal static void Fill(CBodeEventDoc* doc, App.Block sse, DeviceReadData record)
+        {
+            string[] names = sse.get_OutputList(ConfigType.RAM, true).Select(output => output.Name).Skip(1).ToArray();
+            int count = names.Length, size = 4 * count, steps = count > 0 ? record.Count / size : 0;
+            CBodeChannelData* data = (CBodeChannelData*)Module1.@new((uint)(Math.Max(1, count) * sizeof(CBodeChannelData)));
+            for (int i = 0; i < count; i++)
+            {
+                float[] values = Enumerable.Range(0, steps).Select(s => record.ReadSingle(s * size + 4 * i)).ToArray();
+                FillChannel(&data[i].channel, names[i], sse.BlockName, names[i], values.DefaultIfEmpty().Min(), values.DefaultIfEmpty().Max(), values);
+            }
+            doc->m_pChannels = data;
+            doc->m_iNumberOfChannels = count;
+            doc->m_iNumberOfSamples = steps;
+        }
+
         private static void FillChannel(CChannelData* channel, DL.IEventChannel source)
         {
             FillChannel(channel, source.ChannelName, source.AssignedBlockName, source.AssignedOutputName, source.MinValue, source.MaxValue, source.ChannelData.ToArray());
