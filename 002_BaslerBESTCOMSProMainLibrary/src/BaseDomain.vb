@@ -628,8 +628,12 @@ Public MustInherit Class BaseDomain
         Return _viewController IsNot Nothing AndAlso _viewController.GetController("AttentionsViewController", TreeViewCollection.TreeViewLoadType.Settings, blockName) IsNot Nothing
     End Function
 
+    ''' <summary>The block's attention view over its record, read from the device first (Frequency Response's Show Bode plot).</summary>
     Public Sub OpenAttentionView(ByVal blockName As String) Implements IApplication.OpenAttentionView
-        OpenView("AttentionsViewController", blockName)
+        Attentions.RefreshAttentions()
+        Dim eventDoc As App.IEventsDocument = Attentions.GetDocument(blockName)
+        eventDoc.GetDataForEvent(blockName, True)
+        OpenAttentionView(blockName, eventDoc)
     End Sub
 
     Public Sub OpenAttentionView(ByVal blockName As String, ByVal eventDoc As App.IEventsDocument) Implements IApplication.OpenAttentionView

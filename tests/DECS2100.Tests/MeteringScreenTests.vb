@@ -100,6 +100,22 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>Frequency Response's Bode Plot (FreqRespController.ShowBodePlot) shows the frequency response the device's SSE block holds.</summary>
+    <Fact>
+    Public Sub BodePlotShowsTheSseBlocksFrequencyResponse()
+        Dim app As IApplication = Connected()
+
+        app.OpenAttentionView("SSE")
+        Dim plot As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Text = "SSE")
+        Dim graph As Object = FileWindow.AllControls(plot).Single(Function(c) c.Name = "uiGph")
+        Dim curves As New List(Of String)
+        For Each curve As Object In graph.GraphPane.CurveList
+            curves.Add(curve.Label.Text & ":" & curve.Points.Count)
+        Next
+        Assert.Equal({"SSE_AMP1:20", "SSE_PHASE1:20"}, curves.Take(2))
+        plot.Close()
+    End Sub
+
     ''' <summary>Every meter of the view is bound to a block output of the device, whose value it shows.</summary>
     <Theory>
     <InlineData("SyncPanelController", "SyncPanelView")>
