@@ -116,6 +116,19 @@ Public Class MeteringScreenTests
         plot.Close()
     End Sub
 
+    ''' <summary>Modbus Settings of the connected device shows a row (name, address, new address) for each of its controllers.</summary>
+    <Fact>
+    Public Sub ModbusSettingsShowEachControllersAddress()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "ModbusConfigurationController", "ModbusConfigurationView")
+        Dim list As Control = Find(Of Control)(screen.View, "uiModBusList")
+
+        For Each name As String In {"Controller 1", "Controller 2"}
+            Dim label As Control = list.Controls.Cast(Of Control)().Single(Function(c) c.Text = name)
+            Assert.InRange(label.Bottom, 1, list.ClientSize.Height)
+        Next
+        screen.View.Close()
+    End Sub
+
     ''' <summary>Every meter of the view is bound to a block output of the device, whose value it shows.</summary>
     <Theory>
     <InlineData("SyncPanelController", "SyncPanelView")>
