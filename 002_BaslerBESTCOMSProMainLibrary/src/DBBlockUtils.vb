@@ -165,13 +165,14 @@ Public Class DBBlockUtils
         Return blkio.IsConstantType
     End Function
     ''' <summary>
-    ''' Never returns Nothing. Non-OUTPUT ports and missing ports give an empty list, otherwise one
-    ''' entry per link end point.
+    ''' Never returns Nothing. Parameters and missing ports give an empty list, otherwise one entry
+    ''' per link end point: the inputs an output feeds, or the output an input is assigned to (the
+    ''' EZ block list looks up an input's source here).
     ''' </summary>
     Public Function GetOutputAssignments(configType As ConfigType, blocknum As Integer, portnum As Integer, iotype As PortType) As IEnumerable(Of DB_BlockIO)
         Dim obj As New List(Of DB_BlockIO)
         Dim blkio As IBlockIO
-        If iotype = PortType.OUTPUT Then
+        If iotype = PortType.OUTPUT Or iotype = PortType.Input Then
             blkio = GetBlockio(configType, blocknum, portnum, iotype)
             If blkio Is Nothing Then
                 Return obj

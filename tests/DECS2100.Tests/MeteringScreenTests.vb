@@ -264,5 +264,20 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>Each graph of the real-time monitor is titled with the device output its data channel plots.</summary>
+    <Fact>
+    Public Sub RealTimeMonitorGraphsAreTitledWithTheOutputsTheyPlot()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "RTViewController", "RTView")
+
+        ' The graphs are made once the view is shown.
+        Dim titles As Func(Of String()) = Function() Enumerable.Range(1, 3).Select(Function(i) String.Join("", screen.View.Controls.Find("uiGph" & i, True).SelectMany(Function(g) g.Controls.Find("uiTitle", True)).Select(Function(t) t.Text))).ToArray()
+        Dim until As Date = Now.AddSeconds(10)
+        While titles().Contains(String.Empty) AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.Equal({"MS_VGEN", "MS_FGEN", "MS_ANGLE"}, titles())
+        screen.View.Close()
+    End Sub
 
 End Class
