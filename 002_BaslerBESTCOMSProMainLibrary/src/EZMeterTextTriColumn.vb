@@ -136,7 +136,7 @@ Public Class EZMeterTextTriColumn
             ' Nothing is shown until the base holds two values, which are read back by the Per
             ' Unit and Rated contexts. For example, SetValue("1.02", "Per Unit") followed by
             ' SetValue("480", "Rated") shows 1.02 and 480.
-            If MyBase.CurrentValue.Count = 2 Then
+            If MyBase.CurrentValues.Count = 2 Then
                 Me.uiBaseValue.Text = MyBase.GetCurrentValue(Context_PU)
                 Me.uiCalculated.Text = MyBase.GetCurrentValue(Context_Rated)
                 ' Clearing only happens after both labels are written, so the next pair starts

@@ -146,6 +146,18 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>The AVR set point meter shows its per-unit and its rated value, each from its own binding to the device.</summary>
+    <Fact>
+    Public Sub ControlPanelSetpointShowsItsPerUnitAndRatedValues()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "ControlPanelController", "ControlPanelView")
+        Dim meter As Control = Find(Of Control)(screen.View, "uiAvrHdr")
+
+        Dim perUnit As Double = Double.Parse(Find(Of Control)(meter, "uiValue").Text)
+        Assert.Equal(perUnit * 4160, Double.Parse(Find(Of Control)(meter, "uiCalculated").Text), 1)
+        Assert.InRange(perUnit, 0.9, 1.1)
+        screen.View.Close()
+    End Sub
+
     <Fact>
     Public Sub SimulationShowsItsSettingButtonsInTheView()
         Dim screen As BaseDataController = OpenScreen(Connected(), "SimulationViewController", "SimulationViewII")

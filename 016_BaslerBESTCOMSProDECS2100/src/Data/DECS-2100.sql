@@ -99,6 +99,11 @@ INSERT INTO MeteringTreeSetup VALUES ('8', -1, 'Metrics', 'MetricsController', N
 INSERT INTO ObjDefs VALUES ('AVR', '1', 'AVR', 2, '1', 'SETPOINT', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('AVR', '1', 'AVR', '1', 2, 1, 0);
 INSERT INTO UiBindings VALUES (1, 'AVR', '1', 'ControlPanelView', 'uiAvrSetpoint');
+INSERT INTO UIBindingProperties VALUES (4760, 1, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4761, 1, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4760, 'AVR', '1', 'ControlPanelView', 'uiAvrSetpoint');
+INSERT INTO UIBindingProperties VALUES (4762, 4760, 18, -1, NULL, 'Rated');
+INSERT INTO UIBindingProperties VALUES (4763, 4760, 12, -1, NULL, '41.6');
 -- The settings screens of the limiters, their curves and the PSS: each settings box, check box and status LED of a
 -- screen bound to a port of the stand-in's block (version 1, revision 0; inputs, then outputs, numbered from 1 in
 -- this order). Keys and subkeys are the logic blocks' where 011 has one (MEL_LogicBlock, UEL_LogicBlock,
@@ -1822,6 +1827,10 @@ INSERT INTO UIBindingProperties VALUES (4345, 4327, 5, -1, NULL, 'Temperature Ba
 -- Control Panel: its states on the status block CP_STATUS (24); the AVR, manual, VAR and PF set points and pre-positions
 -- on ACVLTADJ, MANADJ, VARCONTR and PFCONTR (25 to 28; raise, lower, pre-positions as inputs, the reference as output),
 -- keyed as their 011 logic blocks read them (raise, lower, PP1, PP2 or PP, Ref).
+-- The AVR and VAR meters (EZMeterTextTriColumn) show a value once they have both their 'Per Unit' and 'Rated' one: each
+-- is bound twice to its port, the binding's value property (18) naming the column. The port holds percent of rated
+-- (the stand-in's references run about 100): per unit is it scaled (12) by 0.01; rated the AVR's volts of a 4160 V
+-- generator (41.6), the VAR's the percent itself. uiAvrSetpoint is bound so too (above, on the AVR's SETPOINT).
 INSERT INTO ObjDefs VALUES ('CP_STATUS', '1', 'CP_STATUS', 24, '1', 'CP_ALARM', 1, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('CP_STATUS', '1', 'CP_STATUS', '1', 24, 1, 0);
 INSERT INTO ObjDefs VALUES ('CP_STATUS', '2', 'CP_STATUS', 24, '1', 'CP_ASYNCACT', 2, 1);
@@ -1929,10 +1938,25 @@ INSERT INTO ObjDefs VALUES ('ACVLTADJ', '50', 'ACVLTADJ', 25, '1', 'ACV_REF', 1,
 INSERT INTO ObjDefsCompatibility VALUES ('ACVLTADJ', '50', 'ACVLTADJ', '50', 25, 1, 0);
 INSERT INTO UiBindings VALUES (4347, 'ACVLTADJ', '50', 'ControlPanelView', 'uiAvrHdr');
 INSERT INTO UIBindingProperties VALUES (4384, 4347, 5, -1, NULL, 'Setpoint|V');
+INSERT INTO UIBindingProperties VALUES (4764, 4347, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4765, 4347, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4761, 'ACVLTADJ', '50', 'ControlPanelView', 'uiAvrHdr');
+INSERT INTO UIBindingProperties VALUES (4766, 4761, 18, -1, NULL, 'Rated');
+INSERT INTO UIBindingProperties VALUES (4767, 4761, 12, -1, NULL, '41.6');
 INSERT INTO UiBindings VALUES (4348, 'ACVLTADJ', '20', 'ControlPanelView', 'uiAvrPP1');
 INSERT INTO UIBindingProperties VALUES (4385, 4348, 5, -1, NULL, 'Pre-position 1|V');
+INSERT INTO UIBindingProperties VALUES (4768, 4348, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4769, 4348, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4762, 'ACVLTADJ', '20', 'ControlPanelView', 'uiAvrPP1');
+INSERT INTO UIBindingProperties VALUES (4770, 4762, 18, -1, NULL, 'Rated');
+INSERT INTO UIBindingProperties VALUES (4771, 4762, 12, -1, NULL, '41.6');
 INSERT INTO UiBindings VALUES (4349, 'ACVLTADJ', '21', 'ControlPanelView', 'uiAvrPP2');
 INSERT INTO UIBindingProperties VALUES (4386, 4349, 5, -1, NULL, 'Pre-position 2|V');
+INSERT INTO UIBindingProperties VALUES (4772, 4349, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4773, 4349, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4763, 'ACVLTADJ', '21', 'ControlPanelView', 'uiAvrPP2');
+INSERT INTO UIBindingProperties VALUES (4774, 4763, 18, -1, NULL, 'Rated');
+INSERT INTO UIBindingProperties VALUES (4775, 4763, 12, -1, NULL, '41.6');
 INSERT INTO ObjDefs VALUES ('MANADJ', '16', 'MANADJ', 26, '1', 'MAN_RAISE', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('MANADJ', '16', 'MANADJ', '16', 26, 1, 0);
 INSERT INTO ObjDefs VALUES ('MANADJ', '17', 'MANADJ', 26, '1', 'MAN_LOWER', 2, 0);
@@ -1959,10 +1983,22 @@ INSERT INTO ObjDefs VALUES ('VARCONTR', '52', 'VARCONTR', 27, '1', 'VAR_REF', 1,
 INSERT INTO ObjDefsCompatibility VALUES ('VARCONTR', '52', 'VARCONTR', '52', 27, 1, 0);
 INSERT INTO UiBindings VALUES (4353, 'VARCONTR', '52', 'ControlPanelView', 'uiVarSetpoint');
 INSERT INTO UIBindingProperties VALUES (4390, 4353, 5, -1, NULL, 'Setpoint|%');
+INSERT INTO UIBindingProperties VALUES (4776, 4353, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4777, 4353, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4764, 'VARCONTR', '52', 'ControlPanelView', 'uiVarSetpoint');
+INSERT INTO UIBindingProperties VALUES (4778, 4764, 18, -1, NULL, 'Rated');
 INSERT INTO UiBindings VALUES (4354, 'VARCONTR', '18', 'ControlPanelView', 'uiVarPP1');
 INSERT INTO UIBindingProperties VALUES (4391, 4354, 5, -1, NULL, 'Pre-position|%');
+INSERT INTO UIBindingProperties VALUES (4779, 4354, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4780, 4354, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4765, 'VARCONTR', '18', 'ControlPanelView', 'uiVarPP1');
+INSERT INTO UIBindingProperties VALUES (4781, 4765, 18, -1, NULL, 'Rated');
 INSERT INTO UiBindings VALUES (4355, 'VARCONTR', '52', 'ControlPanelView', 'uiVarModeHdr');
 INSERT INTO UIBindingProperties VALUES (4392, 4355, 5, -1, NULL, 'Setpoint|%');
+INSERT INTO UIBindingProperties VALUES (4782, 4355, 18, -1, NULL, 'Per Unit');
+INSERT INTO UIBindingProperties VALUES (4783, 4355, 12, -1, NULL, '0.01');
+INSERT INTO UiBindings VALUES (4766, 'VARCONTR', '52', 'ControlPanelView', 'uiVarModeHdr');
+INSERT INTO UIBindingProperties VALUES (4784, 4766, 18, -1, NULL, 'Rated');
 INSERT INTO ObjDefs VALUES ('PFCONTR', '17', 'PFCONTR', 28, '1', 'PFC_RAISE', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('PFCONTR', '17', 'PFCONTR', '17', 28, 1, 0);
 INSERT INTO ObjDefs VALUES ('PFCONTR', '18', 'PFCONTR', 28, '1', 'PFC_LOWER', 2, 0);
