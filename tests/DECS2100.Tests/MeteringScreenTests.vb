@@ -54,7 +54,7 @@ Public Class MeteringScreenTests
     ''' <summary>
     ''' Behind the level check (the program's security object at the change level), Start pressed as the screen's
     ''' Start button does runs the test on the device; once its noise buffer is full, Bode Plot shows the response
-    ''' the device recorded. The messages the screen shows on the way (test completed, a download error) are closed.
+    ''' the device recorded, in view. The messages the screen shows on the way (test completed, a download error) are closed.
     ''' </summary>
     <Fact>
     Public Sub WhiteNoiseRunGivesTheBodePlotOfTheDevicesResponse()
@@ -81,8 +81,10 @@ Public Class MeteringScreenTests
             plot = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot screen.View AndAlso f.Text = "White Noise Response")
         End Using
         Assert.NotNull(plot)
-        Dim points As Integer = FileWindow.AllControls(plot).OfType(Of ZedGraph.ZedGraphControl)().SelectMany(Function(g) g.GraphPane.CurveList).Sum(Function(c) c.Points.Count)
-        Assert.True(points > 0)
+        Dim graph As ZedGraph.ZedGraphControl = FileWindow.AllControls(plot).OfType(Of ZedGraph.ZedGraphControl)().Single()
+        Assert.True(graph.GraphPane.CurveList.Sum(Function(c) c.Points.Count) > 0)
+        ' The graph lies in the plot's window.
+        Assert.InRange(plot.PointToClient(graph.PointToScreen(New Drawing.Point(graph.Width, graph.Height))).Y, 1, plot.ClientSize.Height)
         plot.Close()
         screen.View.Close()
     End Sub

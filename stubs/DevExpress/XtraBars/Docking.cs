@@ -151,7 +151,7 @@ namespace DevExpress.XtraBars.Docking
                 visibility = value;
                 if (Parent is AutoHideContainer c) Home = c;
                 if (value == DockVisibility.AutoHide && Home != null) SlideIn();
-                else if (value == DockVisibility.Visible && Home != null && Parent == Home) { Visible = false; PopOut(); }
+                else if (value == DockVisibility.Visible && Home != null && Parent == Home) { Visible = false; PopOut(false); }
                 else Visible = value != DockVisibility.Hidden;
                 Home?.Invalidate();
                 VisibilityChanged?.Invoke(this, new VisibilityChangedEventArgs(this, old));
@@ -159,9 +159,10 @@ namespace DevExpress.XtraBars.Docking
         }
 
         /// <summary>Shows an auto-hidden panel beside its tab strip, or puts it back.</summary>
-        internal void ToggleSlide() { if (Parent == Home) PopOut(); else SlideIn(); }
+        internal void ToggleSlide() { if (Parent == Home) PopOut(true); else SlideIn(); }
 
-        void PopOut()
+        /// <summary>Docks the panel beside its tab strip: slid out over the content, or (made visible) taking its side's room.</summary>
+        void PopOut(bool slide)
         {
             var host = Home?.Parent;
             if (host == null) return;
@@ -173,7 +174,7 @@ namespace DevExpress.XtraBars.Docking
             Dock = dock;
             if (OriginalSize.Width > 0) Size = OriginalSize;
             Visible = true;
-            BringToFront();
+            if (slide) BringToFront();
         }
         void SlideIn()
         {

@@ -90,7 +90,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
         /// </summary>
         protected override unsafe bool DoWork(TaskArguments arguments)
         {
-            int waited = 0, polled = _headerInterval;
+            int waited = 0, polled = 0;
             using (Jobs.ReadPortsTask ports = new Jobs.ReadPortsTask(arguments.GetDomain()))
             {
                 for (int port = 1; port <= arguments.Block.InputCount; port++)
