@@ -17,6 +17,14 @@ Public Class ControlPanelController
         End Get
     End Property
 
+    ''' <summary>
+    ''' Its meters follow the device: the screen refreshes itself, as the other settings-and-meter screens do.
+    ''' </summary>
+    Protected Overrides Sub InitializeController(ByVal app As IApplication, ByVal viewName As String, ByVal viewNameSuffix As String, ByVal viewText As String)
+        MyBase.InitializeController(app, viewName, viewNameSuffix, viewText)
+        AutoRefreshEnabled = True
+    End Sub
+
     Friend Sub FireStartEvent()
         Using block As New ECM2.PcControlLogicBlock(App, ConfigurationType)
             block.UpdateBooleanValue(ECM2.PcControlLogicBlock.PcControlSubKeys.StartPC, True)

@@ -40,6 +40,17 @@ Public Class MeteringScreenTests
         Return CType(view.Controls.Find(name, True).Single(), T)
     End Function
 
+    ''' <summary>The control's text changes within 10 seconds, while the screen refreshes.</summary>
+    Private Shared Sub AssertChanges(ByVal control As Control)
+        Dim first As String = control.Text
+        Dim until As Date = Now.AddSeconds(10)
+        While control.Text = first AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.NotEqual(first, control.Text)
+    End Sub
+
     <Fact>
     Public Sub WhiteNoiseResponseShowsTheHoldTimeOfTheDevicesSseBlock()
         Dim screen As BaseDataController = OpenScreen(Connected(), "WhiteNoiseResponseController", "WhiteNoiseResponseView")
@@ -161,6 +172,14 @@ Public Class MeteringScreenTests
     End Sub
 
     <Fact>
+    Public Sub ControlPanelSetpointFollowsTheDevice()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "ControlPanelController", "ControlPanelView")
+
+        AssertChanges(Find(Of Control)(Find(Of Control)(screen.View, "uiManAdjustSetpoint"), "uiValue"))
+        screen.View.Close()
+    End Sub
+
+    <Fact>
     Public Sub SimulationShowsItsSettingButtonsInTheView()
         Dim screen As BaseDataController = OpenScreen(Connected(), "SimulationViewController", "SimulationViewII")
         Dim view As Control = CType(screen.View, Control)
@@ -208,13 +227,7 @@ Public Class MeteringScreenTests
         Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
         Dim meter As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiVoltageGenerator"), "uiValue")
 
-        Dim first As String = meter.Text
-        Dim until As Date = Now.AddSeconds(10)
-        While meter.Text = first AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        End While
-        Assert.NotEqual(first, meter.Text)
+        AssertChanges(meter)
         Assert.InRange(Double.Parse(meter.Text), 4000, 4300)
         screen.View.Close()
     End Sub
