@@ -247,6 +247,17 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    <Fact>
+    Public Sub BridgeStatusMetersScrollIntoView()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "BridgeStatusController", "BridgeStatusView")
+        Dim panel As ScrollableControl = Find(Of ScrollableControl)(screen.View, "FlowLayoutPanel2")
+        Dim meter As Control = Find(Of Control)(panel, "uiTempBalanceSetpoint")
+
+        panel.ScrollControlIntoView(meter)
+        Assert.InRange(panel.PointToClient(meter.PointToScreen(New Drawing.Point(0, meter.Height \ 2))).Y, 0, panel.ClientSize.Height)
+        screen.View.Close()
+    End Sub
+
     ''' <summary>
     ''' Behind the level check (the program's security object at the change level, as a logged-on user's), Start
     ''' pressed as the screen's Start button does: the device's monitor runs and its running values reach the graphs.
