@@ -163,9 +163,10 @@ Public Class ConfigureBlockControl
         Dim block As Block = _app.BlockList.GetBlock(_blockName)
         If block IsNot Nothing Then
             For Each dataField In block.get_InputList(True)
-                ' Value order here must follow TreeColumn: Name, Type, PortNumber, PortType.
+                ' Value order here must follow TreeColumn: Name, Type, PortNumber, PortType; the port type by its
+                ' first name (Input, Output, Parameter), as ToString may print an alias of it (_Input).
                 Dim newNode = uiInputList.AppendNode(New Object() {dataField.Name, dataField.FormattedDataType, _
-                                               dataField.IONumber, dataField.Type}, -1)
+                                               dataField.IONumber, If({"Input", "Output", "Parameter"}.ElementAtOrDefault(dataField.Type), dataField.Type.ToString())}, -1)
                 ' Convert.ToInt32(True) is 1, so an assigned input gets -1 (no state image) and an
                 ' unassigned one gets 0, the warning image at index 0 of uiImageList.
                 newNode.StateImageIndex = -Convert.ToInt32(dataField.IsAssigned(_config))
@@ -207,7 +208,7 @@ Public Class ConfigureBlockControl
         Dim name As String = node(CInt(TreeColumn.Name)).ToString
         ' The port number column is used as the bitfield index.
         Dim bitfieldIndex As Integer = Convert.ToInt32(node.GetValue(CInt(TreeColumn.PortNumber)))
-        Dim blockType As PortType = CType(Convert.ToInt32(node.GetValue(CInt(TreeColumn.PortType))), PortType)
+        Dim blockType As PortType = CType([Enum].Parse(GetType(PortType), node.GetValue(CInt(TreeColumn.PortType)).ToString()), PortType)
         If _assignments.ContainsKey(name) AndAlso (_assignments(name) IsNot Nothing) Then
             uiConfigureInputControl.SelectInput(uiBlockName.Text, bitfieldIndex, blockType, _config, _assignments(name))
         Else
@@ -245,7 +246,7 @@ Public Class ConfigureBlockControl
 
             ' Command inputs always take the assignment; Status inputs only take a Character
             ' assignment. Other port types are left unchanged.
-            Select Case CType(Convert.ToInt32(node.GetValue(CInt(TreeColumn.PortType))), PortType)
+            Select Case CType([Enum].Parse(GetType(PortType), node.GetValue(CInt(TreeColumn.PortType)).ToString()), PortType)
                 Case PortType.Command
                     UpdateAssignmentBuffer(name)
                     node.StateImageIndex = -1

@@ -165,6 +165,15 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ConfigureBlocksShowsThePortTypesByTheirNames()
+        Using control As New ConfigureBlockControl()
+            control.Initialize(New DeviceAppDomain(), ConfigType.File, "AVR")
+            Dim inputs As DevExpress.XtraTreeList.TreeList = CType(control.Controls.Find("uiInputList", True).Single(), DevExpress.XtraTreeList.TreeList)
+            Assert.Contains("Input", inputs.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)().Select(Function(node) node.GetDisplayText(3)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnUnassignedInputShowsAConstantOfZero()
         Dim app As New DeviceAppDomain()
         Dim enable As IBlockIO = app.BlockList.GetBlock("AVR").FindInput("ENABLE")
