@@ -123,7 +123,7 @@ Public Class EZMeterSyncGraph
             ' Frequency and voltage arrive in separate calls. A point is plotted only once both
             ' values are held, and clearing afterwards makes the next pair start fresh. Any
             ' failure is logged as a warning instead of propagating.
-            If (Me.CurrentValue.Count = 2) Then
+            If (Me.CurrentValues.Count = 2) Then
                 Dim frequency As Single = Me.GetCurrentValue(Context_Frequency)
                 Dim rms As Single = Me.GetCurrentValue(Context_Voltage)
                 Dim zpt As New ZGphPoint(frequency, rms)

@@ -233,6 +233,15 @@ Public Class MeteringScreenTests
     End Sub
 
     <Fact>
+    Public Sub SyncGraphPlotsTheSlipAndVoltageDifference()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim graph As ZedGraph.ZedGraphControl = Find(Of ZedGraph.ZedGraphControl)(Find(Of Control)(screen.View, "uiSyncGph"), "uiGph")
+
+        Assert.NotEqual(0, graph.GraphPane.CurveList.Single(Function(curve) CStr(curve.Tag) = "curve").Points.Count)
+        screen.View.Close()
+    End Sub
+
+    <Fact>
     Public Sub BridgeStatusShowsItsStatesInColour()
         Dim screen As BaseDataController = OpenScreen(Connected(), "BridgeStatusController", "BridgeStatusView")
         Dim led As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiRunningState"), "uiLED")
