@@ -20,8 +20,11 @@ Public Class MeteringScreenTests
         _device.Dispose()
     End Sub
 
-    Private Function Connected() As Domain
-        Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), Nothing, _connection)
+    ''' <summary>The plug-in's domain on the stand-in; with change, at the change level of the program's security object.</summary>
+    Private Function Connected(Optional ByVal change As Boolean = False) As Domain
+        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
+        If change Then tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
+        Dim app As New Domain(tool, Nothing, _connection)
         _app = app
         app.ProcessShellCommand(ShellCommands.Command.Initialize)
         Application.DoEvents()
@@ -69,11 +72,7 @@ Public Class MeteringScreenTests
     ''' </summary>
     <Fact>
     Public Sub WhiteNoiseRunGivesTheBodePlotOfTheDevicesResponse()
-        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
-        tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        Dim app As New Domain(tool, Nothing, _connection)
-        _app = app
-        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Dim app As Domain = Connected(True)
         Dim screen As BaseDataController = OpenScreen(app, "WhiteNoiseResponseController", "WhiteNoiseResponseView")
         Dim press As Action(Of String) = Sub(button) screen.View.GetType().GetMethod(button & "_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen.View, {Nothing, EventArgs.Empty})
         Dim bode As Control = CType(screen.View.GetType().GetProperty("uiBodePlot", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(screen.View), Control)
@@ -273,11 +272,7 @@ Public Class MeteringScreenTests
     ''' </summary>
     <Fact>
     Public Sub RealTimeMonitorPlotsTheDevicesRunningValuesOnceStarted()
-        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
-        tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        Dim app As New Domain(tool, Nothing, _connection)
-        _app = app
-        app.ProcessShellCommand(ShellCommands.Command.Initialize)
+        Dim app As Domain = Connected(True)
         Dim screen As BaseDataController = OpenScreen(app, "RTViewController", "RTView")
         screen.View.Size = New Drawing.Size(1000, 700)
         Dim start As Control = Find(Of Control)(screen.View, "uiStart")

@@ -45,7 +45,6 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// <summary>
         /// Progress goes out through the base worker's signal.
         /// </summary>
-
         private void UpdateProgress( ReadEventProgress msg )
         {
             base.WorkerProgressSignal( msg );

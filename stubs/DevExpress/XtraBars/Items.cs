@@ -160,11 +160,7 @@ namespace DevExpress.XtraBars
             yield return Register(v, link);
         }
 
-        /// <summary>
-        /// The views' font, one for all, as .NET's ToolStripManager keeps its default font. Mono's makes a new font each time an item
-        /// outside a laid-out strip asks for its font (at every change of its text, image or place: tens of thousands in a test run),
-        /// all left to the finalizer thread, where libgdiplus freeing them while the UI thread makes more now and then corrupts its heap.
-        /// </summary>
+        /// <summary>The views' font, one for all, as .NET's ToolStripManager keeps its default font (Mono's makes one at each ask).</summary>
         internal static readonly Font ViewFont = SystemFonts.MessageBoxFont;
 
         protected ToolStripItem Register(ToolStripItem v, BarItemLink link)
