@@ -43,7 +43,7 @@ namespace Basler.BESTCOMSPro.ccTool
         CommunicatingPaused = ExecutingBlocks,
         DisabledRead = ExecutingBlocks,
         DataCollectionComplete = ExecutingBlocks,
-        ProgramIdle = Initialized,
+        ProgramIdle = ExecutingApplication,
         DirtySettings = Unresolved,
         ConfigurationDifferent = Unresolved,
         UserResolve = Unresolved,

@@ -45,13 +45,18 @@ Public Class MeteringScreenTests
 
     ''' <summary>The control's text changes within 10 seconds, while the screen refreshes.</summary>
     Private Shared Sub AssertChanges(ByVal control As Control)
-        Dim first As String = control.Text
+        AssertChanges(Function() control.Text)
+    End Sub
+
+    ''' <summary>The value read changes within 10 seconds, while the screen refreshes.</summary>
+    Private Shared Sub AssertChanges(ByVal read As Func(Of String))
+        Dim first As String = read()
         Dim until As Date = Now.AddSeconds(10)
-        While control.Text = first AndAlso Now < until
+        While read() = first AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         End While
-        Assert.NotEqual(first, control.Text)
+        Assert.NotEqual(first, read())
     End Sub
 
     <Fact>
@@ -228,6 +233,17 @@ Public Class MeteringScreenTests
 
         AssertChanges(meter)
         Assert.InRange(Double.Parse(meter.Text), 4000, 4300)
+        screen.View.Close()
+    End Sub
+
+    ''' <summary>The phase angle gauge's needle leaves its rest for the angle read from the device's MET_SYNC output 7.</summary>
+    <Fact>
+    Public Sub SyncPanelGaugeShowsTheDevicesPhaseAngle()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim gauge As DevExpress.XtraGauges.Win.GaugeControl = Find(Of DevExpress.XtraGauges.Win.GaugeControl)(screen.View, "uiGauge")
+        Dim needle As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent = CType(gauge.Gauges.Single(), DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge).Needles.Single()
+
+        AssertChanges(Function() needle.ArcScale.Name & needle.ArcScale.Value)
         screen.View.Close()
     End Sub
 
