@@ -15,9 +15,9 @@ namespace ccTool.Tests
     {
         /// <summary>
         /// A copy of DeviceLibrary.Tests' Settings.bpf (SOURCE's output SOURCE_OUT feeds GATE's input GATE_IN) with the
-        /// blocks placed at (90, 90) and (360, 90).
+        /// blocks placed at (90, 90) and (360, 90), or GATE where asked.
         /// </summary>
-        internal static string PlacedSettings()
+        internal static string PlacedSettings(int gateX = 360, int gateY = 90)
         {
             string dir = AppDomain.CurrentDomain.BaseDirectory, fixture;
             while (!File.Exists(fixture = Path.Combine(dir, "tests", "DeviceLibrary.Tests", "Settings.bpf"))) dir = Path.GetDirectoryName(dir.TrimEnd('/'));
@@ -26,7 +26,7 @@ namespace ccTool.Tests
             {
                 device.LoadConfigFile(fixture);
                 device.BlockList.GetBlock("SOURCE").set_Origin(ConfigType.File, new Point(90, 90));
-                device.BlockList.GetBlock("GATE").set_Origin(ConfigType.File, new Point(360, 90));
+                device.BlockList.GetBlock("GATE").set_Origin(ConfigType.File, new Point(gateX, gateY));
                 device.SaveConfigFile(file);
             }
             return file;

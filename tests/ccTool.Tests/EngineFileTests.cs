@@ -86,5 +86,20 @@ namespace ccTool.Tests
                 using (Image exported = Image.FromFile(file)) Assert.True(exported.Width >= 450);
             }
         }
+
+        [Fact]
+        public void AlignObjectsToGridMovesAnOffGridBlockOntoAGridPoint()
+        {
+            string file = DiagramTests.PlacedSettings(365, 95);
+            Domain domain = DiagramTests.OpenDomain(file);
+            using (Panel area = new Panel { Size = new Size(600, 300) })
+                domain.GetDiagramView(ConfigType.File, area.Handle).AlignObjectsToGrid();
+            Assert.True(domain.SaveConfigFile());
+            using (Basler.BESTCOMSPro.Device.BaslerDevice device = new Basler.BESTCOMSPro.Device.BaslerDevice())
+            {
+                device.LoadConfigFile(file);
+                Assert.Equal(new Point(369, 99), device.BlockList.GetBlock("GATE").get_Origin(ConfigType.File));   // the grid's spacing is 9
+            }
+        }
     }
 }

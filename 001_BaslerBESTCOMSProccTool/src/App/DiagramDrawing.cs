@@ -467,6 +467,24 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Repaint();
         }
 
+        /// <summary>
+        /// Moves every block onto the nearest point of the grid. Block positions are kept in grid points times
+        /// the grid spacing, 9 (005's UserAreaConstants.DEFAULT_GRID_SPACING, as BlockPosition scales them).
+        /// </summary>
+        internal unsafe void AlignToGrid()
+        {
+            foreach (NativeBlock block in NativeDoc.Of(_doc).Blocks)
+            {
+                Dev.IBlock source = block.Source as Dev.IBlock;
+                if (source == null) continue;
+                Point origin = source.get_Origin(_config), aligned = new Point((int)Math.Round(origin.X / 9.0) * 9, (int)Math.Round(origin.Y / 9.0) * 9);
+                if (aligned == origin) continue;
+                source.set_Origin(_config, aligned);
+                NativeDoc.Of(_doc).Modified = true;
+            }
+            Repaint();
+        }
+
         /// <summary>Gives the selected port, or the selected block (and all its inputs or outputs if asked), a hardware symbol.</summary>
         internal unsafe void AssignSymbol(DisplaySymbolType symbol, bool allInputs, bool allOutputs)
         {

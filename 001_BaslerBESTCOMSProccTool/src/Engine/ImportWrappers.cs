@@ -34,13 +34,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 doc->fPageWidth = width;
                 doc->fPageHeight = height;
             }
-            internal static void AlignGridObjects(CDrawView* view) { }
-            internal static void AlignObjectsToGrid(CDrawView* view) { }
+            internal static void AlignGridObjects(CDrawView* view) { AlignObjectsToGrid(view); }
+            internal static void AlignObjectsToGrid(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).AlignToGrid(); }
             internal static void AssignHardwareSymbol(CDrawView* view, object symbol, int allInputs, int allOutputs)
             {
                 NativeHeap.Get<DiagramViewWrapper>(view).AssignSymbol((Utilities.DisplaySymbolType)symbol, allInputs != 0, allOutputs != 0);
             }
-            internal static void CompactRam(CFCAdminDoc* doc) { }
+            internal static void CompactRam(CFCAdminDoc* doc) { NativeDoc.Of(doc).CompactUserArea(); }
             internal static void EndPrinting(CDrawView* view) { }
             internal static void ExportMetafile(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).ExportImage(); }
             internal static void PanToBlock(CDrawView* view, string blockName) { NativeHeap.Get<DiagramViewWrapper>(view).CenterOnBlock(blockName, false); }
