@@ -14,11 +14,11 @@ Friend Class ConfigFile
 
 #Region "Member Data"
    ''' <summary>
-   ''' The legacy format is written as 12 and the current one as 15. On read, every section after
+   ''' The legacy format is written as 12 and the current one as 16. On read, every section after
    ''' the header is gated by these numbers.
    ''' </summary>
    Private Const CCTOOL_DOC_VERSION_NUM As Int16 = 12
-   Private Const CURRENT_DOC_VERSION_NUM As Int16 = 15
+   Private Const CURRENT_DOC_VERSION_NUM As Int16 = 16
    Private ReadOnly log As Logger = Logger.GetLogger("Basler.BESTCOMSPro.Device.ConfigFile")
    Private _version As Int16
    Private _fileVersion As String
@@ -173,6 +173,12 @@ Friend Class ConfigFile
             If Version >= 15 Then
                ar.Write(_deviceInfo.DeviceType)
                CType(_device.CommentBlockList(ConfigType.SCL), CommentBlockCollection).Serialize(ar)
+            End If
+            ' Version 16 adds the controller ID and exciter name after the comment blocks. The
+            ' reader puts them in the password table, where ProductInfo reads them.
+            If Version >= 16 Then
+               ar.Write(ProductInfo.ControllerID)
+               ar.Write(ProductInfo.ExciterName)
             End If
          Else
             ''____________________________________Version_____________________________________________________
@@ -344,6 +350,10 @@ Friend Class ConfigFile
             If Version >= 15 Then
                ar.Read(_deviceInfo.DeviceType)
                CType(_device.CommentBlockList(ConfigType.SCL), CommentBlockCollection).Serialize(ar)
+            End If
+            If Version >= 16 Then
+               ar.Read(CType(ProductInfo.Security, PasswordTable)._controllerID)
+               ar.Read(CType(ProductInfo.Security, PasswordTable)._exciterName)
             End If
          End If
       End Using

@@ -57,10 +57,10 @@ Friend Class PasswordTable
 
 #End Region
 
-	Private _controllerID As UInteger
+	Friend _controllerID As UInteger
 	Private _passwordCount As Short
 	Private _purchasedBlockCount As Short
-	Private _exciterName As String
+	Friend _exciterName As String
 	''' <summary>
 	''' Neither dictionary is cleared between parses, so levels and blocks from an earlier Parse
 	''' stay unless overwritten.

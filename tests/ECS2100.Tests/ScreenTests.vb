@@ -176,7 +176,9 @@ Public Class ScreenTests
         Dim screen As BaseDataController = EcsSettingsFile.OpenScreen(app, "ProductInfoController", "ProductInfoView")
 
         Assert.Equal("ECM", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerName").Text)
-        Assert.Equal(app.ProductInfo.ExciterName, EcsSettingsFile.Find(Of Control)(screen.View, "uiExciterName").Text)
+        ' The file was saved from the stand-in: its controller ID and exciter name came with it.
+        Assert.Equal("08BC614E", EcsSettingsFile.Find(Of Control)(screen.View, "uiControllerID").Text)
+        Assert.Equal("ECS-2100", EcsSettingsFile.Find(Of Control)(screen.View, "uiExciterName").Text)
         screen.View.Close()
     End Sub
 
