@@ -30,12 +30,15 @@ Public Class SyncPanelController : Inherits BaseEZMeterController
 				If pBlock.get_IsAssigned(ConfigType.Online) Then
 					Dim pPort As ccTool.App.IBlockIO = pBlock.GetPort(PORT_NUM, PortType.Output)
 					If pPort IsNot Nothing Then
+						' While polling, the metering ports job refreshes the port's online value from the device.
+						args.RealTimeTask.AddPort(BLOCK_NAME, PORT_NUM, PortType.Output)
 						Do While Not InterruptionRequested
 							syncPhasing = pPort.GetCurrentValue(ConfigType.Online).FloatValue
 							WorkerProgressSignal(syncPhasing)
 
 							System.Threading.Thread.Sleep(SLEEP_INTERVAL)
 						Loop
+						args.RealTimeTask.RemovePort(BLOCK_NAME, PORT_NUM, PortType.Output)
 					End If
 				End If
 			End If

@@ -247,6 +247,18 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>After its first reading the needle moves on as the device's phase angle moves.</summary>
+    <Fact>
+    Public Sub SyncPanelGaugeFollowsTheDevicesPhaseAngle()
+        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim gauge As DevExpress.XtraGauges.Win.GaugeControl = Find(Of DevExpress.XtraGauges.Win.GaugeControl)(screen.View, "uiGauge")
+        Dim needle As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent = CType(gauge.Gauges.Single(), DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge).Needles.Single()
+
+        AssertChanges(Function() needle.ArcScale.Name & needle.ArcScale.Value)
+        AssertChanges(Function() needle.ArcScale.Name & needle.ArcScale.Value)
+        screen.View.Close()
+    End Sub
+
     <Fact>
     Public Sub SyncGraphPlotsTheSlipAndVoltageDifference()
         Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
