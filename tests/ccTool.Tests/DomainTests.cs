@@ -186,6 +186,33 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>Controller > Set State: the state chosen in its dialog becomes the controller's state, and is told.</summary>
+        [Fact]
+        public void SetsTheControllerStateChosenInTheDialog()
+        {
+            using (StandIn device = new StandIn())
+            using (Domain domain = NewDomain())
+            {
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                ControllerState told = null;
+                domain.OnStateChange += state => told = state;
+                EventHandler choose = (sender, e) =>
+                {
+                    System.Windows.Forms.Form dialog = System.Windows.Forms.Application.OpenForms.Cast<System.Windows.Forms.Form>().FirstOrDefault(f => f.Text == "Set State");
+                    if (dialog == null) return;
+                    dialog.Controls.OfType<System.Windows.Forms.RadioButton>().Single(r => r.Text == "Program Stopped").Checked = true;
+                    dialog.AcceptButton.PerformClick();
+                };
+                System.Windows.Forms.Application.Idle += choose;
+                try { domain.SetControllerState(); }
+                finally { System.Windows.Forms.Application.Idle -= choose; }
+
+                Assert.Equal(2, (int)domain.CurrentControllerState.State);
+                Assert.Equal(2, (int)told.State);
+            }
+        }
+
         /// <summary>After File to RAM and after a RAM change, the refresh reads the RAM values where the device now keeps them.</summary>
         [Fact]
         public void ShowsTheDevicesRamValuesAfterSendingTheFileToRam()

@@ -25,6 +25,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Document.RefreshDisplay = RefreshDisplay;
             Document.RamSent = () => { if (_ramRefreshJob != null) _ramRefreshJob.Reset(); };
             Document.NewEvents = count => GetBridge().NotifyNewEvents(count);
+            Document.StateChanged = state => GetBridge().NotifyStateChanged(new ControllerState(state));
+            GetBridge().OnStateChange += new StateChangeHandler(NotifyStateChange);
             _diagramList = new Dictionary<IntPtr, IDiagramViewWrapper>();
             _navigationViewList = new Dictionary<IntPtr, IDiagramViewWrapper>();
         }

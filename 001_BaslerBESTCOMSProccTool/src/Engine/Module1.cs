@@ -91,9 +91,23 @@ internal partial class Module1
 
     internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
 
-    // The native engine's Set State dialog (its device state machine) and legacy firmware
-    // upload are not in the repo: these calls change nothing.
-    internal static unsafe void dte(CFCAdminDoc* doc) { }
+    /// <summary>
+    /// Controller > Set State: the user chooses a state; one other than the current state and than
+    /// download mode (which the native dialog's OK never sends) is asked for and the result told.
+    /// </summary>
+    internal static unsafe void dte(CFCAdminDoc* doc)
+    {
+        int current = (int)Doc(doc).State;
+        int chosen = StateDialog.Choose(current);
+        if (chosen > 0 && chosen != current && chosen != 7) dti(doc, drv(doc, current, chosen));
+    }
+
+    /// <summary>The document's new controller state is told to the views.</summary>
+    internal static unsafe void dti(CFCAdminDoc* doc, int state)
+    {
+        if (Doc(doc).StateChanged != null) Doc(doc).StateChanged((DeviceState)state);
+    }
+
     /// <summary>Save Current State: what the screens wrote to the controller's RAM is saved to its Flash, as Save RAM to Flash does.</summary>
     internal static unsafe void dtg(CFCAdminDoc* doc) { drn(doc, 0); }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
@@ -105,6 +119,7 @@ internal partial class Module1
         int count = d.UpdateAttentions();
         if (d.NewEvents != null) d.NewEvents(count);
     }
+    // The native engine's legacy firmware upload is not in the repo: this call changes nothing.
     internal static unsafe void dum(CFCAdminDoc* doc) { }
     internal static unsafe void dqm(CFCAdminDoc* doc) { Doc(doc).CompactUserArea(); }
 

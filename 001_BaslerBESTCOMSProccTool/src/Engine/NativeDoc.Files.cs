@@ -24,6 +24,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         /// <summary>Told how many of the device's attentions hold records to read.</summary>
         internal Action<int> NewEvents;
 
+        /// <summary>Told the controller state the document now holds.</summary>
+        internal Action<DeviceState> StateChanged;
+
         internal void ExportUserDefinitions()
         {
             List<string> lines = new List<string>();
