@@ -274,9 +274,10 @@ Public Class AppConfigController
             _view.uiData.DataSource = Nothing
             _view.uiData.Dispose()
             _view.uiDataGridView.Dispose()
-            _view.Close()
-            _view.Dispose()
             _repo.ClearData()
+            ' Closing disposes the view, and the view disposes this controller (its view and repository).
+            _view.Close()
+            _view?.Dispose()
             _repo.Dispose()
             If _searchDialog IsNot Nothing Then _searchDialog.Dispose()
             If _timer IsNot Nothing Then
@@ -421,8 +422,7 @@ Public Class AppConfigController
                 'hide selected UserDefs
             Case AppConfigView.AppViewFilterMode.HideSelected
                 If Not _view.ShowOutputs AndAlso relationIndex = 0 Then
-                    ' The enum formats as its name, giving e.g. "PortType<>'Output'".
-                    filterString = String.Format("{0}<>'{1}'", IOColumns.PortType, PortType.Output)
+                    filterString = String.Format("{0}<>'{1}'", IOColumns.PortType, GetBlockIOTypeName(PortType.Output))
                 End If
 
                 'show selected UserDefs
@@ -749,7 +749,7 @@ Public Class AppConfigController
                         ' port number, port type.
                         Dim portRow = _repo.MainIOTable.Rows.Find(New Object() {blockName,
                                                                                 portNo,
-                                                                                portType})
+                                                                                GetBlockIOTypeName(portType)})
 
                         If portRow IsNot Nothing Then
 
@@ -1162,7 +1162,7 @@ Public Class AppConfigController
                     For portHandle As Integer = 0 To dv.RowCount - 1
                         Dim portnumber As Integer = CInt(dv.GetRowCellValue(portHandle, IOColumns.PortNumber.ToString))
                         If info.PortNumber = portnumber Then
-                            If info.PortType.ToString = dv.GetRowCellValue(portHandle, IOColumns.PortType.ToString).ToString Then
+                            If GetBlockIOTypeName(info.PortType) = dv.GetRowCellValue(portHandle, IOColumns.PortType.ToString).ToString Then
                                 dv.Focus()
                                 dv.TopRowIndex = portHandle
                                 dv.FocusedRowHandle = portHandle
@@ -1553,9 +1553,17 @@ Public Class AppConfigController
 
         ' The match is case-sensitive. Unknown text yields the enum's zero value rather than an
         ' error.
-        Return CType((From type In [Enum].GetValues(GetType(PortType)) Where _
-           type.ToString = value Select type).FirstOrDefault, PortType)
+        Dim type As PortType
+        [Enum].TryParse(value, type)
+        Return type
 
+    End Function
+
+    ''' <summary>
+    ''' The port type's first name (Input, Output, Parameter), as ToString may print an alias of it (_Input).
+    ''' </summary>
+    Friend Shared Function GetBlockIOTypeName(ByVal type As PortType) As String
+        Return If({"Input", "Output", "Parameter"}.ElementAtOrDefault(type), type.ToString())
     End Function
 
     Friend Shared Function GetMainColumnHeaderText(ByVal item As MainColumns) As String
@@ -1758,7 +1766,7 @@ Public Class AppConfigController
         ' refresh state are set together.
         _repo.MainIOTable.Rows.Find(New Object() {blockName, _
                         portNumber, _
-                        portType})(IOColumns.RAM_Value_Selected) = state
+                        GetBlockIOTypeName(portType)})(IOColumns.RAM_Value_Selected) = state
         _actUtils.SetRamRefreshState(blockName, portNumber, portType, state)
 
     End Sub
@@ -2193,8 +2201,9 @@ Public Class AppConfigController
     Protected Overridable Sub Dispose(disposing As Boolean)
         Using Log.VerboseCall()
 
-            ' disposedValue makes repeated Dispose calls do nothing.
+            ' disposedValue makes repeated Dispose calls do nothing, also the view's, whose Dispose disposes this.
             If Not Me.disposedValue Then
+                Me.disposedValue = True
                 If disposing Then
                     If _repo IsNot Nothing Then
                         _repo.Dispose()
@@ -2219,8 +2228,6 @@ Public Class AppConfigController
                         _refreshGridWorker = Nothing
                     End If
                 End If
-
-                Me.disposedValue = True
             End If
 
         End Using

@@ -265,7 +265,7 @@ Friend Class AppConfigViewRepository
                             ' Ports the application no longer reports are skipped.
                             Dim appPort As ccTool.App.IBlockIO = Me._controller.ACTUtils.GetPort(blockName, portNum, ioType)
                             If appPort IsNot Nothing Then
-                                Dim portRow As DataRow = Me.PortsTable.Rows.Find(New Object() {blockName, portNum, ioType})
+                                Dim portRow As DataRow = Me.PortsTable.Rows.Find(New Object() {blockName, portNum, AppConfigController.GetBlockIOTypeName(ioType)})
                                 If portRow IsNot Nothing Then
                                     ' Only rows whose RAM value or refresh state differs are
                                     ' rewritten and flagged. A flag set here stays set until
@@ -478,7 +478,7 @@ Friend Class AppConfigViewRepository
                             .Item(IOColumns.Type.ToString) = String.Format(MLString.ml_string(993, "{0} Invisible"), blockInput.FormattedType)
                         End If
                         .Item(IOColumns.PortNumber.ToString) = blockInput.PortNumber
-                        .Item(IOColumns.PortType.ToString) = blockInput.PortType
+                        .Item(IOColumns.PortType.ToString) = AppConfigController.GetBlockIOTypeName(blockInput.PortType)
                         .Item(IOColumns.RAM_Value_Selected.ToString) = False
                     End With
                     Me.PortsTable.Rows.Add(portRow)
@@ -504,7 +504,7 @@ Friend Class AppConfigViewRepository
                         .Item(IOColumns.Input_Output_Name.ToString) = output.PortName
                         .Item(IOColumns.Type.ToString) = output.FormattedType
                         .Item(IOColumns.PortNumber.ToString) = output.PortNumber
-                        .Item(IOColumns.PortType.ToString) = output.PortType
+                        .Item(IOColumns.PortType.ToString) = AppConfigController.GetBlockIOTypeName(output.PortType)
                         .Item(IOColumns.RAM_Value_Selected.ToString) = False
                     End With
                     Me.PortsTable.Rows.Add(portRow)
@@ -644,7 +644,7 @@ Friend Class AppConfigViewRepository
                 If input IsNot Nothing Then
                     ' New ports found on the block are added here, so the table can grow after the
                     ' initial load.
-                    Dim row As DataRow = table.Rows.Find(New Object() {block.BlockName, input.IONumber, input.Type})
+                    Dim row As DataRow = table.Rows.Find(New Object() {block.BlockName, input.IONumber, AppConfigController.GetBlockIOTypeName(input.Type)})
                     If row Is Nothing Then
                         log.VerboseFormat("Could not find row for {0} - {1}, {2}", block.BlockName, input.IONumber, input.Type)
                         row = table.NewRow
@@ -655,7 +655,7 @@ Friend Class AppConfigViewRepository
                             row.Item(IOColumns.Type.ToString) = String.Format(MLString.ml_string(993, "{0} Invisible"), input.FormattedDataType)
                         End If
                         row.Item(IOColumns.Input_Output_Name.ToString) = input.Name
-                        row.Item(IOColumns.PortType.ToString) = input.Type.ToString()
+                        row.Item(IOColumns.PortType.ToString) = AppConfigController.GetBlockIOTypeName(input.Type)
                         row.Item(IOColumns.PortNumber.ToString) = input.IONumber.ToString()
                         table.Rows.Add(row)
                     End If
@@ -685,14 +685,14 @@ Friend Class AppConfigViewRepository
 
             For Each output As ccTool.App.BlockOutput In block.OutputList
                 If output IsNot Nothing Then
-                    Dim outrow As DataRow = table.Rows.Find(New Object() {block.BlockName, output.IONumber, output.Type})
+                    Dim outrow As DataRow = table.Rows.Find(New Object() {block.BlockName, output.IONumber, AppConfigController.GetBlockIOTypeName(output.Type)})
                     If outrow Is Nothing Then
                         log.VerboseFormat("Could not find row for {0} - {1}, {2}", block.BlockName, output.IONumber, output.Type)
                         outrow = table.NewRow
                         outrow.Item(IOColumns.Main_Block_Name.ToString) = block.BlockName
                         outrow.Item(IOColumns.Type.ToString) = output.FormattedDataType
                         outrow.Item(IOColumns.Input_Output_Name.ToString) = output.Name
-                        outrow.Item(IOColumns.PortType.ToString) = output.Type.ToString()
+                        outrow.Item(IOColumns.PortType.ToString) = AppConfigController.GetBlockIOTypeName(output.Type)
                         outrow.Item(IOColumns.PortNumber.ToString) = output.IONumber.ToString()
                         table.Rows.Add(outrow)
                     End If

@@ -174,6 +174,17 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub TheApplicationConfigInputsListTheBlocksInputs()
+        Dim controller As AppConfigController = OpenScreen(Of AppConfigController)(New DeviceAppDomain(), "AppConfigView")
+        Dim blocks As DevExpress.XtraGrid.Views.Grid.GridView = CType(CType(controller.View.Controls.Find("uiData", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim avr As Integer = Enumerable.Range(0, blocks.RowCount).Single(Function(i) CStr(blocks.GetRowCellValue(i, "Block_Name")) = "AVR")
+        blocks.ExpandMasterRow(avr, 1)
+        Dim inputs As DevExpress.XtraGrid.Views.Grid.GridView = CType(blocks.GetDetailView(avr, 1), DevExpress.XtraGrid.Views.Grid.GridView)
+        Assert.Contains("SETPOINT", Enumerable.Range(0, inputs.RowCount).Select(Function(i) CStr(inputs.GetRowCellValue(i, "Input_Output_Name"))))
+        controller.Destroy()
+    End Sub
+
+    <Fact>
     Public Sub AnUnassignedInputShowsAConstantOfZero()
         Dim app As New DeviceAppDomain()
         Dim enable As IBlockIO = app.BlockList.GetBlock("AVR").FindInput("ENABLE")
