@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports Basler.BESTCOMSPro.Communications
 Imports Basler.BESTCOMSPro.DataLibrary
 Imports Basler.BESTCOMSPro.DECS_2100
 Imports Basler.BESTCOMSPro.MainLibrary
@@ -16,11 +15,8 @@ Public Class ConnectTests
             db.ExecuteQuery("DELETE FROM AppSettings WHERE SettingName IN ('SseHeaderRefreshMS', 'SseDataUpdateMS', 'ControllerUpdateInterval', 'ControllerUpdateEnabled')")
         End Using
         AppDatabase.Cleanup()
-        Using device As New StandIn("DECS-2100")
-            Dim shell As New Form With {.IsMdiContainer = True}
-            shell.Show()
-            Dim connection As IConnection = device.Connect()
-            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
+        Using device As New ConnectedDevice(withShell:=True)
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), device.Shell, device.Connection)
             Dim result As Boolean? = Nothing
             AddHandler app.DomainInitialized, Sub(cancel) result = Not cancel
             app.ProcessShellCommand(ShellCommands.Command.Initialize)
@@ -31,9 +27,7 @@ Public Class ConnectTests
             Loop
 
             Assert.True(result)
-            Assert.Contains("DECS-2100", shell.MdiChildren.Single().Text)
-            shell.Close()
-            connection.Disconnect()
+            Assert.Contains("DECS-2100", device.Shell.MdiChildren.Single().Text)
         End Using
     End Sub
 

@@ -8,36 +8,23 @@ Public Class ConnectedWindowTests
 
     <Fact>
     Public Sub AssociateFileNamesTheFileTheUserChooses()
-        Dim shell As New Form With {.IsMdiContainer = True}
-        shell.Show()
-        Using device As New StandIn("DECS-2100")
-            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = device.Connect()
-            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
-            app.ProcessShellCommand(ShellCommands.Command.InitApplication)
-            Application.DoEvents()
+        Using device As New ConnectedDevice(withShell:=True)
+            Dim app As Domain = device.Open()
             Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bpf")
             Dim item As DevExpress.XtraBars.BarItem = CType(GetType(MainMDIView).GetProperty("uiConfigurationsAssociateFile", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), DevExpress.XtraBars.BarItem)
             ChoosingFile(file, AddressOf item.PerformClick)
             Assert.Equal(file, app.FileConfigNamenPath)
-            connection.Disconnect()
         End Using
-        shell.Close()
     End Sub
 
     ''' <summary>Connect with "View memory only" opens the memory view of the device once.</summary>
     <Fact>
     Public Sub ViewMemoryOnlyOpensTheMemoryView()
-        Dim shell As New Form With {.IsMdiContainer = True}
-        shell.Show()
-        Using device As New StandIn("DECS-2100")
-            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = device.Connect()
-            connection.ConnectionParms.ViewMemoryOnly = True
-            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
-            app.ProcessShellCommand(ShellCommands.Command.InitApplication)
-            Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.StandaloneMemoryView)(shell.MdiChildren.Single())
-            connection.Disconnect()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open()
+            Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.StandaloneMemoryView)(device.Shell.MdiChildren.Single())
         End Using
-        shell.Close()
     End Sub
 
     ''' <summary>
@@ -46,12 +33,8 @@ Public Class ConnectedWindowTests
     ''' </summary>
     <Fact>
     Public Sub RealTimeMonitorChosenAgainIsBroughtForward()
-        Dim shell As New Form With {.IsMdiContainer = True}
-        shell.Show()
-        Using device As New StandIn("DECS-2100")
-            Dim connection As Basler.BESTCOMSPro.Communications.IConnection = device.Connect()
-            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, connection)
-            app.ProcessShellCommand(ShellCommands.Command.InitApplication)
+        Using device As New ConnectedDevice(withShell:=True)
+            Dim app As Domain = device.Open()
             Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
             For Each name As String In {"Real Time Monitor", "Metrics", "Real Time Monitor"}
                 GetType(MainMDITreeView).GetField("_node", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(explorer, explorer.uiTreeView.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = name))
@@ -64,10 +47,7 @@ Public Class ConnectedWindowTests
                 End While
             Next
             Dim monitors As BaseView() = app.MeterControllers.Controllers.Cast(Of BaseController)().Select(Function(c) c.View).Where(Function(v) v.Name = "RTView").ToArray()
-            Dim active As Object = app.MainView.uiMeteringDockPanel.ActiveDocument
-            connection.Disconnect()
-            Assert.Same(monitors.Single(), active)
+            Assert.Same(monitors.Single(), app.MainView.uiMeteringDockPanel.ActiveDocument)
         End Using
-        shell.Close()
     End Sub
 End Class

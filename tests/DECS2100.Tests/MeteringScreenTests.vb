@@ -10,26 +10,11 @@ Public Class MeteringScreenTests
     Implements IDisposable
 
     ' Each test's stand-in and connection, ended with the test.
-    Private ReadOnly _device As New StandIn("DECS-2100")
-    Private ReadOnly _connection As Basler.BESTCOMSPro.Communications.IConnection = _device.Connect()
-    Private _app As Domain
+    Private ReadOnly _device As New ConnectedDevice()
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _app.ClosePlugin()
-        _connection.Disconnect()
         _device.Dispose()
     End Sub
-
-    ''' <summary>The plug-in's domain on the stand-in; with change, at the change level of the program's security object.</summary>
-    Private Function Connected(Optional ByVal change As Boolean = False) As Domain
-        Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
-        If change Then tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)
-        Dim app As New Domain(tool, Nothing, _connection)
-        _app = app
-        app.ProcessShellCommand(ShellCommands.Command.Initialize)
-        Application.DoEvents()
-        Return app
-    End Function
 
     Private Shared Function OpenScreen(ByVal app As Domain, ByVal controllerName As String, ByVal viewName As String) As BaseDataController
         Dim controller As BaseDataController = CType(app.CreateController(controllerName), BaseDataController)
@@ -61,7 +46,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub WhiteNoiseResponseShowsTheHoldTimeOfTheDevicesSseBlock()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "WhiteNoiseResponseController", "WhiteNoiseResponseView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "WhiteNoiseResponseController", "WhiteNoiseResponseView")
 
         Dim holdTime As Double
         Dim label As Control = CType(screen.View.GetType().GetField("uiHoldTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(screen.View), Control)
@@ -77,7 +62,7 @@ Public Class MeteringScreenTests
     ''' </summary>
     <Fact>
     Public Sub WhiteNoiseRunGivesTheBodePlotOfTheDevicesResponse()
-        Dim app As Domain = Connected(True)
+        Dim app As Domain = _device.Open(change:=True)
         Dim screen As BaseDataController = OpenScreen(app, "WhiteNoiseResponseController", "WhiteNoiseResponseView")
         Dim press As Action(Of String) = Sub(button) screen.View.GetType().GetMethod(button & "_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen.View, {Nothing, EventArgs.Empty})
         Dim bode As Control = CType(screen.View.GetType().GetProperty("uiBodePlot", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(screen.View), Control)
@@ -109,7 +94,7 @@ Public Class MeteringScreenTests
     <InlineData("uiExciterType", "Rotary|Static")>
     <InlineData("uiConfigPowerInputType", "PMG External|Shunt")>
     Public Sub AutoTuneOpensOnTheDevicesAutoTuneBlock(ByVal name As String, ByVal entries As String)
-        Dim screen As BaseDataController = OpenScreen(Connected(), "AutoTuneController", "AutoTuneView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "AutoTuneController", "AutoTuneView")
 
         Dim setting As EZComboBox = Find(Of EZComboBox)(screen.View, name)
         Dim list As ComboBox = setting.Controls.Find("uiList", True).OfType(Of ComboBox)().Single()
@@ -120,7 +105,7 @@ Public Class MeteringScreenTests
     ''' <summary>Frequency Response's Bode Plot (FreqRespController.ShowBodePlot) shows the frequency response the device's SSE block holds.</summary>
     <Fact>
     Public Sub BodePlotShowsTheSseBlocksFrequencyResponse()
-        Dim app As IApplication = Connected()
+        Dim app As IApplication = _device.Open()
 
         app.OpenAttentionView("SSE")
         Dim plot As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Text = "SSE")
@@ -136,7 +121,7 @@ Public Class MeteringScreenTests
     ''' <summary>Modbus Settings of the connected device shows a row (name, address, new address) for each of its controllers.</summary>
     <Fact>
     Public Sub ModbusSettingsShowEachControllersAddress()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "ModbusConfigurationController", "ModbusConfigurationView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "ModbusConfigurationController", "ModbusConfigurationView")
         Dim list As Control = Find(Of Control)(screen.View, "uiModBusList")
 
         For Each name As String In {"Controller 1", "Controller 2"}
@@ -152,7 +137,7 @@ Public Class MeteringScreenTests
     <InlineData("BridgeStatusController", "BridgeStatusView")>
     <InlineData("ControlPanelController", "ControlPanelView")>
     Public Sub EveryMeterShowsABlockOutputOfTheDevice(ByVal controllerName As String, ByVal viewName As String)
-        Dim screen As BaseDataController = OpenScreen(Connected(), controllerName, viewName)
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), controllerName, viewName)
         Dim errorBorder As Reflection.PropertyInfo = GetType(EZMeterControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
         Dim meters As List(Of EZMeterControl) = FileWindow.AllControls(screen.View).OfType(Of EZMeterControl)().ToList()
@@ -166,7 +151,7 @@ Public Class MeteringScreenTests
     ''' <summary>The AVR set point meter shows its per-unit and its rated value, each from its own binding to the device.</summary>
     <Fact>
     Public Sub ControlPanelSetpointShowsItsPerUnitAndRatedValues()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "ControlPanelController", "ControlPanelView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "ControlPanelController", "ControlPanelView")
         Dim meter As Control = Find(Of Control)(screen.View, "uiAvrHdr")
 
         Dim perUnit As Double = Double.Parse(Find(Of Control)(meter, "uiValue").Text)
@@ -177,7 +162,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub ControlPanelSetpointFollowsTheDevice()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "ControlPanelController", "ControlPanelView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "ControlPanelController", "ControlPanelView")
 
         AssertChanges(Find(Of Control)(Find(Of Control)(screen.View, "uiManAdjustSetpoint"), "uiValue"))
         screen.View.Close()
@@ -185,7 +170,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub SimulationShowsItsSettingButtonsInTheView()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "SimulationViewController", "SimulationViewII")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SimulationViewController", "SimulationViewII")
         Dim view As Control = CType(screen.View, Control)
 
         For Each name As String In {"uiFaults", "uiSystem", "uiGenerator", "uiShowHelp"}
@@ -198,7 +183,7 @@ Public Class MeteringScreenTests
     ''' <summary>The panel's System pop-up, made as the panel makes it: each of its settings is bound to the device.</summary>
     <Fact>
     Public Sub SimulationSystemSettingsAreBoundToTheDevice()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "SimulationViewController", "SimulationViewII")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SimulationViewController", "SimulationViewII")
         Dim settings As New SimulationSettingsController(CType(screen, SimulationViewController))
         Dim view As Form = settings.CreateEZView(screen.App, "SystemSettings", "System Settings")
         view.Show()
@@ -216,7 +201,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub TestInjectionSelectsAmongTheDevicesTestInjectionSignals()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "TestInjectionController", "TestInjectionScreen")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "TestInjectionController", "TestInjectionScreen")
 
         Dim selector As EZSelectBlockNodeBase = Find(Of EZSelectBlockNodeBase)(screen.View, "uiTestInjection")
         Dim errorBorder As Reflection.PropertyInfo = GetType(EZSettingsControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
@@ -228,7 +213,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub SyncPanelShowsTheGeneratorVoltageAsItChanges()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SyncPanelController", "SyncPanelView")
         Dim meter As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiVoltageGenerator"), "uiValue")
 
         AssertChanges(meter)
@@ -239,7 +224,7 @@ Public Class MeteringScreenTests
     ''' <summary>The phase angle gauge's needle leaves its rest for the angle read from the device's MET_SYNC output 7.</summary>
     <Fact>
     Public Sub SyncPanelGaugeShowsTheDevicesPhaseAngle()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SyncPanelController", "SyncPanelView")
         Dim gauge As DevExpress.XtraGauges.Win.GaugeControl = Find(Of DevExpress.XtraGauges.Win.GaugeControl)(screen.View, "uiGauge")
         Dim needle As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent = CType(gauge.Gauges.Single(), DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge).Needles.Single()
 
@@ -250,7 +235,7 @@ Public Class MeteringScreenTests
     ''' <summary>After its first reading the needle moves on as the device's phase angle moves.</summary>
     <Fact>
     Public Sub SyncPanelGaugeFollowsTheDevicesPhaseAngle()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SyncPanelController", "SyncPanelView")
         Dim gauge As DevExpress.XtraGauges.Win.GaugeControl = Find(Of DevExpress.XtraGauges.Win.GaugeControl)(screen.View, "uiGauge")
         Dim needle As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent = CType(gauge.Gauges.Single(), DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge).Needles.Single()
 
@@ -261,7 +246,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub SyncGraphPlotsTheSlipAndVoltageDifference()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "SyncPanelController", "SyncPanelView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SyncPanelController", "SyncPanelView")
         Dim graph As ZedGraph.ZedGraphControl = Find(Of ZedGraph.ZedGraphControl)(Find(Of Control)(screen.View, "uiSyncGph"), "uiGph")
 
         Assert.NotEqual(0, graph.GraphPane.CurveList.Single(Function(curve) CStr(curve.Tag) = "curve").Points.Count)
@@ -270,7 +255,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub BridgeStatusShowsItsStatesInColour()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "BridgeStatusController", "BridgeStatusView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "BridgeStatusController", "BridgeStatusView")
         Dim led As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiRunningState"), "uiLED")
 
         Dim shown As Object = Nothing
@@ -285,7 +270,7 @@ Public Class MeteringScreenTests
 
     <Fact>
     Public Sub BridgeStatusMetersScrollIntoView()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "BridgeStatusController", "BridgeStatusView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "BridgeStatusController", "BridgeStatusView")
         Dim panel As ScrollableControl = Find(Of ScrollableControl)(screen.View, "FlowLayoutPanel2")
         Dim meter As Control = Find(Of Control)(panel, "uiTempBalanceSetpoint")
 
@@ -300,7 +285,7 @@ Public Class MeteringScreenTests
     ''' </summary>
     <Fact>
     Public Sub RealTimeMonitorPlotsTheDevicesRunningValuesOnceStarted()
-        Dim app As Domain = Connected(True)
+        Dim app As Domain = _device.Open(change:=True)
         Dim screen As BaseDataController = OpenScreen(app, "RTViewController", "RTView")
         screen.View.Size = New Drawing.Size(1000, 700)
         Dim start As Control = Find(Of Control)(screen.View, "uiStart")
@@ -337,7 +322,7 @@ Public Class MeteringScreenTests
     ''' <summary>Each graph of the real-time monitor is titled with the device output its data channel plots.</summary>
     <Fact>
     Public Sub RealTimeMonitorGraphsAreTitledWithTheOutputsTheyPlot()
-        Dim screen As BaseDataController = OpenScreen(Connected(), "RTViewController", "RTView")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "RTViewController", "RTView")
 
         ' The graphs are made once the view is shown.
         Dim titles As Func(Of String()) = Function() Enumerable.Range(1, 3).Select(Function(i) String.Join("", screen.View.Controls.Find("uiGph" & i, True).SelectMany(Function(g) g.Controls.Find("uiTitle", True)).Select(Function(t) t.Text))).ToArray()
