@@ -50,4 +50,30 @@ Public Class ConnectedWindowTests
             Assert.Same(monitors.Single(), app.MainView.uiMeteringDockPanel.ActiveDocument)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Status > Inputs chosen in the View Explorer shows an LED per contact input of the device's I/O block,
+    ''' lit as the device holds it (IN1 and IN3 closed, IN2 open).
+    ''' </summary>
+    <Fact>
+    Public Sub StatusInputsShowTheStatesOfTheContactInputs()
+        Using device As New ConnectedDevice(withShell:=True)
+            Dim app As Domain = device.Open()
+            Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
+            Dim status As TreeNode = explorer.uiTreeView.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = "Status")
+            GetType(MainMDITreeView).GetField("_node", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(explorer, status.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = "Inputs"))
+            GetType(MainMDITreeView).GetMethod("clickTimer_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(explorer, {explorer, EventArgs.Empty})
+            Dim view As BaseView = app.MeterControllers.Controllers.Cast(Of BaseController)().Single(Function(c) c.View.Name = "MeterInputOutputView").View
+            Dim leds As EZMeterLEDNormal() = FileWindow.AllControls(view).OfType(Of EZMeterLEDNormal)().ToArray()
+            Dim until As Date = Now.AddSeconds(10)
+            While leds.Any(Function(led) led.Caption = "") AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Dim lit As Func(Of EZMeterLEDNormal, Integer) = Function(led) CType(led.Controls.Find("uiLED", True).Single().Controls.Cast(Of Object)().SelectMany(Function(c) CType(c.Shapes, IEnumerable).Cast(Of Object)()).Single(Function(shape) shape.Visible).FillColor, Drawing.Color).ToArgb()
+            Assert.Equal({"IN1", "IN2", "IN3", "IN4"}, leds.Select(Function(led) led.Caption.Split(" "c)(0)).ToArray())
+            Assert.Equal(lit(leds(0)), lit(leds(2)))
+            Assert.NotEqual(lit(leds(0)), lit(leds(1)))
+        End Using
+    End Sub
 End Class

@@ -92,6 +92,9 @@ INSERT INTO MeteringTreeSetup VALUES ('6', -1, 'Control Panel', 'ControlPanelCon
 INSERT INTO MeteringTreeSetup VALUES ('7', 64, 'Status', '', NULL, '', '', 0, 0, '', 0, '', 0, 12, '');
 INSERT INTO MeteringTreeSetup VALUES ('7.1', 66, 'Alarms', 'AlarmsViewController', NULL, 'AlarmsView', '', 1, 1, '', 0, '', 0, 13, '');
 INSERT INTO MeteringTreeSetup VALUES ('7.2', 63, 'Real Time Clock', 'MeterClockController', NULL, 'MeterClock', '', 1, 1, '', 0, '', 0, 14, '');
+-- The states of the contact inputs (the I/O block CONTACTS' (30) logic outputs) and output contacts (its logic inputs).
+INSERT INTO MeteringTreeSetup VALUES ('7.3', 70, 'Inputs', 'MeterInputOutputController', NULL, 'MeterInputOutputView', '', 1, 1, '', 0, '-blocks=30 -displaytype=0', 0, 16, '');
+INSERT INTO MeteringTreeSetup VALUES ('7.4', 71, 'Outputs', 'MeterInputOutputController', NULL, 'MeterInputOutputView', '', 1, 1, '', 0, '-blocks=30 -displaytype=1', 0, 17, '');
 INSERT INTO MeteringTreeSetup VALUES ('8', -1, 'Metrics', 'MetricsController', NULL, 'MetricsView', '', 1, 1, '', 0, '', 0, 15, '');
 
 -- Blocks of the device the screens bind to (Key, SubKey -> block and port), as the stand-in device has them:
