@@ -210,6 +210,7 @@ namespace ccTool.Tests
 
                 Assert.Equal(2, (int)domain.CurrentControllerState.State);
                 Assert.Equal(2, (int)told.State);
+                Assert.Equal("Unresolved", told.ToString());
             }
         }
 

@@ -17,8 +17,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public DeviceState State => _state;
 
-        // The shell's status bar shows the state as this object's text.
-        public override string ToString() => _state.ToString();
+        // The shell's status bar shows the state as this object's text, by its own name: the
+        // states' aliases share its value, and Enum.ToString may print any of them.
+        public override string ToString() => System.Linq.Enumerable.ElementAtOrDefault(new[] { "NotConnected", "Unknown", "Unresolved", "Resolved",
+            "Initialized", "ExecutingBlocks", "ExecutingApplication", "Boot" }, (int)_state) ?? _state.ToString();
 
     }
 }
