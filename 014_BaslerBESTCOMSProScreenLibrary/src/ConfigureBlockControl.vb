@@ -163,10 +163,9 @@ Public Class ConfigureBlockControl
         Dim block As Block = _app.BlockList.GetBlock(_blockName)
         If block IsNot Nothing Then
             For Each dataField In block.get_InputList(True)
-                ' Value order here must follow TreeColumn: Name, Type, PortNumber, PortType; the port type by its
-                ' first name (Input, Output, Parameter), as ToString may print an alias of it (_Input).
+                ' Value order here must follow TreeColumn: Name, Type, PortNumber, PortType (by its first name).
                 Dim newNode = uiInputList.AppendNode(New Object() {dataField.Name, dataField.FormattedDataType, _
-                                               dataField.IONumber, If({"Input", "Output", "Parameter"}.ElementAtOrDefault(dataField.Type), dataField.Type.ToString())}, -1)
+                                               dataField.IONumber, AppConfigController.GetBlockIOTypeName(dataField.Type)}, -1)
                 ' Convert.ToInt32(True) is 1, so an assigned input gets -1 (no state image) and an
                 ' unassigned one gets 0, the warning image at index 0 of uiImageList.
                 newNode.StateImageIndex = -Convert.ToInt32(dataField.IsAssigned(_config))

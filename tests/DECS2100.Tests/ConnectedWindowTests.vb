@@ -35,10 +35,8 @@ Public Class ConnectedWindowTests
     Public Sub RealTimeMonitorChosenAgainIsBroughtForward()
         Using device As New ConnectedDevice(withShell:=True)
             Dim app As Domain = device.Open()
-            Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
             For Each name As String In {"Real Time Monitor", "Metrics", "Real Time Monitor"}
-                GetType(MainMDITreeView).GetField("_node", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(explorer, explorer.uiTreeView.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = name))
-                GetType(MainMDITreeView).GetMethod("clickTimer_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(explorer, {explorer, EventArgs.Empty})
+                ChooseInViewExplorer(app, name)
                 ' The screen refreshes its settings from the device before the next choice.
                 Dim until As Date = Now.AddSeconds(3)
                 While Now < until
@@ -59,10 +57,7 @@ Public Class ConnectedWindowTests
     Public Sub StatusInputsShowTheStatesOfTheContactInputs()
         Using device As New ConnectedDevice(withShell:=True)
             Dim app As Domain = device.Open()
-            Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
-            Dim status As TreeNode = explorer.uiTreeView.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = "Status")
-            GetType(MainMDITreeView).GetField("_node", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(explorer, status.Nodes.Cast(Of TreeNode)().Single(Function(node) node.Text = "Inputs"))
-            GetType(MainMDITreeView).GetMethod("clickTimer_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(explorer, {explorer, EventArgs.Empty})
+            ChooseInViewExplorer(app, "Status", "Inputs")
             Dim view As BaseView = app.MeterControllers.Controllers.Cast(Of BaseController)().Single(Function(c) c.View.Name = "MeterInputOutputView").View
             Dim leds As EZMeterLEDNormal() = FileWindow.AllControls(view).OfType(Of EZMeterLEDNormal)().ToArray()
             Dim until As Date = Now.AddSeconds(10)
@@ -75,5 +70,16 @@ Public Class ConnectedWindowTests
             Assert.Equal(lit(leds(0)), lit(leds(2)))
             Assert.NotEqual(lit(leds(0)), lit(leds(1)))
         End Using
+    End Sub
+
+    ''' <summary>The View Explorer's node on this path of names chosen as the tree reports a click (its click timer's tick).</summary>
+    Private Shared Sub ChooseInViewExplorer(ByVal app As Domain, ByVal ParamArray path As String())
+        Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
+        Dim node As TreeNode = Nothing
+        For Each name As String In path
+            node = If(node Is Nothing, explorer.uiTreeView.Nodes, node.Nodes).Cast(Of TreeNode)().Single(Function(n) n.Text = name)
+        Next
+        GetType(MainMDITreeView).GetField("_node", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(explorer, node)
+        GetType(MainMDITreeView).GetMethod("clickTimer_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(explorer, {explorer, EventArgs.Empty})
     End Sub
 End Class

@@ -221,18 +221,10 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
-    ''' <summary>The phase angle gauge's needle leaves its rest for the angle read from the device's MET_SYNC output 7.</summary>
-    <Fact>
-    Public Sub SyncPanelGaugeShowsTheDevicesPhaseAngle()
-        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SyncPanelController", "SyncPanelView")
-        Dim gauge As DevExpress.XtraGauges.Win.GaugeControl = Find(Of DevExpress.XtraGauges.Win.GaugeControl)(screen.View, "uiGauge")
-        Dim needle As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent = CType(gauge.Gauges.Single(), DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge).Needles.Single()
-
-        AssertChanges(Function() needle.ArcScale.Name & needle.ArcScale.Value)
-        screen.View.Close()
-    End Sub
-
-    ''' <summary>After its first reading the needle moves on as the device's phase angle moves.</summary>
+    ''' <summary>
+    ''' The phase angle gauge's needle leaves its rest for the angle read from the device's MET_SYNC output 7, and
+    ''' after its first reading moves on as the device's phase angle moves.
+    ''' </summary>
     <Fact>
     Public Sub SyncPanelGaugeFollowsTheDevicesPhaseAngle()
         Dim screen As BaseDataController = OpenScreen(_device.Open(), "SyncPanelController", "SyncPanelView")
