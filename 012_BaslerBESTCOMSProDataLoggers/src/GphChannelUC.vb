@@ -136,8 +136,7 @@ Partial Friend Class GphChannelUC
 
     End Sub
     ''' <summary>
-    ''' Cleanup can also run from FormClosing. Any exception raised on a second pass is caught and
-    ''' logged inside Cleanup.
+    ''' Cleanup can also run from FormClosing; a second pass finds the pane gone and does nothing.
     ''' </summary>
     Private Sub GphChannelUC_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Using log.VerboseCall()
@@ -221,6 +220,8 @@ Partial Friend Class GphChannelUC
     Private Sub Cleanup()
         Using log.VerboseCall()
             Try
+                ' A first pass (FormClosing) already emptied the graph and set GraphPane to Nothing.
+                If uiGph.GraphPane Is Nothing Then Return
                 ClearLabels()
                 RemoveHandler uiGph.ContextMenuBuilder, AddressOf uiGph_ContextMenuBuilder
 

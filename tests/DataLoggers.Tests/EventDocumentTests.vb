@@ -172,6 +172,22 @@ Public Class EventDocumentTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ClosingADataLogViewLogsNoError()
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        Dim logFile As Basler.TracerX.BinaryFile = Basler.TracerX.Logger.DefaultBinaryFile
+        logFile.Directory = _folder
+        logFile.Open()
+        Try
+            DocumentFactory.ShowDocument(WriteTextLog("Data Logged: "), Nothing, IEventDocument.EventDataType.DataLogger)
+            Application.OpenForms(Application.OpenForms.Count - 1).Close()
+        Finally
+            logFile.Close()
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+        Assert.DoesNotContain(" Error ", File.ReadAllText(logFile.FullPath))
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
