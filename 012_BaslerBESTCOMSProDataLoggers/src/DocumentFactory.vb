@@ -67,6 +67,8 @@ Public NotInheritable Class DocumentFactory
     Public Shared Sub ShowDocument(ByVal fileNameAndPath As String, ByVal owner As Form, ByVal type As IEventDocument.EventDataType)
         Dim doc As IEventDocument = OpenDocument(fileNameAndPath, type)
 
+        ' A file that did not open (the user chose not to read on, or it held no data) shows no view.
+        If doc.GetChannelCount() = 0 Then Return
         If TypeOf doc Is WhiteNoiseDocument Then
             Call New WhiteNoiseResponseController().ShowDocument(doc, owner)
         ElseIf TypeOf doc Is ISSEDocument Then

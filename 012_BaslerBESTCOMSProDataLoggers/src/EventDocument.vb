@@ -366,18 +366,15 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
                     EventType = IEventDocument.EventDataType.DataLogger
                     _event = New DLBlockEvent
 
-                    DirectCast(_event, DLBlockEvent).OpenTextFile(fileNameAndPath)
+                    ' Channel ranges are recomputed only when the text file opened.
+                    If DirectCast(_event, DLBlockEvent).OpenTextFile(fileNameAndPath) Then CheckChannelRanges()
                     _sampleRate = CType(_event, DLBlockEvent).DeltaTime
-
-                    CheckChannelRanges()
                 Case LoggerType.EventRecorder
                     EventType = IEventDocument.EventDataType.EventRecorder
 
                     _event = New ERBlockEvent()
-                    DirectCast(_event, ERBlockEvent).OpenTextFile(fileNameAndPath)
+                    If DirectCast(_event, ERBlockEvent).OpenTextFile(fileNameAndPath) Then CheckChannelRanges()
                     _sampleRate = CType(_event, ERBlockEvent).DeltaTime
-
-                    CheckChannelRanges()
 
                 Case Else
                     ' Text files carry no type marker, so the caller must pass a concrete

@@ -188,6 +188,29 @@ Public Class EventDocumentTests
         Assert.DoesNotContain(" Error ", File.ReadAllText(logFile.FullPath))
     End Sub
 
+    ''' <summary>
+    ''' Rows of numbers with no header: a data log asks whether to read on (the user answers No),
+    ''' an SSE plot finds no data. Neither opens a view.
+    ''' </summary>
+    <Theory>
+    <InlineData(IEventDocument.EventDataType.DataLogger)>
+    <InlineData(IEventDocument.EventDataType.SSEBlockEvent)>
+    Public Sub MalformedFileImportsShowNoView(type As IEventDocument.EventDataType)
+        Dim fileName As String = Path.Combine(_folder, "bad.txt")
+        File.WriteAllLines(fileName, Enumerable.Repeat("1.5" & vbTab & "2.5" & vbTab & "3.5", 5))
+        Dim answerNo As EventHandler = Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).SelectMany(Function(f) f.Controls.OfType(Of Button)).Where(Function(b) b.Text = "No").ToList().ForEach(Sub(b) b.PerformClick())
+        AddHandler Application.Idle, answerNo
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        Dim before As Integer = Application.OpenForms.Count
+        Try
+            DocumentFactory.ShowDocument(fileName, Nothing, type)
+        Finally
+            RemoveHandler Application.Idle, answerNo
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+        Assert.Equal(before, Application.OpenForms.Count)
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
