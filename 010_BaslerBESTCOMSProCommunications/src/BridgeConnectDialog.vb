@@ -67,8 +67,8 @@ Public Class BridgeConnectDialog
     ''' DialogForm is closing
     ''' </summary>
     Private Sub BridgeConnect_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing from the title bar or with Alt+F4 reports Cancel.
-        If e.CloseReason = CloseReason.UserClosing Then
+        ' Closing from the title bar or with Alt+F4 reports Cancel; a close by OK (which Mono also reports as UserClosing) stays OK.
+        If e.CloseReason = CloseReason.UserClosing AndAlso Me.DialogResult <> Windows.Forms.DialogResult.OK Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
     End Sub

@@ -25,4 +25,17 @@ Public Class ConnectDialogTests
         End Using
     End Sub
 
+    ''' <summary>The bridge dialog closed by OK (Mono reports that close as UserClosing) gives OK and the bridge chosen.</summary>
+    <Fact>
+    Public Sub BridgeDialogOkGivesTheBridgeChosen()
+        Using dlg As New BridgeConnectDialog()
+            AddHandler dlg.Shown, Sub()
+                                      dlg.uiBridge.SelectedIndex = 3
+                                      dlg.uiOk.PerformClick()
+                                  End Sub
+            Assert.Equal(DialogResult.OK, dlg.Initialize(New ConnectionParameters()))
+            Assert.Equal(3, dlg.BridgeChoosen)
+        End Using
+    End Sub
+
 End Class

@@ -17,13 +17,27 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
-    ''' <summary>Connect with "View memory only" opens the memory view of the device once.</summary>
+    '''
+    ''' Connect with "View memory only" opens the memory view of the device once, in byte mode: Read shows its
+    ''' 256 bytes in 16 rows of 16, each row headed by its own address.
+    '''
     <Fact>
     Public Sub ViewMemoryOnlyOpensTheMemoryView()
         Using device As New ConnectedDevice(withShell:=True)
             device.Connection.ConnectionParms.ViewMemoryOnly = True
             device.Open()
-            Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.StandaloneMemoryView)(device.Shell.MdiChildren.Single())
+            Dim view As Form = device.Shell.MdiChildren.Single()
+            Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.StandaloneMemoryView)(view)
+            Dim control As Object = view.GetType().GetProperty("uiMemoryControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
+            Dim grid As DataGridView = CType(control.GetType().GetProperty("uiData", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DataGridView)
+            CType(control.GetType().GetProperty("uiRead", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), Button).PerformClick()
+            Dim until As Date = Now.AddSeconds(10)
+            While grid.Rows.Count = 0 AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.Equal(16, grid.Rows.Count)
+            Assert.Equal("10", grid.Rows(1).HeaderCell.Value)
         End Using
     End Sub
 
