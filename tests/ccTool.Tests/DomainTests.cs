@@ -214,6 +214,25 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>A state set is asked of the device, which keeps it: a new connection reads it back.</summary>
+        [Fact]
+        public void TheStateSetIsTheDevicesStateAfterAReconnect()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.Equal(3, (int)domain.SetControllerState(DeviceState.Resolved));
+                domain.Connection.Disconnect();
+
+                Domain again = NewDomain();
+                again.Connection = device.Connect();
+                ReadDevice(again);
+                Assert.Equal(3, (int)again.CurrentControllerState.State);
+            }
+        }
+
         /// <summary>After File to RAM and after a RAM change, the refresh reads the RAM values where the device now keeps them.</summary>
         [Fact]
         public void ShowsTheDevicesRamValuesAfterSendingTheFileToRam()

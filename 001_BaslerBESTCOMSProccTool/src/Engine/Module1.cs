@@ -76,10 +76,10 @@ internal partial class Module1
     internal static unsafe void duf(CFCAdminDoc* doc) { Doc(doc).Reset(); }
     internal static unsafe void dsk(CFCAdminDoc* doc, CProgramBlock* block) { Doc(doc).RemoveBlock(NativeHeap.Get<NativeBlock>(block)); }
 
-    /// <summary>Asks for a controller state; the state the document then holds is returned.</summary>
+    /// <summary>Asks the device for a controller state; the state it then reports is returned.</summary>
     internal static unsafe int drv(CFCAdminDoc* doc, int current, int requested)
     {
-        Doc(doc).State = (DeviceState)requested;
+        Doc(doc).State = Doc(doc).RequestState((DeviceState)requested);
         return (int)Doc(doc).State;
     }
 

@@ -110,7 +110,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             LoadAlarms(connection);
             SetConfigName(ConfigType.RAM, device.get_ConfigName(ConfigType.RAM));
             SetConfigName(ConfigType.FLASH, device.get_ConfigName(ConfigType.FLASH));
-            State = DeviceState.ExecutingApplication;
+            State = ReadState();
             progress(LoaderAction.Complete);
             return true;
         }
@@ -504,6 +504,24 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             data.AddUInt16((ushort)time.Year);
             data.AddByteArray(new[] { (byte)time.Month, (byte)time.Day, (byte)time.Hour, (byte)time.Minute, (byte)time.Second });
             return _device.Connection.WriteMemory(table.StartAddress, data);
+        }
+
+        /// <summary>
+        /// The controller's state, where the device keeps it: the byte after the two controllers' Modbus addresses in
+        /// the MAIN STATES table. A state written to the STATE CTRL table asks for it; the state then read is returned.
+        /// </summary>
+        internal DeviceState ReadState()
+        {
+            Dev.ITableEntry table = _device.TablesList.GetEntry("MAIN STATES");
+            return (DeviceState)_device.Connection.ReadDevice(table.StartAddress + 2, 1).ReadByte(0);
+        }
+
+        internal DeviceState RequestState(DeviceState state)
+        {
+            DeviceWriteData data = new DeviceWriteData();
+            data.AddByteArray(new[] { (byte)state });
+            _device.Connection.WriteMemory(_device.TablesList.GetEntry("STATE CTRL").StartAddress, data);
+            return ReadState();
         }
 
         internal string GetPassword(SecurityLevel level) { return _device.ProductInfo.GetPassword(level); }
