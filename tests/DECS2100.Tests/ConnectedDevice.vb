@@ -12,11 +12,13 @@ Friend NotInheritable Class ConnectedDevice
     Implements IDisposable
 
     Private ReadOnly _device As New StandIn("DECS-2100")
-    Friend ReadOnly Connection As IConnection = _device.Connect()
+    Friend ReadOnly Connection As IConnection
     Friend ReadOnly Shell As Form
     Private _app As Domain
 
-    Friend Sub New(Optional ByVal withShell As Boolean = False)
+    ''' <summary>With usb, the connection is the stand-in's over USB (StandIn.ConnectUsb), else over Ethernet.</summary>
+    Friend Sub New(Optional ByVal withShell As Boolean = False, Optional ByVal usb As Boolean = False)
+        Connection = If(usb, _device.ConnectUsb(), _device.Connect())
         If withShell Then Shell = New Form With {.IsMdiContainer = True, .Visible = True}
     End Sub
 

@@ -102,6 +102,40 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>Behind the level check, the screen's Start button is enabled on the device's AutoTune block (its AutoTuneEnabled rule: the block's enable).</summary>
+    <Fact>
+    Public Sub AutoTuneStartIsEnabledOnTheDevicesBlock()
+        Dim screen As BaseDataController = OpenScreen(_device.Open(change:=True), "AutoTuneController", "AutoTuneView")
+
+        Assert.True(Find(Of Button)(screen.View, "uibtnAutoTune").Enabled)
+        screen.View.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Behind the level check, over USB (the connections the AutoTune block runs its task on), File > Loop Gain runs the
+    ''' device's AutoTune: Stop Test is offered while it runs, the graphs plot the samples the device records, and at the
+    ''' device's steady state the run ends with the loop gain.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoTuneLoopGainPlotsTheDevicesSamples()
+        Using device As New ConnectedDevice(usb:=True)
+            Dim screen As BaseDataController = OpenScreen(device.Open(change:=True), "AutoTuneController", "AutoTuneView")
+            Dim menu As Func(Of String, ToolStripMenuItem) = Function(name) CType(screen.View.GetType().GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(screen.View), ToolStripMenuItem)
+            Dim gain As Control = Find(Of Control)(screen.View, "uiATResultsKg")
+
+            menu("uiMnuLoopGain").PerformClick()
+            Assert.True(menu("uimnuStopTest").Enabled AndAlso menu("uimnuStopTest").Text = "Stop Test")
+            Dim until As Date = Now.AddSeconds(30)
+            While gain.Text = String.Empty AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.NotEqual(String.Empty, gain.Text)
+            Assert.True(FileWindow.AllControls(screen.View).OfType(Of ZedGraph.ZedGraphControl)().All(Function(g) g.GraphPane.CurveList.Sum(Function(c) c.Points.Count) > 0))
+            screen.View.Close()
+        End Using
+    End Sub
+
     ''' <summary>Frequency Response's Bode Plot (FreqRespController.ShowBodePlot) shows the frequency response the device's SSE block holds.</summary>
     <Fact>
     Public Sub BodePlotShowsTheSseBlocksFrequencyResponse()

@@ -95,6 +95,22 @@ Friend NotInheritable Class StandIn
         Return connection
     End Function
 
+    ''' <summary>
+    ''' A USB connection to the stand-in, as Connect > USB > Discover finds it: the USBIO driver stand-in presents the device
+    ''' USBIO_STANDIN names (read once per process, so one stand-in per test run); its host is the one the discovery lists.
+    ''' </summary>
+    Friend Function ConnectUsb() As IConnection
+        Environment.SetEnvironmentVariable("USBIO_STANDIN", "127.0.0.1:" & _port)
+        Dim hosts As New List(Of IHost)
+        GetType(ConnectionParameters).Assembly.GetType("Basler.BESTCOMSPro.Communications.USBHost").GetMethod("GetConnectedDevices").Invoke(Nothing, {hosts})
+        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.USB, .ModBusAddress = 1, .Valid = True}
+        parms.USBConnection.DeviceGUID = CObj(hosts.Single()).DeviceGuid
+        DirectCast(parms, IConnectionParms).ConnectionHost = hosts.Single()
+        Dim connection As New ModbusConnection(parms)
+        If Not connection.Connect() Then Throw New InvalidOperationException("no USB connection to the stand-in")
+        Return connection
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not _process.HasExited Then _process.Kill()
         _process.Dispose()

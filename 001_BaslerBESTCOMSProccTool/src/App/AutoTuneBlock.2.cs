@@ -12,7 +12,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private bool IsReady(AutoTuneMode mode, ref string statusMessage)
         {
             DeviceState state = ((Domain)hut).CurrentControllerState.State;
-            if (!this.get_IsAssigned(ConfigType.Settings) || _modeInput == null)
+            if (!this.get_IsAssigned(ConfigType.RunningConfig) || _modeInput == null)
             {
                 statusMessage = "The AutoTune block is not assigned.";
                 return false;

@@ -76,15 +76,15 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 
     /// <summary>
     /// Reading the value refreshes the cached flag and returns false whenever the block has no
-    /// Settings assignment or no enable input.
+    /// running assignment or no enable input.
     /// </summary>
     internal bool Enabled {
       [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
       get {
         _enabled = false;
-        if (this.get_IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.RunningConfig) == true) {
           if (_enableInput != null) {
-            int value = _enableInput.GetCurrentValue(ConfigType.Settings).IntegerValue;
+            int value = _enableInput.GetCurrentValue(ConfigType.RunningConfig).IntegerValue;
             _enabled = Convert.ToBoolean(value);
           }
         }
@@ -100,9 +100,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 
         try {
           if (value == true) {
-            _enableInput.AssignLogicTrue(ConfigType.Settings);
+            _enableInput.AssignLogicTrue(ConfigType.RunningConfig);
           } else {
-            _enableInput.AssignLogicFalse(ConfigType.Settings);
+            _enableInput.AssignLogicFalse(ConfigType.RunningConfig);
           }
           _enabled  = value;
         } catch (AssignmentException ex) {
@@ -151,7 +151,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
     internal bool IsActive() {
       bool b = false;
-      if (this.get_IsAssigned(ConfigType.Settings) == true) {
+      if (this.get_IsAssigned(ConfigType.RunningConfig) == true) {
         if (_activeOutput != null) {
           b = Convert.ToBoolean(_activeOutput.GetCurrentValue(ConfigType.Settings).IntegerValue);
         }
@@ -169,9 +169,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     public AutoTuneMode Mode {
       // Without an assignment or a mode input the last mode read is returned.
       get {
-        if (this.get_IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.RunningConfig) == true) {
           if (_modeInput != null) {
-            _mode = (AutoTuneMode)_modeInput.GetCurrentValue(ConfigType.Settings).IntegerValue;
+            _mode = (AutoTuneMode)_modeInput.GetCurrentValue(ConfigType.RunningConfig).IntegerValue;
           }
         }
         return _mode;
@@ -186,9 +186,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
       // rate is zero.
       get {
         ValueType value = TimeSpan.FromSeconds(0);
-        if (this.get_IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.RunningConfig) == true) {
           if (_rateInput != null) {
-            value = TimeSpan.FromMilliseconds(_rateInput.GetCurrentValue(ConfigType.Settings).IntegerValue);
+            value = TimeSpan.FromMilliseconds(_rateInput.GetCurrentValue(ConfigType.RunningConfig).IntegerValue);
           }
         }
         return value;
@@ -201,7 +201,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     public int Status {
       get {
         int value = 0;
-        if (this.get_IsAssigned(ConfigType.Settings) == true) {
+        if (this.get_IsAssigned(ConfigType.RunningConfig) == true) {
           if (_statusOutput != null) { 
             value = _statusOutput.GetCurrentValue(ConfigType.Settings).IntegerValue;
           }
@@ -287,7 +287,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
       }
 
       // Verify the state and assignment
-      _isAssigned = this.get_IsAssigned(ConfigType.Settings);
+      _isAssigned = this.get_IsAssigned(ConfigType.RunningConfig);
       _currentState = ((Domain)_domain).CurrentControllerState.State;
 
       // Create the task for the supported connection methods.
@@ -325,13 +325,13 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     private void SetMode(AutoTuneMode mode) {
       if (_isAssigned == true && _modeInput != null) {
         try {
-          Assignment assignment = _modeInput.get_Assignment(ConfigType.Settings);
+          Assignment assignment = _modeInput.get_Assignment(ConfigType.RunningConfig);
           // The assignment is updated only if the mode differs, which avoids a needless write to
           // the device configuration.
           if (assignment != null && assignment.Value.IntegerValue != Convert.ToInt32(mode)) {
             int iVal = Convert.ToInt32(mode);
             assignment.Update(iVal.ToString(), _modeInput.DisplayBase);
-            _modeInput.UpdateAssignment(assignment, ConfigType.Settings);
+            _modeInput.UpdateAssignment(assignment, ConfigType.RunningConfig);
           }
         } catch (AssignmentException ex) {
           Utils.AddExceptionToEventsLog(ex, true);

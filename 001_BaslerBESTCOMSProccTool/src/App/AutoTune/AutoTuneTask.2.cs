@@ -22,10 +22,12 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune
             _manager = new AsyncManager<TaskProgress, bool>("AutoTuneTask", worker);
             _manager.WorkerProgress += WorkerProgress;
             _manager.WorkerDone += WorkerComplete;
-            _isAssigned = block.get_IsAssigned(ConfigType.Settings);
+            _isAssigned = block.get_IsAssigned(ConfigType.RunningConfig);
             _currentState = ((Domain)domain).CurrentControllerState.State;
             ((Domain)_domain).OnStateChange += new StateChangeHandler(OnStateChanged);
             ((Domain)_domain).OnAssignmentChanged += new AssignmentChangedHandler(OnAssignmentChanged);
+            // A block made while the device already runs sees no state change: its worker starts now (as RTMTask's).
+            StartTask();
         }
     }
 }

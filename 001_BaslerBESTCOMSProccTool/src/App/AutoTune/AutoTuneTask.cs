@@ -72,7 +72,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     internal void StartTask() { 
       DeviceState currentState = ((Domain)_domain).CurrentControllerState.State;
 
-      // The worker starts only when there is a manager, it is idle and the block has a Settings
+      // The worker starts only when there is a manager, it is idle and the block has a running
       // assignment; a running worker is never restarted here.
       if (_manager != null && _manager.IsWorkerBusy == false && _isAssigned == true) {
         // Only start the AutoTune task when the controller is online.
@@ -174,11 +174,11 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     }
 
     /// <summary>
-    /// The worker is started or stopped only on a change of the Settings assignment, not when it
+    /// The worker is started or stopped only on a change of the running assignment, not when it
     /// stays the same.
     /// </summary>
     private void OnBlockAssignmentChanged(string blockName) {
-      bool assigned = _block.get_IsAssigned(ConfigType.Settings);
+      bool assigned = _block.get_IsAssigned(ConfigType.RunningConfig);
       if (_isAssigned == true && assigned == false) {
         if (_manager != null && _manager.IsWorkerBusy == true) {
           _manager.StopWorkerAndWait();
