@@ -23,6 +23,8 @@ Public Class LogonDialog
 
         'set to be text edit value as stored value
         uiInitials.Text = _initials
+        ' An empty start value is refused as a cleared box is: it raises no EditValueChanging.
+        uiOK.Enabled = _initials <> String.Empty
         Return MyBase.ShowDialog()
     End Function
 

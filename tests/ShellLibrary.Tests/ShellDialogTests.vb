@@ -1,0 +1,30 @@
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.DataLibrary
+Imports Basler.BESTCOMSPro.ShellLibrary
+
+''' <summary>The shell's own dialogs: the initials asked at the start, the activation notice, the alarm list.</summary>
+Public Class ShellDialogTests
+
+    ''' <summary>At the first start no initials are stored: the empty box is refused (OK greyed) as a cleared one is.</summary>
+    <Fact>
+    Public Sub FirstStartRefusesEmptyInitials()
+        AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.AppSettingUserInitials, String.Empty)
+        Dim okEnabled As Boolean? = Nothing
+        Dim answer As EventHandler = Sub(sender, e)
+                                         Dim dialog = Application.OpenForms.OfType(Of LogonDialog)().FirstOrDefault()
+                                         If dialog Is Nothing OrElse okEnabled.HasValue Then Return
+                                         okEnabled = dialog.Controls.Find("uiOK", True).Single().Enabled
+                                         dialog.Close()
+                                     End Sub
+        AddHandler Application.Idle, answer
+        Try
+            Using dialog As New LogonDialog
+                dialog.ShowDialog()
+            End Using
+        Finally
+            RemoveHandler Application.Idle, answer
+        End Try
+        Assert.False(okEnabled)
+    End Sub
+
+End Class
