@@ -26,6 +26,13 @@ Public Class PreferencesTests
         Assert.Equal(System.Windows.Forms.DialogResult.OK, result)
     End Sub
 
+    ''' <summary>An emptied TINT Time box holds no value (Nothing), which OK takes.</summary>
+    <Fact>
+    Public Sub EmptiedTintTimeIsTaken()
+        Dim result = ShowAndConfirm(Sub(find) find("uiTINTTime").Text = "")
+        Assert.Equal(System.Windows.Forms.DialogResult.OK, result)
+    End Sub
+
     <Fact>
     Public Sub ResetBoxShowsTheHiddenActivationNoticeAgain()
         ' As the activation notice stores "Do not show this message again".

@@ -132,7 +132,8 @@ namespace DevExpress.XtraEditors
             SetEditValue(ParseText(text), true);
             OnTextChanged(EventArgs.Empty);
         }
-        protected virtual object ParseText(string text) => text;
+        /// <summary>A blank numeric box has no value (Nothing), as the callers expect.</summary>
+        protected virtual object ParseText(string text) => text == "" && Properties.Mask.MaskType == MaskType.Numeric ? null : text;
 
         void MaskKeyPress(object sender, KeyPressEventArgs e)
         {
