@@ -404,7 +404,7 @@ Public MustInherit Class BaseMainMDIViewController
                         controller.OnSecurityLevelChanged(newSecurityLevel)
                     End If
                 Next
-                SetFormCaption()
+                UpdateControllerDisplayStatus()
             Catch ex As Exception
                 Log.Error(ex)
             End Try

@@ -86,6 +86,33 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>Tools > Set Security Level in the window asks for the level, as the shell's item does, and the window takes it.</summary>
+    <Fact>
+    Public Sub SetSecurityLevelAsksForTheLevelTheWindowTakes()
+        Using device As New ConnectedDevice(withShell:=True)
+            Dim app As Domain = device.Open(change:=True)
+            Dim answer As EventHandler = Sub(sender, e)
+                                             Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(form) form.Text = "Set Security Level")
+                                             If dialog Is Nothing Then Return
+                                             CType(dialog.Controls.Find("uiLevel", True).Single(), NumericUpDown).Value = 1
+                                             dialog.AcceptButton.PerformClick()
+                                         End Sub
+            AddHandler Application.Idle, answer
+            Try
+                WindowItem(app, "uiSetSecurityLevel").PerformClick()
+            Finally
+                RemoveHandler Application.Idle, answer
+            End Try
+            Assert.Equal(1, app.SecurityLevel)
+            Assert.Contains("Level: 1)", app.MainView.Text)
+            Assert.Contains("Level: 1)", WindowItem(app, "uiControllerType").Caption)
+        End Using
+    End Sub
+
+    Private Shared Function WindowItem(ByVal app As Domain, ByVal name As String) As DevExpress.XtraBars.BarItem
+        Return CType(GetType(MainMDIView).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), DevExpress.XtraBars.BarItem)
+    End Function
+
     ''' <summary>The View Explorer's node on this path of names chosen as the tree reports a click (its click timer's tick).</summary>
     Private Shared Sub ChooseInViewExplorer(ByVal app As Domain, ByVal ParamArray path As String())
         Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)

@@ -1087,6 +1087,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public unsafe void SetSecurityLevel()
         {
             Module1.dsu(_doc);
+            UpdateSecurityLevel(GetSecurityLevel());
         }
 
         // Set the control state to the specified state

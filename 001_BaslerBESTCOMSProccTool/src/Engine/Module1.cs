@@ -83,13 +83,18 @@ internal partial class Module1
         return (int)Doc(doc).State;
     }
 
-    /// <summary>The document takes the application's security level.</summary>
+    /// <summary>Tools > Set Security Level of a document: the application's level dialog (heg), then the document takes that level.</summary>
     internal static unsafe void dsu(CFCAdminDoc* doc)
+    {
+        if (Doc(doc).App != null) heg(Doc(doc).App);
+        dst(doc);
+    }
+
+    /// <summary>The document takes the application's security level.</summary>
+    internal static unsafe void dst(CFCAdminDoc* doc)
     {
         if (Doc(doc).App != null) Doc(doc).SecurityLevel = *((byte*)Doc(doc).App + 200 + 60);
     }
-
-    internal static unsafe void dst(CFCAdminDoc* doc) { dsu(doc); }
 
     /// <summary>
     /// Controller > Set State: the user chooses a state; one other than the current state and than
