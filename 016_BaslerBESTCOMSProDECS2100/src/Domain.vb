@@ -177,6 +177,9 @@ Public NotInheritable Class Domain
             Case MainLibrary.ShellCommands.Command.ViewAttentions
                 ViewAttentions()
 
+            Case MainLibrary.ShellCommands.Command.ViewAlarms
+                ShellLibrary.ShellUtils.ViewAlarms(Owner)
+
             ' Commands not handled here go to the base domain unchanged.
             Case Else
                 MyBase.ProcessShellCommand(command, context)

@@ -230,6 +230,8 @@ Partial Public NotInheritable Class Domain
 
             Case ShellCommands.Command.ViewAttentions
                 ViewAttentions()
+            Case ShellCommands.Command.ViewAlarms
+                ShellLibrary.ShellUtils.ViewAlarms(MyBase.Owner)
             Case Else
                 MyBase.ProcessShellCommand(command, context)
         End Select

@@ -109,6 +109,15 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>The window's Alarm Status opens the alarm list, as the shell's View > Alarms does.</summary>
+    <Fact>
+    Public Sub AlarmStatusOpensTheAlarmList()
+        Using device As New ConnectedDevice(withShell:=True)
+            WindowItem(device.Open(), "uiAlarmStatus").PerformClick()
+            Assert.Single(Application.OpenForms.Cast(Of Form)().Where(Function(form) form.Name = "AlarmsDialog")).Close()
+        End Using
+    End Sub
+
     Private Shared Function WindowItem(ByVal app As Domain, ByVal name As String) As DevExpress.XtraBars.BarItem
         Return CType(GetType(MainMDIView).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), DevExpress.XtraBars.BarItem)
     End Function
