@@ -27,4 +27,19 @@ Public Class ShellDialogTests
         Assert.False(okEnabled)
     End Sub
 
+    ''' <summary>View > Alarms: the list widens with its window, so long descriptions can be read whole.</summary>
+    <Fact>
+    Public Sub AlarmListWidensWithItsWindow()
+        ShellUtils.ViewAlarms(Nothing)
+        Dim alarms As Form = Application.OpenForms.Cast(Of Form)().Single(Function(form) form.Name = "AlarmsDialog")
+        Try
+            Dim grid As Control = alarms.Controls.Find("uiAlarmsGrid", True).Single()
+            Dim width As Integer = grid.Width
+            alarms.Width += 200
+            Assert.Equal(width + 200, grid.Width)
+        Finally
+            alarms.Close()
+        End Try
+    End Sub
+
 End Class

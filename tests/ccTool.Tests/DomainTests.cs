@@ -126,7 +126,7 @@ namespace ccTool.Tests
             }
         }
 
-        /// <summary>The alarm task reads the alarm the device logged: the bit's description, in alarm, with its time.</summary>
+        /// <summary>The alarm task reads the alarm the device logged: the bit's description, in alarm, with its time and, still active, no clear time.</summary>
         [Fact]
         public void ReadsTheAlarmTheDeviceLogged()
         {
@@ -142,6 +142,7 @@ namespace ccTool.Tests
                 Assert.Equal(AlarmState.Alarm, entry.Status);
                 Assert.Equal("Field overcurrent", entry.Description);
                 Assert.True(entry.SetTime > DateTime.Now.AddMinutes(-5));
+                Assert.Equal(DateTime.MinValue, entry.ClearTime);
             }
         }
 

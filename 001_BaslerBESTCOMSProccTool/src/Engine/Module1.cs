@@ -318,9 +318,12 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void* dyq(CAlarm* alarm, int bit) { return (byte*)alarm + SET_TIMES + 64 * bit; }
+    internal static unsafe void* dyq(CAlarm* alarm, int bit) { return Time((byte*)alarm + SET_TIMES + 64 * bit); }
 
-    internal static unsafe void* dys(CAlarm* alarm, int bit) { return (byte*)alarm + CLEAR_TIMES + 64 * bit; }
+    internal static unsafe void* dys(CAlarm* alarm, int bit) { return Time((byte*)alarm + CLEAR_TIMES + 64 * bit); }
+
+    /// <summary>An alarm's time, or null while it is unset (0): an active alarm has no clear time.</summary>
+    private static unsafe void* Time(byte* time) { return ((CTimeMSec*)time)->m_dt == 0 ? null : time; }
 
     internal static unsafe uint dzc(CAlarm* alarm) { return alarm->descriptionStart; }
 
