@@ -27,6 +27,18 @@ Public Class ShellDialogTests
         Assert.False(okEnabled)
     End Sub
 
+    ''' <summary>The activation notice has room for its whole message, the last paragraph too, above the check box.</summary>
+    <Fact>
+    Public Sub ActivationNoticeShowsItsWholeMessage()
+        Using notice As New ActivationRequiredDialog
+            notice.Show()
+            Application.DoEvents()
+            Dim message As Control = notice.Controls.Find("uiActivationError", True).Single()
+            Dim needed As Integer = TextRenderer.MeasureText(message.Text, message.Font, New Drawing.Size(message.Width, 0), TextFormatFlags.WordBreak).Height
+            Assert.InRange(message.Top + needed, message.Top, Math.Min(message.Bottom, notice.Controls.Find("uiHideMessage", True).Single().Top))
+        End Using
+    End Sub
+
     ''' <summary>View > Alarms: the list widens with its window, so long descriptions can be read whole.</summary>
     <Fact>
     Public Sub AlarmListWidensWithItsWindow()
