@@ -68,6 +68,22 @@ namespace ccTool.Tests
         }
 
         [Fact]
+        public void EachZoomRedrawsTheDiagram()
+        {
+            Domain domain = OpenDomain(PlacedSettings());
+            using (Panel area = new Panel { Size = new Size(600, 300) })
+            {
+                IDiagramViewWrapper view = domain.GetDiagramView(ConfigType.File, area.Handle);
+                int redrawn = 0;
+                area.Invalidated += (sender, e) => redrawn++;
+                view.ZoomIn();
+                view.ZoomOut();
+                view.OnZoomToBase();
+                Assert.Equal(3, redrawn);
+            }
+        }
+
+        [Fact]
         public void ABlockPickedOnTheDiagramHasItsPropertiesFilled()
         {
             Domain domain = OpenDomain(PlacedSettings());

@@ -14,10 +14,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
     {
         internal static class DrawView
         {
-            internal static void ZoomIn(CDrawView* view) { view->FZoomFactor = (view->FZoomFactor <= 0 ? 1f : view->FZoomFactor) * 1.25f; }
-            internal static void ZoomOut(CDrawView* view) { view->FZoomFactor = (view->FZoomFactor <= 0 ? 1f : view->FZoomFactor) / 1.25f; }
+            internal static void ZoomIn(CDrawView* view) { view->FZoomFactor = (view->FZoomFactor <= 0 ? 1f : view->FZoomFactor) * 1.25f; NativeHeap.Get<DiagramViewWrapper>(view).Repaint(); }
+            internal static void ZoomOut(CDrawView* view) { view->FZoomFactor = (view->FZoomFactor <= 0 ? 1f : view->FZoomFactor) / 1.25f; NativeHeap.Get<DiagramViewWrapper>(view).Repaint(); }
             internal static void OnZoomIn(CDrawView* view) { ZoomIn(view); }
-            internal static void ZoomToBase(CDrawView* view) { view->FZoomFactor = 1f; view->ScrollX = view->ScrollY = 0; }
+            internal static void ZoomToBase(CDrawView* view) { view->FZoomFactor = 1f; view->ScrollX = view->ScrollY = 0; NativeHeap.Get<DiagramViewWrapper>(view).Repaint(); }
             internal static void ZoomToFit(CDrawView* view, int force) { NativeHeap.Get<DiagramViewWrapper>(view).FitToControl(); }
             internal static void OnZoomToBox(CDrawView* view) { NativeHeap.Get<DiagramViewWrapper>(view).StartZoomToBox(); }
             internal static void SetDisplayUserDscMode(CDrawView* view, ViewUserDscMode mode) { view->NDisplayUserDscMode = (int)mode; }
