@@ -55,6 +55,20 @@ Public Class ModbusConnectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MetricsCountEachExchange()
+        Using device As New FakeDevice(False), connection As ModbusConnection = Connect(device, EthernetProtocol.TCP)
+            Assert.True(connection.Connect())
+            Dim m As Basler.BESTCOMSPro.Utilities.CommMetrics = connection.Metrics
+            Dim before As Long() = {m.TxPackets, m.RxPackets, m.TotalValidTrans, m.RxBytes}
+            connection.ReadDevice(FakeDevice.TOT_ADDRESS, 20)
+
+            ' One request and its reply: slave address, function 65 and the 20 bytes read at least.
+            Assert.Equal({before(0) + 1, before(1) + 1, before(2) + 1}, {m.TxPackets, m.RxPackets, m.TotalValidTrans})
+            Assert.InRange(m.RxBytes - before(3), 22, 40)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(FakeDevice.Behaviour.ExceptionReply, ConnectStatus.CONNECT_STATUS_ERROR)>
     <InlineData(FakeDevice.Behaviour.Silent, ConnectStatus.CONNECT_STATUS_TIMEOUT)>
