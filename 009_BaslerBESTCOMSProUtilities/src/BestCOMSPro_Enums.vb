@@ -211,10 +211,11 @@ Public Enum PortType As Short
     SiteInputPort = 7
     Port = 8
     ' DeviceLibrary (008) difference report: ip an input port, serial the output port an input
-    ' is assigned to, DP a parameter, disabled a port of no type.
+    ' is assigned to, DP a parameter (the Device's type of an input that is a parameter), disabled a
+    ' port of no type.
     ip = Input
     serial = Output
-    DP = Parameter
+    DP = OutputEnabled
     disabled = UNDEFINED
     ' ECM2 (011): the logic settings of a block's parameter list (Logic, Bit), a test output
     ' (AnalogOutput), an output port (op) and a port that is not connected (OPEN).

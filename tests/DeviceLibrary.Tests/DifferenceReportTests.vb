@@ -60,6 +60,34 @@ Public Class DifferenceReportTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A parameter (an input the Device types OutputEnabled) is listed among its block's ports: here GATE_IN
+    ''' made a parameter in both files, its user description changed in the second.
+    ''' </summary>
+    <Fact>
+    Public Sub ParameterDifferingBetweenTwoFilesIsListed()
+        Dim parameter As Action(Of IDevice) = Sub(device)
+                                                  Dim input As IBlockInput = device.GetBlock("GATE").BlockInputs.GetPort(1)
+                                                  input.GetType().BaseType.GetField("_isParameter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(input, True)
+                                              End Sub
+        Dim leftFile As String = ChangedCopy(parameter)
+        Dim rightFile As String = ChangedCopy(Sub(device)
+                                                  parameter(device)
+                                                  device.GetBlock("GATE").BlockInputs.GetPort(1).UserDescription(ConfigType.File) = "Spare input"
+                                              End Sub)
+        Try
+            Using left = Side(leftFile), right = Side(rightFile)
+                Dim model As New DifferenceReportModel()
+                model.LoadDifferences(left, right)
+                Dim generator As New TextReportGenerator(model) With {.IncludeUserDescriptionDifferences = True, .ShowDifferencesOnly = True}
+                Assert.Contains("Spare input", generator.GenerateReport())
+            End Using
+        Finally
+            IO.File.Delete(leftFile)
+            IO.File.Delete(rightFile)
+        End Try
+    End Sub
+
     ''' <summary>The report window's grid lists the compared blocks, each side's values in its row.</summary>
     <Fact>
     Public Sub ReportGridListsTheBlocksOfBothFiles()
