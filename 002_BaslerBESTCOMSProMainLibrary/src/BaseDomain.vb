@@ -216,10 +216,13 @@ Public MustInherit Class BaseDomain
     End Sub
 
     ''' <summary>
-    ''' Opens the view of the named controller in the settings area.
+    ''' Opens the view of the named controller in the settings area; one already open is brought
+    ''' forward instead (GetController activates it), as choosing its tree row again does.
     ''' </summary>
     Protected Sub OpenView(ByVal controllerName As String, ByVal viewNameSuffix As String)
-        MainMDIViewController.OpenNewView(controllerName, TreeViewCollection.TreeViewLoadType.Settings, viewNameSuffix)
+        If MainMDIViewController.GetController(controllerName, TreeViewCollection.TreeViewLoadType.Settings, viewNameSuffix) Is Nothing Then
+            MainMDIViewController.OpenNewView(controllerName, TreeViewCollection.TreeViewLoadType.Settings, viewNameSuffix)
+        End If
     End Sub
 
     Protected Function CreateController(ByVal controllerName As String, ByVal searchList As List(Of String), ByVal viewType As TreeViewCollection.TreeViewLoadType) As BaseController
