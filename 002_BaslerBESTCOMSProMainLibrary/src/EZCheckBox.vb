@@ -74,8 +74,8 @@ Public Class EZCheckBox
                 Return False
             End If
             ShowError(uiCheck, String.Empty)
-            ' Boolean.ToString, so the stored value is "True" or "False".
-            fnValChanged.Invoke(uiCheck.Checked.ToString(), Me)
+            ' 1 or 0, the number a numeric port takes (a logic port's UpdateBoolean reads it too).
+            fnValChanged.Invoke(IIf(uiCheck.Checked, "1", "0"), Me)
             EvtDataSaved()
         End If
     End Function

@@ -122,6 +122,32 @@ Public Class ConnectedWindowTests
         Return CType(GetType(MainMDIView).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), DevExpress.XtraBars.BarItem)
     End Function
 
+    ''' <summary>
+    ''' Behind the level check (the program's security object at the change level), Limiters > VARL's Enable Limiter
+    ''' ticked as a click ticks it is written to the device as the port's number: the window closed and the device
+    ''' read again, the screen shows it ticked.
+    ''' </summary>
+    <Fact>
+    Public Sub LimiterEnableTickedIsOnTheDeviceAfterARereadOfIt()
+        Using device As New ConnectedDevice()
+            Dim enableLimiter As Func(Of Domain, CheckBox) =
+                Function(app)
+                    Dim controller As BaseDataController = CType(app.CreateController("VARLConfigurationController"), BaseDataController)
+                    controller.Initialize(app, New TreeViewCollection.TreeViewItem With {.ControllerName = "VARLConfigurationController", .ViewName = "VARLConfigurationView", .TreeNodeName = "VARL", .ViewNameSuffix = String.Empty, .IsValidScreen = True, .IsScreenReady = True, .ViewType = TreeViewCollection.TreeViewLoadType.Settings})
+                    controller.View.Show()
+                    controller.UpdateScreenThreadSafe()
+                    Return controller.View.Controls.Find("uiEnableLimiter", True).Single().Controls.Find("uiCheck", True).OfType(Of CheckBox)().Single()
+                End Function
+            Dim first As Domain = device.Open(change:=True)
+            Dim check As CheckBox = enableLimiter(first)
+            Assert.False(check.Checked)
+            check.Checked = True
+            first.ClosePlugin()
+
+            Assert.True(enableLimiter(device.Open()).Checked)
+        End Using
+    End Sub
+
     ''' <summary>The View Explorer's node on this path of names chosen as the tree reports a click (its click timer's tick).</summary>
     Private Shared Sub ChooseInViewExplorer(ByVal app As Domain, ByVal ParamArray path As String())
         Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
