@@ -310,7 +310,7 @@ Public Class ModbusMapController
 		If port IsNot Nothing Then
 			If port.Type = PortType.op Then
 				' Only output ports list links; inputs and null ports give an empty string.
-				Array.ForEach(port.get_Links(_config).ToArray, Sub(ByVal link As ILink) assignment &= String.Format("{0}, ", link.EndPoint.ToString()))
+				Array.ForEach(port.get_Links(_config).ToArray, Sub(ByVal link As ILink) assignment &= String.Format("{0}, ", link.EndPoint.IOPoint.Name))
 			End If
 		End If
 

@@ -53,4 +53,25 @@ Public Class SettingsScreenBindingTests
         Assert.True(unbound.Count = 0, String.Join(" ", unbound))
     End Sub
 
+    ''' <summary>
+    ''' Communications > Modbus Map names in its Assignment column the port each register's output is linked to, as
+    ''' the other views name a port (the stand-in links METER's VOLTS and FREQ to the data logger's DL_DATA1 and DL_DATA2).
+    ''' </summary>
+    <Fact>
+    Public Sub ModbusMapNamesThePortsTheRegistersAreLinkedTo()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Dim main As IMainMDIViewController = CType(FileWindow.Open(shell), IApplication).MainMDIViewController
+        Application.DoEvents()
+        main.OpenNewView("ModbusMapController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty)
+        Application.DoEvents()
+
+        Dim map As DevExpress.XtraTreeList.TreeList = CType(main.GetController("ModbusMapController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty).View.Controls.Find("uiModbusMap", True).Single(), DevExpress.XtraTreeList.TreeList)
+        ' The registers' rows (those with a Modbus address) under Registers: name = assignment.
+        Dim registers As String() = (From n In map.Nodes(0).Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode)()
+                                     Where n.GetDisplayText(1) <> "" Select n.GetDisplayText(0) & "=" & n.GetDisplayText(3)).ToArray()
+        shell.Close()
+        Assert.Equal({"VOLTS=DL_DATA1", "AMPS=", "WATTS=", "VARS=", "FREQ=DL_DATA2", "PF="}, registers)
+    End Sub
+
 End Class
