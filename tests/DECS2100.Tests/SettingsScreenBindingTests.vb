@@ -7,7 +7,8 @@ Imports Basler.BESTCOMSPro.MainLibrary
 ''' <summary>
 ''' Each screen of the DECS-2100 Settings Explorer, opened by the plug-in's main view as a node of the
 ''' tree opens it over a settings file read from the stand-in: every settings control of the screen is
-''' bound through the device database (an unbound one is left uninitialized, with its error border).
+''' bound through the device database (an unbound one is left uninitialized, with its error border), and every
+''' binding of the screen names one of its controls or properties.
 ''' The assignment selectors (EZSelectBlockNodeBase) of the data recorder are bound by their view instead.
 ''' </summary>
 Public Class SettingsScreenBindingTests
@@ -48,6 +49,10 @@ Public Class SettingsScreenBindingTests
             unbound.AddRange(From control In AllControls(view).OfType(Of IEZSettingsControl)()
                              Where Not control.DXInitialized() AndAlso Not TypeOf control Is EZSelectBlockNodeBase
                              Select view.Name & "." & CType(control, Control).Name)
+            ' and each binding of the screen names one of its controls or a property it sets (others are logged as not found).
+            unbound.AddRange(From b In CType(app, IApplication).GetDatabase().DB.GetViewSettingsPropertyBindings(view)
+                             Where Not view.GetType().GetProperties().Any(Function(p) p.CanWrite AndAlso String.Equals(p.Name, b.UIElement, StringComparison.InvariantCultureIgnoreCase))
+                             Select view.Name & "." & b.UIElement)
         Next
         shell.Close()
         Assert.True(unbound.Count = 0, String.Join(" ", unbound))
