@@ -147,7 +147,7 @@ Public Class MonitorSettingsView
         newRow = table.LoadDataRow(newRow.ItemArray, False)
 
         'Set selected value for binding
-        uiMonitorList.SelectedValue = newGuid
+        uiMonitorList.SelectedValue = newGuid.ToString()
 
         ' This uses the same placeholder header as the row above, so the list and the control
         ' match until the user renames the view.
@@ -292,15 +292,16 @@ Public Class MonitorSettingsView
             Dim table As DataTable = TryCast(uiMonitorList.DataSource, DataTable)
 
             If table IsNot Nothing Then
+                ' The selected row is the one added in uiAddMonitor_Click, because the list is
+                ' disabled while editing. It is taken before the merge, which under Mono leaves the
+                ' list with no selection.
+                Dim selectedRowView As DataRowView = TryCast(uiMonitorList.SelectedItem, DataRowView)
 
                 ' The stored rows are merged into the bound table before it is written back, and
                 ' the new unsaved row stays in the same table instance.
                 table.Merge(MonitorBL.MonitorViews.GetMonitorList())
 
                 'set the monitor name in the listbox so that it doesn't take us a second to see it change in the list
-                Dim selectedRowView As DataRowView = TryCast(uiMonitorList.SelectedItem, DataRowView)
-                ' The selected row is the one added in uiAddMonitor_Click, because the list is
-                ' disabled while editing.
                 selectedRowView.Row(DataLibrary.AppTables.MonitorViews.Header) = uiMonitorControl.MonitorName
                 saveSuccessful = MonitorBL.MonitorViews.UpdateMonitorViewTable(table)
             End If
