@@ -234,6 +234,35 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>Table States names the device's state by its own name, not by an alias that shares its value.</summary>
+        [Fact]
+        public void TableStatesNameTheStateByItsOwnName()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.StartsWith("State: ExecutingApplication,", domain.GetTableStates());
+            }
+        }
+
+        /// <summary>The execution view's order of a block is its place in the device's execution table, which a reorder sets.</summary>
+        [Fact]
+        public void TheExecutionOrderIsTheBlocksPlaceInTheExecutionTable()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                ExeViewUtils exe = domain.GetExecutionViewUtils();
+                Assert.Equal(1, exe.GetBlockRowIndex(ConfigType.RAM, "OVL_P"));
+                exe.UpdateBlockRowIndices(ConfigType.RAM, new System.Collections.Generic.List<BlockRowIndex> { new BlockRowIndex("OVL_P", 5) });
+                Assert.Equal(5, exe.GetBlockRowIndex(ConfigType.RAM, "OVL_P"));
+            }
+        }
+
         /// <summary>After File to RAM and after a RAM change, the refresh reads the RAM values where the device now keeps them.</summary>
         [Fact]
         public void ShowsTheDevicesRamValuesAfterSendingTheFileToRam()

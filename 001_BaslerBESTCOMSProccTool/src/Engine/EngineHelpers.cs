@@ -4,17 +4,17 @@ using Basler.BESTCOMSPro.ccTool.Engine;
 
 namespace Basler.BESTCOMSPro.ccTool.App
 {
-    /// <summary>The execution view's row of each block, kept per configuration by the engine.</summary>
+    /// <summary>The execution view's row of each block: its execution order in the configuration, which the reorder sets.</summary>
     internal static unsafe class CheckExecution
     {
         internal static int GetBlockRowIndex(CProgramBlock* block, ConfigurationTypeLegacy config)
         {
-            return NativeHeap.Get<NativeBlock>(block).State((ConfigType)(int)config).RowIndex;
+            return NativeHeap.Get<NativeBlock>(block).State((ConfigType)(int)config).ExecutionIndex;
         }
 
         internal static void SetBlockRowIndex(CProgramBlock* block, ConfigurationTypeLegacy config, int rowIndex)
         {
-            NativeHeap.Get<NativeBlock>(block).State((ConfigType)(int)config).RowIndex = rowIndex;
+            NativeHeap.Get<NativeBlock>(block).State((ConfigType)(int)config).ExecutionIndex = rowIndex;
         }
     }
 

@@ -85,7 +85,6 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         internal ushort ExecutionStrategy;
         internal DisplaySymbolType Symbol;
         internal int ExecutionIndex = -1;
-        internal int RowIndex = -1;
 
         internal void CopyFrom(BlockState other)
         {
@@ -96,7 +95,6 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             ExecutionStrategy = other.ExecutionStrategy;
             Symbol = other.Symbol;
             ExecutionIndex = other.ExecutionIndex;
-            RowIndex = other.RowIndex;
         }
     }
 

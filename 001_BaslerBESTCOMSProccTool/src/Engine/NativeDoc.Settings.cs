@@ -114,7 +114,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
 
         internal string GetTableStates()
         {
-            return string.Format("State: {0}, Modified: {1}, Blocks: {2}", State, Modified, Blocks.Count);
+            return string.Format("State: {0}, Modified: {1}, Blocks: {2}", new App.ControllerState(State), Modified, Blocks.Count);
         }
 
         /// <summary>Asks whether to save unsaved changes: Yes, No or Cancel.</summary>
