@@ -203,6 +203,15 @@ Public Class ScreenTests
         Assert.NotEmpty(cycles.Items)
     End Sub
 
+    ''' <summary>The Mainline Execution view lists the settings file's mainline blocks, its File column named for the file.</summary>
+    <Fact>
+    Public Sub TheMainlineExecutionViewListsTheMainlineBlocks()
+        Dim controller As MainlineExecutionController = OpenScreen(Of MainlineExecutionController)(New DeviceAppDomain(), "MainlineExecutionView")
+        Dim table As DataTable = CType(CType(controller.View.Controls.Find("uiDataGrid", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+        Assert.Equal({"BCM00", "CP_STATUS"}, table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(1))).ToArray())
+        Assert.Equal("File (" & Path.GetFileNameWithoutExtension(StandIn.SettingsFile) & ")", table.Columns(4).ColumnName)
+    End Sub
+
     <Fact>
     Public Sub ModbusSettingsOfAFileWithNoAddressEntryAreNotAvailable()
         Dim controller As New ModbusConfigurationController()

@@ -39,7 +39,8 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             _device = device;
             FileName = fileName;
             LoadBlocks(ConfigType.File);
-            SetConfigName(ConfigType.File, device.get_ConfigName(ConfigType.File));
+            // A configuration is named for its file, as the Device model names the RAM's by the file it finds for it.
+            SetConfigName(ConfigType.File, System.IO.Path.GetFileNameWithoutExtension(fileName));
             Modified = false;
             return true;
         }
