@@ -30,6 +30,11 @@ Friend NotInheritable Class UserDefinitions
       _list.Clear()
    End Sub
 
+   ''' <summary>Adds a definition, or replaces the one of its name.</summary>
+   Friend Sub Add(def As IUserDefinition)
+      _list(def.Name) = def
+   End Sub
+
    ''' <summary>
    ''' Replaces the contents rather than adding to them. The entries are shared with defs, so a
    ''' change to IsSelected on one collection shows in the other.

@@ -46,6 +46,18 @@ namespace ccTool.Tests
         }
 
         [Fact]
+        public void ImportedUserDefinitionsAreSavedWithTheFile()
+        {
+            string file = DiagramTests.PlacedSettings(), definitions = Path.GetTempFileName();
+            File.WriteAllLines(definitions, new[] { "Pump\tthe feed pump" });
+            Domain domain = DiagramTests.OpenDomain(file);
+            Answer(domain, definitions);
+            domain.ImportUserDefinitions();
+            Assert.True(domain.SaveConfigFile());
+            Assert.True(DiagramTests.OpenDomain(file).UserDefinitions.Contains("Pump"));
+        }
+
+        [Fact]
         public void InputAssignmentsAreSavedAndOnlyUnassignedInputsTakeANewImport()
         {
             string file = Path.GetTempFileName();

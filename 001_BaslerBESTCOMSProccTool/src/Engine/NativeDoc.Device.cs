@@ -49,6 +49,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         {
             if (string.IsNullOrEmpty(FileName)) return SaveAs();
             StoreBlocks(ConfigType.File);
+            StoreUserDefinitions();
             try
             {
                 _device.SaveConfigFile(FileName);
@@ -416,6 +417,22 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                 {
                     ((Dev.IBlockIO)port.Source).set_UserDescription(config, port.State(config).UserDescription);
                 }
+            }
+        }
+
+        /// <summary>Puts the engine's user definitions back into the model, whose file keeps them; a kept name keeps its selection.</summary>
+        private void StoreUserDefinitions()
+        {
+            Dev.UserDefinitions model = _device.DeviceInfo.UserDefinitions;
+            Dictionary<string, Dev.IUserDefinition> kept = model.ToDictionary(d => d.Name);
+            model.Clear();
+            foreach (IntPtr entry in UserDefinitions)
+            {
+                Dev.IUserDefinition definition;
+                string name = new string(((CUserDefsEntry*)entry)->name);
+                if (!kept.TryGetValue(name, out definition)) definition = new Dev.UserDefinition { Name = name };
+                definition.Description = new string(((CUserDefsEntry*)entry)->description);
+                model.Add(definition);
             }
         }
 
