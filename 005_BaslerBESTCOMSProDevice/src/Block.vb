@@ -677,6 +677,13 @@ Friend Class Block
         End Get
     End Property
 
+    ''' <summary>The positions in the device's user definitions of those chosen for this block.</summary>
+    Friend ReadOnly Property UserDefinitionPositions As List(Of Int16)
+        Get
+            Return _userDefinitions
+        End Get
+    End Property
+
     Public ReadOnly Property UserDefinitions() As String Implements IBlock.UserDefinitions
         Get
             Return _device.UserDefinitions.ToString(Me._userDefinitions)

@@ -300,6 +300,13 @@ Friend MustInherit Class BlockIO
 		End Get
 	End Property
 
+	''' <summary>The positions in the device's user definitions of those chosen for this IO.</summary>
+	Friend ReadOnly Property UserDefinitionPositions As List(Of Short)
+		Get
+			Return _userDefinitions
+		End Get
+	End Property
+
 	''' <summary>
 	''' The User Definitions associated with this IO
 	''' </summary>

@@ -58,6 +58,22 @@ namespace ccTool.Tests
         }
 
         [Fact]
+        public void ABlocksUserDefinitionsAreItsOwnNamedAndSavedWithTheFile()
+        {
+            string file = DiagramTests.PlacedSettings(), definitions = Path.GetTempFileName();
+            File.WriteAllLines(definitions, new[] { "Pump\tthe feed pump", "Fan\tthe cooling fan" });
+            Domain domain = DiagramTests.OpenDomain(file);
+            Answer(domain, definitions);
+            domain.ImportUserDefinitions();
+            domain.BlockList.GetBlock("GATE").UserDefinitions.Value = "Fan";   // as the Application Config view's User_Definitions column takes an edit
+            Assert.True(domain.SaveConfigFile());
+
+            Domain reopened = DiagramTests.OpenDomain(file);
+            Assert.Equal("Fan", reopened.BlockList.GetBlock("GATE").UserDefinitions.Value);
+            Assert.Equal(string.Empty, reopened.BlockList.GetBlock("SOURCE").UserDefinitions.Value);
+        }
+
+        [Fact]
         public void InputAssignmentsAreSavedAndOnlyUnassignedInputsTakeANewImport()
         {
             string file = Path.GetTempFileName();

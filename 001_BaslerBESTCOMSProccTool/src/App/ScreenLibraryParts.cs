@@ -350,6 +350,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
             List<IntPtr> entries = Engine.NativeHeap.Get<List<IntPtr>>(pUserDefs);
             entries.RemoveAll(p => new string(((CUserDefsEntry*)p)->name) == name);
         }
+
+        /// <summary>The names of the definitions, separated by commas, as Value gives and takes them.</summary>
+        public override string ToString()
+        {
+            return string.Join(", ", this.Select(d => d.Name));
+        }
     }
 }
 

@@ -8,8 +8,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
     public partial class UserDefinitionsList
     {
         /// <summary>
-        /// Keeps the edits and drops the copy taken at the start; the document's own list (not a
-        /// block's or port's selection) takes the edited definitions.
+        /// Keeps the edits and drops the copy taken at the start; the document's own list takes the
+        /// edited definitions, a block's or port's selection their positions in the document's list.
         /// </summary>
         public virtual unsafe void CommitTransaction()
         {
@@ -17,6 +17,15 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (_block == null && _blockIO == null)
             {
                 Module1.dla((CUserDefs*)((byte*)App.GetDocument() + 1160), pUserDefs);
+                Block.CFCAdminDoc_SetModified(App.GetDocument(), 1);
+            }
+            else
+            {
+                List<short> selection = NativeHeap.Get<List<short>>(_block != null ? (byte*)_block + 340 : (byte*)_blockIO + 176);
+                List<IntPtr> all = NativeHeap.Get<List<IntPtr>>((byte*)App.GetDocument() + 1160);
+                selection.Clear();
+                foreach (IntPtr entry in NativeHeap.Get<List<IntPtr>>(pUserDefs))
+                    selection.Add((short)all.FindIndex(e => new string(((CUserDefsEntry*)e)->name) == new string(((CUserDefsEntry*)entry)->name)));
                 Block.CFCAdminDoc_SetModified(App.GetDocument(), 1);
             }
             Module1.cks(pClone);

@@ -261,7 +261,17 @@ internal partial class Module1
         return list;
     }
 
-    internal static unsafe CUserDefs* dla(CUserDefs* target, CUserDefs* source, CWordArray* selection) { return dla(target, source); }
+    /// <summary>A block's or port's list: the source's entries at the positions its selection (a list of positions) holds.</summary>
+    internal static unsafe CUserDefs* dla(CUserDefs* target, CUserDefs* source, CWordArray* selection)
+    {
+        CUserDefs* list = dla(target, source);
+        System.Collections.Generic.List<System.IntPtr> entries = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(list);
+        System.Collections.Generic.List<System.IntPtr> all = new System.Collections.Generic.List<System.IntPtr>(entries);
+        entries.Clear();
+        foreach (short position in NativeHeap.Get<System.Collections.Generic.List<short>>(selection))
+            if (position >= 0 && position < all.Count) entries.Add(all[position]);
+        return list;
+    }
 
     /// <summary>A new user definition entry with this name and description.</summary>
     internal static unsafe CUserDefsEntry* NewUserDefinition(string name, string description)

@@ -306,6 +306,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                 block.TypeName = source.BlockTypeString;
                 block.Properties = ((Dev.Block)source).GetPropertiesString();
                 block.Source = source;
+                NativeHeap.Register((byte*)block.Ptr + 340, ((Dev.Block)source).UserDefinitionPositions);
                 *((byte*)block.Ptr + 244) = source.BlockGroup;
                 *(int*)((byte*)block.Ptr + 336) = source.IsPurchased() ? 1 : 0;
                 foreach (Dev.IBlockInput input in source.BlockInputs)
@@ -313,6 +314,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                     NativePort port = new NativePort(block, input.PortNumber, PortType.Input, input.PortName, (short)input.DataType, input.IsParameter);
                     port.ShortName = input.ShortName;
                     port.Source = input;
+                    NativeHeap.Register((byte*)port.Ptr + 176, ((Dev.BlockIO)input).UserDefinitionPositions);
                     SetPortFields(port, input);
                     block.Inputs.Add(port);
                 }
@@ -321,6 +323,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                     NativePort port = new NativePort(block, output.PortNumber, PortType.Output, output.PortName, (short)output.DataType, false);
                     port.ShortName = output.ShortName;
                     port.Source = output;
+                    NativeHeap.Register((byte*)port.Ptr + 176, ((Dev.BlockIO)output).UserDefinitionPositions);
                     SetPortFields(port, output);
                     block.Outputs.Add(port);
                 }

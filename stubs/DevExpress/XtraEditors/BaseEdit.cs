@@ -648,7 +648,8 @@ namespace DevExpress.XtraEditors
                 Properties.RaiseCloseUp(this, args);
                 if (args.AcceptValue) EditValue = args.Value;
                 Properties.RaiseClosed(this, new ClosedEventArgs(mode));
-                BeginInvoke((Action)popup.Dispose);
+                // The popup is not disposed: Mono's message loop read the disposed drop-down's Handle on the next message
+                // (ObjectDisposedException in Application.RunLoop, which ended the program).
             };
             popup.Show(this, new Point(0, Height));
             list.Focus();
