@@ -80,10 +80,12 @@ Friend NotInheritable Class StandIn
 
     ''' <summary>
     ''' A Modbus TCP connection to the stand-in, valid as the connect dialog hands it on. The host class
-    ''' is internal to Communications, so it is made by reflection and its public members are set late bound.
+    ''' is internal to Communications, so it is made by reflection and its public members are set late bound. With a
+    ''' bridge number, it is a bridge connection to the device on that bridge, as the Device Library's Bridge button makes it.
     ''' </summary>
-    Friend Function Connect() As IConnection
-        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1, .Valid = True}
+    Friend Function Connect(Optional ByVal bridgeNumber As Integer = -1) As IConnection
+        Dim parms As New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1, .Valid = True,
+            .IsBridgeConnect = bridgeNumber >= 0, .BridgeNumber = Math.Max(0, bridgeNumber)}
         Dim host As Object = Activator.CreateInstance(GetType(ConnectionParameters).Assembly.GetType("Basler.BESTCOMSPro.Communications.EthernetHost"), True)
         host.Description = "stand-in"
         host.IPAddressText = "127.0.0.1"
