@@ -303,6 +303,8 @@ Public MustInherit Class BaseDomain
             End If
         Finally
             RaiseEvent PluginClosed()
+            ' The closed window's domain lets go of its device, whose connection then releases the shared link.
+            If _isClosing Then Dispose()
         End Try
     End Sub
 
@@ -813,7 +815,8 @@ Public MustInherit Class BaseDomain
 
     Private Sub _viewController_MainMDIViewClosing(ByVal e As CancelEventArgs) Handles _viewController.MainMDIViewClosing
         RaiseEvent MainViewClosing(e)
-        If Not e.Cancel Then
+        ' A window closed by its own close box has had ClosePlugin, and so Dispose, already.
+        If Not e.Cancel AndAlso Not _disposed Then
             _isClosing = True
             PauseRealTimeTasks()
         End If

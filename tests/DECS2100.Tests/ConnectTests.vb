@@ -31,4 +31,22 @@ Public Class ConnectTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' File > Close of a device's window lets go of its link (the program keeps one per IP address), so a
+    ''' Connect after the device restarted opens the window again.
+    ''' </summary>
+    <Fact>
+    Public Sub ConnectAfterTheDeviceRestartedOpensTheWindow()
+        Using device As New StandIn("DECS-2100"), shell As New Form With {.IsMdiContainer = True, .Visible = True}
+            Dim app As New Domain(New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture), shell, device.Connect())
+            app.ProcessShellCommand(ShellCommands.Command.Initialize)
+            Application.DoEvents()
+            app.ProcessShellCommand(ShellCommands.Command.ClosePlugin)
+        End Using
+        Using restarted As New ConnectedDevice(withShell:=True)
+            restarted.Open()
+            Assert.Contains("DECS-2100", restarted.Shell.MdiChildren.Single().Text)
+        End Using
+    End Sub
+
 End Class
