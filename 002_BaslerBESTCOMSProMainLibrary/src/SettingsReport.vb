@@ -186,7 +186,7 @@ Partial Public Class SettingsReport
         If _pvwDialog IsNot Nothing Then _pvwDialog.Dispose()
         If preview Then
           'Make the dlg so we can position it to correct place (the application if not first time shown).
-          _pvwDialog = New Utilities.PrintPreviewDialog(report)
+          _pvwDialog = New Utilities.PrintPreviewDialog(report) With {.StartPosition = FormStartPosition.Manual, .Bounds = _owner.TopLevelControl.Bounds}
           _pvwDialog.ShowDialog(_owner)
         Else
           'Does not require xtratab.

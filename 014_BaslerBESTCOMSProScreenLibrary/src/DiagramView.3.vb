@@ -534,6 +534,7 @@ Partial Class DiagramView
 
                             ' Use a metafile with a scale similar to the screen.
                             smallMetafile = MakeMetafile(diagramWidth, diagramHeight, "")
+                            Dim pageImage As Image = smallMetafile
 
                             ' Disposing the Graphics ends recording into smallMetafile, so the
                             ' brick below gets a complete image.
@@ -542,20 +543,26 @@ Partial Class DiagramView
                                 ' The source rectangle is this page's bounds inside the full-size
                                 ' metafile. Drawing it into a destination of the scaled size both
                                 ' clips out that page and scales it.
-                                metafileGraphics.EnumerateMetafile(diagramMetaFile, rectf, New RectangleF(pageProperties.Bounds.Left,
-                                                                                                          pageProperties.Bounds.Top,
-                                                                                                          pageProperties.Bounds.Width,
-                                                                                                          pageProperties.Bounds.Height),
-                                                                   GraphicsUnit.Pixel, pageEnumeratorLibrary)
+                                Try
+                                    metafileGraphics.EnumerateMetafile(diagramMetaFile, rectf, New RectangleF(pageProperties.Bounds.Left,
+                                                                                                              pageProperties.Bounds.Top,
+                                                                                                              pageProperties.Bounds.Width,
+                                                                                                              pageProperties.Bounds.Height),
+                                                                       GraphicsUnit.Pixel, pageEnumeratorLibrary)
+                                Catch ex As NotImplementedException
+                                    ' Mono plays no metafiles: the page is the engine's picture of its part of the diagram.
+                                    pageImage = DiagramView.GenerateImage(pageProperties.Bounds)
+                                End Try
 
                                 metafileGraphics.Flush()
                             End Using
+                            If pageImage IsNot smallMetafile Then smallMetafile.Dispose()
 
                             ' Save the Metafile (image) on this page, so it is not lost.
-                            _imageList.Add(smallMetafile)
+                            _imageList.Add(pageImage)
 
                             Dim imageBrick As New ImageBrick() With {
-                                .Image = smallMetafile,
+                                .Image = pageImage,
                                 .Rect = RectangleF.FromLTRB(0, 0, diagramWidth, diagramHeight),
                                 .BackColor = Color.Transparent,
                                 .Sides = DevExpress.XtraPrinting.BorderSide.None}

@@ -45,4 +45,42 @@ Public Class DiagramScreenTests
         Assert.True(reopened.OpenConfigFile(file))
         Assert.Equal("7", reopened.BlockList.GetBlock("AVR").GetPort("SETPOINT", PortType.Input).get_Assignment(ConfigType.File).StringValue)
     End Sub
+
+    ''' <summary>
+    ''' File > Print Preview of the diagram (SettingsReport.PrintView, as the domain's PrintPreview runs it) opens the
+    ''' preview over the application, its page showing the diagram's blocks.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePrintPreviewOpensOverTheApplicationShowingTheDiagram()
+        Dim app As New DeviceAppDomain()
+        app.BlockList(ConfigType.File).GetBlock("AVR").set_Visible(ConfigType.File, True)
+        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
+        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
+                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Using shell As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Drawing.Rectangle(30, 40, 1000, 700)}
+            shell.Show()
+            controller.View.Show()
+            Dim bounds As Drawing.Rectangle
+            Dim pixels As New List(Of Integer)
+            Dim shown As EventHandler = Nothing
+            shown = Sub()
+                        Dim preview As Form = Application.OpenForms.OfType(Of Basler.BESTCOMSPro.Utilities.PrintPreviewDialog)().FirstOrDefault(Function(f) f.Visible)
+                        If preview Is Nothing Then Return
+                        RemoveHandler Application.Idle, shown
+                        bounds = preview.Bounds
+                        Dim pages As Control = preview.Controls.OfType(Of DevExpress.XtraPrinting.Control.PrintControl)().Single()
+                        Using picture As New Drawing.Bitmap(pages.Width, pages.Height)
+                            pages.DrawToBitmap(picture, New Drawing.Rectangle(Drawing.Point.Empty, pages.Size))
+                            pixels.AddRange(From x In Enumerable.Range(0, pages.Width) From y In Enumerable.Range(0, pages.Height) Select picture.GetPixel(x, y).ToArgb())
+                        End Using
+                        preview.Close()
+                    End Sub
+            AddHandler Application.Idle, shown
+            Dim report As New SettingsReport(shell, app)
+            report.PrintView(controller.View, True)
+
+            Assert.Equal(shell.Bounds, bounds)
+            Assert.Contains(Drawing.Color.LightYellow.ToArgb(), pixels)
+        End Using
+    End Sub
 End Class

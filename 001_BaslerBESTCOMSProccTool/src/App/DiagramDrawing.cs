@@ -516,16 +516,20 @@ namespace Basler.BESTCOMSPro.ccTool.App
             NativeDoc doc = NativeDoc.Of(_doc);
             string fileName = doc.AskFile == null ? null : doc.AskFile(true, "PNG images (*.png)|*.png", "Export Diagram");
             if (string.IsNullOrEmpty(fileName)) return;
-            Size size = DrawingSize;
-            using (Bitmap image = new Bitmap(Math.Max(1, size.Width), Math.Max(1, size.Height)))
+            using (Image image = GenerateImage(new Rectangle(Point.Empty, DrawingSize))) image.Save(fileName, ImageFormat.Png);
+        }
+
+        /// <summary>The part of the diagram within bounds at zoom 1, on white: the picture ExportImage writes, and a printed page where Mono plays no metafile.</summary>
+        public virtual unsafe Image GenerateImage(Rectangle bounds)
+        {
+            Bitmap image = new Bitmap(Math.Max(1, bounds.Width), Math.Max(1, bounds.Height));
+            using (Graphics g = Graphics.FromImage(image))
             {
-                using (Graphics g = Graphics.FromImage(image))
-                {
-                    g.Clear(Color.White);
-                    DrawShapes(g, Layout());
-                }
-                image.Save(fileName, ImageFormat.Png);
+                g.Clear(Color.White);
+                g.TranslateTransform(-bounds.X, -bounds.Y);
+                DrawShapes(g, Layout());
             }
+            return image;
         }
 
         /// <summary>The whole diagram at zoom 1, as a metafile the printing cuts into pages.</summary>

@@ -313,6 +313,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         Metafile GenerateMetaFile();
 
         /// <summary>
+        /// The part of the diagram within bounds, at zoom 1, as a picture (ExportMetafile writes the whole drawing's).
+        /// </summary>
+        Image GenerateImage(Rectangle bounds);
+
+        /// <summary>
         /// Update settings to be used for page setup and print.
         /// </summary>
         void UpdatePageSettings(PaperSize paperSize, PageOrientation orientation);
