@@ -233,15 +233,33 @@ Public Class MeteringScreenTests
         Assert.True(unbound.Length = 0, String.Join(" ", unbound))
     End Sub
 
+    ''' <summary>
+    ''' The test injection selector lists the device's TestInjectionSignals within its box; a signal chosen there (as the
+    ''' list commits a choice, behind the level check) is connected to the switch's test signal and shown chosen when the
+    ''' screen reads the device again.
+    ''' </summary>
     <Fact>
     Public Sub TestInjectionSelectsAmongTheDevicesTestInjectionSignals()
-        Dim screen As BaseDataController = OpenScreen(_device.Open(), "TestInjectionController", "TestInjectionScreen")
+        Dim screen As BaseDataController = OpenScreen(_device.Open(change:=True), "TestInjectionController", "TestInjectionScreen")
 
         Dim selector As EZSelectBlockNodeBase = Find(Of EZSelectBlockNodeBase)(screen.View, "uiTestInjection")
         Dim errorBorder As Reflection.PropertyInfo = GetType(EZSettingsControl).GetProperty("ShowErrBorder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Assert.False(CBool(errorBorder.GetValue(selector)))
         Assert.DoesNotContain(FileWindow.AllControls(selector), Function(c) c.GetType().Name = "ErrorWindow" AndAlso c.Visible)
         Assert.InRange(selector.GetTextBox().Parent.Bottom, 0, selector.Height)
+        Dim list As ComboBox = selector.GetEZList().uiList
+        Assert.Equal({"OEL", "OEL 3 Step", "HXL", "OVL", "MEL", "UEL", "MFEL", "UVL", "VARL"}, list.Items.Cast(Of DB_AssignmentListItem)().Select(Function(item) item.Name))
+        Assert.InRange(list.Right, list.Width, list.Parent.Width)
+        list.SelectedIndex = 8
+        GetType(EZSelectBlockNodeComboBox).GetMethod("uiEzBlockList_SelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(selector.GetEZList(), {list, EventArgs.Empty})
+        list.SelectedIndex = -1
+        Dim until As Date = Now.AddSeconds(10)
+        While selector.GetText() <> "VARL" AndAlso Now < until
+            screen.UpdateScreenThreadSafe()
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.Equal("VARL", selector.GetText())
         screen.View.Close()
     End Sub
 

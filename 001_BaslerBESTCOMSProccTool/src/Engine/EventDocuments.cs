@@ -105,11 +105,12 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
 
         /// <summary>
         /// An SSE's frequency response read from the device: whole steps, each a Single per output of the block after its
-        /// first (done) output, that is the frequency, then each amplitude and phase; the channels are named by those outputs.
+        /// done and excitation signal outputs (SSE_LogicBlockKeys DONE, EXC_SIG), that is the frequency, then each amplitude
+        /// and phase; the channels are named by those outputs.
         /// </summary>
         internal static void Fill(CBodeEventDoc* doc, App.Block sse, DeviceReadData record)
         {
-            string[] names = sse.get_OutputList(ConfigType.RAM, true).Select(output => output.Name).Skip(1).ToArray();
+            string[] names = sse.get_OutputList(ConfigType.RAM, true).Select(output => output.Name).Skip(2).ToArray();
             int count = names.Length, size = 4 * count, steps = count > 0 ? record.Count / size : 0;
             CBodeChannelData* data = (CBodeChannelData*)Module1.@new((uint)(Math.Max(1, count) * sizeof(CBodeChannelData)));
             for (int i = 0; i < count; i++)

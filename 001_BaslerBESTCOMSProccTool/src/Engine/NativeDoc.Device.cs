@@ -350,6 +350,7 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             *(int*)(p + 56) = (int)io.DefaultBase;
             *(int*)(p + 68) = (int)io.RamValueAddress;
             *(int*)(p + 196) = (int)io.SymbolType;
+            *(int*)(p + 204) = io.IsVisible ? 0 : 1;    // HiddenPort: the lists of inputs and of parameters tell them apart by it
         }
 
         /// <summary>The device's tables, as the table list reads them from the document.</summary>

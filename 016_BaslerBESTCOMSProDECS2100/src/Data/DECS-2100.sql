@@ -1463,27 +1463,27 @@ INSERT INTO ObjDefs VALUES ('SSE', '18', 'SSE', 14, '1', 'SSE_NUM2', 14, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '18', 'SSE', '18', 14, 1, 0);
 INSERT INTO ObjDefs VALUES ('SSE', '19', 'SSE', 14, '1', 'SSE_RPTCNT', 15, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '19', 'SSE', '19', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '24', 'SSE', 14, '1', 'SSE_EXC_SIG', 16, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '24', 'SSE', 14, '1', 'SSE_EXC_SIG', 2, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '24', 'SSE', '24', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '31', 'SSE', 14, '1', 'SSE_SIGMA', 17, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '31', 'SSE', 14, '1', 'SSE_SIGMA', 16, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '31', 'SSE', '31', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '32', 'SSE', 14, '1', 'SSE_IN_SAMP', 18, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '32', 'SSE', 14, '1', 'SSE_IN_SAMP', 17, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '32', 'SSE', '32', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '33', 'SSE', 14, '1', 'SSE_OUT_SAMP', 19, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '33', 'SSE', 14, '1', 'SSE_OUT_SAMP', 18, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '33', 'SSE', '33', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '34', 'SSE', 14, '1', 'SSE_NUM_SAMP', 20, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '34', 'SSE', 14, '1', 'SSE_NUM_SAMP', 19, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '34', 'SSE', '34', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '35', 'SSE', 14, '1', 'SSE_OFLT_EN', 21, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '35', 'SSE', 14, '1', 'SSE_OFLT_EN', 20, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '35', 'SSE', '35', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '36', 'SSE', 14, '1', 'SSE_OFLT_T', 22, 0);
+INSERT INTO ObjDefs VALUES ('SSE', '36', 'SSE', 14, '1', 'SSE_OFLT_T', 21, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '36', 'SSE', '36', 14, 1, 0);
 INSERT INTO ObjDefs VALUES ('SSE', '23', 'SSE', 14, '1', 'SSE_DONE', 1, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '23', 'SSE', '23', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '25', 'SSE', 14, '1', 'SSE_FREQ', 2, 1);
+INSERT INTO ObjDefs VALUES ('SSE', '25', 'SSE', 14, '1', 'SSE_FREQ', 3, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '25', 'SSE', '25', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '26', 'SSE', 14, '1', 'SSE_AMP1', 3, 1);
+INSERT INTO ObjDefs VALUES ('SSE', '26', 'SSE', 14, '1', 'SSE_AMP1', 4, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '26', 'SSE', '26', 14, 1, 0);
-INSERT INTO ObjDefs VALUES ('SSE', '27', 'SSE', 14, '1', 'SSE_PHASE1', 4, 1);
+INSERT INTO ObjDefs VALUES ('SSE', '27', 'SSE', 14, '1', 'SSE_PHASE1', 5, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SSE', '27', 'SSE', '27', 14, 1, 0);
 INSERT INTO ObjDefs VALUES ('SIMCON', '15', 'SIMCON', 15, '1', 'SIM_REGOUT', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SIMCON', '15', 'SIMCON', '15', 15, 1, 0);
@@ -2012,7 +2012,8 @@ INSERT INTO UiBindings VALUES (4357, 'PFCONTR', '20', 'ControlPanelView', 'uiPfP
 INSERT INTO UIBindingProperties VALUES (4394, 4357, 5, -1, NULL, 'Pre-position|PF');
 -- Test Injection: SwitchTestBlock's keys (SWITCHTEST, subkeys as its PortKeys) on the SWITCHTEST block (29): the internal and
 -- external test signal and external enable inputs (1 to 3), each function's enable switch (parameters, 4 to 29) and test signal
--- output (101 to 126); the screen's test injection selector bound to the internal test signal, listing the TestInjectionSignals.
+-- output (101 to 126); the screen's test injection selector bound to the test signal selector (SSE_LogicBlockKeys
+-- Setting_TestSignal_SELCTR, the SSE's excitation signal output), listing the TestInjectionSignals.
 INSERT INTO ObjDefs VALUES ('SWITCHTEST', '1', 'SWITCHTEST', 29, '1', 'SWTEST_INT_SIG', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('SWITCHTEST', '1', 'SWITCHTEST', '1', 29, 1, 0);
 INSERT INTO ObjDefs VALUES ('SWITCHTEST', '2', 'SWITCHTEST', 29, '1', 'SWTEST_EXT_SIG', 2, 0);
@@ -2123,5 +2124,5 @@ INSERT INTO ObjDefs VALUES ('SWITCHTEST', '125', 'SWITCHTEST', 29, '1', 'SWTEST_
 INSERT INTO ObjDefsCompatibility VALUES ('SWITCHTEST', '125', 'SWITCHTEST', '125', 29, 1, 0);
 INSERT INTO ObjDefs VALUES ('SWITCHTEST', '126', 'SWITCHTEST', 29, '1', 'SWTEST_USER_TEST', 26, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SWITCHTEST', '126', 'SWITCHTEST', '126', 29, 1, 0);
-INSERT INTO UiBindings VALUES (4400, 'SWITCHTEST', '1', 'TestInjectionScreen', 'uiTestInjection');
+INSERT INTO UiBindings VALUES (4400, 'SSE', '24', 'TestInjectionScreen', 'uiTestInjection');
 INSERT INTO UIBindingProperties VALUES (4400, 4400, 1, -1, NULL, 'TestInjectionSignals');
