@@ -79,4 +79,23 @@ Public Class SettingsScreenBindingTests
         Assert.Equal({"VOLTS=DL_DATA1", "AMPS=", "WATTS=", "VARS=", "FREQ=DL_DATA2", "PF="}, registers)
     End Sub
 
+    ''' <summary>The Modbus Map's own bar (Show Print Preview, Export, Page Setup, Refresh) shows above the map, where Export can be clicked.</summary>
+    <Fact>
+    Public Sub ModbusMapShowsItsBarAboveTheMap()
+        Dim shell As New Form With {.IsMdiContainer = True, .Size = New Drawing.Size(1000, 800)}
+        shell.Show()
+        Dim main As IMainMDIViewController = CType(FileWindow.Open(shell), IApplication).MainMDIViewController
+        Application.DoEvents()
+        main.OpenNewView("ModbusMapController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty)
+        Application.DoEvents()
+
+        Dim view As Form = main.GetController("ModbusMapController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty).View
+        Dim bar As ToolStrip = FileWindow.AllControls(view).OfType(Of ToolStrip)().Single()
+        Dim export As ToolStripItem = bar.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Export")
+        Dim place As Drawing.Point = view.PointToClient(bar.PointToScreen(export.Bounds.Location))
+        Dim shown As Boolean = view.ClientRectangle.Contains(place)
+        shell.Close()
+        Assert.True(shown, place.ToString())
+    End Sub
+
 End Class
