@@ -13,6 +13,7 @@ Public Class EZDataExchangeSettings
 
     Private _dxBlock As DXBlock
     Private _dbBlockUtils As DBBlockUtils
+    Private ReadOnly _outputPorts As New List(Of IBlockIO)
     Protected _viewBindings As List(Of DB_UIBinding) = Nothing
     ''' <summary>
     ''' Lookups by element name ignore case here and in GetControlBindings. _viewProperties uses
@@ -51,6 +52,14 @@ Public Class EZDataExchangeSettings
                     ' GetControlBindings.
                     If ctrl IsNot Nothing AndAlso Not _viewCtrls.ContainsKey(b.UIElement) Then
                         _viewCtrls.Add(b.UIElement, ctrl)
+                    End If
+                    ' A control bound to a block output shows the device's value: the metering ports job of a connected
+                    ' device refreshes it, as it does the metering exchange's ports.
+                    Dim dbdef As DB_ObjDef = DBData.DB.GetDBObjDef(b.Key, b.SubKey)
+                    Dim blockio As IBlockIO = If(dbdef Is Nothing OrElse Not App.IsConnected, Nothing, dbdef.BlockIO.GetBlockio(ConfigurationType))
+                    If ctrl IsNot Nothing AndAlso blockio IsNot Nothing AndAlso blockio.Type = PortType.Output Then
+                        App.RealTimeTask.AddPort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
+                        _outputPorts.Add(blockio)
                     End If
                 Next
 
@@ -613,6 +622,12 @@ Public Class EZDataExchangeSettings
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso App IsNot Nothing Then
+            For Each blockio As IBlockIO In _outputPorts
+                App.RealTimeTask.RemovePort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
+            Next
+            _outputPorts.Clear()
+        End If
         If (disposing) Then
             ' Only references are dropped and lists cleared. The block itself is not disposed
             ' here.

@@ -214,6 +214,44 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>
+    ''' The switches of the panel's diagram, its simulation and turbine control buttons and the speed reference follow
+    ''' the device's simulation control (SIMCON): each one's state or value changes as the device's does.
+    ''' </summary>
+    <Fact>
+    Public Sub SimulationFollowsTheDevicesSimulationControl()
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SimulationViewController", "SimulationViewII")
+        Dim read As Func(Of Control, String) = Function(c) If(TypeOf c Is EZSwitchControl, CType(c, EZSwitchControl).State.ToString(),
+                                                              If(TypeOf c Is EZToggleButton, CType(c, EZToggleButton).CurrentMode.ToString(), Find(Of Control)(c, "uiValue").Text))
+        Dim controls As Control() = {"ui52G", "ui52B", "uiClosePF", "uiCloseMotor", "uiCloseFault", "uiSimCtrlMode", "uiSimCtrlStartStop",
+                                     "uiTurbineCtrlMode", "uiSpeedReferenceValue"}.Select(Function(name) Find(Of Control)(screen.View, name)).ToArray()
+        Dim first As String() = controls.Select(read).ToArray()
+        Dim unchanged As Func(Of String) = Function() String.Join(" ", controls.Where(Function(c, i) read(c) = first(i)).Select(Function(c) c.Name))
+        Dim until As Date = Now.AddSeconds(20)
+        While unchanged() <> String.Empty AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.Equal(String.Empty, unchanged())
+        screen.View.Close()
+    End Sub
+
+    ''' <summary>Every part of the panel can be reached: the view scrolls to each of them, which then lies in its window.</summary>
+    <Fact>
+    Public Sub SimulationScrollsEveryPartIntoView()
+        Dim screen As BaseDataController = OpenScreen(_device.Open(), "SimulationViewController", "SimulationViewII")
+        Dim view As Form = screen.View
+
+        For Each name As String In {"uiCloseMotor", "ui52G", "uiSimCtrlStartStop", "uiTurbineCtrlMode", "uiSpeedReferenceValue"}
+            Dim part As Control = Find(Of Control)(view, name)
+            view.AutoScrollPosition = Drawing.Point.Empty
+            view.AutoScrollPosition = view.PointToClient(part.PointToScreen(Drawing.Point.Empty))  ' as its scroll bars are moved
+            Dim corner As Drawing.Point = view.PointToClient(part.PointToScreen(New Drawing.Point(part.Width, part.Height)))
+            Assert.True(view.ClientRectangle.Contains(corner), name & " " & corner.ToString())
+        Next
+        screen.View.Close()
+    End Sub
+
     ''' <summary>The panel's System pop-up, made as the panel makes it: each of its settings is bound to the device.</summary>
     <Fact>
     Public Sub SimulationSystemSettingsAreBoundToTheDevice()

@@ -1545,6 +1545,13 @@ INSERT INTO ObjDefs VALUES ('SIMCON', '68', 'SIMCON', 15, '1', 'SIMO_SPDDN', 15,
 INSERT INTO ObjDefsCompatibility VALUES ('SIMCON', '68', 'SIMCON', '68', 15, 1, 0);
 INSERT INTO ObjDefs VALUES ('SIMCON', '71', 'SIMCON', 15, '1', 'SIMO_TURB', 16, 1);
 INSERT INTO ObjDefsCompatibility VALUES ('SIMCON', '71', 'SIMCON', '71', 15, 1, 0);
+-- SIMCON's close fault switch (input 15 and its output 17, beside the close motor's) and speed reference (output 18).
+INSERT INTO ObjDefs VALUES ('SIMCON', '26', 'SIMCON', 15, '1', 'SIM_CLFLT', 15, 0);
+INSERT INTO ObjDefsCompatibility VALUES ('SIMCON', '26', 'SIMCON', '26', 15, 1, 0);
+INSERT INTO ObjDefs VALUES ('SIMCON', '53', 'SIMCON', 15, '1', 'SIMO_CLFLT', 17, 1);
+INSERT INTO ObjDefsCompatibility VALUES ('SIMCON', '53', 'SIMCON', '53', 15, 1, 0);
+INSERT INTO ObjDefs VALUES ('SIMCON', '69', 'SIMCON', 15, '1', 'SIMO_SPDREF', 18, 1);
+INSERT INTO ObjDefsCompatibility VALUES ('SIMCON', '69', 'SIMCON', '69', 15, 1, 0);
 INSERT INTO ObjDefs VALUES ('PCCONTROL', '1', 'PCCONTROL', 16, '1', 'PC_START', 1, 0);
 INSERT INTO ObjDefsCompatibility VALUES ('PCCONTROL', '1', 'PCCONTROL', '1', 16, 1, 0);
 INSERT INTO ObjDefs VALUES ('PCCONTROL', '2', 'PCCONTROL', 16, '1', 'PC_STOP', 2, 0);
@@ -1635,6 +1642,57 @@ INSERT INTO UiBindings VALUES (66, 'SIMCON', '22', 'SimulationViewII', 'ui52G');
 INSERT INTO UiBindings VALUES (67, 'SIMCON', '23', 'SimulationViewII', 'ui52B');
 INSERT INTO UiBindings VALUES (68, 'SIMCON', '24', 'SimulationViewII', 'uiClosePF');
 INSERT INTO UiBindings VALUES (69, 'SIMCON', '25', 'SimulationViewII', 'uiCloseMotor');
+-- The panel's switches and toggle buttons by context (property 11, as EZSwitchControlTV and EZToggleButtonTV/TMV look their
+-- ports up): each switch's trigger on its SIMCON input, its value on the output beside it (as True or False, property 15
+-- value 2, the switch's states); the simulation control's PC
+-- control and start/stop buttons on the PC enable/disable and on/off inputs, their monitors and state outputs; the turbine
+-- control mode on the speed enable input and the turbine mode output; the speed reference meter on its output.
+INSERT INTO UIBindingProperties VALUES (4900, 66, 11, -1, NULL, 'Trigger');
+INSERT INTO UIBindingProperties VALUES (4901, 67, 11, -1, NULL, 'Trigger');
+INSERT INTO UIBindingProperties VALUES (4902, 68, 11, -1, NULL, 'Trigger');
+INSERT INTO UIBindingProperties VALUES (4903, 69, 11, -1, NULL, 'Trigger');
+INSERT INTO UiBindings VALUES (4900, 'SIMCON', '49', 'SimulationViewII', 'ui52G');
+INSERT INTO UIBindingProperties VALUES (4904, 4900, 11, -1, NULL, 'Value');
+INSERT INTO UIBindingProperties VALUES (4922, 4900, 15, -1, NULL, '2');
+INSERT INTO UiBindings VALUES (4901, 'SIMCON', '50', 'SimulationViewII', 'ui52B');
+INSERT INTO UIBindingProperties VALUES (4905, 4901, 11, -1, NULL, 'Value');
+INSERT INTO UIBindingProperties VALUES (4923, 4901, 15, -1, NULL, '2');
+INSERT INTO UiBindings VALUES (4902, 'SIMCON', '51', 'SimulationViewII', 'uiClosePF');
+INSERT INTO UIBindingProperties VALUES (4906, 4902, 11, -1, NULL, 'Value');
+INSERT INTO UIBindingProperties VALUES (4924, 4902, 15, -1, NULL, '2');
+INSERT INTO UiBindings VALUES (4903, 'SIMCON', '52', 'SimulationViewII', 'uiCloseMotor');
+INSERT INTO UIBindingProperties VALUES (4907, 4903, 11, -1, NULL, 'Value');
+INSERT INTO UIBindingProperties VALUES (4925, 4903, 15, -1, NULL, '2');
+INSERT INTO UiBindings VALUES (4904, 'SIMCON', '26', 'SimulationViewII', 'uiCloseFault');
+INSERT INTO UIBindingProperties VALUES (4908, 4904, 11, -1, NULL, 'Trigger');
+INSERT INTO UiBindings VALUES (4905, 'SIMCON', '53', 'SimulationViewII', 'uiCloseFault');
+INSERT INTO UIBindingProperties VALUES (4909, 4905, 11, -1, NULL, 'Value');
+INSERT INTO UIBindingProperties VALUES (4926, 4905, 15, -1, NULL, '2');
+INSERT INTO UiBindings VALUES (4906, 'SIMCON', '16', 'SimulationViewII', 'uiSimCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4910, 4906, 11, -1, NULL, 'TriggerOn');
+INSERT INTO UiBindings VALUES (4907, 'SIMCON', '17', 'SimulationViewII', 'uiSimCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4911, 4907, 11, -1, NULL, 'TriggerOff');
+INSERT INTO UiBindings VALUES (4908, 'SIMCON', '60', 'SimulationViewII', 'uiSimCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4912, 4908, 11, -1, NULL, 'MonitorOn');
+INSERT INTO UiBindings VALUES (4909, 'SIMCON', '61', 'SimulationViewII', 'uiSimCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4913, 4909, 11, -1, NULL, 'MonitorOff');
+INSERT INTO UiBindings VALUES (4910, 'SIMCON', '59', 'SimulationViewII', 'uiSimCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4914, 4910, 11, -1, NULL, 'Value');
+INSERT INTO UiBindings VALUES (4911, 'SIMCON', '18', 'SimulationViewII', 'uiSimCtrlStartStop');
+INSERT INTO UIBindingProperties VALUES (4915, 4911, 11, -1, NULL, 'TriggerOn');
+INSERT INTO UiBindings VALUES (4912, 'SIMCON', '19', 'SimulationViewII', 'uiSimCtrlStartStop');
+INSERT INTO UIBindingProperties VALUES (4916, 4912, 11, -1, NULL, 'TriggerOff');
+INSERT INTO UiBindings VALUES (4913, 'SIMCON', '62', 'SimulationViewII', 'uiSimCtrlStartStop');
+INSERT INTO UIBindingProperties VALUES (4917, 4913, 11, -1, NULL, 'MonitorOn');
+INSERT INTO UiBindings VALUES (4914, 'SIMCON', '63', 'SimulationViewII', 'uiSimCtrlStartStop');
+INSERT INTO UIBindingProperties VALUES (4918, 4914, 11, -1, NULL, 'MonitorOff');
+INSERT INTO UiBindings VALUES (4915, 'SIMCON', '47', 'SimulationViewII', 'uiSimCtrlStartStop');
+INSERT INTO UIBindingProperties VALUES (4919, 4915, 11, -1, NULL, 'Value');
+INSERT INTO UiBindings VALUES (4916, 'SIMCON', '28', 'SimulationViewII', 'uiTurbineCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4920, 4916, 11, -1, NULL, 'Trigger');
+INSERT INTO UiBindings VALUES (4917, 'SIMCON', '71', 'SimulationViewII', 'uiTurbineCtrlMode');
+INSERT INTO UIBindingProperties VALUES (4921, 4917, 11, -1, NULL, 'Value');
+INSERT INTO UiBindings VALUES (4918, 'SIMCON', '69', 'SimulationViewII', 'uiSpeedReferenceValue');
 -- The frequency response screen's magnitude and two frequency ranges (low, high, steps) on the SSE block.
 INSERT INTO UiBindings VALUES (70, 'SSE', '11', 'FreqRespView', 'uiMagnitude');
 INSERT INTO UiBindings VALUES (71, 'SSE', '9', 'FreqRespView', 'uiRange1Low');
