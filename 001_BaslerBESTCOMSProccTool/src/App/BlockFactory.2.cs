@@ -15,16 +15,15 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (model == null) return null;
             string name = model.Name;
             if (name == RTM_BLOCK) return new RTMBlock(block, _domain, config);
-            if (name == AUTO_TUNE_BLOCK) return new AutoTuneBlock(block, _domain, config);
-            if (name == SSE_BLOCK)
-                // Kept with the special blocks: one SSE block (and its task) per engine block, not one per lookup.
+            if (name == SSE_BLOCK || name == AUTO_TUNE_BLOCK)
+                // Kept with the special blocks: one SSE or AutoTune block (and its task) per engine block, not one per lookup.
                 lock (_specialBlocks)
                 {
                     foreach (IBlock special in _specialBlocks)
                         if (((Block)special).WrappedBlock == block) return special;
-                    IBlock sse = new SseBlock(block, _domain, config);
-                    _specialBlocks.Add(sse);
-                    return sse;
+                    IBlock kept = name == SSE_BLOCK ? (IBlock)new SseBlock(block, _domain, config) : new AutoTuneBlock(block, _domain, config);
+                    _specialBlocks.Add(kept);
+                    return kept;
                 }
             if (name == EVNT_BLOCK) return new EventRecordBlock(block, _domain, config);
             if (name == DL_BLOCK) return new DataLogBlock(block, _domain, config);
