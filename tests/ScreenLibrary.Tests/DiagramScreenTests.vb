@@ -83,4 +83,27 @@ Public Class DiagramScreenTests
             Assert.Contains(Drawing.Color.LightYellow.ToArgb(), pixels)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Printed to fit (Page Setup's default), each page of the diagram (Letter landscape, its own page setup) lies whole
+    ''' on the paper: the scale the view sets for the link (ApplyCustomScaling) takes the page as it lies, and the page
+    ''' the drawing is cut into (BeginPrint) is its paper's inches at 96 pixels, the printed pictures' unit.
+    ''' </summary>
+    <Fact>
+    Public Sub EachDiagramPagePrintsWholeOnThePaper()
+        Dim app As New DeviceAppDomain()
+        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
+        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
+                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Dim link As New DevExpress.XtraPrinting.PrintableComponentLink() With {.PrintingSystem = New DevExpress.XtraPrinting.PrintingSystem()}
+        CType(controller.View, IPrintable).ApplyCustomScaling(link)
+        Dim wrapper As IDiagramViewWrapper = CType(GetType(DiagramViewController).GetProperty("DiagramView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(controller), IDiagramViewWrapper)
+        Dim page As Drawing.Rectangle = wrapper.BeginPrint(False).First().Bounds
+        wrapper.EndPrint()
+
+        With link.PrintingSystem
+            Assert.InRange(page.Width * .Document.ScaleFactor, 1, .PageSettings.UsablePageSizeInPixels.Width)
+            Assert.InRange(page.Height * .Document.ScaleFactor, 1, .PageSettings.UsablePageSizeInPixels.Height)
+        End With
+    End Sub
 End Class

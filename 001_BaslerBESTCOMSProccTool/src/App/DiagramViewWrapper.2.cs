@@ -25,7 +25,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // The drawing area starts at the Device model's default size (DEFAULT_DRAWVIEW_WIDTH/HEIGHT).
             _drawView->CanvasWidth = _drawView->CanvasHeight = 1000;
             _drawView->BPanMode = 1;   // the screen starts with its pan tool checked
-            _paperSize = new System.Drawing.Printing.PaperSize("Letter", 850, 1100);
+            _paperSize = new System.Drawing.Printing.PaperSize("Letter", 1100, 850);   // as it lies, as UpdatePageSettings keeps it
             _paperOrientation = PageOrientation.Landscape;
             _drawViewEvents = new DrawViewEvents();
             _drawViewEvents.MouseMove += new MouseHandler(this.OnMouseMove);
@@ -91,7 +91,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
         }
 
-        /// <summary>Pages across and down that the drawing takes on the paper (in hundredths of an inch, a unit each).</summary>
+        /// <summary>Pages across and down that the drawing takes on the paper (its inches at 96 pixels each, as Page Setup counts them).</summary>
         public virtual Size PageLayout
         {
             get
@@ -106,7 +106,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                int small = Math.Min(_paperSize.Width, _paperSize.Height), large = Math.Max(_paperSize.Width, _paperSize.Height);
+                int small = Math.Min(_paperSize.Width, _paperSize.Height) * 96 / 100, large = Math.Max(_paperSize.Width, _paperSize.Height) * 96 / 100;
                 return _paperOrientation == PageOrientation.Landscape ? new Size(large, small) : new Size(small, large);
             }
         }
