@@ -76,9 +76,8 @@ Partial Friend NotInheritable Class AppConfigTable
                Throw New UploadTableOfTablesException
             End If
 
-            ' A record is parsed only while more than 14 bytes remain from its start. The last
-            ' record of a chunk is read again at the start of the next chunk.
-            While (curr_position + 14) < devReadData.Count
+            ' Each whole record of the chunk is parsed, the last one too.
+            While (curr_position + 14) <= devReadData.Count
                If AppConfigEntry.IsValid(devReadData, curr_position) Then
                   Dim entry As New AppConfigEntry
                   entry.ParseEntry(devReadData, curr_position, SeriesStartAddress)

@@ -113,6 +113,20 @@ Public Class DeviceTests
         End Using
     End Sub
 
+    ''' <summary>An application configuration table whose records fill it to its end (no room for the empty record that ends it) is read to its last record.</summary>
+    <Fact>
+    Public Sub ApplicationConfigurationTableFilledToItsEndIsRead()
+        Dim memory As MemoryConnection = LayOutMemory(RequiredTables)
+        memory.UInt32(&H100 + 20 * 3 + 16, &H600 + 14)   ' ACT RAM (the fourth record) holds GATE's record only
+        Dim states As List(Of LoaderState) = Nothing
+        Dim loading As Task(Of BaslerDevice) = Task.Run(Function() Load(memory, states))
+        Assert.True(loading.Wait(TimeSpan.FromSeconds(20)), "the load did not end")
+        Using device As BaslerDevice = loading.Result
+            Assert.Equal("Complete", String.Join(",", states))
+            Assert.Equal(258, device.GetBlock(3).BlockInputs.GetPort(1)(ConfigType.RAM).BlockNumber)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TableOfTablesWithoutARequiredTableEndsTheLoadInError()
         Dim states As List(Of LoaderState) = Nothing

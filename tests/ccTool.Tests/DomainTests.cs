@@ -168,6 +168,31 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>With every input of the device assigned (ACT RAM then holds a record of each), a changed setting still reaches the device.</summary>
+        [Fact]
+        public void SendsASettingWithEveryInputAssigned()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                foreach (Block block in domain.get_BlockList(ConfigType.RAM))
+                    for (int i = 1; i <= block.InputCount; i++)
+                    {
+                        BlockIO input = (BlockIO)block.GetInput(i);
+                        if (input.get_Assignment(ConfigType.RAM).Type == AssignmentType.NotAssigned)
+                            Assert.True(input.UpdateAssignment(new Assignment("0", input.DataType, NumberBaseType.Decimal), ConfigType.RAM), input.Name);
+                    }
+                Assert.True(((Block)domain.BlockList.GetBlock("VARL_P")).FindInput("VARL_PICKUP1").UpdateAssignment(new Assignment("12.5", IODataType.Float, NumberBaseType.Decimal), ConfigType.RAM));
+
+                Domain reread = NewDomain();
+                reread.Connection = device.Connect();
+                ReadDevice(reread);
+                Assert.Equal("12.5", ((Block)reread.BlockList.GetBlock("VARL_P")).FindInput("VARL_PICKUP1").get_Assignment(ConfigType.RAM).StringValue);
+            }
+        }
+
         /// <summary>The settings screens' "Save Current State": what was changed in the device's RAM is kept in its Flash.</summary>
         [Fact]
         public void SavesTheControllersRamStateToFlash()
