@@ -187,7 +187,7 @@ namespace DevExpress.XtraBars
             {
                 form = value;
                 if (form == null) return;
-                form.HandleCreated += (s, e) => Build();
+                form.HandleCreated += (s, e) => { if (!built) Build(); };
                 if (form is Form f) f.MdiChildActivate += (s, e) => UpdateMerge();
                 if (form.IsHandleCreated) Build();
             }
