@@ -82,6 +82,15 @@ Public MustInherit Class EZDataExchangeBase
         End Get
     End Property
 
+    ''' <summary>The ports added to the metering ports job, removed again when the exchange is disposed.</summary>
+    Private ReadOnly _meteredPorts As New List(Of IBlockIO)
+
+    ''' <summary>The metering ports job of the connected device refreshes the port until the exchange is disposed.</summary>
+    Protected Sub MeterPort(ByVal blockio As IBlockIO)
+        _app.RealTimeTask.AddPort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
+        _meteredPorts.Add(blockio)
+    End Sub
+
     ''' <summary>
     ''' ConfigType - So that we know if it is either FACTORY/USER
     ''' </summary>
@@ -513,6 +522,13 @@ Public MustInherit Class EZDataExchangeBase
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
             If disposing Then
+
+                If _app IsNot Nothing Then
+                    For Each blockio As IBlockIO In _meteredPorts
+                        _app.RealTimeTask.RemovePort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
+                    Next
+                End If
+                _meteredPorts.Clear()
 
                 ' This only drops references. Nothing referenced here is disposed, and any
                 ' call after the first does nothing.

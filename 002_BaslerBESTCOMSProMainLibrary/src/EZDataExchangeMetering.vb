@@ -19,9 +19,6 @@ Public Class EZDataExchangeMetering
     ''' <remarks></remarks>
     Protected _viewBindings As List(Of DB_UIBinding) = Nothing
 
-    ''' <summary>The ports added to the metering ports job, removed again when the exchange is disposed.</summary>
-    Private ReadOnly _meteredPorts As New List(Of IBlockIO)
-
 #Region "Constructors"
 
     ''' <summary>
@@ -68,16 +65,6 @@ Public Class EZDataExchangeMetering
 
 #End Region ' "Properties"
 
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso App IsNot Nothing Then
-            For Each blockio As IBlockIO In _meteredPorts
-                App.RealTimeTask.RemovePort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
-            Next
-            _meteredPorts.Clear()
-        End If
-        MyBase.Dispose(disposing)
-    End Sub
-
 #Region "Init Methods"
 
     ''' <summary>
@@ -96,10 +83,7 @@ Public Class EZDataExchangeMetering
 
             ' The metering ports job of a connected device refreshes the ports the open views read.
             Dim blockio As IBlockIO = If(dbdef Is Nothing OrElse Not App.IsConnected, Nothing, dbdef.BlockIO.GetBlockio(ConfigurationType))
-            If blockio IsNot Nothing Then
-                App.RealTimeTask.AddPort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
-                _meteredPorts.Add(blockio)
-            End If
+            If blockio IsNot Nothing Then MeterPort(blockio)
 
             If ctrl Is Nothing Then
                 ' A missing control is reported only when its binding's condition holds, so

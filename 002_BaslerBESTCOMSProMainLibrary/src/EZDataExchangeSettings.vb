@@ -13,7 +13,6 @@ Public Class EZDataExchangeSettings
 
     Private _dxBlock As DXBlock
     Private _dbBlockUtils As DBBlockUtils
-    Private ReadOnly _outputPorts As New List(Of IBlockIO)
     Protected _viewBindings As List(Of DB_UIBinding) = Nothing
     ''' <summary>
     ''' Lookups by element name ignore case here and in GetControlBindings. _viewProperties uses
@@ -57,10 +56,7 @@ Public Class EZDataExchangeSettings
                     ' device refreshes it, as it does the metering exchange's ports.
                     Dim dbdef As DB_ObjDef = DBData.DB.GetDBObjDef(b.Key, b.SubKey)
                     Dim blockio As IBlockIO = If(dbdef Is Nothing OrElse Not App.IsConnected, Nothing, dbdef.BlockIO.GetBlockio(ConfigurationType))
-                    If ctrl IsNot Nothing AndAlso blockio IsNot Nothing AndAlso blockio.Type = PortType.Output Then
-                        App.RealTimeTask.AddPort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
-                        _outputPorts.Add(blockio)
-                    End If
+                    If ctrl IsNot Nothing AndAlso blockio IsNot Nothing AndAlso blockio.Type = PortType.Output Then MeterPort(blockio)
                 Next
 
                 'set up the form level bindings.  These are form properties and not controls
@@ -622,12 +618,6 @@ Public Class EZDataExchangeSettings
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing AndAlso App IsNot Nothing Then
-            For Each blockio As IBlockIO In _outputPorts
-                App.RealTimeTask.RemovePort(CInt(blockio.ParentBlock.BlockNumber), blockio.IONumber, blockio.Type)
-            Next
-            _outputPorts.Clear()
-        End If
         If (disposing) Then
             ' Only references are dropped and lists cleared. The block itself is not disposed
             ' here.
