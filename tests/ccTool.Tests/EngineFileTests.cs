@@ -74,6 +74,24 @@ namespace ccTool.Tests
         }
 
         [Fact]
+        public void ARenameCancelledInTheUserDefinitionsDialogIsGone()
+        {
+            string definitions = Path.GetTempFileName();
+            File.WriteAllLines(definitions, new[] { "Fan\tthe cooling fan" });
+            Domain domain = DiagramTests.OpenDomain(DiagramTests.PlacedSettings());
+            Answer(domain, definitions);
+            domain.ImportUserDefinitions();
+            foreach (bool ok in new[] { false, true })
+            {
+                UserDefinitionsList list = domain.UserDefinitions;   // as the User Definitions dialog opens, renames and ends
+                list.BeginTransaction();
+                list.First().Name = "Valve";
+                if (ok) list.CommitTransaction(); else list.AbortTransaction();
+                Assert.Equal(ok ? "Valve" : "Fan", domain.UserDefinitions.Value);
+            }
+        }
+
+        [Fact]
         public void InputAssignmentsAreSavedAndOnlyUnassignedInputsTakeANewImport()
         {
             string file = Path.GetTempFileName();

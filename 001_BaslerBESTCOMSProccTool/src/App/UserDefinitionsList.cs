@@ -430,6 +430,14 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     }
                 }
                 pClone = clone;
+                // The edits go to copies of the entries, so the clone (and the document) keep them as they were until a commit.
+                List<IntPtr> entries = Engine.NativeHeap.Get<List<IntPtr>>(pUserDefs);
+                for (int i = 0; i < entries.Count; i++)
+                {
+                    CUserDefsEntry* copy = (CUserDefsEntry*)Module1.@new((uint)sizeof(CUserDefsEntry));
+                    *copy = *(CUserDefsEntry*)entries[i];
+                    entries[i] = (IntPtr)copy;
+                }
             }
         }
 
