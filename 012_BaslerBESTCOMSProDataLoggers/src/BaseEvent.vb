@@ -371,6 +371,7 @@ Friend MustInherit Class BaseEvent : Implements IEvent
                         End If
                     End If
                     readStr = reader.ReadLine
+                    Me.LineCounter += 1
                 Loop
             End Using
 
@@ -625,7 +626,6 @@ Friend MustInherit Class BaseEvent : Implements IEvent
             ' ChannelCount columns are read, so the time column is ignored on load.
             If words.Count < Me.ChannelCount Then
                 Me.ErrorString = String.Format(INVALID_LOADFILE, Me.LineCounter)
-                success = False
                 Exit While
             End If
 
@@ -682,9 +682,9 @@ Friend MustInherit Class BaseEvent : Implements IEvent
                     ' The line after the header line is always consumed here, whether or not
                     ' it is the controller ID line.
                     readStr = reader.ReadLine()
+                    Me.LineCounter += 1
 
                     If (Not String.IsNullOrWhiteSpace(readStr)) AndAlso readStr.StartsWith(CONTROLLERID_HEADER) Then
-                        Me.LineCounter += 1
                         ' The ID is read as unpadded hexadecimal after the first "=". For
                         ' example, "ControllerID=1A2B" gives 0x1A2B, which is the same form
                         ' SaveTextFile writes.
@@ -718,9 +718,9 @@ Friend MustInherit Class BaseEvent : Implements IEvent
             Me.AssignedOutputNames.Clear()
 
             Dim readStr As String = reader.ReadLine
+            Me.LineCounter += 1
             Dim words As String()
             Do While Not String.IsNullOrWhiteSpace(readStr)
-                Me.LineCounter += 1
                 words = readStr.Split(New Char() {":"c})
                 If words.Count > 0 Then
                     ' The input name is the text before the first ":", kept untrimmed.
@@ -795,6 +795,7 @@ Friend MustInherit Class BaseEvent : Implements IEvent
                     Exit Do
                 End If
                 readStr = reader.ReadLine
+                Me.LineCounter += 1
             Loop
 
             If String.IsNullOrWhiteSpace(_ErrorString) Then

@@ -366,14 +366,15 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
                     EventType = IEventDocument.EventDataType.DataLogger
                     _event = New DLBlockEvent
 
-                    ' Channel ranges are recomputed only when the text file opened.
-                    If DirectCast(_event, DLBlockEvent).OpenTextFile(fileNameAndPath) Then CheckChannelRanges()
+                    ' Channel ranges are recomputed only when the text file opened; a file the user
+                    ' chose not to read on keeps no channels, so it shows no view (DocumentFactory).
+                    If DirectCast(_event, DLBlockEvent).OpenTextFile(fileNameAndPath) Then CheckChannelRanges() Else DirectCast(_event, DLBlockEvent).EventChannels.Clear()
                     _sampleRate = CType(_event, DLBlockEvent).DeltaTime
                 Case LoggerType.EventRecorder
                     EventType = IEventDocument.EventDataType.EventRecorder
 
                     _event = New ERBlockEvent()
-                    If DirectCast(_event, ERBlockEvent).OpenTextFile(fileNameAndPath) Then CheckChannelRanges()
+                    If DirectCast(_event, ERBlockEvent).OpenTextFile(fileNameAndPath) Then CheckChannelRanges() Else DirectCast(_event, ERBlockEvent).EventChannels.Clear()
                     _sampleRate = CType(_event, ERBlockEvent).DeltaTime
 
                 Case Else

@@ -211,6 +211,50 @@ Public Class EventDocumentTests
         Assert.Equal(before, Application.OpenForms.Count)
     End Sub
 
+    ''' <summary>
+    ''' Imports the data log with its second sample row (line 13) cut short, answering each
+    ''' question with the given button and each message with OK; returns the messages shown.
+    ''' </summary>
+    Private Function ImportDataLogWithABadRow(answer As String) As List(Of String)
+        Dim fileName As String = WriteTextLog("Data Logged: ")
+        File.WriteAllLines(fileName, File.ReadAllLines(fileName).Select(Function(l, i) If(i = 12, "7", l)).ToArray())
+        Dim messages As New List(Of String)
+        Dim answerBoxes As EventHandler = Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToList().ForEach(
+            Sub(f)
+                messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                f.Controls.OfType(Of Button).First(Function(b) b.Text = answer OrElse b.Text = "OK").PerformClick()
+            End Sub)
+        AddHandler Application.Idle, answerBoxes
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        Try
+            DocumentFactory.ShowDocument(fileName, Nothing, IEventDocument.EventDataType.DataLogger)
+        Finally
+            RemoveHandler Application.Idle, answerBoxes
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+        Return messages
+    End Function
+
+    ''' <summary>
+    ''' Asked whether to go on with the one sample read before the bad row, No opens no view and
+    ''' Yes opens the view of that sample.
+    ''' </summary>
+    <Theory>
+    <InlineData("No", 0)>
+    <InlineData("Yes", 1)>
+    Public Sub PartialDataLogIsShownOnlyWhenAccepted(answer As String, views As Integer)
+        Dim before As Integer = Application.OpenForms.Count
+        ImportDataLogWithABadRow(answer)
+        Dim shown As Integer = Application.OpenForms.Count - before
+        If shown > 0 Then Application.OpenForms(Application.OpenForms.Count - 1).Close()
+        Assert.Equal(views, shown)
+    End Sub
+
+    <Fact>
+    Public Sub RefusedImportNamesTheBadRowsLineInTheFile()
+        Assert.Contains(String.Format("Error uploading data!{0}{0}Error reading file on line 13.", Environment.NewLine), ImportDataLogWithABadRow("No"))
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
