@@ -444,6 +444,20 @@ namespace ccTool.Tests
             Assert.Equal(new[] { -10f, -45f }, plot.GetChannelData(2).Data);
         }
 
+        /// <summary>Each lookup of the RTM block (the Real Time Monitor's, the task stops') finds the one block whose worker polls the device.</summary>
+        [Fact]
+        public void LooksUpTheOneRtmBlockOfTheDevice()
+        {
+            using (StandIn device = new StandIn("--device DECS-2100"))
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+
+                Assert.Same(domain.RTMBlock, domain.RTMBlock);
+            }
+        }
+
         /// <summary>The device's RTM block carries its settings, so the window closes once the RTM is in the Flash configuration.</summary>
         [Fact]
         public void ClosesOnceTheRamIsSavedToFlash()

@@ -14,14 +14,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
             NativeBlock model = NativeHeap.Get<NativeBlock>(block);
             if (model == null) return null;
             string name = model.Name;
-            if (name == RTM_BLOCK) return new RTMBlock(block, _domain, config);
-            if (name == SSE_BLOCK || name == AUTO_TUNE_BLOCK)
-                // Kept with the special blocks: one SSE or AutoTune block (and its task) per engine block, not one per lookup.
+            if (name == SSE_BLOCK || name == AUTO_TUNE_BLOCK || name == RTM_BLOCK)
+                // Kept with the special blocks: one SSE, AutoTune or RTM block (and its task) per engine block, not one per lookup.
                 lock (_specialBlocks)
                 {
                     foreach (IBlock special in _specialBlocks)
                         if (((Block)special).WrappedBlock == block) return special;
-                    IBlock kept = name == SSE_BLOCK ? (IBlock)new SseBlock(block, _domain, config) : new AutoTuneBlock(block, _domain, config);
+                    IBlock kept = name == SSE_BLOCK ? (IBlock)new SseBlock(block, _domain, config) : name == RTM_BLOCK ? (IBlock)new RTMBlock(block, _domain, config) : new AutoTuneBlock(block, _domain, config);
                     _specialBlocks.Add(kept);
                     return kept;
                 }
