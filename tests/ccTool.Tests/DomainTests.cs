@@ -89,6 +89,55 @@ namespace ccTool.Tests
             Assert.True(File.Exists(file));
         }
 
+        /// <summary>A file made by Upload RAM to File draws its blocks where Dgm RAM drew them once saved and reopened.</summary>
+        [Fact]
+        public void AFileUploadedFromRamKeepsRamsDiagram()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
+            string atRam;
+            using (StandIn device = new StandIn())
+            using (System.Windows.Forms.Panel area = new System.Windows.Forms.Panel { Size = new System.Drawing.Size(800, 300) })
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                atRam = domain.GetDiagramView(ConfigType.RAM, area.Handle).GetObjectAtPosition(600, 100).Block.BlockName;   // the third column's block
+                Assert.True(domain.CopyRamToFile());
+                domain.AssociateFile(file);
+                Assert.True(domain.SaveConfigFile());
+            }
+            using (System.Windows.Forms.Panel area = new System.Windows.Forms.Panel { Size = new System.Drawing.Size(800, 300) })
+            {
+                SelectedItem atFile = DiagramTests.OpenDomain(file).GetDiagramView(ConfigType.File, area.Handle).GetObjectAtPosition(600, 100);
+                Assert.Equal(atRam, atFile == null ? null : atFile.Block.BlockName);
+            }
+        }
+
+        /// <summary>A file made by Upload RAM to File keeps RAM's execution strategies, and a block reordered in Exe File its place, once saved and reopened.</summary>
+        [Fact]
+        public void AFileUploadedFromRamKeepsItsExecutionStrategiesAndOrder()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
+            short strategy;
+            int order;
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.True(domain.CopyRamToFile());
+                Block ovl = (Block)domain.BlockList.GetBlock("OVL_P");
+                strategy = ovl.get_ExecutionStrategy(ConfigType.RAM).Value;
+                order = ovl.get_ExecutionStrategyIndex(ConfigType.RAM) + 3;
+                ovl.SetExecutionOrder(ConfigType.File, order);   // as the Reorder dialog places it
+                domain.AssociateFile(file);
+                Assert.True(domain.SaveConfigFile());
+            }
+            Block saved = (Block)DiagramTests.OpenDomain(file).BlockList.GetBlock("OVL_P");
+            Assert.Equal(strategy, saved.get_ExecutionStrategy(ConfigType.File).Value);
+            Assert.Equal(order, saved.get_ExecutionStrategyIndex(ConfigType.File));
+        }
+
         /// <summary>The refresh the shell starts on connecting reads the running values of the device's logic.</summary>
         [Fact]
         public void RefreshesTheRunningValuesOfTheDevicesLogic()

@@ -71,6 +71,8 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         internal void CopyState(ConfigType from, ConfigType to)
         {
             State(to).CopyFrom(State(from));
+            Basler.BESTCOMSPro.Device.IBlock source = Source as Basler.BESTCOMSPro.Device.IBlock;
+            if (source != null) source.set_Origin(to, source.get_Origin(from));   // its place on the diagram, which the model keeps
             foreach (NativePort port in Inputs) port.State(to).CopyFrom(port.State(from));
             foreach (NativePort port in Outputs) port.State(to).CopyFrom(port.State(from));
         }

@@ -410,6 +410,8 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
                 source.SetAssigned(config, state.Assigned);
                 source.set_Visible(config, state.Visible);
                 source.set_UserDescription(config, state.UserDescription);
+                ((Dev.Block)source).SetExecutionStrategy(config, state.ExecutionStrategy);
+                source.set_ExecutionOrder(config, state.ExecutionIndex);
                 foreach (NativePort port in block.Inputs)
                 {
                     Dev.IBlockInput input = (Dev.IBlockInput)port.Source;
