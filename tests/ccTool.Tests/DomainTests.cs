@@ -521,6 +521,27 @@ namespace ccTool.Tests
             }
         }
     
+        /// <summary>The memory view's Boolean display, byte by byte: zero is False, all ones True, any other byte its value in the "F(0x...)" form.</summary>
+        [Fact]
+        public void TheMemoryViewShowsEachByteAsABoolean()
+        {
+            using (StandIn device = new StandIn())
+            {
+                IConnection connection = device.Connect();
+                Domain domain = NewDomain();
+                domain.Connection = connection;
+                DeviceWriteData bytes = new DeviceWriteData();
+                bytes.AddByteArray(new byte[] { 0, 0xFF, 1 });
+                Assert.True(connection.WriteMemory(0x10, bytes));
+                using (MemoryViewController view = domain.GetMemoryViewController())
+                {
+                    view.DisplayMode = DisplayMode.Byte;
+                    view.DisplayBase = NumberBaseType.Boolean;
+                    Assert.Equal(new[] { "False", "True", "F(0x01)" }, view.ReadMemory(0x10, 3).Select(item => item.DisplayString));
+                }
+            }
+        }
+
         /// <summary>Tools > Compact RAM: the RAM user area's records are written back without the padding between them.</summary>
         [Fact]
         public void CompactsTheRamUserArea()

@@ -296,6 +296,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     return signed.ToString();
                 case Basler.BESTCOMSPro.Utilities.NumberBaseType.Decimal:
                     return number.ToString();
+                case Basler.BESTCOMSPro.Utilities.NumberBaseType.Boolean:
+                    // As the view's GetValueOfHex: all ones is True, zero False, else the "F(0x...)" form.
+                    return number == 0 ? bool.FalseString : number == (1UL << bits) - 1 ? bool.TrueString : "F(0x" + number.ToString("X" + (size * 2)) + ")";
                 default:
                     return number.ToString("X" + (size * 2));
             }
