@@ -212,6 +212,20 @@ Public Class ScreenTests
         Assert.Equal("File (" & Path.GetFileNameWithoutExtension(StandIn.SettingsFile) & ")", table.Columns(4).ColumnName)
     End Sub
 
+    ''' <summary>The memory view's tabs and display choices and the Mainline Execution view's reference choices show their captions whole.</summary>
+    <Fact>
+    Public Sub TheMemoryAndMainlineViewsShowTheirCaptionsWhole()
+        Dim app As New DeviceAppDomain()
+        Dim memory As Control = OpenScreen(Of Basler.BESTCOMSPro.ScreenLibrary.MemoryViewController)(app, "MemoryView").View
+        Dim mainline As Control = OpenScreen(Of MainlineExecutionController)(app, "MainlineExecutionView").View
+        Dim tabs As DevExpress.XtraTab.XtraTabControl = CType(memory.Controls.Find("XtraTabControl1", True).Single(), DevExpress.XtraTab.XtraTabControl)
+        Assert.All(tabs.TabPages.Cast(Of DevExpress.XtraTab.XtraTabPage)(), Sub(page) Assert.NotEmpty(page.Text))
+        Dim radios = memory.Controls.Find("uiDefaultDisplay", True).Concat(mainline.Controls.Find("uiReferenceGroup", True)).SelectMany(Function(group) group.Controls(0).Controls.OfType(Of RadioButton)())
+        Assert.Equal({"Decimal", "Hex", "Binary", "Boolean", "Float", "Flash", "File", "RAM"}, radios.Select(Function(radio) radio.Text).ToArray())
+        ' A radio's caption follows its 13-pixel mark and a gap.
+        Assert.All(radios, Sub(radio) Assert.True(TextRenderer.MeasureText(radio.Text, radio.Font).Width + 16 <= radio.Width, radio.Text & " cut"))
+    End Sub
+
     <Fact>
     Public Sub ModbusSettingsOfAFileWithNoAddressEntryAreNotAvailable()
         Dim controller As New ModbusConfigurationController()
