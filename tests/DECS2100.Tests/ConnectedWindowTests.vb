@@ -42,6 +42,26 @@ Public Class ConnectedWindowTests
     End Sub
 
     ''' <summary>
+    ''' The memory view's Tools menu opened and left with Escape, then the view closed: its disposed menu strip is not left as
+    ''' the keyboard capture that the message loop asks for a handle at the next click (Mono: Cannot access a disposed object).
+    ''' </summary>
+    <Fact>
+    Public Sub MemoryViewClosedAfterItsMenuWasUsedLeavesNoMenuBehind()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open()
+            Dim view As Form = device.Shell.MdiChildren.Single()
+            Dim tools As ToolStripMenuItem = FileWindow.AllControls(view).OfType(Of MenuStrip)().Single().Items.OfType(Of ToolStripMenuItem)().Single(Function(item) item.Text = "Tools")
+            tools.ShowDropDown()
+            Dim escape As Message = Message.Create(tools.DropDown.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
+            tools.DropDown.PreProcessMessage(escape)
+            view.Close()
+            Dim capture As Control = CType(GetType(Application).GetProperty("KeyboardCapture", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Control)
+            Assert.True(capture Is Nothing OrElse Not capture.IsDisposed)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Real Time Monitor chosen in the View Explorer again after another screen, as the tree reports a click: the
     ''' open monitor is brought forward and no second one is made.
     ''' </summary>

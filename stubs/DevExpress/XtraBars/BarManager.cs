@@ -223,7 +223,7 @@ namespace DevExpress.XtraBars
         void CreateStrip(Bar bar)
         {
             if (bar.Strip != null) return;
-            ToolStrip strip = bar == MainMenu ? new MenuStrip() : bar == StatusBar ? new StatusStrip { SizingGrip = false } : new ToolStrip { GripStyle = ToolStripGripStyle.Hidden };
+            ToolStrip strip = bar == MainMenu ? new BarMenuStrip() : bar == StatusBar ? new StatusStrip { SizingGrip = false } : new ToolStrip { GripStyle = ToolStripGripStyle.Hidden };
             strip.Dock = DockStyle.None;
             strip.AutoSize = false;
             strip.Tag = bar;
@@ -238,6 +238,16 @@ namespace DevExpress.XtraBars
                 strip.Dock = bar.DockStyle == BarDockStyle.Bottom ? DockStyle.Bottom : bar.DockStyle == BarDockStyle.Left ? DockStyle.Left : bar.DockStyle == BarDockStyle.Right ? DockStyle.Right : DockStyle.Top;
                 form.Controls.Add(strip);
             }
+        }
+
+        /// <summary>
+        /// A main menu's strip. Mono leaves a menu strip that Escape returned to from its drop-down as the keyboard capture, and its
+        /// message loop asks that strip for its handle at the next click or key, even once it is disposed with its window; a main menu
+        /// strip that goes with its window leaves that menu mode first, as Escape pressed on it does.
+        /// </summary>
+        class BarMenuStrip : MenuStrip
+        {
+            protected override void Dispose(bool disposing) { if (disposing) ProcessDialogKey(Keys.Escape); base.Dispose(disposing); }
         }
 
         /// <summary>Replaces the ToolStrip items in <paramref name="items"/> with views of <paramref name="links"/>.</summary>
