@@ -23,7 +23,13 @@ Public Class DiagramScreenTests
                                                           .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
         Dim area As Control = controller.View.Controls.Find("uiDrawArea", True).Single()
 
-        ' AVR has no place in the file, so the drawing sets it at (100, 20): SETPOINT is its first input row.
+        ' AVR keeps the place the device's RAM gives it (the file was uploaded from RAM): its SETPOINT row is found as the view finds it.
+        Dim wrapper As Basler.BESTCOMSPro.ccTool.App.IDiagramViewWrapper = CType(GetType(DiagramViewController).GetProperty("_diagramView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(controller), Basler.BESTCOMSPro.ccTool.App.IDiagramViewWrapper)
+        wrapper.PanToBlock("AVR")
+        Dim at As Drawing.Point = (From y In Enumerable.Range(0, area.Height \ 4) From x In Enumerable.Range(0, area.Width \ 4)
+                                   Let item = wrapper.GetObjectAtPosition(x * 4, y * 4)
+                                   Where item IsNot Nothing AndAlso item.Block IsNot Nothing AndAlso item.Input IsNot Nothing AndAlso item.Block.BlockName = "AVR" AndAlso item.Input.Name = "SETPOINT"
+                                   Select New Drawing.Point(x * 4, y * 4)).First()
         Dim shown As EventHandler = Nothing
         shown = Sub()
                     Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is AssignInputDialog AndAlso f.Visible)
@@ -33,7 +39,7 @@ Public Class DiagramScreenTests
                     CType(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
                 End Sub
         AddHandler Application.Idle, shown
-        Dim click As New MouseEventArgs(MouseButtons.Right, 1, 110, 45, 0)
+        Dim click As New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)
         For Each raise As String In {"OnMouseDown", "OnMouseUp"}
             GetType(Control).GetMethod(raise, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(area, {click})
         Next
