@@ -62,7 +62,8 @@ Friend Class MemoryViewControl
          ' holds the byte offset within that row. Dropping the row's last digit and appending the
          ' column header gives the cell address: row "1F0" and column "A" give 0x1FA.
          Dim address As UInt32 = Convert.ToUInt32(tempAddress.Remove(tempAddress.Length - 1) + uiData.Columns(e.ColumnIndex).HeaderText, 16)
-         Dim ValueToWrite As String = uiData(e.ColumnIndex, e.RowIndex).FormattedValue.ToString()
+         ' The edited text: the cell's own value may take it only after this event (Mono).
+         Dim ValueToWrite As String = uiData(e.ColumnIndex, e.RowIndex).EditedFormattedValue.ToString()
          Dim bytesToWrite As New List(Of Byte)
          ' The hex is padded to the item width so a full item is written: "A" in word mode becomes
          ' "000A".

@@ -41,6 +41,30 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>An edit in the memory view, in View Edit Mode, is on the device when the user leaves the cell: 5A typed at 0x2.</summary>
+    <Fact>
+    Public Sub AByteEditedInTheMemoryViewIsWrittenToTheDevice()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open(change:=True)
+            Dim view As Form = device.Shell.MdiChildren.Single()
+            Dim control As Object = view.GetType().GetProperty("uiMemoryControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
+            Dim grid As DataGridView = CType(control.GetType().GetProperty("uiData", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DataGridView)
+            CType(control.GetType().GetProperty("uiRead", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), Button).PerformClick()
+            Dim until As Date = Now.AddSeconds(10)
+            While grid.Rows.Count = 0 AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            CType(control.GetType().GetProperty("uiViewEditMode", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DevExpress.XtraBars.BarCheckItem).Checked = True
+            grid.CurrentCell = grid(2, 0)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "5A"
+            grid.CurrentCell = grid(2, 1)
+            Assert.Equal(CByte(&H5A), device.Connection.ReadDevice(2, 1).Buffer.Single())
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The memory view's Tools menu opened and left with Escape, then the view closed: its disposed menu strip is not left as
     ''' the keyboard capture that the message loop asks for a handle at the next click (Mono: Cannot access a disposed object).
