@@ -542,6 +542,20 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>A memory view write asked to be verified (Edit Value's Verify) fails when the device reads back other bytes: its LOGIN RAM reads as zeros.</summary>
+        [Fact]
+        public void AVerifiedMemoryViewWriteTheDeviceDoesNotReadBackFails()
+        {
+            using (StandIn device = new StandIn())
+            {
+                IConnection connection = device.Connect();
+                Domain domain = NewDomain();
+                domain.Connection = connection;
+                using (MemoryViewController view = domain.GetMemoryViewController())
+                    Assert.False(view.WriteMemory(connection.GetDeviceTable("LOGIN RAM").StartAddress, new System.Collections.Generic.List<byte> { 0x41 }, false));
+            }
+        }
+
         /// <summary>Tools > Compact RAM: the RAM user area's records are written back without the padding between them.</summary>
         [Fact]
         public void CompactsTheRamUserArea()

@@ -1212,7 +1212,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             
             // The final argument is always passed as true, and only disableVerification is exposed
             // to callers.
-            return _domain.Connection.WriteMemory(startAddress, wData, disableVerification, true);
+            return _domain.Connection.WriteMemory(startAddress, wData, !disableVerification, true);
         }
 
         /// <summary>
