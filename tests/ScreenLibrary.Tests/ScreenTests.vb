@@ -212,7 +212,7 @@ Public Class ScreenTests
         Assert.Equal("File (" & Path.GetFileNameWithoutExtension(StandIn.SettingsFile) & ")", table.Columns(4).ColumnName)
     End Sub
 
-    ''' <summary>The memory view's tabs and display choices and the Mainline Execution view's reference choices show their captions whole.</summary>
+    ''' <summary>The memory view's tabs and display choices and the Mainline Execution view's reference choices and check boxes show their captions whole; its reference chosen is the controller's.</summary>
     <Fact>
     Public Sub TheMemoryAndMainlineViewsShowTheirCaptionsWhole()
         Dim app As New DeviceAppDomain()
@@ -222,8 +222,17 @@ Public Class ScreenTests
         Assert.All(tabs.TabPages.Cast(Of DevExpress.XtraTab.XtraTabPage)(), Sub(page) Assert.NotEmpty(page.Text))
         Dim radios = memory.Controls.Find("uiDefaultDisplay", True).Concat(mainline.Controls.Find("uiReferenceGroup", True)).SelectMany(Function(group) group.Controls(0).Controls.OfType(Of RadioButton)())
         Assert.Equal({"Decimal", "Hex", "Binary", "Boolean", "Float", "Flash", "File", "RAM"}, radios.Select(Function(radio) radio.Text).ToArray())
-        ' A radio's caption follows its 13-pixel mark and a gap.
-        Assert.All(radios, Sub(radio) Assert.True(TextRenderer.MeasureText(radio.Text, radio.Font).Width + 16 <= radio.Width, radio.Text & " cut"))
+        Dim views As Control = mainline.Controls.Find("GroupBox1", True).Single()
+        Dim boxes As CheckBox() = views.Controls.OfType(Of CheckBox)().ToArray()
+        ' A radio's or check box's caption follows its 13-pixel mark and a gap.
+        Assert.All(radios.Cast(Of ButtonBase)().Concat(boxes), Sub(button) Assert.True(TextRenderer.MeasureText(button.Text, button.Font).Width + 16 <= button.Width, button.Text & " cut"))
+        ' No control of the Mainline view's options panel lies under another; its check boxes stand in their group.
+        For Each side As Control() In {mainline.Controls.Find("XtraScrollableControl1", True).Single().Controls.Cast(Of Control)().ToArray(), boxes}
+            Assert.All(side, Sub(a) Assert.DoesNotContain(side, Function(b) b IsNot a AndAlso b.Bounds.IntersectsWith(a.Bounds)))
+        Next
+        Assert.All(boxes, Sub(box) Assert.True(views.DisplayRectangle.Contains(box.Bounds), box.Text & " outside its group"))
+        ' File, the controller's first reference, is the one chosen.
+        Assert.Equal("File", radios.Skip(5).Single(Function(radio) radio.Checked).Text)
     End Sub
 
     <Fact>
