@@ -138,6 +138,27 @@ namespace ccTool.Tests
             Assert.Equal(order, saved.get_ExecutionStrategyIndex(ConfigType.File));
         }
 
+        /// <summary>The slots chosen in Exe File (Set Executions Per Cycle, a click on a slot) are the ones its X marks, once saved and reopened too.</summary>
+        [Fact]
+        public void TheSlotsChosenInExeFileAreTheOnesItMarks()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.True(domain.CopyRamToFile());
+                ExeViewUtils exe = domain.GetExecutionViewUtils();
+                exe.SetExecutionsPerCycle(ConfigType.File, "OVL_P", 4, 2);   // slot 5's column, 2 per cycle
+                Assert.Equal(0x1010, domain.BlockList.GetBlock("OVL_P").get_ExecutionStrategy(ConfigType.File).Value);   // X in slots 5 and 13
+                exe.SetExecutionSlot(ConfigType.File, "OVL_P", 2);   // a click in slot 3's column
+                domain.AssociateFile(file);
+                Assert.True(domain.SaveConfigFile());
+            }
+            Assert.Equal(0x0404, DiagramTests.OpenDomain(file).BlockList.GetBlock("OVL_P").get_ExecutionStrategy(ConfigType.File).Value);   // slots 3 and 11
+        }
+
         /// <summary>The refresh the shell starts on connecting reads the running values of the device's logic.</summary>
         [Fact]
         public void RefreshesTheRunningValuesOfTheDevicesLogic()

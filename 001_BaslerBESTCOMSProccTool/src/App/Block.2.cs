@@ -72,29 +72,39 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         /// <summary>
-        /// The slot number is kept in the low byte of the strategy, the executions per cycle in the
-        /// next four bits; the mainline flags above them are kept.
+        /// The strategy is the mask of the sixteen slots the block executes in, bit 0 for slot 1 (slot
+        /// numbers count from 0 here): its executions are spread evenly over the cycle from the chosen
+        /// slot, or from its first slot when only their count is chosen.
         /// </summary>
         public virtual unsafe ExecutionStrategy SetExecutionSlot(ConfigType config, int slotNumber)
         {
             BlockState state = Model.State(config);
-            state.ExecutionStrategy = (ushort)((state.ExecutionStrategy & 0xFF00) | (slotNumber & 0xFF));
+            state.ExecutionStrategy = Slots(slotNumber, Math.Max(1, get_ExecutionStrategy(config).CurrentExecutionsPerCycle));
             CFCAdminDoc_SetModified(hut.GetDocument(), 1);
             return new ExecutionStrategy(pInner, (short)state.ExecutionStrategy, Context);
         }
 
         public virtual unsafe ExecutionStrategy SetExecutionsPerCycle(ConfigType config, int executionsPerCycle, int slotNumber)
         {
-            SetExecutionSlot(config, slotNumber);
-            return SetExecutionsPerCycle(config, executionsPerCycle);
+            SetExecutionsPerCycle(config, executionsPerCycle);
+            return SetExecutionSlot(config, slotNumber);
         }
 
         public virtual unsafe ExecutionStrategy SetExecutionsPerCycle(ConfigType config, int executionsPerCycle)
         {
             BlockState state = Model.State(config);
-            state.ExecutionStrategy = (ushort)((state.ExecutionStrategy & 0xF0FF) | ((executionsPerCycle & 0x0F) << 8));
+            int first = 0;
+            while (first < 16 && (state.ExecutionStrategy & (1 << first)) == 0) first++;
+            state.ExecutionStrategy = Slots(first, executionsPerCycle);
             CFCAdminDoc_SetModified(hut.GetDocument(), 1);
             return new ExecutionStrategy(pInner, (short)state.ExecutionStrategy, Context);
+        }
+
+        private static ushort Slots(int first, int executions)
+        {
+            int mask = 0;
+            for (int i = 0; i < executions; i++) mask |= 1 << ((first + i * 16 / executions) % 16);
+            return (ushort)mask;
         }
 
         internal unsafe void ToggleMainline(ConfigType config)
