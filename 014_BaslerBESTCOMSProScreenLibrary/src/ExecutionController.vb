@@ -303,6 +303,7 @@ Public Class ExecutionController
     ''' <remarks></remarks>
     Friend Sub SetExecutionSlot(ByVal blockName As String, ByVal slotNumber As Integer)
         ExeViewUtils.SetExecutionSlot(_configurationType, blockName, slotNumber)
+        _view.RefreshGrid()
     End Sub
 
     Friend Sub SetExecutionsPerCycle(ByVal blockName As String, ByVal slotNumber As Integer, ByVal executionsPerCycle As Integer)

@@ -212,6 +212,24 @@ Public Class ScreenTests
         Assert.Equal("File (" & Path.GetFileNameWithoutExtension(StandIn.SettingsFile) & ")", table.Columns(4).ColumnName)
     End Sub
 
+    ''' <summary>A click in a slot's column of Exe File puts the block in that slot, and the view shows its X there at once.</summary>
+    <Fact>
+    Public Sub AClickInASlotOfExeFileShowsTheBlockThere()
+        Dim controller As ExecutionController = OpenScreen(Of ExecutionController)(New DeviceAppDomain(), "ExecutionView", "File")
+        controller.View.Show()
+        Dim grid As DevExpress.XtraGrid.GridControl = CType(controller.View.Controls.Find("uiDataGrid", True).Single(), DevExpress.XtraGrid.GridControl)
+        Dim surface As DataGridView = grid.Controls.OfType(Of DataGridView)().Single()
+        Dim row As DataGridViewRow = surface.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("Block Name")) = "OVL_P")
+        Dim cell As Drawing.Rectangle = surface.GetCellDisplayRectangle(surface.Columns("col5").Index, row.Index, False)
+        Dim click As New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0)
+        For Each raise As String In {"OnMouseDown", "OnMouseClick"}
+            GetType(Control).GetMethod(raise, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(surface, {click})
+        Next
+        Dim shown As DataRow = CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow)().First(Function(r) CStr(r("Block Name")) = "OVL_P")
+        Assert.Equal("X", CStr(shown("5")))
+        controller.View.Close()
+    End Sub
+
     ''' <summary>The memory view's tabs and display choices and the Mainline Execution view's reference choices and check boxes show their captions whole; its reference chosen is the controller's.</summary>
     <Fact>
     Public Sub TheMemoryAndMainlineViewsShowTheirCaptionsWhole()
