@@ -138,6 +138,25 @@ namespace ccTool.Tests
             Assert.Equal(order, saved.get_ExecutionStrategyIndex(ConfigType.File));
         }
 
+        /// <summary>Blocks reordered in Exe File keep their order when a block is added (the Add Block dialog's OK renumbers the indexes).</summary>
+        [Fact]
+        public void BlocksReorderedInExeFileKeepTheirOrderWhenABlockIsAdded()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Assert.True(domain.CopyRamToFile());
+                Block ovl = (Block)domain.BlockList.GetBlock("OVL_P"), mel = (Block)domain.BlockList.GetBlock("MEL_P");
+                int first = ovl.get_ExecutionStrategyIndex(ConfigType.File), second = mel.get_ExecutionStrategyIndex(ConfigType.File);
+                ovl.SetExecutionOrder(ConfigType.File, second);   // as the Reorder dialog swaps them
+                mel.SetExecutionOrder(ConfigType.File, first);
+                domain.BlockList.UpdateStrategyTableIndexes(ConfigType.File);
+                Assert.True(mel.get_ExecutionStrategyIndex(ConfigType.File) < ovl.get_ExecutionStrategyIndex(ConfigType.File));
+            }
+        }
+
         /// <summary>The slots chosen in Exe File (Set Executions Per Cycle, a click on a slot) are the ones its X marks, once saved and reopened too.</summary>
         [Fact]
         public void TheSlotsChosenInExeFileAreTheOnesItMarks()

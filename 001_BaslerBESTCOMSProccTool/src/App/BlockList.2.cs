@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using Basler.BESTCOMSPro.Utilities;
 using Basler.BESTCOMSPro.ccTool.Engine;
 
@@ -58,11 +59,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Doc(list).SetBlocks(new NativeBlock[0]);
         }
 
-        /// <summary>Numbers the blocks of the configuration that have a strategy, in list order.</summary>
+        /// <summary>
+        /// Numbers the blocks of the configuration that have a strategy in their execution order, without gaps (as the
+        /// Device model's UpdateStrategyTableIndexes does); a block with no place yet (a new one) comes last.
+        /// </summary>
         private static unsafe void CBlockList_UpdateBlockTableIndexes(CBlockList* list, ConfigurationTypeLegacy config)
         {
             int index = 0;
-            foreach (NativeBlock block in Doc(list).Blocks)
+            foreach (NativeBlock block in Doc(list).Blocks.OrderBy(b => (uint)b.State((ConfigType)(int)config).ExecutionIndex))
             {
                 BlockState state = block.State((ConfigType)(int)config);
                 state.ExecutionIndex = state.ExecutionStrategy != 0 ? index++ : -1;
