@@ -293,7 +293,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
         ClearGraphs()
         ClearGainsAndTimeConstants()
 
-        ' A selection value of 1 hides the Te result. GetPIDGains reads Te only for a stationary
+        ' A selection value of 1 hides the Te result. GetPIDGains reads Te only for a rotary
         ' exciter.
         Dim llchide As Boolean = (CInt(_AutoTuneScreen.uiExciterType.GetSelectedData()) = 1)
         _AutoTuneScreen.uiResultsTeLabel.Visible = Not llchide
@@ -669,7 +669,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
 
     ''' <summary>
     ''' Marshals itself to the UI thread. Non-numeric Tdo or Kg text makes CSng throw, which is
-    ''' logged and shown to the user. Te is read only for a stationary exciter and is 0 otherwise.
+    ''' logged and shown to the user. Te is read only for a rotary exciter and is 0 otherwise.
     ''' </summary>
     Private Sub GetPIDGains()
         If _AutoTuneScreen.InvokeRequired Then
@@ -690,7 +690,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
                 Tdo = CSng(.uiResultsTdo.Text)
                 Kg = CSng(.uiATResultsKg.Text)
                 Dim ExciterTD As ATExciterType = CType(_AutoTuneScreen.uiExciterType.GetSelectedData(), ATExciterType)
-                If (ExciterTD = ATExciterType.Stationary) Then
+                If (ExciterTD = ATExciterType.Rotary) Then
                     Te = CSng(.uiResultsTe.Text)
                 End If
 
@@ -835,7 +835,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
     ''' <summary>
     ''' The mapping indices must match the indices passed to the worker: 0 and 1 are the graphs, 4
     ''' and 5 the iteration display, 6 Te, 7 Tdo and 8 the progress bar. Te is mapped only for a
-    ''' stationary exciter; otherwise its index is -1 and the field is cleared.
+    ''' rotary exciter; otherwise its index is -1 and the field is cleared.
     ''' </summary>
     Private Sub RunSwarmAnalysis()
         _rtfSwarm = New RealTimeFramework
@@ -855,7 +855,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
         With _AutoTuneScreen
             rtxMapping.AddMapping(4, .uiSwarmIteration, "")
             rtxMapping.AddMapping(5, .uiSwarmEstIdx, "")
-            If (exctype = ATExciterType.Stationary) Then
+            If (exctype = ATExciterType.Rotary) Then
                 rtxMapping.AddMapping(6, .uiResultsTe, "")
             Else
                 .uiResultsTe.Text = String.Empty

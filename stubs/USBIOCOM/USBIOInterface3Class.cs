@@ -32,12 +32,14 @@ namespace USBIOCOMInterOp
     {
         private const int NotOpen = unchecked((int)0xE0001001);
         private const int NotFound = unchecked((int)0xE0001002);
-        private static readonly string Address = Environment.GetEnvironmentVariable("USBIO_STANDIN");
+        // Read at each call: the device attached is the one the variable names now (a test run starts one stand-in per test).
+        private static string Address { get { return Environment.GetEnvironmentVariable("USBIO_STANDIN"); } }
         // The device's pipes are opened through separate instances; they share the link to the stand-in.
         private static readonly object Link = new object();
         private static readonly List<byte> Request = new List<byte>();
         private static readonly Queue<byte> Reply = new Queue<byte>();
         private static TcpClient _client;
+        private static string _clientAddress;
         private static ushort _transaction;
         private bool _open;
 
@@ -115,9 +117,11 @@ namespace USBIOCOMInterOp
         /// <summary>One Modbus TCP request (transaction, protocol 0, length, unit, PDU) to the stand-in; its reply PDU.</summary>
         private static byte[] Exchange(byte unit, byte[] pdu)
         {
-            if (_client == null)
+            if (_client == null || _clientAddress != Address)
             {
-                string[] parts = Address.Split(':');
+                if (_client != null) _client.Close();
+                _clientAddress = Address;
+                string[] parts = _clientAddress.Split(':');
                 _client = new TcpClient(parts[0], int.Parse(parts[1]));
             }
             NetworkStream stream = _client.GetStream();

@@ -136,6 +136,29 @@ Public Class MeteringScreenTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Behind the level check, over USB, Start with Exciter Type Rotary runs the device's AutoTune (loop gain, step, time
+    ''' constant analysis) to its PID gains: Kp, Ki and Kd are numbers, worked out from the Te and Tdo found.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoTuneWithARotaryExciterGivesPidGains()
+        Using device As New ConnectedDevice(usb:=True)
+            Dim screen As BaseDataController = OpenScreen(device.Open(change:=True), "AutoTuneController", "AutoTuneView")
+            Find(Of EZComboBox)(screen.View, "uiExciterType").Controls.Find("uiList", True).OfType(Of ComboBox)().Single().SelectedIndex = 0
+            Dim gains As Control() = {"uiATResultsKp", "uiATResultsKi", "uiATResultsKd"}.Select(Function(name) Find(Of Control)(screen.View, name)).ToArray()
+
+            Find(Of Button)(screen.View, "uibtnAutoTune").PerformClick()
+            Dim until As Date = Now.AddSeconds(90)
+            While gains.Last().Text = String.Empty AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Dim gain As Single
+            Assert.All(gains, Sub(g) Assert.True(Single.TryParse(g.Text, gain) AndAlso Not Single.IsNaN(gain) AndAlso Not Single.IsInfinity(gain), g.Name & " " & g.Text))
+            screen.View.Close()
+        End Using
+    End Sub
+
     ''' <summary>Frequency Response's Bode Plot (FreqRespController.ShowBodePlot) shows the frequency response the device's SSE block holds.</summary>
     <Fact>
     Public Sub BodePlotShowsTheSseBlocksFrequencyResponse()

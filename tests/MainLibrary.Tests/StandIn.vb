@@ -99,7 +99,7 @@ Friend NotInheritable Class StandIn
 
     ''' <summary>
     ''' A USB connection to the stand-in, as Connect > USB > Discover finds it: the USBIO driver stand-in presents the device
-    ''' USBIO_STANDIN names (read once per process, so one stand-in per test run); its host is the one the discovery lists.
+    ''' USBIO_STANDIN names (this stand-in's, read by the driver stand-in at each call); its host is the one the discovery lists.
     ''' </summary>
     Friend Function ConnectUsb() As IConnection
         Environment.SetEnvironmentVariable("USBIO_STANDIN", "127.0.0.1:" & _port)
