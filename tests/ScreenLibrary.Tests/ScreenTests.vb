@@ -212,7 +212,7 @@ Public Class ScreenTests
         Assert.Equal("File (" & Path.GetFileNameWithoutExtension(StandIn.SettingsFile) & ")", table.Columns(4).ColumnName)
     End Sub
 
-    ''' <summary>A click in a slot's column of Exe File puts the block in that slot, and the view shows its X there at once.</summary>
+    ''' <summary>A click in a slot's column of Exe File puts the block in that slot, and the view shows its X there at once, the clicked cell still selected.</summary>
     <Fact>
     Public Sub AClickInASlotOfExeFileShowsTheBlockThere()
         Dim controller As ExecutionController = OpenScreen(Of ExecutionController)(New DeviceAppDomain(), "ExecutionView", "File")
@@ -227,6 +227,7 @@ Public Class ScreenTests
         Next
         Dim shown As DataRow = CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow)().First(Function(r) CStr(r("Block Name")) = "OVL_P")
         Assert.Equal("X", CStr(shown("5")))
+        Assert.Equal("col5", surface.Columns(surface.CurrentCell.ColumnIndex).Name)
         controller.View.Close()
     End Sub
 

@@ -48,7 +48,7 @@ namespace DevExpress.XtraGrid.Columns
         public bool ShowInCustomizationForm { get; set; } = true;
     }
 
-    /// <summary>A column of a view: the field it shows, its caption, place (VisibleIndex, -1 = hidden) and editor.</summary>
+    /// <summary>A column of a view: the field it shows, its caption, place (VisibleIndex among the shown columns, -1 = hidden) and editor.</summary>
     public class GridColumn : Component
     {
         int visibleIndex = -1; bool visible; ColumnSortOrder sortOrder; int width = 75;
@@ -68,7 +68,7 @@ namespace DevExpress.XtraGrid.Columns
         public bool Visible
         {
             get => visible;
-            set { PlaceSet = true; if (visible == value) return; visible = value; visibleIndex = value ? (Owner?.Columns.Count(c => c.Visible && c != this) ?? 0) : -1; Owner?.OnColumnsChanged(); }
+            set { PlaceSet = true; if (visible == value) return; visible = value; if (!value && Owner != null) foreach (var c in Owner.Columns) if (c.visibleIndex > visibleIndex) c.visibleIndex--; visibleIndex = value ? (Owner?.Columns.Count(c => c.Visible && c != this) ?? 0) : -1; Owner?.OnColumnsChanged(); }
         }
         public int VisibleIndex
         {
