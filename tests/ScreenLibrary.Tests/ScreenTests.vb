@@ -164,6 +164,36 @@ Public Class ScreenTests
         Assert.True(app.BlockList.GetBlock("METER").get_Visible(ConfigType.File))
     End Sub
 
+    ''' <summary>The Add Block dialog's Ex Strategy tab shows each slot's box whole, beside its title, slot 1 first, and the Execution Cycles choice.</summary>
+    <Fact>
+    Public Sub TheAddBlockDialogsExStrategyTabShowsEverySlotWhole()
+        Dim boxes As Control() = Nothing
+        WhenShown("AddBlockDialog",
+            Sub(dialog)
+                dialog.Controls.Find("uiBlockList", True).OfType(Of ListBox)().Single().SelectedItem = "METER"
+                Dim tabs As DevExpress.XtraTab.XtraTabControl = CType(dialog.Controls.Find("uiTabControl", True).Single(), DevExpress.XtraTab.XtraTabControl)
+                tabs.SelectedTabPage = CType(dialog.Controls.Find("uiExStrategyPage", True).Single(), DevExpress.XtraTab.XtraTabPage)
+                Application.DoEvents()
+                boxes = Enumerable.Range(1, 16).SelectMany(Function(i) {dialog.Controls.Find("uiExeTitle" & i, True).Single(), dialog.Controls.Find("uiExeVal" & i, True).Single()}).Concat(dialog.Controls.Find("uiExecutionCycles", True)).ToArray()
+                ' A box shows whole when every container it stands in shows it whole.
+                Assert.All(boxes, Sub(box)
+                                      Dim c As Control = box
+                                      Do While c.Parent IsNot Nothing
+                                          Assert.True(c.Parent.ClientRectangle.Contains(c.Bounds), box.Name & " cut by " & c.Parent.Name)
+                                          c = c.Parent
+                                      Loop
+                                  End Sub)
+                CType(dialog.Controls.Find("Cancel_Button", True).Single(), Button).PerformClick()
+            End Sub)
+        Using dialog As New AddBlockDialog()
+            dialog.ShowDialog(New DeviceAppDomain(), ConfigType.File, AddBlockMode.Add)
+        End Using
+        For i As Integer = 0 To 15
+            Assert.Equal(boxes(2 * i).Top, boxes(2 * i + 1).Top)
+            Assert.True(boxes(2 * i).Right <= boxes(2 * i + 1).Left AndAlso (i = 0 OrElse boxes(2 * i - 2).Bottom <= boxes(2 * i).Top), "slot " & (i + 1) & " out of place")
+        Next
+    End Sub
+
     <Fact>
     Public Sub ConfigureBlocksShowsThePortTypesByTheirNames()
         Using control As New ConfigureBlockControl()
