@@ -1,6 +1,10 @@
 Imports System.Windows.Forms
 Imports Basler.BESTCOMSPro.Communications
 
+' The two test classes' windows measure and draw text through libgdiplus, whose one pango font map is not safe for two
+' threads at once (a test host crash: malloc(): unaligned tcache chunk detected): the test classes run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The Device Library's Bridge button: a connection to bridge 0 of the stand-in, as the button makes it, loads the
 ''' bridged device's tables through the host's bridge buffers in the same dialog the button shows.
