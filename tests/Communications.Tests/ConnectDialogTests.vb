@@ -25,6 +25,21 @@ Public Class ConnectDialogTests
         End Using
     End Sub
 
+    ''' <summary>At level 5 the "View memory only" box shows whole above the OK/Cancel panel.</summary>
+    <Fact>
+    Public Sub MemoryOnlyBoxShowsWholeAtLevel5()
+        Using dlg As New ConnectDialog()
+            Dim box As Drawing.Rectangle, room As Drawing.Rectangle
+            AddHandler dlg.Shown, Sub()
+                                      box = dlg.RectangleToClient(dlg.uiMemoryOnly.RectangleToScreen(dlg.uiMemoryOnly.ClientRectangle))
+                                      room = dlg.RectangleToClient(dlg.uiMemoryOnly.Parent.RectangleToScreen(dlg.uiMemoryOnly.Parent.ClientRectangle))
+                                      dlg.uiCancel.PerformClick()
+                                  End Sub
+            dlg.ShowDialog(Nothing, False, 5, ConnectionMethod.Ethernet, False, New List(Of IHost))
+            Assert.True(room.Contains(box) AndAlso box.Bottom <= dlg.uiPanelBottom.Top, box.ToString() & " not whole in " & room.ToString())
+        End Using
+    End Sub
+
     ''' <summary>The bridge dialog closed by OK (Mono reports that close as UserClosing) gives OK and the bridge chosen.</summary>
     <Fact>
     Public Sub BridgeDialogOkGivesTheBridgeChosen()
