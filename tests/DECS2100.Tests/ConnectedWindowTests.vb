@@ -28,18 +28,25 @@ Public Class ConnectedWindowTests
             device.Open()
             Dim view As Form = device.Shell.MdiChildren.Single()
             Assert.IsType(Of Basler.BESTCOMSPro.ScreenLibrary.StandaloneMemoryView)(view)
-            Dim control As Object = view.GetType().GetProperty("uiMemoryControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
-            Dim grid As DataGridView = CType(control.GetType().GetProperty("uiData", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DataGridView)
-            CType(control.GetType().GetProperty("uiRead", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), Button).PerformClick()
-            Dim until As Date = Now.AddSeconds(10)
-            While grid.Rows.Count = 0 AndAlso Now < until
-                Application.DoEvents()
-                Threading.Thread.Sleep(50)
-            End While
+            Dim control As Object = Nothing
+            Dim grid As DataGridView = ReadMemoryView(view, control)
             Assert.Equal(16, grid.Rows.Count)
             Assert.Equal("10", grid.Rows(1).HeaderCell.Value)
         End Using
     End Sub
+
+    ''' <summary>Reads the memory view's bytes (its Read button) and gives its grid once filled, and its control.</summary>
+    Private Shared Function ReadMemoryView(ByVal view As Form, ByRef control As Object) As DataGridView
+        control = view.GetType().GetProperty("uiMemoryControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
+        Dim grid As DataGridView = CType(control.GetType().GetProperty("uiData", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DataGridView)
+        CType(control.GetType().GetProperty("uiRead", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), Button).PerformClick()
+        Dim until As Date = Now.AddSeconds(10)
+        While grid.Rows.Count = 0 AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Return grid
+    End Function
 
     ''' <summary>An edit in the memory view, in View Edit Mode, is on the device when the user leaves the cell: 5A typed at 0x2.</summary>
     <Fact>
@@ -48,14 +55,8 @@ Public Class ConnectedWindowTests
             device.Connection.ConnectionParms.ViewMemoryOnly = True
             device.Open(change:=True)
             Dim view As Form = device.Shell.MdiChildren.Single()
-            Dim control As Object = view.GetType().GetProperty("uiMemoryControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
-            Dim grid As DataGridView = CType(control.GetType().GetProperty("uiData", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DataGridView)
-            CType(control.GetType().GetProperty("uiRead", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), Button).PerformClick()
-            Dim until As Date = Now.AddSeconds(10)
-            While grid.Rows.Count = 0 AndAlso Now < until
-                Application.DoEvents()
-                Threading.Thread.Sleep(50)
-            End While
+            Dim control As Object = Nothing
+            Dim grid As DataGridView = ReadMemoryView(view, control)
             CType(control.GetType().GetProperty("uiViewEditMode", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DevExpress.XtraBars.BarCheckItem).Checked = True
             grid.CurrentCell = grid(2, 0)
             grid.BeginEdit(True)
