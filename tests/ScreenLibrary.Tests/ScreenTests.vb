@@ -164,7 +164,7 @@ Public Class ScreenTests
         Assert.True(app.BlockList.GetBlock("METER").get_Visible(ConfigType.File))
     End Sub
 
-    ''' <summary>The Add Block dialog's Ex Strategy tab shows each slot's box whole, beside its title, slot 1 first, and the Execution Cycles choice.</summary>
+    ''' <summary>The Add Block dialog's Ex Strategy tab shows each slot's box whole, beside its title showing the slot's number, slot 1 first, and the Execution Cycles choice.</summary>
     <Fact>
     Public Sub TheAddBlockDialogsExStrategyTabShowsEverySlotWhole()
         Dim boxes As Control() = Nothing
@@ -191,6 +191,7 @@ Public Class ScreenTests
         For i As Integer = 0 To 15
             Assert.Equal(boxes(2 * i).Top, boxes(2 * i + 1).Top)
             Assert.True(boxes(2 * i).Right <= boxes(2 * i + 1).Left AndAlso (i = 0 OrElse boxes(2 * i - 2).Bottom <= boxes(2 * i).Top), "slot " & (i + 1) & " out of place")
+            Assert.Equal(CStr(i + 1), boxes(2 * i).Text)
         Next
     End Sub
 
