@@ -561,9 +561,9 @@ namespace ccTool.Tests
             }
         }
     
-        /// <summary>The memory view's Boolean display, byte by byte: zero is False, all ones True, any other byte its value in the "F(0x...)" form.</summary>
+        /// <summary>The memory view's Boolean display, word by word: zero is False, all ones True, any other word its value in the "F(0x...)" form; in Byte mode the bytes show in hex whatever the base, as the view edits them.</summary>
         [Fact]
-        public void TheMemoryViewShowsEachByteAsABoolean()
+        public void TheMemoryViewShowsEachWordAsABooleanAndEachByteInHex()
         {
             using (StandIn device = new StandIn())
             {
@@ -571,13 +571,15 @@ namespace ccTool.Tests
                 Domain domain = NewDomain();
                 domain.Connection = connection;
                 DeviceWriteData bytes = new DeviceWriteData();
-                bytes.AddByteArray(new byte[] { 0, 0xFF, 1 });
+                bytes.AddByteArray(new byte[] { 0, 0, 0xFF, 0xFF, 0, 1 });
                 Assert.True(connection.WriteMemory(0x10, bytes));
                 using (MemoryViewController view = domain.GetMemoryViewController())
                 {
-                    view.DisplayMode = DisplayMode.Byte;
+                    view.DisplayMode = DisplayMode.Word16;
                     view.DisplayBase = NumberBaseType.Boolean;
-                    Assert.Equal(new[] { "False", "True", "F(0x01)" }, view.ReadMemory(0x10, 3).Select(item => item.DisplayString));
+                    Assert.Equal(new[] { "False", "True", "F(0x0001)" }, view.ReadMemory(0x10, 6).Select(item => item.DisplayString));
+                    view.DisplayMode = DisplayMode.Byte;
+                    Assert.Equal(new[] { "FF", "00", "01" }, view.ReadMemory(0x13, 3).Select(item => item.DisplayString));
                 }
             }
         }

@@ -261,7 +261,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     {
         /// <summary>
         /// Reads device memory and formats it as the view shows it: one item per byte, 16-bit or
-        /// 32-bit word of the display mode, in the display base, with its bytes as text.
+        /// 32-bit word of the display mode, in the display base (bytes in hex, as the view edits them), with its bytes as text.
         /// </summary>
         public List<MemoryStructure> ReadMemory(uint startAddress, int byteCount)
         {
@@ -284,6 +284,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             int bits = size * 8;
             if (size == 4 && _dataType == IODataType.SingleFloat)
                 return (BitConverter.ToSingle(value, 0) * _engUnits.ScaleFactor + _engUnits.Offset).ToString();
+            if (size == 1) return number.ToString("X2"); // The view's GetHex/GetValueOfHex take Byte mode as hex whatever the base.
             switch (_base)
             {
                 case Basler.BESTCOMSPro.Utilities.NumberBaseType.Binary:
