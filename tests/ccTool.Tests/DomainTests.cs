@@ -329,6 +329,24 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>A device that stops answering under a connected domain: the controller state task's next pass tells NotConnected.</summary>
+        [Fact]
+        public void ADeviceThatStopsAnsweringIsToldNotConnected()
+        {
+            using (StandIn device = new StandIn())
+            using (Domain domain = NewDomain())
+            {
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                DeviceState? told = null;
+                domain.OnStateChange += state => told = state.State;
+                domain.CompleteInitialization();
+                device.Stop();
+                for (int i = 0; i < 150 && told == null; i++) System.Threading.Thread.Sleep(100);
+                Assert.Equal(DeviceState.NotConnected, told);
+            }
+        }
+
         /// <summary>A state set is asked of the device, which keeps it: a new connection reads it back.</summary>
         [Fact]
         public void TheStateSetIsTheDevicesStateAfterAReconnect()

@@ -55,6 +55,13 @@ namespace ccTool.Tests
             return connection;
         }
 
+        /// <summary>The stand-in stops answering: its process ends, the connection to it left open.</summary>
+        internal void Stop()
+        {
+            _process.Kill();
+            _process.WaitForExit();
+        }
+
         /// <summary>Connections to one address share one socket, so the connection is closed with the stand-in.</summary>
         public void Dispose()
         {

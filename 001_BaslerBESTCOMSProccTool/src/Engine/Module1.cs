@@ -117,10 +117,15 @@ internal partial class Module1
     internal static unsafe void dtg(CFCAdminDoc* doc) { drn(doc, 0); }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
 
-    /// <summary>The controller state task's pass: the device's attentions are read and how many have records told.</summary>
+    /// <summary>
+    /// The controller state task's pass: the device's state is read and, when it differs from the document's (NotConnected
+    /// when the device does not answer), taken and told; then the device's attentions are read and how many have records told.
+    /// </summary>
     internal static unsafe void dpl(CFCAdminDoc* doc)
     {
         NativeDoc d = Doc(doc);
+        DeviceState state = d.ReadState();
+        if (state != d.State) { d.State = state; dti(doc, (int)state); }
         int count = d.UpdateAttentions();
         if (d.NewEvents != null) d.NewEvents(count);
     }

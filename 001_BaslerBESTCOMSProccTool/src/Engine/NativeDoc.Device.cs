@@ -532,12 +532,14 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
 
         /// <summary>
         /// The controller's state, where the device keeps it: the byte after the two controllers' Modbus addresses in
-        /// the MAIN STATES table. A state written to the STATE CTRL table asks for it; the state then read is returned.
+        /// the MAIN STATES table; NotConnected when the device does not answer. A state written to the STATE CTRL table
+        /// asks for it; the state then read is returned.
         /// </summary>
         internal DeviceState ReadState()
         {
             Dev.ITableEntry table = _device.TablesList.GetEntry("MAIN STATES");
-            return (DeviceState)_device.Connection.ReadDevice(table.StartAddress + 2, 1).ReadByte(0);
+            DeviceReadData data = _device.Connection.ReadDevice(table.StartAddress + 2, 1);
+            return data.Count == 1 ? (DeviceState)data.ReadByte(0) : DeviceState.NotConnected;
         }
 
         internal DeviceState RequestState(DeviceState state)
