@@ -91,6 +91,48 @@ Public Class DiagramScreenTests
     End Sub
 
     ''' <summary>
+    ''' On the print preview's toolbar, as it opens over the application, a click at each command's place reaches that command
+    ''' (none is drawn over another), and Show Next Page turns from page 1 to page 2.
+    ''' </summary>
+    <Fact>
+    Public Sub EachPrintPreviewToolbarCommandHasItsOwnPlaceAndShowNextPageTurnsThePage()
+        Dim app As New DeviceAppDomain()
+        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
+        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
+                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Using shell As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Drawing.Rectangle(30, 40, 1000, 700)}
+            shell.Show()
+            controller.View.Show()
+            Dim reached As New List(Of String)
+            Dim commands As New List(Of String)
+            Dim page As String = Nothing
+            Dim shown As EventHandler = Nothing
+            shown = Sub()
+                        Dim preview As Form = Application.OpenForms.OfType(Of Basler.BESTCOMSPro.Utilities.PrintPreviewDialog)().FirstOrDefault(Function(f) f.Visible)
+                        If preview Is Nothing Then Return
+                        RemoveHandler Application.Idle, shown
+                        Dim strips As List(Of ToolStrip) = preview.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of ToolStrip)()).ToList()
+                        Dim toolbar As ToolStrip = strips.Single(Function(s) Not TypeOf s Is MenuStrip AndAlso Not TypeOf s Is StatusStrip)
+                        For Each item As ToolStripItem In toolbar.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available AndAlso i.Placement = ToolStripItemPlacement.Main AndAlso Not TypeOf i Is ToolStripSeparator)
+                            commands.Add(item.Text)
+                            Dim center As New Drawing.Point(item.Bounds.X + item.Bounds.Width \ 2, item.Bounds.Y + item.Bounds.Height \ 2)
+                            reached.Add(toolbar.GetItemAt(center)?.Text)
+                        Next
+                        toolbar.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Show Next Page").PerformClick()
+                        page = strips.OfType(Of StatusStrip)().Single().Items(0).Text
+                        preview.Close()
+                    End Sub
+            AddHandler Application.Idle, shown
+            Dim report As New SettingsReport(shell, app)
+            report.PrintView(controller.View, True)
+
+            Assert.Contains("Zoom In", commands)
+            Assert.Equal(commands, reached)
+            Assert.StartsWith("Page 2 of ", page)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Printed to fit (Page Setup's default), each page of the diagram (Letter landscape, its own page setup) lies whole
     ''' on the paper: the scale the view sets for the link (ApplyCustomScaling) takes the page as it lies, and the page
     ''' the drawing is cut into (BeginPrint) is its paper's inches at 96 pixels, the printed pictures' unit.

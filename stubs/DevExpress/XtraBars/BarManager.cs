@@ -223,7 +223,7 @@ namespace DevExpress.XtraBars
         void CreateStrip(Bar bar)
         {
             if (bar.Strip != null) return;
-            ToolStrip strip = bar == MainMenu ? new BarMenuStrip() : bar == StatusBar ? new StatusStrip { SizingGrip = false } : new ToolStrip { GripStyle = ToolStripGripStyle.Hidden };
+            ToolStrip strip = bar == MainMenu ? new BarMenuStrip() : bar == StatusBar ? new StatusStrip { SizingGrip = false } : new BarToolStrip { GripStyle = ToolStripGripStyle.Hidden };
             strip.Dock = DockStyle.None;
             strip.AutoSize = false;
             strip.Tag = bar;
@@ -248,6 +248,16 @@ namespace DevExpress.XtraBars
         class BarMenuStrip : MenuStrip
         {
             protected override void Dispose(bool disposing) { if (disposing) ProcessDialogKey(Keys.Escape); base.Dispose(disposing); }
+        }
+
+        /// <summary>
+        /// A toolbar's strip. Mono hands an item that fits again from the overflow back to the bar with the overflow laid out once more
+        /// while its list still holds the item: the item keeps its place in the overflow, drawn at the bar's left over the first items,
+        /// where a click reaches those. The bar's items are placed again once each is back on the bar.
+        /// </summary>
+        class BarToolStrip : ToolStrip
+        {
+            protected override void SetDisplayedItems() { base.SetDisplayedItems(); LayoutEngine.Layout(this, new LayoutEventArgs(this, null)); }
         }
 
         /// <summary>Replaces the ToolStrip items in <paramref name="items"/> with views of <paramref name="links"/>.</summary>
