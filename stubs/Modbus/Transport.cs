@@ -93,6 +93,7 @@ namespace Modbus.Device
     {
         private readonly TcpClient _tcp;
         private readonly UdpClient _udp;
+        private NetworkStream _stream;  // taken once: a broken link then fails with an I/O error (GetStream throws InvalidOperationException once the socket is marked not connected)
         private ushort _transactionId;
 
         internal IpTransport(TcpClient tcp, UdpClient udp)
@@ -128,7 +129,7 @@ namespace Modbus.Device
             {
                 if (_tcp != null)
                 {
-                    NetworkStream stream = _tcp.GetStream();
+                    NetworkStream stream = _stream ?? (_stream = _tcp.GetStream());
                     stream.Write(adu, 0, adu.Length);
                     header = new byte[6];
                     ReadExactly(stream.Read, header, 0, 6);

@@ -329,9 +329,12 @@ namespace ccTool.Tests
             }
         }
 
-        /// <summary>A device that stops answering under a connected domain: the controller state task's next pass tells NotConnected.</summary>
+        /// <summary>
+        /// A device that stops answering under a connected domain: the controller state task's next pass tells NotConnected;
+        /// once it answers again on its port, the connection makes a new link and a later pass tells its state.
+        /// </summary>
         [Fact]
-        public void ADeviceThatStopsAnsweringIsToldNotConnected()
+        public void ADeviceThatStopsAnsweringIsToldNotConnectedUntilItAnswersAgain()
         {
             using (StandIn device = new StandIn())
             using (Domain domain = NewDomain())
@@ -344,6 +347,11 @@ namespace ccTool.Tests
                 device.Stop();
                 for (int i = 0; i < 150 && told == null; i++) System.Threading.Thread.Sleep(100);
                 Assert.Equal(DeviceState.NotConnected, told);
+
+                told = null;
+                device.Start();
+                for (int i = 0; i < 150 && told == null; i++) System.Threading.Thread.Sleep(100);
+                Assert.Equal(DeviceState.ExecutingApplication, told);
             }
         }
 

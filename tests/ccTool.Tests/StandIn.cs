@@ -13,7 +13,8 @@ namespace ccTool.Tests
     /// <summary>The device stand-in (stubs/DeviceStandIn) on a free port of 127.0.0.1, and a connection to it.</summary>
     internal sealed class StandIn : IDisposable
     {
-        private readonly Process _process;
+        private readonly string _options;
+        private Process _process;
         private IConnection _connection;
         internal readonly int Port;
 
@@ -23,10 +24,16 @@ namespace ccTool.Tests
             probe.Start();
             Port = ((IPEndPoint)probe.LocalEndpoint).Port;
             probe.Stop();
+            _options = options;
+            Start();
+        }
 
+        /// <summary>Starts the stand-in's process on Port, and waits until it answers.</summary>
+        internal void Start()
+        {
             string dir = AppDomain.CurrentDomain.BaseDirectory;
             while (!File.Exists(Path.Combine(dir, "out", "DeviceStandIn.exe"))) dir = Path.GetDirectoryName(dir.TrimEnd('/'));
-            _process = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --seconds 120 {2}", Path.Combine(dir, "out", "DeviceStandIn.exe"), Port, options))
+            _process = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --seconds 120 {2}", Path.Combine(dir, "out", "DeviceStandIn.exe"), Port, _options))
             {
                 UseShellExecute = false,
                 RedirectStandardInput = true
