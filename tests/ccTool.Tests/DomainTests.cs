@@ -205,8 +205,8 @@ namespace ccTool.Tests
                 db.ExecuteQuery("DELETE FROM AppSettings WHERE SettingName = 'SseHeaderRefreshMS'");
             Basler.BESTCOMSPro.DataLibrary.AppDatabase.Cleanup();
             using (StandIn device = new StandIn())
+            using (Domain domain = NewDomain())
             {
-                Domain domain = NewDomain();
                 domain.Connection = device.Connect();
                 ReadDevice(domain);
 
