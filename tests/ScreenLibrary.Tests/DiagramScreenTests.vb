@@ -54,10 +54,11 @@ Public Class DiagramScreenTests
 
     ''' <summary>
     ''' File > Print Preview of the diagram (SettingsReport.PrintView, as the domain's PrintPreview runs it) opens the
-    ''' preview over the application, its page showing the diagram's blocks.
+    ''' preview over the application, its page showing the diagram's blocks. On its toolbar a click at each command's place
+    ''' reaches that command (none is drawn over another), and Show Next Page turns from page 1 to page 2.
     ''' </summary>
     <Fact>
-    Public Sub ThePrintPreviewOpensOverTheApplicationShowingTheDiagram()
+    Public Sub ThePrintPreviewOpensOverTheApplicationShowingTheDiagramAndTurnsItsPages()
         Dim app As New DeviceAppDomain()
         app.BlockList(ConfigType.File).GetBlock("AVR").set_Visible(ConfigType.File, True)
         Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
@@ -68,6 +69,9 @@ Public Class DiagramScreenTests
             controller.View.Show()
             Dim bounds As Drawing.Rectangle
             Dim pixels As New List(Of Integer)
+            Dim reached As New List(Of String)
+            Dim commands As New List(Of String)
+            Dim page As String = Nothing
             Dim shown As EventHandler = Nothing
             shown = Sub()
                         Dim preview As Form = Application.OpenForms.OfType(Of Basler.BESTCOMSPro.Utilities.PrintPreviewDialog)().FirstOrDefault(Function(f) f.Visible)
@@ -79,38 +83,6 @@ Public Class DiagramScreenTests
                             pages.DrawToBitmap(picture, New Drawing.Rectangle(Drawing.Point.Empty, pages.Size))
                             pixels.AddRange(From x In Enumerable.Range(0, pages.Width) From y In Enumerable.Range(0, pages.Height) Select picture.GetPixel(x, y).ToArgb())
                         End Using
-                        preview.Close()
-                    End Sub
-            AddHandler Application.Idle, shown
-            Dim report As New SettingsReport(shell, app)
-            report.PrintView(controller.View, True)
-
-            Assert.Equal(shell.Bounds, bounds)
-            Assert.Contains(Drawing.Color.LightYellow.ToArgb(), pixels)
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' On the print preview's toolbar, as it opens over the application, a click at each command's place reaches that command
-    ''' (none is drawn over another), and Show Next Page turns from page 1 to page 2.
-    ''' </summary>
-    <Fact>
-    Public Sub EachPrintPreviewToolbarCommandHasItsOwnPlaceAndShowNextPageTurnsThePage()
-        Dim app As New DeviceAppDomain()
-        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
-        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
-                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
-        Using shell As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Drawing.Rectangle(30, 40, 1000, 700)}
-            shell.Show()
-            controller.View.Show()
-            Dim reached As New List(Of String)
-            Dim commands As New List(Of String)
-            Dim page As String = Nothing
-            Dim shown As EventHandler = Nothing
-            shown = Sub()
-                        Dim preview As Form = Application.OpenForms.OfType(Of Basler.BESTCOMSPro.Utilities.PrintPreviewDialog)().FirstOrDefault(Function(f) f.Visible)
-                        If preview Is Nothing Then Return
-                        RemoveHandler Application.Idle, shown
                         Dim strips As List(Of ToolStrip) = preview.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of ToolStrip)()).ToList()
                         Dim toolbar As ToolStrip = strips.Single(Function(s) Not TypeOf s Is MenuStrip AndAlso Not TypeOf s Is StatusStrip)
                         For Each item As ToolStripItem In toolbar.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available AndAlso i.Placement = ToolStripItemPlacement.Main AndAlso Not TypeOf i Is ToolStripSeparator)
@@ -126,6 +98,8 @@ Public Class DiagramScreenTests
             Dim report As New SettingsReport(shell, app)
             report.PrintView(controller.View, True)
 
+            Assert.Equal(shell.Bounds, bounds)
+            Assert.Contains(Drawing.Color.LightYellow.ToArgb(), pixels)
             Assert.Contains("Zoom In", commands)
             Assert.Equal(commands, reached)
             Assert.StartsWith("Page 2 of ", page)
