@@ -55,7 +55,8 @@ Public Class DiagramScreenTests
     ''' <summary>
     ''' File > Print Preview of the diagram (SettingsReport.PrintView, as the domain's PrintPreview runs it) opens the
     ''' preview over the application, its page showing the diagram's blocks. On its toolbar a click at each command's place
-    ''' reaches that command (none is drawn over another), and Show Next Page turns from page 1 to page 2.
+    ''' reaches that command (none is drawn over another), and Show Next Page turns from page 1 to page 2. Widened and zoomed
+    ''' out, so that the last page is shorter than the view, the counter names the page Show Last and Show Prev Page went to.
     ''' </summary>
     <Fact>
     Public Sub ThePrintPreviewOpensOverTheApplicationShowingTheDiagramAndTurnsItsPages()
@@ -71,7 +72,7 @@ Public Class DiagramScreenTests
             Dim pixels As New List(Of Integer)
             Dim reached As New List(Of String)
             Dim commands As New List(Of String)
-            Dim page As String = Nothing
+            Dim counter As New List(Of String)
             Dim shown As EventHandler = Nothing
             shown = Sub()
                         Dim preview As Form = Application.OpenForms.OfType(Of Basler.BESTCOMSPro.Utilities.PrintPreviewDialog)().FirstOrDefault(Function(f) f.Visible)
@@ -90,8 +91,11 @@ Public Class DiagramScreenTests
                             Dim center As New Drawing.Point(item.Bounds.X + item.Bounds.Width \ 2, item.Bounds.Y + item.Bounds.Height \ 2)
                             reached.Add(toolbar.GetItemAt(center)?.Text)
                         Next
-                        toolbar.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Show Next Page").PerformClick()
-                        page = strips.OfType(Of StatusStrip)().Single().Items(0).Text
+                        For Each command As String In {"Show Next Page", "Zoom Out", "Show Last Page", "Show Prev Page"}
+                            If command = "Zoom Out" Then preview.Size = New Drawing.Size(1260, 1000)
+                            toolbar.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = command).PerformClick()
+                            counter.Add(strips.OfType(Of StatusStrip)().Single().Items(0).Text)
+                        Next
                         preview.Close()
                     End Sub
             AddHandler Application.Idle, shown
@@ -102,7 +106,7 @@ Public Class DiagramScreenTests
             Assert.Contains(Drawing.Color.LightYellow.ToArgb(), pixels)
             Assert.Contains("Zoom In", commands)
             Assert.Equal(commands, reached)
-            Assert.StartsWith("Page 2 of ", page)
+            Assert.Equal({"Page 2 of 6", "Page 2 of 6", "Page 6 of 6", "Page 5 of 6"}, counter)
         End Using
     End Sub
 

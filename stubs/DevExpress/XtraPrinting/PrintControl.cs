@@ -10,6 +10,7 @@ namespace DevExpress.XtraPrinting.Control
         const int Gap = 12;
         PrintingSystemBase ps;
         float zoom = 1;
+        int selected;
 
         public PrintControl()
         {
@@ -32,12 +33,19 @@ namespace DevExpress.XtraPrinting.Control
 
         /// <summary>Raised when the pages, the zoom or the shown page change (the bar manager updates its items).</summary>
         public event EventHandler StateChanged;
-        public float Zoom { get => zoom; set { zoom = Math.Max(0.1f, Math.Min(5f, value)); OnPagesChanged(this, EventArgs.Empty); } }
+        public float Zoom { get => zoom; set { int page = SelectedPageIndex; zoom = Math.Max(0.1f, Math.Min(5f, value)); OnPagesChanged(this, EventArgs.Empty); ShowPage(page); } }
         public int PageCount => ps?.Pages.Count ?? 0;
-        /// <summary>Zero-based number of the page at the top of the view.</summary>
-        public int SelectedPageIndex
+        /// <summary>Zero-based number of the page last shown (a last page shorter than the view never reaches its top), or mostly in view after scrolling by hand.</summary>
+        public int SelectedPageIndex => Math.Max(0, Math.Min(PageCount - 1, selected));
+
+        void SelectPageInView()
         {
-            get { int y = -AutoScrollPosition.Y, top = Gap; for (int i = 0; i < PageCount; i++) { top += PageRect(i).Height + Gap; if (top > y + Gap) return i; } return Math.Max(0, PageCount - 1); }
+            int y = -AutoScrollPosition.Y, most = -1;
+            for (int i = 0; i < PageCount; i++)
+            {
+                var r = PageRect(i); int seen = Math.Min(r.Bottom, y + ClientSize.Height) - Math.Max(r.Top, y);
+                if (seen > most) { most = seen; selected = i; }
+            }
         }
 
         Size PixelSize(Page p) => new Size((int)(p.PageSize.Width * zoom * 0.96f), (int)(p.PageSize.Height * zoom * 0.96f));
@@ -63,6 +71,7 @@ namespace DevExpress.XtraPrinting.Control
             if (PageCount == 0) return;
             index = Math.Max(0, Math.Min(PageCount - 1, index));
             AutoScrollPosition = new Point(-AutoScrollPosition.X, PageRect(index).Top - Gap);
+            selected = index;
             Invalidate(); StateChanged?.Invoke(this, EventArgs.Empty);
         }
 
@@ -80,8 +89,8 @@ namespace DevExpress.XtraPrinting.Control
             }
         }
 
-        protected override void OnScroll(ScrollEventArgs se) { base.OnScroll(se); StateChanged?.Invoke(this, EventArgs.Empty); }
-        protected override void OnMouseWheel(MouseEventArgs e) { base.OnMouseWheel(e); StateChanged?.Invoke(this, EventArgs.Empty); }
+        protected override void OnScroll(ScrollEventArgs se) { base.OnScroll(se); SelectPageInView(); StateChanged?.Invoke(this, EventArgs.Empty); }
+        protected override void OnMouseWheel(MouseEventArgs e) { base.OnMouseWheel(e); SelectPageInView(); StateChanged?.Invoke(this, EventArgs.Empty); }
 
         protected override void OnPaint(PaintEventArgs e)
         {
