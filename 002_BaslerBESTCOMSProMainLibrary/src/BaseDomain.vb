@@ -93,6 +93,7 @@ Public MustInherit Class BaseDomain
         ElseIf _connectionParms IsNot Nothing Then
             dev.ConnectionParms = _connectionParms
         End If
+        AddHandler dev.OnAssignmentChanged, AddressOf Device_OnAssignmentChanged
         AddHandler dev.OnBlockAssignmentChanged, AddressOf Device_OnBlockAssignmentChanged
         AddHandler dev.OnConfigFileChanged, AddressOf Device_OnConfigFileChanged
         AddHandler dev.OnNewAlarms, AddressOf Device_OnNewAlarms
@@ -758,6 +759,12 @@ Public MustInherit Class BaseDomain
         Else
             RaiseEvent BlockAssignmentChanged(blockName)
         End If
+    End Sub
+
+    ''' <summary>Save As gives a file session a new file name: the caption names it.</summary>
+    Private Sub Device_OnAssignmentChanged()
+        Dim controller As BaseMainMDIViewController = TryCast(_viewController, BaseMainMDIViewController)
+        If controller IsNot Nothing Then controller.SetFormCaption()
     End Sub
 
     Private Sub Device_OnConfigFileChanged(ByVal configFileName As String)

@@ -31,4 +31,16 @@ Public Class OpenSettingsFileTests
         shell.Close()
     End Sub
 
+    ''' <summary>After File > Save As the window's caption (which the shell's Window menu lists) names the new file.</summary>
+    <Fact>
+    Public Sub SaveAsNamesTheNewFileInTheWindowsCaption()
+        Dim shell As New Form With {.IsMdiContainer = True}
+        shell.Show()
+        Dim app As Domain = FileWindow.Open(shell)
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bpf")
+        ChoosingFile(file, Sub() app.ProcessShellCommand(ShellCommands.Command.SaveFileAs))
+        Assert.EndsWith(" - " & file, shell.MdiChildren.Single().Text)
+        shell.Close()
+    End Sub
+
 End Class

@@ -778,7 +778,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (retVal)
             {
                 //Set the Config File Name and Path in connection Parms
-                if (ConfigFileOnly)
+                if (this.Connection.ConnectionParms.ConnectionMethod == ConnectionMethod.File)
                     this.Connection.ConnectionParms.FileName = this.FileConfigNamenPath;
 
                 //Broadcast Config Path State Changed
