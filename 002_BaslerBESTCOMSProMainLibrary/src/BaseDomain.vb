@@ -811,9 +811,9 @@ Public MustInherit Class BaseDomain
         args.FilterIndex = dialog.FilterIndex
     End Sub
 
-    ''' <summary>The device's messages are shown owned by the shell; the user's choice goes back in args.Result.</summary>
+    ''' <summary>The device's messages are shown owned by PopupMessageOwner (the wait view while a file loads); the user's choice goes back in args.Result.</summary>
     Private Sub Device_OnShowMessageBox(ByVal args As ccTool.Events.MessageBoxEventArgs)
-        args.Result = CustomMessageBoxController.ShowMessage(_owner, args.Prompt, String.Empty, "BESTCOMS™Pro Message", args.Buttons, args.Icon, False, True)
+        args.Result = CustomMessageBoxController.ShowMessage(PopupMessageOwner, args.Prompt, String.Empty, "BESTCOMS™Pro Message", args.Buttons, args.Icon, False, True)
     End Sub
 
     Private Sub _viewController_MainMDIViewActivated() Handles _viewController.MainMDIViewActivated

@@ -461,12 +461,16 @@ namespace ccTool.Tests
         }
 
         [Fact]
-        public void AFileThatIsNoSettingsFileIsNotOpened()
+        public void AFileThatIsNoSettingsFileIsNotOpenedAndTheUserIsToldWhy()
         {
             string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".bpf");
             File.WriteAllText(file, "not a settings file");
+            Domain domain = NewDomain();
+            string shown = null;
+            domain.OnShowMessageBox += args => shown = args.Prompt;
 
-            Assert.False(NewDomain().OpenConfigFile(file));
+            Assert.False(domain.OpenConfigFile(file));
+            Assert.Equal("Attempted to read past the end of the stream.", shown);
         }
 
         [Fact]

@@ -20,6 +20,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             _doc = NativeDoc.Create(_app);
             Document.AskFileName = AskSaveFileName;
+            Document.ShowMessage = text => ShowMessageBox(new MessageBoxEventArgs(text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error));
             Document.AskSaveChanges = AskSaveChanges;
             Document.AskFile = AskFile;
             Document.RefreshDisplay = RefreshDisplay;

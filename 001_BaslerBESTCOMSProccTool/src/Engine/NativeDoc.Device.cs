@@ -20,6 +20,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
         /// <summary>Asks where to save when the document has no file yet; null cancels.</summary>
         internal Func<string> AskFileName;
 
+        /// <summary>Tells the user why a settings file can't be read.</summary>
+        internal Action<string> ShowMessage;
+
         internal Dev.BaseBaslerDevice Device { get { return _device; } }
 
         /// <summary>Reads a settings file into the File configuration.</summary>
@@ -32,8 +35,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             }
             catch (Exception e)
             {
-                // An unreadable or newer file is reported and leaves the document as it was.
+                // An unreadable or newer file is reported to the user and leaves the document as it was.
                 Utils.AddExceptionToEventsLog(e, false);
+                if (ShowMessage != null) ShowMessage(e.Message);
                 return false;
             }
             _device = device;
