@@ -95,4 +95,27 @@ Public Class WorkerTests
         Assert.Equal(3, results("second"))
     End Sub
 
+    ''' <summary>File > Open Configuration shows the wait view, its two messages readable, while its work loads the file.</summary>
+    <Fact>
+    Public Sub TheWaitViewShowsItsMessagesWholeWhileItsWorkRuns()
+        Dim shown As New List(Of Drawing.Rectangle)
+        Dim client As Drawing.Rectangle
+        Using view As New WaitView()
+            view.Initialize("Loading...", "Loading A.bpf...", "*EMPTY*", False, 100, 1, True,
+                            Sub(close, status, state)
+                                view.Invoke(Sub()
+                                                client = view.ClientRectangle
+                                                For Each name In {"uiWaitMessage1", "uiWaitMessage2"}
+                                                    Dim message = view.Controls.Find(name, True).Single()
+                                                    shown.Add(view.RectangleToClient(message.RectangleToScreen(message.ClientRectangle)))
+                                                Next
+                                            End Sub)
+                                close()
+                            End Sub)
+            view.ShowDialog(Nothing)
+        End Using
+        Assert.Equal(2, shown.Count)
+        Assert.All(shown, Sub(r) Assert.True(client.Contains(r), $"{r} outside {client}"))
+    End Sub
+
 End Class
