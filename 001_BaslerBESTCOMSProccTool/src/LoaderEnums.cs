@@ -21,14 +21,15 @@ namespace Basler.BESTCOMSPro.ccTool
         UploadAlarmDefinitions = 3,
         UploadBlockDefinitions = 2,
         Connecting = 0,
-        // The names the load dialog (002) shows the steps by.
+        // The names the load dialog (002) shows the steps by: each is the step it points its
+        // arrow at (LoadDiagramInfo only checks the diagram).
         LoadAddressTable = UploadTableOfTables,
         LoadingBlocksTable = UploadBlockDefinitions,
-        LoadingBlockdefinitions = ReadBlockDescriptions,
+        LoadingBlockdefinitions = ReadRAMConfiguration,
         LoadingBlockAlarms = UploadAlarmDefinitions,
-        LoadingRamSetting = ReadRAMConfiguration,
-        LoadFlash = ReadFlashConfiguration,
-        LoadDiagramInfo = ReadBlockDiagramInfo,
+        LoadingRamSetting = ReadFlashConfiguration,
+        LoadFlash = ReadBlockDiagramInfo,
+        LoadDiagramInfo = ReadBlockDescriptions,
         Validating = ValidatingController,
     }
 

@@ -75,6 +75,8 @@ namespace Basler.BESTCOMSPro.ccTool
             _progress = new LoaderProgress();
             bool loaded = Engine.NativeDoc.Of(_doc).LoadFromDevice(domain.Connection, action =>
             {
+                // Each step gets its own progress, as the dialog reads it after the next has begun.
+                _progress = new LoaderProgress();
                 _progress.Action = action;
                 UpdateProgress();
                 return !InterruptionRequested;

@@ -8,7 +8,7 @@ Imports Basler.BESTCOMSPro.MainLibrary
 ''' <summary>File > Connect: the dialog showing the steps of loading the device's table of tables.</summary>
 Public Class LoadTableOfTablesDialogTests
 
-    ''' <summary>Each step reads by its name, its arrow or check (not a blank square) beside the name, not over it.</summary>
+    ''' <summary>Each step reads by its name, its arrow or check (not a blank square) beside the name, not over it; after the load all but the last are checked.</summary>
     <Fact>
     Public Sub EachStepShowsItsNameWithItsImageBeside()
         Using device As New StandIn("DECS-2100"), dialog As New LoadTableOfTablesDialog()
@@ -34,6 +34,9 @@ Public Class LoadTableOfTablesDialogTests
                 Assert.True(Enumerable.Range(0, 256).Select(Function(i) bitmap.GetPixel(i Mod 16, i \ 16)).Distinct().Count() > 1, stepLabel.Name)
             Next
             Assert.DoesNotContain(labels, Function(l) l.Text.StartsWith("Static"))
+            ' The steps were marked in order: each is checked and the arrow is left on the last.
+            Dim marks As Integer() = labels.Where(Function(l) l.ImageList IsNot Nothing AndAlso l.Text = "").OrderBy(Function(l) l.Top).Select(Function(l) l.ImageIndex).ToArray()
+            Assert.Equal(Enumerable.Repeat(1, 7).Concat({0}), marks)
         End Using
     End Sub
 

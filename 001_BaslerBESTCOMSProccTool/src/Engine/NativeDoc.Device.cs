@@ -101,9 +101,22 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             Dev.BaseBaslerDevice device = new Dev.BaslerDevice();
             device.Connection = connection;
             Dev.LoaderState result = Dev.LoaderState.Err;
+            HashSet<LoaderAction> started = new HashSet<LoaderAction>();
+            int told = 0;
             using (Dev.ILoadTablesTask task = device.GetLoadTablesTask(null))
             {
-                task.Progress += (sender, state) => { if (!progress(ActionOf(state))) sender.Cancel(); };
+                // The task reads the block definitions, alarms, RAM and Flash at once; each step is
+                // told once, in the dialog's order, when it and the steps before it have started.
+                // Validation follows every read, so all the steps before it have then run.
+                task.Progress += (sender, state) =>
+                {
+                    lock (started)
+                    {
+                        started.Add(ActionOf(state));
+                        while (told < Steps.Length && (started.Contains(Steps[told]) || state == Dev.LoaderState.ValidatingControllerComplete))
+                            if (!progress(Steps[told++])) sender.Cancel();
+                    }
+                };
                 task.Complete += (sender, state) => { if (result != Dev.LoaderState.Err) result = state; };
                 result = Dev.LoaderState.Connecting;
                 task.Start();
@@ -280,6 +293,13 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
             for (int i = 0; i < length; i++) to[i] = text[i];
             to[length] = '\0';
         }
+
+        /// <summary>
+        /// The steps in the order the load dialog (002) lists them.
+        /// </summary>
+        private static readonly LoaderAction[] Steps = { LoaderAction.Connecting, LoaderAction.LoadAddressTable, LoaderAction.LoadingBlocksTable,
+            LoaderAction.LoadingBlockdefinitions, LoaderAction.LoadingRamSetting, LoaderAction.LoadFlash, LoaderAction.LoadDiagramInfo,
+            LoaderAction.LoadingBlockAlarms, LoaderAction.Validating };
 
         private static LoaderAction ActionOf(Dev.LoaderState state)
         {
