@@ -98,4 +98,24 @@ Public Class SettingsScreenBindingTests
         Assert.True(shown, place.ToString())
     End Sub
 
+    ''' <summary>
+    ''' Settings Explorer > Product Information shows its help text whole in the Help panel beside the product's
+    ''' details: every character of the three lines lies inside the box.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductInformationShowsItsHelpTextWhole()
+        Dim shell As New Form With {.IsMdiContainer = True, .Size = New Drawing.Size(1000, 800)}
+        shell.Show()
+        Dim main As IMainMDIViewController = CType(FileWindow.Open(shell), IApplication).MainMDIViewController
+        Application.DoEvents()
+        main.OpenNewView("ProductInfoController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty)
+        Application.DoEvents()
+
+        Dim help As TextBox = CType(main.GetController("ProductInfoController", TreeViewCollection.TreeViewLoadType.Settings, String.Empty).View.Controls.Find("uiHelpText", True).Single(), TextBox)
+        Dim last As Drawing.Point = help.GetPositionFromCharIndex(help.Text.TrimEnd().Length - 1)
+        Dim inside As Boolean = help.ClientRectangle.Contains(last)
+        shell.Close()
+        Assert.True(inside, last.ToString() & " " & help.ClientSize.ToString())
+    End Sub
+
 End Class
