@@ -39,6 +39,26 @@ Public Class ShellDialogTests
         End Using
     End Sub
 
+    ''' <summary>The activation dialog shows the whole activation request (three lines) the user is to send.</summary>
+    <Fact>
+    Public Sub ActivationDialogShowsTheWholeRequest()
+        Dim inside As Boolean? = Nothing
+        Dim look As EventHandler = Sub(sender, e)
+                                       Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(form) form.Name = "ActivationDialog")
+                                       If dialog Is Nothing OrElse inside.HasValue Then Return
+                                       Dim request As TextBox = CType(dialog.Controls.Find("uiActivationRequest", True).Single(), TextBox)
+                                       inside = request.ClientRectangle.Contains(request.GetPositionFromCharIndex(request.Text.TrimEnd().Length - 1))
+                                       dialog.Close()
+                                   End Sub
+        AddHandler Application.Idle, look
+        Try
+            ShellUtils.RequestActivationKey(Nothing)
+        Finally
+            RemoveHandler Application.Idle, look
+        End Try
+        Assert.True(inside)
+    End Sub
+
     ''' <summary>View > Alarms: the list widens with its window, so long descriptions can be read whole.</summary>
     <Fact>
     Public Sub AlarmListWidensWithItsWindow()
