@@ -255,6 +255,36 @@ Public Class EventDocumentTests
         Assert.Contains(String.Format("Error uploading data!{0}{0}Error reading file on line 13.", Environment.NewLine), ImportDataLogWithABadRow("No"))
     End Sub
 
+    ''' <summary>View > View Channel Props of an event recording shows its properties whole, the sample counts last.</summary>
+    <Fact>
+    Public Sub EventPropertiesAreShownWhole()
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        DocumentFactory.ShowDocument(WriteTextLog("Triggered: "), Nothing, IEventDocument.EventDataType.EventRecorder)
+        Dim view As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+        Dim inside As Boolean? = Nothing
+        Dim seen As String = Nothing
+        ' The dialog is looked at before the class's timer closes it.
+        _closeDialogs.Stop()
+        Dim look As New Timer With {.Interval = 50, .Enabled = True}
+        AddHandler look.Tick, Sub()
+                                  Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Name = "EventProperties")
+                                  If dialog Is Nothing OrElse inside.HasValue Then Return
+                                  Dim header As TextBox = CType(dialog.Controls.Find("uiHeader", True).Single(), TextBox)
+                                  Dim last As Drawing.Point = header.GetPositionFromCharIndex(header.Text.TrimEnd().Length - 1)
+                                  inside = header.ClientRectangle.Contains(last)
+                                  seen = last.ToString() & " " & header.ClientSize.ToString()
+                                  dialog.Close()
+                              End Sub
+        Try
+            CType(view.GetType().GetProperty("uiViewChannelProps", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevExpress.XtraBars.BarItem).PerformClick()
+        Finally
+            look.Dispose()
+            view.Close()
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+        Assert.True(inside, seen)
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
