@@ -161,6 +161,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             
             ((IDisposable)_numericValue)?.Dispose();
             (_context as IDisposable)?.Dispose();
+            _numericValue = null;
+            _context = null;
 
             _dirtyFlag = true;
         }
@@ -180,6 +182,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             
             ((IDisposable)_numericValue)?.Dispose();
             (_context as IDisposable)?.Dispose();
+            _numericValue = null;
+            _context = null;
 
             _dirtyFlag = true;
         }
@@ -193,7 +197,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             _value = value;
             _displayType = displayType;
             _type = AssignmentType.Constant;
-            _numericValue.SetValue(value, displayType);
+            _numericValue?.SetValue(value, displayType);
 
             _dirtyFlag = true;
         }
