@@ -558,8 +558,13 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     }
 
     public virtual void ResetBuffers() { 
-      ClearBuffer(BufferType.Current);
-      ClearBuffer(BufferType.Return);
+      System.Threading.Monitor.Enter(_lock);
+      try {
+        ClearBuffer(BufferType.Current);
+        ClearBuffer(BufferType.Return);
+      } finally {
+        System.Threading.Monitor.Exit(_lock);
+      }
     }
     #endregion IAutoTuneWorker Members
     #region Private Methods
@@ -646,8 +651,8 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     }
 
     /// <summary>
-    /// The buffers are cleared without taking the lock, so ResetBuffers can run alongside
-    /// ParseData.
+    /// The buffers are cleared without taking the lock; callers that share them with ParseData
+    /// hold the lock around this.
     /// </summary>
     private void ClearBuffer(BufferType bufferType) {
       switch (bufferType) {
