@@ -519,9 +519,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 this._context = new ContextFlags();
             }
 
-            // This overwrites the port's own configuration with the requested one as a side
-            // effect, not only for this call.
-            this._context.Configuration = config;
+            // The requested configuration applies only to the copy below, not to the port's own
+            // context.
 
             Assignment result;
             try
@@ -529,6 +528,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // The Assignment receives a temporary copy of the context that is disposed once
                 // construction is done, so it must not keep that copy.
                 context = new ContextFlags(this.Context);
+                context.Configuration = config;
                 context.ShowEngineeringUnits = showEngineerUnits;
                 CProgramBlockIO* ptrWrapped = this.pInner;
                 result = new Assignment(this._domain, (CProgramBlockInput*)ptrWrapped, context);
