@@ -153,13 +153,13 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         }
 
         /// <summary>
-        /// Returns null when the version byte at 150 differs. A missing block number is not checked
-        /// before that byte is read.
+        /// Returns null when the version byte at 150 differs. A missing block number also returns
+        /// null.
         /// </summary>
         public unsafe IBlock FindBlock(int blockNumber, int version) {
             CBlockList* pInner = this.pInner;
             CProgramBlock* program = CBlockList_GetBlock(pInner, (ushort)blockNumber, 0);
-            if (*((byte*)program + 150) == version) {
+            if (program != null && *((byte*)program + 150) == version) {
                 IBlock block;
                 ContextFlags context;
                 if (_context == null) {
