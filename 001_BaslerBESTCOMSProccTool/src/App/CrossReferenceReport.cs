@@ -71,6 +71,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
     public partial class CrossReferenceReport
     {
         private IDomain _domain;
+        private CrossReferenceReportArguments _arguments = new CrossReferenceReportArguments();
 
         internal CrossReferenceReport(IDomain domain)
         {
@@ -82,9 +83,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         public CrossReferenceReportArguments Arguments
         {
-            // Each read returns a fresh object at defaults, so settings made on an earlier
-            // instance are not carried over.
-            get { return new CrossReferenceReportArguments(); }
+            // Each read returns the same object, so settings made on it are carried over
+            // to report generation.
+            get { return _arguments; }
         }
     }
 }
