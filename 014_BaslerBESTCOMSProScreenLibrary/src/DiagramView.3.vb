@@ -710,9 +710,12 @@ Partial Class DiagramView
                     With ps.PageSettings
                         ' The smaller ratio makes the diagram page fit in both directions, and
                         ' both sizes must be in the same unit. For example, usable 750×1000
-                        ' against paper 1100×850 gives 0.6818 and 1.176, so 0.6818 is chosen.
-                        scalefactor = Math.Min(.UsablePageSize.Width / _controller.DiagramView.PaperSize.Width,
-                                               .UsablePageSize.Height / _controller.DiagramView.PaperSize.Height)
+                        ' against paper 1100×850 gives 0.6818 and 1.176, so 0.6818 is chosen. The
+                        ' diagram's paper size is in portrait form, so a landscape page swaps it.
+                        Dim paper = _controller.DiagramView.PaperSize
+                        Dim landscape As Boolean = _controller.DiagramView.PaperOrientation = PageOrientation.Landscape
+                        scalefactor = Math.Min(.UsablePageSize.Width / If(landscape, paper.Height, paper.Width),
+                                               .UsablePageSize.Height / If(landscape, paper.Width, paper.Height))
                     End With
 
                     ' Report scaling is additive over many pages, and single-digit percentages look horrible.

@@ -95,6 +95,21 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>A page set to landscape in Page Setup turns back to portrait when the orientation is set to it.</summary>
+        [Fact]
+        public void ALandscapePageTurnsBackToPortrait()
+        {
+            Domain domain = OpenDomain(PlacedSettings());
+            using (Panel area = new Panel { Size = new Size(600, 300) })
+            {
+                IDiagramViewWrapper view = domain.GetDiagramView(ConfigType.File, area.Handle);
+                view.UpdatePageSettings(new System.Drawing.Printing.PaperSize("Letter", 850, 1100), PageOrientation.Landscape);
+                Assert.Equal(PageOrientation.Landscape, view.PaperOrientation);
+                view.PaperOrientation = PageOrientation.Portrait;
+                Assert.Equal(PageOrientation.Portrait, view.PaperOrientation);
+            }
+        }
+
         [Fact]
         public void ARemovedBlockIsLeftOutOfTheSavedFile()
         {

@@ -25,7 +25,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // The drawing area starts at the Device model's default size (DEFAULT_DRAWVIEW_WIDTH/HEIGHT).
             _drawView->CanvasWidth = _drawView->CanvasHeight = 1000;
             _drawView->BPanMode = 1;   // the screen starts with its pan tool checked
-            _paperSize = new System.Drawing.Printing.PaperSize("Letter", 1100, 850);   // as it lies, as UpdatePageSettings keeps it
+            _paperSize = new System.Drawing.Printing.PaperSize("Letter", 850, 1100);   // in portrait form, as UpdatePageSettings keeps it
             _paperOrientation = PageOrientation.Landscape;
             _drawViewEvents = new DrawViewEvents();
             _drawViewEvents.MouseMove += new MouseHandler(this.OnMouseMove);

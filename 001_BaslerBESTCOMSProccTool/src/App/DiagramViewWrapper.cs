@@ -587,7 +587,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
       /// <summary>
       /// Reads the page size in inches back from the document. Width greater than height counts as
       /// landscape and a square page counts as portrait. The size is stored in hundredths of an
-      /// inch, for example 11 by 8.5 inches becomes 1100 by 850.
+      /// inch in portrait form, for example 11 by 8.5 inches becomes 850 by 1100.
       /// </summary>
       private unsafe void DeterminePaperSize()
       {
@@ -606,7 +606,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             this._paperOrientation = Utilities.PageOrientation.Portrait;
          }
 
-         _paperSize = new PaperSize("Unknown", Convert.ToInt32(width * 100), Convert.ToInt32(height * 100));
+         _paperSize = new PaperSize("Unknown", Convert.ToInt32(Math.Min(width, height) * 100), Convert.ToInt32(Math.Max(width, height) * 100));
       }
 
       /// <summary>
