@@ -365,9 +365,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
 			{
 				_sampleRate = value;
 
-				// Milliseconds is only the 0-999 component, not TotalMilliseconds, so a rate of
-				// 1.5 s is written as 500.
-				int rateMsec = _sampleRate.Milliseconds;
+				// TotalMilliseconds covers the whole span, so a rate of 1.5 s is written as 1500.
+				int rateMsec = (int)_sampleRate.TotalMilliseconds;
 
 				UpdateParameter("RATE", rateMsec.ToString());
 			}
