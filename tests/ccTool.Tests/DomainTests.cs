@@ -178,6 +178,16 @@ namespace ccTool.Tests
             Assert.Equal(0x0404, DiagramTests.OpenDomain(file).BlockList.GetBlock("OVL_P").get_ExecutionStrategy(ConfigType.File).Value);   // slots 3 and 11
         }
 
+        /// <summary>The execution view keeps the stored share of a tint period that an execution block may take, start after start.</summary>
+        [Fact]
+        public void TheExecutionBlockShareKeepsItsValueOnEachStart()
+        {
+            Basler.BESTCOMSPro.DataLibrary.AppDatabase.UpdateOrInsertAppSettingShared(Basler.BESTCOMSPro.DataLibrary.AppSettingsEnum.DevelopmentExeBlockPercentage, "85");
+            NewDomain().GetExecutionViewUtils();
+            NewDomain().GetExecutionViewUtils();
+            Assert.Equal("85", Basler.BESTCOMSPro.DataLibrary.AppDatabase.ReadSettingShared(Basler.BESTCOMSPro.DataLibrary.AppSettingsEnum.DevelopmentExeBlockPercentage, "0"));
+        }
+
         /// <summary>The refresh the shell starts on connecting reads the running values of the device's logic.</summary>
         [Fact]
         public void RefreshesTheRunningValuesOfTheDevicesLogic()

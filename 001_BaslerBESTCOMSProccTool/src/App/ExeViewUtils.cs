@@ -271,8 +271,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 return _maxSliceTime;
             }
             // Stores the value in milliseconds for legacy devices and as a percentage of the tint
-            // period otherwise. The percentage uses integer division, so 870 with a 1024 period
-            // stores 84, not 85.
+            // period otherwise. The percentage is rounded to the nearest whole number, so 870 with
+            // a 1024 period stores 85.
             set
             {
                 if (((Domain)_domain).ProductInfo.IsLegacyDevice()) 
@@ -284,7 +284,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 {
                     //For more powerful classes of devices the execution block milliseconds
                     int slicePeriodMs = Convert.ToInt32(_tintRate.TotalMilliseconds * 1000);
-                    int sliceActual = Convert.ToInt32((value * 100) / slicePeriodMs);
+                    int sliceActual = Convert.ToInt32((value * 100.0) / slicePeriodMs);
                     AppDatabase.UpdateOrInsertAppSettingShared(
                         AppSettingsEnum.DevelopmentExeBlockPercentage, sliceActual.ToString());
                 
