@@ -877,8 +877,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
 			catch (KeyNotFoundException knfe )
 			{
 				// A configuration with no saved assignment is recorded for testing and skipped.
-				// Notifications then stay disabled because the reset line is not reached.
 				Utils.AddEventForTesting( String.Format( "No Assignment exists - {0}", knfe.Source ) );
+			}
+			finally
+			{
+				// Notifications are enabled again on every path, also when UpdateAssignment throws.
+				this.Context.DisableAssignmentChangeNotification = false;
 			}
 		}
 		#endregion

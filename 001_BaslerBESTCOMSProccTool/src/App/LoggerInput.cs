@@ -17,10 +17,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         //==============================================================================================
         // Constructor for block provided with name and index
         //==============================================================================================
-        private Dictionary<ConfigType, Assignment> _assignmentList;
+        private Dictionary<ConfigType, Assignment> _assignmentList = new Dictionary<ConfigType, Assignment>();
 
         /// <summary>
-        /// Wraps an existing native block input; the assignment dictionary stays null here, so
+        /// Wraps an existing native block input; the assignment dictionary starts empty here, so
         /// SaveState must run before RestoreState for such an input.
         /// </summary>
         unsafe internal LoggerInput(CProgramBlockInput* ptr, IDomain app, IBlock block, ContextFlags context)
@@ -99,12 +99,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // Change notifications stay off while the saved assignment is written back, so
                 // listeners see no intermediate state during a restore.
                 this.Context.DisableAssignmentChangeNotification = true;
-                // An unsaved configuration throws KeyNotFoundException here before notifications
-                // are disabled, so the flag is not left set on that path.
+                // An unsaved configuration throws KeyNotFoundException here; the finally block
+                // re-enables notifications on that path.
                 Assignment assignment = _assignmentList[config];
                 UpdateAssignment(assignment, config, true);
-                // If UpdateAssignment throws, this line is skipped and notifications stay
-                // disabled.
+                // If UpdateAssignment throws, this line is skipped and the finally block
+                // re-enables notifications.
                 this.Context.DisableAssignmentChangeNotification = false;
             }
             catch (KeyNotFoundException e)
@@ -112,6 +112,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // A missing saved assignment is recorded as a test event and otherwise ignored,
                 // leaving the block unchanged.
                 Utils.AddEventForTesting(String.Format("No Assignment exists - {0}", e.Source));
+            }
+            finally
+            {
+                this.Context.DisableAssignmentChangeNotification = false;
             }
         }
 
