@@ -587,6 +587,36 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>The Real Time Monitor goes on getting the device's samples once its block, unassigned in RAM, is assigned again while the device runs.</summary>
+        [Fact]
+        public void MonitorsAgainOnceTheRtmBlockIsAssignedAgain()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                RTMBlock rtm = domain.RTMBlock;
+                foreach (RTMChannel channel in rtm.Channels) channel.Enabled = true;
+                rtm.Attach(this);
+                rtm.Start();
+
+                rtm.set_IsAssigned(ConfigType.RunningConfig, false);
+                Assert.True(domain.CopyRamToFile());   // tells the domain's listeners of the change
+                rtm.set_IsAssigned(ConfigType.RunningConfig, true);
+                Assert.True(domain.CopyRamToFile());
+                rtm.GetNextBuffer();
+                int samples = 0;
+                for (int i = 0; i < 50 && samples == 0; i++)
+                {
+                    System.Threading.Thread.Sleep(100);
+                    samples = rtm.GetNextBuffer().Sum(channel => channel.Data.Count);
+                }
+                Assert.NotEqual(0, samples);
+                domain.ClosePlugin();
+            }
+        }
+
         /// <summary>The device's RTM block carries its settings, so the window closes once the RTM is in the Flash configuration.</summary>
         [Fact]
         public void ClosesOnceTheRamIsSavedToFlash()

@@ -304,7 +304,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         private void OnAssignmentChanged()
         {
             // Start or stop only on a change in assignment state; _isAssigned is updated
-            // afterwards so the next call compares against this result.
+            // before starting and afterwards so the next call compares against this result.
             bool bAssigned = _block.get_IsAssigned(ConfigType.RunningConfig);
 
             if (_isAssigned && (!bAssigned))
@@ -317,6 +317,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
             }
             else if (!_isAssigned && bAssigned)
             {
+                _isAssigned = bAssigned;
                 StartTask();
             }
 
