@@ -617,6 +617,25 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>A device whose RTM block holds a signal count above its number of data channels still gives its RTM block, its channels as they are.</summary>
+        [Fact]
+        public void TakesAnRtmBlockCountingMoreSignalsThanItHasChannels()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                BlockInput count = (BlockInput)domain.RTMBlock.FindInput("RTM_NSIGNALS");
+                Assert.True(count.UpdateAssignment(new Assignment("5", count.DataType, NumberBaseType.Decimal), ConfigType.Default));
+
+                Domain again = NewDomain();
+                again.Connection = domain.Connection;
+                ReadDevice(again);
+                Assert.Equal(3, again.RTMBlock.Channels.Count);
+            }
+        }
+
         /// <summary>The device's RTM block carries its settings, so the window closes once the RTM is in the Flash configuration.</summary>
         [Fact]
         public void ClosesOnceTheRamIsSavedToFlash()

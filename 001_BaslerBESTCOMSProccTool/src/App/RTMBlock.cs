@@ -380,8 +380,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 				if (_numberSignals != null) {
 					int numSignals = _numberSignals.get_Assignment(ConfigType.Default).Value.IntegerValue;
 					// Marks the first numSignals channels as enabled if they have an assignment. A
-					// count larger than the number of channels would index past the list.
-					for (int i = 0; i < numSignals; i++) {
+					// count larger than the number of channels stops at the end of the list.
+					for (int i = 0; i < numSignals && i < _channels.Count; i++) {
 						if (_channels[i] != null) {
 							if (_channels[i].get_Assignment(ConfigType.Default) != null) {
 								_channels[i].Enabled = true;
