@@ -225,6 +225,31 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>The SSE block's task goes on reading its ports from the device once the block, unassigned in RAM, is assigned again while the device runs.</summary>
+        [Fact]
+        public void ReadsTheSsePortsAgainOnceTheSseBlockIsAssignedAgain()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                ReadDevice(domain);
+                Block sse = (Block)domain.BlockList.GetBlock("SSE");
+                sse.set_IsAssigned(ConfigType.RunningConfig, false);
+                Assert.True(domain.CopyRamToFile());   // tells the domain's listeners of the change
+                sse.set_IsAssigned(ConfigType.RunningConfig, true);
+                Assert.True(domain.CopyRamToFile());
+
+                IBlockIO done = sse.FindOutput(1);
+                DeviceWriteData value = new DeviceWriteData();
+                value.AddSingle(2.5f);
+                Assert.True(domain.Connection.WriteMemory(done.RamValueAddress, value));
+                for (int i = 0; i < 100 && done.RamValue.FloatValue != 2.5f; i++) System.Threading.Thread.Sleep(100);
+                Assert.Equal(2.5f, done.RamValue.FloatValue);
+                domain.ClosePlugin();
+            }
+        }
+
         /// <summary>The alarm task reads the alarm the device logged: the bit's description, in alarm, with its time and, still active, no clear time.</summary>
         [Fact]
         public void ReadsTheAlarmTheDeviceLogged()

@@ -192,8 +192,8 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
             }
             else if (!_isAssigned && assigned)
             {
-                // StartTask checks _isAssigned, which is still false here because it is updated
-                // below, so this call will not start the worker.
+                // StartTask checks _isAssigned, so it is updated before this call.
+                _isAssigned = assigned;
                 StartTask(_currentState);
             }
             _isAssigned = assigned;
