@@ -137,7 +137,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                                         "ControllerTypeID={0} and Name='{1}'", controllerIdentity, alarmName);
 
                 // is this alarm already in the database?
-                string cmdX = _mainDb.ReadAllDataFromTableWhereCommand("AlarmStructures",
+                string cmdX = AlarmsDB.ReadAllDataFromTableWhereCommand("AlarmStructures",
                                                                          cmdWhereAlarms);
                 // An existing row with the same controller type and name is reused, so the same
                 // alarm name is never stored twice for one controller type.
@@ -244,7 +244,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
 										time.ToString("s", CultureInfo.InvariantCulture)));
 				cmd.Append(string.Format(CultureInfo.InvariantCulture, " and TimeFraction={0}", time.Millisecond));
 
-				string cmdX = _mainDb.ReadAllDataFromTableWhereCommand("AlarmLog", cmd.ToString());
+				string cmdX = AlarmsDB.ReadAllDataFromTableWhereCommand("AlarmLog", cmd.ToString());
 				dataReader = AlarmsDB.ReadData(cmdX);
 				// Only the first matching row is used, and -1 means no match or a failed query.
 				if (dataReader != null && dataReader.Read())
@@ -598,7 +598,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                 cmd.Append(string.Format(CultureInfo.InvariantCulture, " and TimeFraction={0}", time.Millisecond));
 
                 // is this alarm already in the alarms database?
-                string cmdX = _mainDb.ReadAllDataFromTableWhereCommand("SOE", cmd.ToString());
+                string cmdX = AlarmsDB.ReadAllDataFromTableWhereCommand("SOE", cmd.ToString());
                 dataReader = AlarmsDB.ReadData(cmdX);
                 if (dataReader != null && dataReader.Read())
                 {
