@@ -434,10 +434,9 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
             {
                 return 0;
             }
-            // Parsed as signed then cast, so stored values above Int32.MaxValue throw
-            // OverflowException even though the setter writes them from a UInt32; negative text
-            // wraps, e.g. "-1" gives 0xFFFFFFFF.
-            return ((UInt32)(Convert.ToInt32(value, System.Globalization.CultureInfo.InvariantCulture)));
+            // Parsed as a 64-bit signed value then cast, so the full UInt32 range written by the
+            // setter reads back; negative text wraps, e.g. "-1" gives 0xFFFFFFFF.
+            return ((UInt32)(Convert.ToInt64(value, System.Globalization.CultureInfo.InvariantCulture)));
         }
 
         /// <summary>
