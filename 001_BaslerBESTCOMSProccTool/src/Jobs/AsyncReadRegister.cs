@@ -113,9 +113,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             }
             catch ( Exception ex )
             {
-                // An exception ends all remaining reads; the result keeps whatever value it had
-                // before.
+                // An exception ends all remaining reads; the result is set to false.
                 Trace.WriteLine( ex.Message );
+                isSuccess = false;
             }
 
             return isSuccess;
@@ -146,9 +146,13 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 {
                     arguments.RegisterList.ParseBooleanData( group, result );
                 }
+                else
+                {
+                    success = false;
+                }
             }
 
-            // The result is always true here; a mismatched reply is skipped and not reported.
+            // A mismatched reply is skipped and reported as a failure.
             return success;
 
         }
@@ -176,6 +180,10 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 if ( result != null && result.Count() == group.registerCount )
                 {
                     arguments.RegisterList.ParseIntegerData( group, result );
+                }
+                else
+                {
+                    success = false;
                 }
             }
 
@@ -206,6 +214,10 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 if ( result != null && result.Count() == group.registerCount )
                 {
                     arguments.RegisterList.ParseIntegerData( group, result );
+                }
+                else
+                {
+                    success = false;
                 }
             }
 
