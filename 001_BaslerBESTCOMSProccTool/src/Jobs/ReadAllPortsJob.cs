@@ -154,9 +154,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         {
             base.Detach(observer, context);
 
-            // With no observers left the job pauses, and Run will not start it again until an
-            // observer attaches.
-            if (ObserverList.Count < 1)
+            // With no observers left the job pauses (a run still processing is paused by
+            // WorkerComplete), and Run will not start it again until an observer attaches.
+            if (ObserverList.Count < 1 && State != JobState.Processing)
             {
                 State = JobState.Paused;
             }
@@ -178,6 +178,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                     System.Threading.Monitor.Enter(_syncRoot);
                     try
                     {
+                        if (State == JobState.Processing)
+                            return;
+
                         _oldState = State;
                         State = JobState.Processing;
 
@@ -214,6 +217,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 System.Threading.Monitor.Enter(_syncRoot);
                 try
                 {
+                    if (State == JobState.Processing)
+                        return;
+
                     _oldState = State;
                     State = JobState.Processing;
 
@@ -236,6 +242,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 System.Threading.Monitor.Enter(_syncRoot);
                 try
                 {
+                    if (State == JobState.Processing)
+                        return;
+
                     _oldState = State;
                     State = JobState.Processing;
 

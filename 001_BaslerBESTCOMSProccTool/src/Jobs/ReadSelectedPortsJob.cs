@@ -374,9 +374,16 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             if (State != JobState.Executing)
             {
                 // The prior state is saved so WorkerComplete can restore it; Pause and Restart
-                // overwrite it while executing.
-                _oldState = State;
-                State = JobState.Executing;
+                // overwrite it while executing. The state is checked again under the lock so a
+                // RunOnce on another thread cannot start a second read.
+                lock (this)
+                {
+                    if (State == JobState.Executing)
+                        return;
+
+                    _oldState = State;
+                    State = JobState.Executing;
+                }
 
                 // Address entries are rebuilt only after a port or assignment change, otherwise
                 // the last set is reused.
@@ -425,11 +432,14 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             // Always rebuilds the address entries and starts the worker, even when none are found.
             if (State != JobState.Executing)
             {
-                _oldState = State;
-                State = JobState.Executing;
-
                 lock (this)
                 {
+                    if (State == JobState.Executing)
+                        return;
+
+                    _oldState = State;
+                    State = JobState.Executing;
+
                     _arguments.AddressList.Clear();
                     IBlock block;
                     int address;
