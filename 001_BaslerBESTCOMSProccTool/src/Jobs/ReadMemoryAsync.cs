@@ -58,6 +58,7 @@ internal class ReadMemoryAsync : WorkerBase<MemoryTaskArguments, string, bool>
         AddressGroup group = null;
         List<AddressGroup> groupList = null;
         bool interrupted = false;
+        bool readFailed = false;
         DeviceReadData result;
         bool isSuccess = false;
         AddressEntity addr = null;
@@ -129,7 +130,7 @@ internal class ReadMemoryAsync : WorkerBase<MemoryTaskArguments, string, bool>
                         result = arguments.GetDomain().ReadMemory( readGroup.startAddress, readGroup.readCount );
 
                         // A failed or empty read leaves the address values as they were, and the
-                        // loop moves on to the next group.
+                        // loop moves on to the next group; the result becomes false below.
                         if( result.Status == ConnectStatus.Success && result.Count > 0 )
                         {
                             foreach( int addrVal in readGroup.addressList )
@@ -155,14 +156,18 @@ internal class ReadMemoryAsync : WorkerBase<MemoryTaskArguments, string, bool>
                                 }
                             }
                         }
+                        else
+                        {
+                            readFailed = true;
+                        }
                     }
 
                 }
             }
 
-            // True is returned even when reads failed or the job was interrupted; only an
+            // True is returned even when the job was interrupted; a failed or empty read or an
             // exception gives false.
-            isSuccess = true;
+            isSuccess = !readFailed;
         }
         catch ( Exception exError )
         {

@@ -147,10 +147,11 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                         // Read from the device
                         DeviceReadData devData = arguments.GetDomain().ReadMemory(bufObj.startAddress, bufObj.readCount);
 
-                        // A lost connection or an empty reply stops the remaining blocks. Result
-                        // still becomes true below unless an interruption was requested.
+                        // A lost connection or an empty reply stops the remaining blocks and
+                        // makes the result false below.
                         if (devData.Status != ConnectStatus.Connected || devData.Count <= 0)
                         {
+                            is_connection_valid = false;
                             break;
                         }
 
@@ -182,7 +183,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 }
 
                 // If the process was interrupted, then the operation was not complete
-                if (InterruptionRequested == false)
+                if (InterruptionRequested == false && is_connection_valid == true)
                     result = true;
 
                 // Освобождаем выделенную память
