@@ -207,6 +207,28 @@ namespace ccTool.Tests
             }
         }
 
+        /// <summary>The monitor reads two 32-bit holding registers entered one address apart (1 - 2 and 2 - 3): the read of their joined range ends, the first showing its two words.</summary>
+        [Fact]
+        public void TheMonitorReadsHoldingRegistersThatOverlap()
+        {
+            using (StandIn device = new StandIn())
+            {
+                Domain domain = NewDomain();
+                domain.Connection = device.Connect();
+                Assert.True(domain.Connection.WriteHoldingRegister(1, new ushort[] { 0x0001, 0x0002, 0x0003 }));
+                using (MonitorViewUtils monitor = domain.GetMonitorUtils("Monitor"))
+                using (System.Threading.ManualResetEvent done = new System.Threading.ManualResetEvent(false))
+                {
+                    foreach (int address in new[] { 1, 2 })
+                        monitor.AddEntry(new MonitorEntry { EntryType = MonitorEntryType.HoldingRegister, Address = address, DataType = IODataType.UInt_32, ControllerID = 0, RegisterCount = 2, SizeInBytes = 4 });
+                    monitor.OnTaskComplete += () => done.Set();
+                    monitor.RunOnce();
+                    Assert.True(done.WaitOne(10000));
+                    Assert.Equal(0x10002, monitor.MonitorList.First().Value.IntegerValue);
+                }
+            }
+        }
+
         /// <summary>The refresh job made on connecting survives the SSE block adding its settings to a new application database.</summary>
         [Fact]
         public void StartsTheRefreshWhileTheSseBlockAddsItsSettings()

@@ -146,8 +146,7 @@ internal sealed class RegisterList : IDisposable
             {
                   _list = new ConcurrentDictionary<string, RegisterEntity>();
             }
-            // When the current register has no entry, nextRegister never advances and this loop
-            // does not end.
+            // When the current register has no entry, it is skipped along with its data item.
             if ( _list.TryGetValue( key, out result ) )
             {
                 result.ClearValue();
@@ -161,6 +160,11 @@ internal sealed class RegisterList : IDisposable
                 }
                 // Now, increment the register beyond the end of this register entity
                 nextRegister += result.RegisterCount;
+            }
+            else
+            {
+                nextRegister++;
+                dataIndex++;
             }
         }
     }
@@ -203,6 +207,11 @@ internal sealed class RegisterList : IDisposable
                 }
                 // Now, increment the register beyond the end of this register entity
                 nextRegister += result.RegisterCount;
+            }
+            else
+            {
+                nextRegister++;
+                dataIndex++;
             }
         }
     }
