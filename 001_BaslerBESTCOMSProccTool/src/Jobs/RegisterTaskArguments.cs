@@ -25,11 +25,19 @@ internal class RegisterTaskArguments : IDisposable
     /// </summary>
     internal RegisterTaskArguments( IDomain domain, List<RegisterEntity> registerList )
     {
-        // The registerList argument is not used; the register list always starts empty.
+        // The register list starts with the registers passed in registerList.
         _domain = domain;
 
         // Create list of registers
         _registerList = new RegisterList();
+
+        if( registerList != null )
+        {
+            foreach( RegisterEntity entry in registerList )
+            {
+                _registerList.AddRegister( entry );
+            }
+        }
     }
 
     #region Properties
