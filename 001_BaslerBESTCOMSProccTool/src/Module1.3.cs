@@ -693,7 +693,8 @@ internal partial class Module1
         float pointY = (float) *(int*) ((IntPtr) pt + 4);
         float dx = (float) ((double) endX - (double) startX);
         float dy = (float) ((double) endY - (double) startY);
-        float ratio = (float) (((double) pointY + (double) pointX - startX - startY) / ((double) dy + (double) dx));
+        double lengthSquared = (double) dx * (double) dx + (double) dy * (double) dy;
+        float ratio = lengthSquared == 0.0 ? 0f : (float) ((((double) pointX - (double) startX) * (double) dx + ((double) pointY - (double) startY) * (double) dy) / lengthSquared);
         if (ratio < 0f)
         {
             dx = (float) ((double) pointX - (double) startX);
