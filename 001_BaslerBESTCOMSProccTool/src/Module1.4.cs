@@ -1045,10 +1045,11 @@ internal partial class Module1
             float units = *(float*)((nint)b + 4);
             // The rounding test compares the remainder in value units against 0.5, not against
             // half a step. The remainder also keeps the sign of value, so negative values never
-            // round here.
+            // round here. As value is positive, the count steps one away from zero in the sign of
+            // the scale, also when it was truncated to 0.
             if ((float)((double)value % (double)units) > 0.5f)
             {
-                if (count > 0)
+                if (units > 0f)
                 {
                     count = count + 1;
                 }
