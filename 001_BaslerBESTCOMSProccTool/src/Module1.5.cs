@@ -221,7 +221,7 @@ internal partial class Module1
 
     internal static unsafe int ListBoxGetListBoxInfo(CListBox* pThis)
     {
-        return SendMessageW(*(HWND__**)((byte*)pThis + 32), 0x19f, 0, 0);
+        return SendMessageW(*(HWND__**)((byte*)pThis + 32), 0x1b2, 0, 0);
     }
 
     internal static unsafe int ListBoxInsertString(CListBox* pThis, int nIndex, char* lpszItem)
