@@ -34,7 +34,7 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
             get
             {
                 // Every access to the controller is serialized through CommandLock; Close sets the
-                // controller to null without taking it.
+                // controller to null while holding it.
                 lock (CommandLock)
                 {
                     if (this._usbController != null) return this._usbController.IsOpen;
@@ -294,22 +294,25 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
         /// </summary>
         public override void Close()
         {
-            try
+            lock (CommandLock)
             {
-                if (this._usbController != null)
+                try
                 {
-                    // Handlers are removed before Disconnect so that messages raised during
-                    // shutdown are not sent to this instance.
-                    RemoveHandlers();
-                    this._usbController.Disconnect();
-                    this._usbController = null;
+                    if (this._usbController != null)
+                    {
+                        // Handlers are removed before Disconnect so that messages raised during
+                        // shutdown are not sent to this instance.
+                        RemoveHandlers();
+                        this._usbController.Disconnect();
+                        this._usbController = null;
+                    }
                 }
-            }
-            catch (Exception)
-            {
-                if (this._usbController != null)
+                catch (Exception)
                 {
-                    this._usbController = null;
+                    if (this._usbController != null)
+                    {
+                        this._usbController = null;
+                    }
                 }
             }
         }
