@@ -62,6 +62,14 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
             set
             {
                 withEventsField__device = value;
+                if (withEventsField__device != null)
+                {
+                    withEventsField__device.ReadComplete += ReadComplete_Handler;
+                    withEventsField__device.WriteComplete += WriteComplete_Handler;
+                    withEventsField__device.WriteStatusAvailable += WriteStatusAvailable_Handler;
+                    withEventsField__device.PnPAddNotification += PnPAddNotification_Handler;
+                    withEventsField__device.PnPRemoveNotification += PnPRemoveNotification_Handler;
+                }
             }
         } 
 

@@ -158,6 +158,8 @@ namespace USBIOCOMInterOp
 
         public void ResetDevice(out int errorCode) { Done(out errorCode); }
         public void ResetPipe(out int errorCode) { Done(out errorCode); }
+        // The driver's events. Reads and writes here complete within their calls and no device is plugged in or out, so none is raised.
+        public event Action<object> ReadComplete, WriteComplete, WriteStatusAvailable, PnPAddNotification, PnPRemoveNotification;
         public void EnablePnPNotification(string guid, out int errorCode) { errorCode = 0; }
         public void DisablePnPNotification(string guid, out int errorCode) { errorCode = 0; }
     }
