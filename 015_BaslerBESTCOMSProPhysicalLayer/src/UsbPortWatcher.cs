@@ -11,6 +11,8 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
 
         private static System.Threading.Timer timer;
 
+        private static readonly object timerLock = new object();
+
         /// <summary>
         /// fires when usb devices are plugged or unplugged from the system
         /// </summary>
@@ -45,9 +47,16 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
         {
             using (log.VerboseCall())
             {
-                // The timer is one-shot and a new one is created for each notification; it is
+                // The timer is one-shot and is created when no notification is pending; it is
                 // disposed when it fires.
-                timer.Dispose();
+                lock (timerLock)
+                {
+                    if (timer != null)
+                    {
+                        timer.Dispose();
+                        timer = null;
+                    }
+                }
                 if (DeviceChanged != null)
                 {
                     DeviceChanged();
@@ -102,14 +111,23 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
             using (log.VerboseCall())
             {
                 // Devices are reset right away, and subscribers are only notified 500 ms later on
-                // a timer thread. A second event within that time replaces the timer field, so the
-                // earlier timer is no longer referenced.
+                // a timer thread. A second event within that time restarts the pending timer.
                 Usb.ResetDevices();
                 // Period Infinite means the callback runs once, after 500 ms.
-                timer = new System.Threading.Timer((obj) =>
+                lock (timerLock)
                 {
-                    OnDeviceChanged();
-                }, null, 500, System.Threading.Timeout.Infinite);
+                    if (timer == null)
+                    {
+                        timer = new System.Threading.Timer((obj) =>
+                        {
+                            OnDeviceChanged();
+                        }, null, 500, System.Threading.Timeout.Infinite);
+                    }
+                    else
+                    {
+                        timer.Change(500, System.Threading.Timeout.Infinite);
+                    }
+                }
             }
         }
 
