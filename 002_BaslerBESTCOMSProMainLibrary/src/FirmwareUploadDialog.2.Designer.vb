@@ -1,4 +1,0 @@
-Partial Class FirmwareUploadDialog
-    Inherits System.Windows.Forms.Form
-
-End Class
