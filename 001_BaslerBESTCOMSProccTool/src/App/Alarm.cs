@@ -86,7 +86,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 // This throws a NullReferenceException if the entry list is null, but Initialize
                 // always assigns one during construction, even when there are no bits.
-                int num2 = 0;
+                int count = 0;
                 List<AlarmEntry>.Enumerator enumerator = this._alarmEntryList.GetEnumerator();
                 if (enumerator.MoveNext())
                 {
@@ -94,12 +94,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         if (enumerator.Current.Status == AlarmState.Alarm)
                         {
-                            num2++;
+                            count++;
                         }
                     }
                     while (enumerator.MoveNext());
                 }
-                return num2;
+                return count;
             }
         }
         /// <summary>
@@ -252,13 +252,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         private unsafe DateTime GetTime(CTimeMSec* time)
         {
-            int num = 0;
-            int num2 = 0;
-            int num3 = 0;
-            int num4 = 0;
-            int num5 = 0;
-            int num6 = 0;
-            int itemp = 0;
+            int year = 0;
+            int month = 0;
+            int day = 0;
+            int hour = 0;
+            int minute = 0;
+            int second = 0;
+            int millisecond = 0;
             DateTime temp;
             Exception e = null;
 
@@ -268,67 +268,67 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 if (time != null)
                 {
-                    num = 0;
-                    num2 = 0;
-                    num3 = 0;
-                    num4 = 0;
-                    num5 = 0;
-                    num6 = 0;
-                    itemp = 0;
+                    year = 0;
+                    month = 0;
+                    day = 0;
+                    hour = 0;
+                    minute = 0;
+                    second = 0;
+                    millisecond = 0;
 
-                    num = Module1.csr((ATL.COleDateTime*)time);
-                    num2 = Module1.csp((ATL.COleDateTime*)time);
-                    num3 = Module1.cso((ATL.COleDateTime*)time);
-                    num4 = Module1.csn((ATL.COleDateTime*)time);
-                    num5 = Module1.csm((ATL.COleDateTime*)time);
-                    num6 = Module1.csl((ATL.COleDateTime*)time);
+                    year = Module1.csr((ATL.COleDateTime*)time);
+                    month = Module1.csp((ATL.COleDateTime*)time);
+                    day = Module1.cso((ATL.COleDateTime*)time);
+                    hour = Module1.csn((ATL.COleDateTime*)time);
+                    minute = Module1.csm((ATL.COleDateTime*)time);
+                    second = Module1.csl((ATL.COleDateTime*)time);
                     var milliseconds = (uint)time->FmsecFrac;
-                    itemp = (int)milliseconds;
+                    millisecond = (int)milliseconds;
 
                     // Compensate for bad user input in case of eeprom wipe.
 
-                    if (num <= 0)
+                    if (year <= 0)
                     {
                         // Year 2000 is the default for a blank or negative year.
-                        num = 2000;
+                        year = 2000;
                     }
 
-                    if (num2 <= 0 || num2 > 12)
+                    if (month <= 0 || month > 12)
                     {
-                        num2 = 1;
+                        month = 1;
                     }
 
-                    if (num3 <= 0 || num3 > 31)
+                    if (day <= 0 || day > 31)
                     {
                         // Days only go up to 31, so an invalid date such as 30 February still
                         // reaches the constructor, which throws, and the catch block handles it.
-                        num3 = 1;
+                        day = 1;
                     }
 
-                    if (num4 < 0 || num4 > 23)
+                    if (hour < 0 || hour > 23)
                     {
-                        num4 = 0;
+                        hour = 0;
                     }
 
-                    if (num5 < 0 || num5 > 59)
+                    if (minute < 0 || minute > 59)
                     {
-                        num5 = 0;
+                        minute = 0;
                     }
 
-                    if (num6 < 0 || num6 > 59)
+                    if (second < 0 || second > 59)
                     {
-                        num6 = 0;
+                        second = 0;
                     }
 
                     //There are 999 milliseconds, this is verified through testing if greater value than 999 will result in a conversion exception. 
-                    if (itemp < 0 || itemp > 999)
+                    if (millisecond < 0 || millisecond > 999)
                     {
-                        itemp = 0;
+                        millisecond = 0;
                     }
 
                     // The value is marked as local time. The clamps above guarantee every field is
                     // in range except the day-of-month versus month combination.
-                    DateTime dateTime = new DateTime(num, num2, num3, num4, num5, num6, itemp, DateTimeKind.Local);
+                    DateTime dateTime = new DateTime(year, month, day, hour, minute, second, millisecond, DateTimeKind.Local);
                     temp = dateTime;
                 }
             }

@@ -180,19 +180,19 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // size, 240 bytes give 10 entries and 250 bytes are rejected entirely.
                 if (buffer.Count % this._controlBuffer.EntrySize == 0)
                 {
-                    var num = 0;
+                    var offset = 0;
 
-                    while (num < buffer.Count)
+                    while (offset < buffer.Count)
                     {
                         //Build an AlarmLogEntry and add it to the LogEntry List
-                        var temp = LogEntry.ParseEntry(this._domain, buffer.Subset(num, this._controlBuffer.EntrySize), parseDeviceLog);
+                        var temp = LogEntry.ParseEntry(this._domain, buffer.Subset(offset, this._controlBuffer.EntrySize), parseDeviceLog);
                         // ParseEntry never returns null as written, but it can return an empty
                         // list, which AddRange ignores.
                         if (temp != null)
                         {
                             AddRange(temp);
                         }
-                        num = this._controlBuffer.EntrySize + num;
+                        offset = this._controlBuffer.EntrySize + offset;
                     }
                 }
                 else
@@ -367,18 +367,18 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (this.DidBufferWrap())
             {
                 controlBuffer = this._controlBuffer;
-                var num = controlBuffer.BufferEnd - controlBuffer.BufferPointer;
+                var olderLength = controlBuffer.BufferEnd - controlBuffer.BufferPointer;
                 var bufferPointerAddress = controlBuffer.BufferPointer;
 
                 // The oldest segment is read first so that after Append the combined buffer is in
                 // chronological order.
-                var deviceReadData = this._domain.ReadMemory(bufferPointerAddress, num);
+                var deviceReadData = this._domain.ReadMemory(bufferPointerAddress, olderLength);
                 if (deviceReadData.Status == ConnectStatus.Success)
                 {
                     controlBuffer = this._controlBuffer;
-                    var num2 = controlBuffer.BufferPointer - controlBuffer.BufferStart;
+                    var newerLength = controlBuffer.BufferPointer - controlBuffer.BufferStart;
                     var instanceAddress = controlBuffer.BufferStart;
-                    var deviceReadData2 = this._domain.ReadMemory(instanceAddress, num2);
+                    var deviceReadData2 = this._domain.ReadMemory(instanceAddress, newerLength);
                     if (deviceReadData2.Status == ConnectStatus.Success)
                     {
                         deviceReadData.Append(deviceReadData2);
@@ -402,9 +402,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 controlBuffer = this._controlBuffer;
                 // Without a wrap, valid data spans BufferStart up to BufferPointer. If the pointer
                 // equals the start, a zero-length read is requested.
-                var num3 = controlBuffer.BufferPointer - controlBuffer.BufferStart;
-                var num2 = controlBuffer.BufferStart;
-                var deviceReadData = this._domain.ReadMemory(num2, num3);
+                var length = controlBuffer.BufferPointer - controlBuffer.BufferStart;
+                var bufferStart = controlBuffer.BufferStart;
+                var deviceReadData = this._domain.ReadMemory(bufferStart, length);
                 if (deviceReadData.Status == ConnectStatus.Success)
                 {
                     ParseBuffer(deviceReadData, true);
@@ -447,12 +447,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
             var item = this._controlBuffer;
             // The wrap check looks at the last five entry slots at the end of the ring. For
             // example, with a 24-byte entry size it reads 120 bytes.
-            int num = item.EntrySize * 5;
+            int tailLength = item.EntrySize * 5;
             // Get the last entries in the buffer
-            int buffEnd = item.BufferEnd - num;
+            int buffEnd = item.BufferEnd - tailLength;
             // Read the last entries in the buffer, if you don't get
             // back zeros, it is wrapped.
-            var deviceReadData = _domain.ReadMemory(buffEnd, num);
+            var deviceReadData = _domain.ReadMemory(buffEnd, tailLength);
             if (deviceReadData.Status == ConnectStatus.Success)
             {
                 foreach (var byte2 in deviceReadData.Buffer)
@@ -794,46 +794,46 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (alarm != null)
             {
                 _securityLevel = alarm->FSecurityLevel;
-                int num = 0;
-                int data = 8;
-                int num4 = 12;
-                int num3 = alarm->FnumBits;
+                int bitNumber = 0;
+                int bitsPerWord = 8;
+                int offset = 12;
+                int bitCount = alarm->FnumBits;
                 // Groups whose bit count is a multiple of 32 are stored as 32-bit words. All
                 // others use one byte per 8 bits. For example, 64 bits take two uint32 words and
                 // 12 bits take two bytes.
-                if (num3 % 32 == 0)
+                if (bitCount % 32 == 0)
                 {
-                    data = 32;
+                    bitsPerWord = 32;
                 }
-                int num2 = 0;
-                if (0 < num3)
+                int bitsScanned = 0;
+                if (0 < bitCount)
                 {
-                    int delta = data / 8;
+                    int delta = bitsPerWord / 8;
                     do
                     {
-                        uint num6;
-                        uint num7;
-                        if (data == 32)
+                        uint mask;
+                        uint bits;
+                        if (bitsPerWord == 32)
                         {
                             // Bits are scanned starting from the most significant bit of each word
                             // or byte, so bit number 0 maps to the MSB.
-                            num6 = 0x80000000;
-                            num7 = buffer.ReadUInt32(num4);
+                            mask = 0x80000000;
+                            bits = buffer.ReadUInt32(offset);
                         }
                         else
                         {
-                            num6 = 0x80;
-                            num7 = buffer.ReadByte(num4);
+                            mask = 0x80;
+                            bits = buffer.ReadByte(offset);
                         }
-                        num4 += delta;
-                        if (0 < data)
+                        offset += delta;
+                        if (0 < bitsPerWord)
                         {
-                            // A whole word is always scanned, so num can go past FnumBits when the
-                            // count is not a multiple of 8. For example, 12 bits scans 16.
-                            int num5 = data;
+                            // A whole word is always scanned, so bitNumber can go past FnumBits when
+                            // the count is not a multiple of 8. For example, 12 bits scans 16.
+                            int bitsLeft = bitsPerWord;
                             do
                             {
-                                if ((num7 & num6) != 0)
+                                if ((bits & mask) != 0)
                                 {
                                     status = AlarmStatus.Alarm;
                                 }
@@ -841,43 +841,43 @@ namespace Basler.BESTCOMSPro.ccTool.App
                                 {
                                     status = AlarmStatus.ClearAfterAlarm;
                                 }
-                                num6 = num6 >> 1;
-                                AlarmStatus status3 = Module1.csb(alarm, num);
+                                mask = mask >> 1;
+                                AlarmStatus storedStatus = Module1.csb(alarm, bitNumber);
                                 // The comparison baseline is either the PLC-side state (csb) or
                                 // the device-side state (csd). The matching setter below keeps the
                                 // two tracks separate.
                                 if (parseDeviceLog)
                                 {
-                                    status3 = Module1.csd(alarm, num);
+                                    storedStatus = Module1.csd(alarm, bitNumber);
                                 }
-                                if (status3 != status)
+                                if (storedStatus != status)
                                 {
                                     // A set bit going to ClearAfterAlarm is skipped while the
                                     // stored state is still Clear, so bits that were never raised
                                     // do not produce clear entries.
-                                    if ((status3 != AlarmStatus.Clear) || (status != AlarmStatus.ClearAfterAlarm))
+                                    if ((storedStatus != AlarmStatus.Clear) || (status != AlarmStatus.ClearAfterAlarm))
                                     {
                                         // Each change takes the parent entry's timestamp. The
                                         // stored state is then updated so the next buffer only
                                         // reports new transitions.
-                                        list.Add(new AlarmLogEntry(alarm, _alarmStructureID, num, _entryTime, (AlarmState)status));
+                                        list.Add(new AlarmLogEntry(alarm, _alarmStructureID, bitNumber, _entryTime, (AlarmState)status));
                                         if (parseDeviceLog)
                                         {
-                                            Module1.cse(alarm, num, status);
+                                            Module1.cse(alarm, bitNumber, status);
                                         }
                                         else
                                         {
-                                            Module1.csc(alarm, num, status);
+                                            Module1.csc(alarm, bitNumber, status);
                                         }
                                     }
                                 }
-                                num++;
+                                bitNumber++;
                             }
-                            while (--num5 > 0);
+                            while (--bitsLeft > 0);
                         }
-                        num2 += data;
+                        bitsScanned += bitsPerWord;
                     }
-                    while (num2 < num3);
+                    while (bitsScanned < bitCount);
                 }
             }
             return list;

@@ -115,8 +115,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 {
                     // Maps a visible-only index to the native port number; a result of zero or
                     // less means there is no such port, and null is returned.
-                    int num2 = Module1.erz(((Block)this._block).WrappedBlock, index, 0);
-                    if (num2 <= 0)
+                    int portNumber = Module1.erz(((Block)this._block).WrappedBlock, index, 0);
+                    if (portNumber <= 0)
                     {
                         return null;
                     }
@@ -124,7 +124,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         // The mapped number, not the caller's index, selects the port; with hidden
                         // ports in between, visible index 2 can map to a higher native number.
-                        cProgramBlockOutputPtr = Module1.eun(((Block)this._block).WrappedBlock, num2);
+                        cProgramBlockOutputPtr = Module1.eun(((Block)this._block).WrappedBlock, portNumber);
                     }
                 }
                 if (cProgramBlockOutputPtr != null)
