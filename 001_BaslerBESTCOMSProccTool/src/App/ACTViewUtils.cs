@@ -620,12 +620,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Raises OnRefreshComplete event.
         /// </summary>
-        protected virtual void raise_OnRefreshComplete(string value0)
+        protected virtual void raise_OnRefreshComplete(string taskID)
         {
             TaskCompletedHandler handler = OnRefreshComplete;
             if (handler != null)
             {
-                handler(value0);
+                handler(taskID);
             }
         }
 

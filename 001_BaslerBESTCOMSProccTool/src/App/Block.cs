@@ -183,12 +183,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public event BlockAssignmentChangedHandler OnAssignmentChanged;
 
-        protected void raise_OnAssignmentChanged(string value0)
+        protected void raise_OnAssignmentChanged(string blockName)
         {
 			BlockAssignmentChangedHandler temp = OnAssignmentChanged;
 			if (temp != null)
 			{
-				temp(value0);
+				temp(blockName);
 			}
         }
         #endregion

@@ -505,63 +505,63 @@ namespace Basler.BESTCOMSPro.ccTool.App
       //events
 
       public virtual event MouseHandler MouseDown;
-      protected virtual void RaiseMouseDown(Object value0, MouseEventArgs value1)
+      protected virtual void RaiseMouseDown(Object sender, MouseEventArgs e)
       {
          // Takes a copy of the handler so a subscriber removed on another thread cannot make the
          // call hit null.
          var MouseDownCopy = MouseDown;
          if (MouseDownCopy != null)
          {
-            MouseDownCopy.Invoke(value0, value1);
+            MouseDownCopy.Invoke(sender, e);
          }
       }
 
       public virtual event MouseHandler MouseMove;
-      protected virtual void RaiseMouseMove(Object value0, MouseEventArgs value1)
+      protected virtual void RaiseMouseMove(Object sender, MouseEventArgs e)
       {
          var MouseMoveCopy = MouseMove;
          if (MouseMoveCopy != null)
          {
-            MouseMoveCopy.Invoke(value0, value1);
+            MouseMoveCopy.Invoke(sender, e);
          }
       }
 
       public virtual event MouseHandler MouseUp;
-      protected virtual void RaiseMouseUp(Object value0, MouseEventArgs value1)
+      protected virtual void RaiseMouseUp(Object sender, MouseEventArgs e)
       {
 
          var MouseUpCopy = MouseUp;
          if (MouseUpCopy != null)
          {
 
-            MouseUpCopy.Invoke(value0, value1);
+            MouseUpCopy.Invoke(sender, e);
          }
       }
       public virtual event ConfirmAssignmentHandler OnConfirmAssignment;
-      protected virtual void OnOnConfirmAssignment(Object value0, ConfirmAssignmentEventArgs value1)
+      protected virtual void OnOnConfirmAssignment(Object sender, ConfirmAssignmentEventArgs args)
       {
          var OnConfirmAssignmentCopy = OnConfirmAssignment;
          if (OnConfirmAssignmentCopy != null)
          {
-            OnConfirmAssignmentCopy.Invoke(value0, value1);
+            OnConfirmAssignmentCopy.Invoke(sender, args);
          }
       }
       public virtual event SendTextHandler OnUpdateStatusMessage;
-      protected virtual void OnOnUpdateStatusMessage(String value0)
+      protected virtual void OnOnUpdateStatusMessage(String message)
       {
          var OnUpdateStatusMessageCopy = OnUpdateStatusMessage;
          if (OnUpdateStatusMessageCopy != null)
          {
-            OnUpdateStatusMessageCopy.Invoke(value0);
+            OnUpdateStatusMessageCopy.Invoke(message);
          }
       }
       public virtual event SendTextHandler OnUpdateCursorCoordinates;
-      protected virtual void OnOnUpdateCursorCoordinates(String value0)
+      protected virtual void OnOnUpdateCursorCoordinates(String message)
       {
          var OnUpdateCursorCoordinatesCopy = OnUpdateCursorCoordinates;
          if (OnUpdateCursorCoordinatesCopy != null)
          {
-            OnUpdateCursorCoordinatesCopy.Invoke(value0);
+            OnUpdateCursorCoordinatesCopy.Invoke(message);
          }
       }
 

@@ -42,12 +42,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Raises KeyDown event.
         /// </summary>
-        protected void raise_KeyDown(object value0, KeyEventArgs value1)
+        protected void raise_KeyDown(object sender, KeyEventArgs e)
         {
             KeyHandler handler = KeyDown;
             if (handler != null)
             {
-                handler(value0, value1);
+                handler(sender, e);
             }
         }
 
@@ -56,12 +56,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Raises KeyUp event.
         /// </summary>
-        protected void raise_KeyUp(object value0, KeyEventArgs value1)
+        protected void raise_KeyUp(object sender, KeyEventArgs e)
         {
             KeyHandler handler = KeyUp;
             if (handler != null)
             {
-                handler(value0, value1);
+                handler(sender, e);
             }
         }
 
@@ -70,67 +70,67 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Raises MouseDown event.
         /// </summary>
-        protected void raise_MouseDown(object value0, MouseEventArgs value1)
+        protected void raise_MouseDown(object sender, MouseEventArgs e)
         {
             MouseHandler handler = MouseDown;
             if (handler != null)
             {
-                handler(value0, value1);
+                handler(sender, e);
             }
         }
 
         public event MouseHandler MouseMove;
 
-        protected void raise_MouseMove(object value0, MouseEventArgs value1)
+        protected void raise_MouseMove(object sender, MouseEventArgs e)
         {
             MouseHandler handler = MouseMove;
             if (handler != null)
             {
-                handler(value0, value1);
+                handler(sender, e);
             }
         }
 
         public event MouseHandler MouseUp;
 
-        protected void raise_MouseUp(object value0, MouseEventArgs value1)
+        protected void raise_MouseUp(object sender, MouseEventArgs e)
         {
             MouseHandler handler = MouseUp;
             if (handler != null)
             {
-                handler(value0, value1);
+                handler(sender, e);
             }
         }
 
         public event ConfirmAssignmentHandler OnConfirmAssignment;
 
-        protected void raise_OnConfirmAssignment(object value0, ConfirmAssignmentEventArgs value1)
+        protected void raise_OnConfirmAssignment(object sender, ConfirmAssignmentEventArgs args)
         {
             ConfirmAssignmentHandler handler = OnConfirmAssignment;
             if (handler != null)
             {
-                handler(value0, value1);
+                handler(sender, args);
             }
         }
 
         public event SendTextHandler OnUpdateStatusMessage;
 
-        protected void raise_OnUpdateStatusMessage(string value0)
+        protected void raise_OnUpdateStatusMessage(string message)
         {
             SendTextHandler handler = OnUpdateStatusMessage;
             if (handler != null)
             {
-                handler(value0);
+                handler(message);
             }
         }
 
         public event SendTextHandler OnUpdateCursorCoordinates;
 
-        protected void raise_OnUpdateCursorCoordinates(string value0)
+        protected void raise_OnUpdateCursorCoordinates(string message)
         {
             SendTextHandler handler = OnUpdateCursorCoordinates;
             if (handler != null)
             {
-                handler(value0);
+                handler(message);
             }
         }
         #endregion
