@@ -156,8 +156,8 @@ Public Class ComTradeFile
                             analogText.Append(CStr(CInt(ch.MinValue / ch.Multiplier)) & ",")
                             analogText.Append(CStr(CInt(ch.MaxValue / ch.Multiplier)) & ",")
                         Else
-                            analogText.Append(CStr(0) & ",")
-                            analogText.Append(CStr(0) & ",")
+                            analogText.Append("0,")
+                            analogText.Append("0,")
                         End If
                         analogText.Append(CStr(ch.VoltageCurrentTransformerRatioPrimary) & ",")
                         analogText.Append(CStr(ch.VoltageCurrentTransformerRatioSecondary) & ",")
@@ -271,7 +271,7 @@ Public Class ComTradeFile
                                     Else 'mult could be negative if the value param is not set
                                         bw.Write(CShort(0))
                                         If RecIdErrors Then
-                                            recstr = recstr & CInt(0) & ","
+                                            recstr = recstr & "0,"
                                         End If
                                     End If
                                 End If

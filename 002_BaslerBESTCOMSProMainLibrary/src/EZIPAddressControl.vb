@@ -35,7 +35,7 @@ Public Class EZIPAddressControl
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub InitControl()
-        Prop_DataTypeFmt = New DXPropertyDataTypeFmt(CStr(0) & "|{0:0}")
+        Prop_DataTypeFmt = New DXPropertyDataTypeFmt("0|{0:0}")
         Me.Prop_NumericRange = New DXPropertyNumericRange(String.Format("{0},{1},{2}", IP_ADDR_MIN, IP_ADDR_MAX, IP_ADDR_INC))
         ' This lets an octet of 0 pass the range check in the TextChanged handler.
         Me.Prop_NumericRange.AllowZero = True

@@ -876,8 +876,8 @@ Public Class ZGraph
     Private Sub GetDeltaCoordinates(ByRef dxOut As String, ByRef dyOut As String)
         Dim x1 As Single = 0.0, x2 As Single = 0.0, y1 As Single = 0.0, y2 As Single = 0.0
         ' Defaults to "0" so a missing cursor curve contributes 0 to the deltas.
-        Dim xstrout As String = CInt(0).ToString
-        Dim ystrout As String = CInt(0).ToString
+        Dim xstrout As String = "0"
+        Dim ystrout As String = "0"
         Dim c As ZedGraph.CurveItem = GetCursorCurve(_CURSOR1NAME)
         If c IsNot Nothing Then
             GetDataCoordinates(ActiveCurveName, c.Points(0).X, xstrout, ystrout)

@@ -1243,7 +1243,7 @@ Partial Public Class RTViewController
                     data = CDbl(row(chl + 1))
                 Else
                     ' A time with no sample for this channel is written as 0.
-                    data = CDbl(0)
+                    data = 0
                 End If
             End If
             Return True

@@ -77,7 +77,7 @@ Friend Class AutoTuneLogicBlock
     End Sub
 
     Public Sub SetModeToInactive()
-        UpdateInt(AUTOTUNE_KEY, 4, CInt(0).ToString)
+        UpdateInt(AUTOTUNE_KEY, 4, "0")
     End Sub
 
     Public Function IsEnabled() As Boolean

@@ -158,7 +158,7 @@ Friend Class RealTimeWorker_SwarmAnalysis
                 _dataEx.FindByKey(_idResultsTe).Value = _atSwarm.GetBestTe().ToString()
             End If
             _dataEx.FindByKey(_idResultsTdo).Value = _atSwarm.GetBestTpdo().ToString()
-            _dataEx.FindByKey(_idProgress).Value = CInt(1).ToString()
+            _dataEx.FindByKey(_idProgress).Value = "1"
 
             ' Runs once, after all values are set, so the controls show one consistent
             ' iteration.

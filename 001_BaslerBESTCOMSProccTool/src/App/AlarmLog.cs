@@ -1366,8 +1366,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 // ToWin32 packs the color as 0x00BBGGRR, so alpha is lost and FromWin32 returns an
                 // opaque color.
-                uint num2 = (uint)ColorTranslator.ToWin32(value);
-                (*(int*)((byte*)this.pChannel + 20)) = ((int)num2);
+                (*(int*)((byte*)this.pChannel + 20)) = ColorTranslator.ToWin32(value);
             }
         }
 

@@ -640,7 +640,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
       // Get the polling interval value from the app settings database...
       if (int.TryParse(AppDatabase.ReadSettingShared(AppSettingsEnum.Monitor_PollingInterval, "250"), out pollingIntervalVal) == false) {                
         pollingIntervalVal = 250;
-        AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.Monitor_PollingInterval, ((int)250).ToString());
+        AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.Monitor_PollingInterval, "250");
       }
 
       // The polling interval is in milliseconds, which is what the interval expects.
