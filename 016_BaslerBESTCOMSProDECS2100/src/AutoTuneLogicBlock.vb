@@ -63,48 +63,48 @@ Friend Class AutoTuneLogicBlock
     Public Sub StopTest()
         SetModeToInactive()
         ' Runs after the mode is cleared, setting index 7 back to 1.
-        UpdateDecimal(AUTOTUNE_KEY, 7, "1")
+        UpdateDecimal(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.PP, "1")
     End Sub
 
     Public Sub SetK1(ByVal val As String)
-        UpdateDecimal(AUTOTUNE_KEY, 15, val)
+        UpdateDecimal(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.K1, val)
     End Sub
 
     Public Sub SetStepDuration(ByVal val As String)
         ' CInt rounds ties to the nearest even integer, so "2.5" is sent as 2, and non-numeric
         ' text throws.
-        UpdateInt(AUTOTUNE_KEY, 12, CInt(val).ToString)
+        UpdateInt(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.StepDuration, CInt(val).ToString)
     End Sub
 
     Public Sub SetModeToInactive()
-        UpdateInt(AUTOTUNE_KEY, 4, "0")
+        UpdateInt(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Mode, "0")
     End Sub
 
     Public Function IsEnabled() As Boolean
-        Return GetValueBool(AUTOTUNE_KEY, 2) = Boolean.TrueString
+        Return GetValueBool(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Enabled) = Boolean.TrueString
     End Function
 
     Public Function IsActive() As Boolean
-        Return GetValueBool(AUTOTUNE_KEY, 18) = Boolean.TrueString
+        Return GetValueBool(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Active) = Boolean.TrueString
     End Function
 
     Public Sub SetModeToGain()
         ' Index 7 is written before the mode, so it is already set when mode 1 takes effect.
-        UpdateDecimal(AUTOTUNE_KEY, 7, "1")
-        UpdateInt(AUTOTUNE_KEY, 4, "1")
+        UpdateDecimal(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.PP, "1")
+        UpdateInt(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Mode, "1")
     End Sub
 
     Public Sub SetModeToStepGain()
-        UpdateInt(AUTOTUNE_KEY, 4, "2")
+        UpdateInt(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Mode, "2")
     End Sub
 
     Public Sub SetModeToStep()
-        UpdateInt(AUTOTUNE_KEY, 4, "3")
+        UpdateInt(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Mode, "3")
     End Sub
 
     Public Function IsSteadyState() As Boolean
         Dim num As Integer = 0
-        Dim val As String = GetValue(AUTOTUNE_KEY, 17)
+        Dim val As String = GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Status)
 
         ' A value that parses as hex counts only when it equals 1. Otherwise only the exact
         ' text "1" counts.
@@ -116,19 +116,19 @@ Friend Class AutoTuneLogicBlock
     End Function
 
     Public Function GetSoftStartDuration() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 5))
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.SoftStartTime))
     End Function
 
     Public Function GetSteadyStateTimeDelay() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 9))
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.SteadyStateTimeDelay))
     End Function
 
     Public Function GetStepMagnitude() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 11))
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.StepMagnitude))
     End Function
 
     Public Function GetStepDuration() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 12))
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.StepDuration))
     End Function
 
     Public Function GetStepPointCount(Optional ByVal addsec As Single = 0) As Single
@@ -140,7 +140,7 @@ Friend Class AutoTuneLogicBlock
     Public Function PtsPerSec() As Single
         ' Index 16 times 1.024 is the sample interval in milliseconds. A value of 1 gives
         ' 1.024 ms, or about 976.6 points per second.
-        Return 1 / ((CSng(GetValue(AUTOTUNE_KEY, 16)) * 1.024F) / 1000)
+        Return 1 / ((CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Rate)) * 1.024F) / 1000)
     End Function
 
     Public Function GetEstDurationOfGainAndStep() As Integer
@@ -167,14 +167,14 @@ Friend Class AutoTuneLogicBlock
     End Function
 
     Public Function GetSampleRate() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 16)) * 1.024F
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Rate)) * 1.024F
     End Function
 
     Public Function GetThreshold() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 8))
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Threshold))
     End Function
 
     Public Function GetVTSSTarget() As Single
-        Return CSng(GetValue(AUTOTUNE_KEY, 7))
+        Return CSng(GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.PP))
     End Function
 End Class
