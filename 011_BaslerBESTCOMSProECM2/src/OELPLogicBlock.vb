@@ -124,7 +124,7 @@ Public Class OELPLogicBlock
 #Region "Methods"
     Public Function GetActiveSettingsGroup() As SettingsGroup
         ' Sub-key 7 is STG_SELECT. True selects group 1, and false selects group 0.
-        If CBool(MyBase.GetValueBool(BlockKeys(selectedBlock), 7, False)) Then
+        If CBool(MyBase.GetValueBool(BlockKeys(selectedBlock), OELP_SubKeys.STG_SELECT, False)) Then
             Return SettingsGroup.SG1 ' Active group is Settings Group 1
         End If
         Return SettingsGroup.SG0 ' Active group is Settings Group 0
@@ -176,11 +176,11 @@ Public Class OELPLogicBlock
             ' above the redundant curve by exactly the manual delay.
             Dim timeShift As Double = 0
             If (settingsGroup = SettingsGroup.SG0) Then
-                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 29, False))
-                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 28, False))
+                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_MANUAL_DELAY_SG0, False))
+                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG0, False))
             Else
-                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 44, False))
-                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 43, False))
+                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_MANUAL_DELAY_SG1, False))
+                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG1, False))
             End If
 
             ' Each point keeps its pu and is moved up by one fixed offset. Points dropped from the
@@ -201,9 +201,9 @@ Public Class OELPLogicBlock
             If (settingsGroup = SettingsGroup.SG0) Then
                 ' The redundant offset is only the redundant delay, which makes it the lowest of
                 ' the shifted curves.
-                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 28, False))
+                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG0, False))
             Else
-                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 43, False))
+                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG1, False))
             End If
 
             For Each pt As PointF In GetLimitCurve(settingsGroup)
@@ -223,13 +223,13 @@ Public Class OELPLogicBlock
             ' give offsets of +2 for redundant, +5 for manual and +10 for trip.
             Dim timeShift As Double = 0
             If (settingsGroup = SettingsGroup.SG0) Then
-                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 30, False))
-                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 28, False))
-                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 29, False))
+                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.TRIP_DELAY_SG0, False))
+                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG0, False))
+                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_MANUAL_DELAY_SG0, False))
             Else
-                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 45, False))
-                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 43, False))
-                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 44, False))
+                timeShift = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.TRIP_DELAY_SG1, False))
+                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG1, False))
+                timeShift += CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_MANUAL_DELAY_SG1, False))
             End If
 
             For Each pt As PointF In GetLimitCurve(settingsGroup)
@@ -256,9 +256,9 @@ Public Class OELPLogicBlock
     Private Function GetCurveConstantA(settingsGroup As SettingsGroup) As Double
         Dim value As Double = 0
         If (settingsGroup = SettingsGroup.SG0) Then
-            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 31, False))
+            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.A_CONSTANT_SG0, False))
         Else
-            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 46, False))
+            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.A_CONSTANT_SG1, False))
         End If
         Return value
     End Function
@@ -266,9 +266,9 @@ Public Class OELPLogicBlock
     Private Function GetCurveConstantB(settingsGroup As SettingsGroup) As Double
         Dim value As Double = 0
         If (settingsGroup = SettingsGroup.SG0) Then
-            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 32, False))
+            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.B_CONSTANT_SG0, False))
         Else
-            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 47, False))
+            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.B_CONSTANT_SG1, False))
         End If
         Return value
     End Function
@@ -276,9 +276,9 @@ Public Class OELPLogicBlock
     Private Function GetCurveConstantC(settingsGroup As SettingsGroup) As Double
         Dim value As Double = 0
         If (settingsGroup = SettingsGroup.SG0) Then
-            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 33, False))
+            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.C_CONSTANT_SG0, False))
         Else
-            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 48, False))
+            value = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.C_CONSTANT_SG1, False))
         End If
         Return value
     End Function
@@ -318,20 +318,20 @@ Public Class OELPLogicBlock
             .CurveConstantB_SG0 = GetCurveConstantB(SettingsGroup.SG0)
             .CurveConstantC_SG0 = GetCurveConstantC(SettingsGroup.SG0)
             'Transfer delay times
-            .TransferToRedundantDelay_SG0 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 28, False))
-            .TransferToManualDelay_SG0 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 29, False))
+            .TransferToRedundantDelay_SG0 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG0, False))
+            .TransferToManualDelay_SG0 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_MANUAL_DELAY_SG0, False))
             'Trip delay time will have minimum time based on transfer times
-            .TripDelay_SG0 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 30, False))
+            .TripDelay_SG0 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.TRIP_DELAY_SG0, False))
 
             '3 curve setpoints: A, B, C [our curve constants]
             .CurveConstantA_SG1 = GetCurveConstantA(SettingsGroup.SG1)
             .CurveConstantB_SG1 = GetCurveConstantB(SettingsGroup.SG1)
             .CurveConstantC_SG1 = GetCurveConstantC(SettingsGroup.SG1)
             'Transfer delay times
-            .TransferToRedundantDelay_SG1 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 43, False))
-            .TransferToManualDelay_SG1 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 44, False))
+            .TransferToRedundantDelay_SG1 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_REDUNDANT_DELAY_SG1, False))
+            .TransferToManualDelay_SG1 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.XFER_MANUAL_DELAY_SG1, False))
             'Trip delay time will have minimum time based on transfer times
-            .TripDelay_SG1 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), 45, False))
+            .TripDelay_SG1 = CDbl(MyBase.GetValue(BlockKeys(selectedBlock), OELP_SubKeys.TRIP_DELAY_SG1, False))
         End With
         Return blkState
     End Function

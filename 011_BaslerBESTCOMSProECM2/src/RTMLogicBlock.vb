@@ -22,7 +22,7 @@ Friend Class RTMLogicBlock
     Public Function GetRate() As Single
         Dim result As Single = 0
         Try
-            result = CSng(GetValue(DB_KEY, 6, False)) / 1000
+            result = CSng(GetValue(DB_KEY, RTM_LogicBlockKeys.RATE, False)) / 1000
         Catch ex As Exception
             EventUtils.AddExceptionToEventLog(ex, True)
             result = 4 / 1000
@@ -41,7 +41,7 @@ Friend Class RTMLogicBlock
     ''' </summary>
     Public Sub SetRate(sampleRate As TimeSpan)
         Try
-            UpdateInt(DB_KEY, 6, Convert.ToInt32(sampleRate.TotalMilliseconds).ToString())
+            UpdateInt(DB_KEY, RTM_LogicBlockKeys.RATE, Convert.ToInt32(sampleRate.TotalMilliseconds).ToString())
         Catch ex As Exception
             EventUtils.AddExceptionToEventLog(ex, True)
         End Try
