@@ -562,8 +562,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // A configuration of -1 means "no specific configuration" (the unfiltered list
                 // uses it); this read falls back to configuration 0 instead of passing -1 to
                 // native code.
-                if (context.Configuration == (ConfigType)(-1)) {
-                    return get_ExecutionStrategy((ConfigType)(0));
+                if (context.Configuration == ConfigType.NA) {
+                    return get_ExecutionStrategy(ConfigType.FileConfiguration);
                 } else {
                     if (_context == null) {
                         _context = new ContextFlags();
@@ -654,8 +654,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     _context = new ContextFlags();
                 }
                 ContextFlags context = _context;
-                if (context.Configuration == (ConfigType)(-1)) {
-                    return get_ExecutionStrategyIndex((ConfigType)(0));
+                if (context.Configuration == ConfigType.NA) {
+                    return get_ExecutionStrategyIndex(ConfigType.FileConfiguration);
                 } else {
                     if (_context == null) {
                         _context = new ContextFlags();

@@ -87,8 +87,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                this._context.Configuration = (ConfigType)(-1);
-                this._config = (ConfigType)(-1);
+                this._context.Configuration = ConfigType.NA;
+                this._config = ConfigType.NA;
                 int num = *(int*)((byte*)this.pInner + 16);
                 this._blockCount = num;
                 flag = true;
@@ -128,7 +128,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// early. Otherwise only assigned blocks are returned, through GetConfiguredEntry.
         /// </summary>
         public unsafe override IBlock GetEntry(ref int index) {
-            if (this._config == (ConfigType)(-1)) {
+            if (this._config == ConfigType.NA) {
                 if (_context == null) {
                     _context = new ContextFlags();
                 }

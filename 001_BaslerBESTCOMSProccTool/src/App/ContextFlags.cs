@@ -30,7 +30,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             _showEngUnits = false;
             _propagateOutputDescriptions = false;
             _disableAssignmentChangeNotification = false;
-            _config = (ConfigType)(-1);
+            _config = ConfigType.NA;
             _nativeConfig = (ConfigurationTypeLegacy)(-1);
         }
 

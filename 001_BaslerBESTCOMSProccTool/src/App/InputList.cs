@@ -110,7 +110,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             this._block = block;
             // A config of -1 is written straight into a new context by Initialize; this sentinel
             // is kept as is, not replaced with Base.
-            this._config = (ConfigType)(-1);
+            this._config = ConfigType.NA;
             this._context = null;
             this._includeParameters = false;
             try
@@ -134,7 +134,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             this._config = ConfigType.Base;
             this._includeParameters = false;
             this._block = null;
-            this._config = (ConfigType)(-1);
+            this._config = ConfigType.NA;
             this._context = null;
             this._includeParameters = false;
             try

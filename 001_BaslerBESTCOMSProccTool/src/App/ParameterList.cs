@@ -58,7 +58,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             this._block = null;
             this._config = ConfigType.Base;
             this._block = block;
-            this._config = (ConfigType)(-1);
+            this._config = ConfigType.NA;
             this._context = null;
             try
             {
@@ -80,7 +80,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             this._block = null;
             this._config = ConfigType.Base;
             this._block = null;
-            this._config = (ConfigType)(-1);
+            this._config = ConfigType.NA;
             this._context = null;
             try
             {
