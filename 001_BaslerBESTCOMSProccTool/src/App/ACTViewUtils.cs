@@ -201,9 +201,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         _context = new ContextFlags();
                     }
-                    ContextFlags context = _context;
 
-                    _blockList = new BlockList(_domain, context);
+                    _blockList = new BlockList(_domain, _context);
                 }
 
                 if (_context == null)

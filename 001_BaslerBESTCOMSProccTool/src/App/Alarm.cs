@@ -328,8 +328,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
                     // The value is marked as local time. The clamps above guarantee every field is
                     // in range except the day-of-month versus month combination.
-                    DateTime dateTime = new DateTime(year, month, day, hour, minute, second, millisecond, DateTimeKind.Local);
-                    temp = dateTime;
+                    temp = new DateTime(year, month, day, hour, minute, second, millisecond, DateTimeKind.Local);
                 }
             }
             catch (Exception exc)

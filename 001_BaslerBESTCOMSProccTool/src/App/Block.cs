@@ -317,8 +317,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return get_UserDescription (context.Configuration);
+                return get_UserDescription (_context.Configuration);
             }
             set {
                 if (_context == null) {
@@ -558,18 +557,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
                 // A configuration of -1 means "no specific configuration" (the unfiltered list
                 // uses it); this read falls back to configuration 0 instead of passing -1 to
                 // native code.
-                if (context.Configuration == ConfigType.NA) {
+                if (_context.Configuration == ConfigType.NA) {
                     return get_ExecutionStrategy(ConfigType.FileConfiguration);
                 } else {
                     if (_context == null) {
                         _context = new ContextFlags();
                     }
-                    ContextFlags context2 = _context;
-                    return get_ExecutionStrategy (context2.Configuration);
+                    return get_ExecutionStrategy (_context.Configuration);
                 }
             }
         }
@@ -586,8 +583,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return get_IsAssigned (context.Configuration);
+                return get_IsAssigned (_context.Configuration);
             }
             [param: MarshalAs(UnmanagedType.U1)]
             set {
@@ -653,15 +649,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                if (context.Configuration == ConfigType.NA) {
+                if (_context.Configuration == ConfigType.NA) {
                     return get_ExecutionStrategyIndex(ConfigType.FileConfiguration);
                 } else {
                     if (_context == null) {
                         _context = new ContextFlags();
                     }
-                    ContextFlags context2 = _context;
-                    return get_ExecutionStrategyIndex (context2.Configuration);
+                    return get_ExecutionStrategyIndex (_context.Configuration);
                 }
             }
         }
@@ -726,8 +720,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return new BlockInput(pNative, hut, this, context);
+                return new BlockInput(pNative, hut, this, _context);
             }
             return null;    // Not found
         }
@@ -764,8 +757,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return new BlockInput(input, hut, this, context);
+                return new BlockInput(input, hut, this, _context);
             }
             return null;
         }

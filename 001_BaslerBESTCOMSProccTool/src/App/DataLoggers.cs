@@ -126,9 +126,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
          {
             if ( _context == null )
                _context = new ContextFlags();
-            ContextFlags context = _context;
             // Returns the list for whatever configuration was last selected.
-            return this[context.Configuration];
+            return this[_context.Configuration];
          }
       }
 

@@ -135,8 +135,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         this._context = new ContextFlags();
                     }
-                    ContextFlags context = this._context;
-                    return new BlockOutput(cProgramBlockOutputPtr, base.App, this._block, context);
+                    return new BlockOutput(cProgramBlockOutputPtr, base.App, this._block, this._context);
                 }
             }
             return null;

@@ -75,15 +75,13 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             System.Threading.Monitor.Enter(this);
             try
             {
-                object alarmLog2 = _alarmLog;
-
-                if (alarmLog2 == null)
+                if (_alarmLog == null)
                 {
                     _alarmLog = new AlarmLog(_domain, (AlarmLog)alarmLog);
                 }
                 else
                 {
-                    ((AlarmLog)alarmLog2).AddRange((AlarmLog)alarmLog);
+                    ((AlarmLog)_alarmLog).AddRange((AlarmLog)alarmLog);
                 }
             }
             finally
