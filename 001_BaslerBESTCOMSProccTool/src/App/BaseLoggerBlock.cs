@@ -45,7 +45,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         #region Constructors and Disposal
         /// <include file='XmlComments.xml' path='//item[@name="BaseLoggerBlockConstructor1"]/*' />
         protected BaseLoggerBlock(IDomain domain, int blockNumber, ConfigType config, Color color, LoggerType type)
-            : base((int)blockNumber, domain, config)
+            : base(blockNumber, domain, config)
         {
             _type = type;
             _color = color;
@@ -244,9 +244,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 // The tick interval is SampleRate times TintRate, both as milliseconds; e.g. 10 ms
                 // rate and 2 ms TintRate give 20 ms.
-                double tintRate = (double)((Domain)Domain).ProductInfo.TintRate.TotalMilliseconds;
+                double tintRate = ((Domain)Domain).ProductInfo.TintRate.TotalMilliseconds;
                 return TimeSpan.FromTicks(Convert.ToInt64(this.SampleRate.TotalMilliseconds *
-                    tintRate * (double)TimeSpan.TicksPerMillisecond));
+                    tintRate * TimeSpan.TicksPerMillisecond));
             }
         }
         #endregion

@@ -41,7 +41,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
                
                 // Holds a one-minute default until GetAppSettings puts in the stored interval.
                 int iTime = 1;
-                TimeSpan interval = TimeSpan.FromMinutes((double)iTime);
+                TimeSpan interval = TimeSpan.FromMinutes(iTime);
                 this._interval = Convert.ToInt32(interval.TotalMilliseconds);
                 GetAppSettings();
                 log = Logger.GetLogger(this.GetType().Name);
@@ -197,7 +197,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
                 AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.AlarmsHistoryInterval, iEnable.ToString());
             }
 
-            TimeSpan interval = TimeSpan.FromMinutes((double)iEnable);
+            TimeSpan interval = TimeSpan.FromMinutes(iEnable);
             this._interval = Convert.ToInt32(interval.TotalMilliseconds);
         }
 

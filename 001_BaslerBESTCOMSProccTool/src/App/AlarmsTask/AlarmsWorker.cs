@@ -236,7 +236,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             }
 
             // Convert to milliseconds.
-            TimeSpan interval = TimeSpan.FromSeconds((double)iTime);
+            TimeSpan interval = TimeSpan.FromSeconds(iTime);
             this._interval = Convert.ToInt32(interval.TotalMilliseconds);
         }
 
@@ -358,7 +358,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
                 DeviceReadData devData2;
 
                 // Wrap to the end of the buffer and read that first...
-                numEntries = (UInt32)(startAddress - currentEntry + lastEntry);
+                numEntries = startAddress - currentEntry + lastEntry;
                 start = (int)_bufferEnd - (int)numEntries;
 
                 readDevData = _arguments.GetDomain().ReadMemory(start, (int)numEntries);
@@ -411,7 +411,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             // is read and the call returns false.
             if (currentAlarmsCount > _bufferStart)
             {
-                lastRead = (UInt32)_lastRead;
+                lastRead = _lastRead;
                 if (currentAlarmsCount != lastRead)
                 {
                     // First read: if the buffer never wrapped, reading starts from the buffer
@@ -425,7 +425,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
                         }
                         else
                         {
-                            _lastRead = (UInt32)_bufferStart;
+                            _lastRead = _bufferStart;
                             ok = this.ReadPartialBuffer();
                         }
                     }
@@ -581,7 +581,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
 
             // The oldest data runs from the pointer to the end and is read first. Then the head,
             // from the start up to the pointer, is appended.
-            numEntries = (UInt32)(_bufferEnd - currentEntry);
+            numEntries = _bufferEnd - currentEntry;
             addr = (int)currentEntry;
 
             readDevData = _arguments.GetDomain().ReadMemory(addr, (Int32)numEntries);
@@ -633,7 +633,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
 
             bool ok = false;
             UInt32 currentEntry = _bufferPtr;
-            UInt32 lastEntry = (UInt32)_lastRead;
+            UInt32 lastEntry = _lastRead;
 
             // The pointer is ahead of the last read address, so one contiguous read covers the new
             // entries.
