@@ -11,7 +11,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         private bool IsReady(AutoTuneMode mode, ref string statusMessage)
         {
-            DeviceState state = ((Domain)hut).CurrentControllerState.State;
+            DeviceState state = ((Domain)_app).CurrentControllerState.State;
             if (!this.get_IsAssigned(ConfigType.RunningConfig) || _modeInput == null)
             {
                 statusMessage = "The AutoTune block is not assigned.";

@@ -14,8 +14,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private unsafe NativeBlock Model { get { return NativeHeap.Get<NativeBlock>(pInner); } }
 
         /// <summary>The domain the block belongs to, under the names the block classes use.</summary>
-        protected Domain Domain { get { return (Domain)hut; } }
-        protected IDomain _domain { get { return hut; } }
+        protected Domain Domain { get { return (Domain)_app; } }
+        protected IDomain _domain { get { return _app; } }
 
         public virtual string BlockName { get { return Model.Name; } }
 
@@ -28,7 +28,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual unsafe void set_UserDescription(ConfigType config, string value)
         {
             Model.State(config).UserDescription = value ?? string.Empty;
-            CFCAdminDoc_SetModified(hut.GetDocument(), 1);
+            CFCAdminDoc_SetModified(_app.GetDocument(), 1);
         }
 
         public virtual string get_Initials(ConfigType config) { return Model.State(config).Initials; }
@@ -80,7 +80,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             BlockState state = Model.State(config);
             state.ExecutionStrategy = Slots(slotNumber, Math.Max(1, get_ExecutionStrategy(config).CurrentExecutionsPerCycle));
-            CFCAdminDoc_SetModified(hut.GetDocument(), 1);
+            CFCAdminDoc_SetModified(_app.GetDocument(), 1);
             return new ExecutionStrategy(pInner, (short)state.ExecutionStrategy, Context);
         }
 
@@ -96,7 +96,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             int first = 0;
             while (first < 16 && (state.ExecutionStrategy & (1 << first)) == 0) first++;
             state.ExecutionStrategy = Slots(first, executionsPerCycle);
-            CFCAdminDoc_SetModified(hut.GetDocument(), 1);
+            CFCAdminDoc_SetModified(_app.GetDocument(), 1);
             return new ExecutionStrategy(pInner, (short)state.ExecutionStrategy, Context);
         }
 
@@ -111,7 +111,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             BlockState state = Model.State(config);
             state.ExecutionStrategy ^= 0x100;
-            CFCAdminDoc_SetModified(hut.GetDocument(), 1);
+            CFCAdminDoc_SetModified(_app.GetDocument(), 1);
         }
 
         #region Engine helpers

@@ -20,7 +20,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// so all of them fail once Cleanup has set it to null.
         /// </summary>
         protected unsafe CProgramBlock* pInner = null;
-        protected IDomain hut = null;
+        protected IDomain _app = null;
 
         protected ContextFlags _context;
         #region Construction / Destruction
@@ -32,7 +32,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe Block(string blockName, IDomain domain, ConfigType config)
         {
-            hut = domain;
+            _app = domain;
             CProgramBlock* pNative;
 
             // The lookup goes through the domain's list, so the domain must be a Domain with its
@@ -56,7 +56,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe Block(string blockName, IDomain domain)
         {
-            hut = domain;
+            _app = domain;
             CProgramBlock* pNative;
 
             Block block = (Block)((Domain)domain).BlockList.FindBlock(blockName);
@@ -79,7 +79,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe Block( int blockNumber, IDomain domain, ConfigType config )
         {
-            hut = domain;
+            _app = domain;
 
             Block block = (Block)((Domain)domain).BlockList.FindBlock(blockNumber);
             unsafe { pInner = block.pInner; }
@@ -94,7 +94,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         internal unsafe Block( int blockNumber, IDomain domain )
         {
-            hut = domain;
+            _app = domain;
 
             Block block = (Block)((Domain)domain).BlockList.FindBlock(blockNumber);
             unsafe { pInner = block.pInner; }
@@ -112,7 +112,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe Block( Block block, IDomain app, ConfigType config )
         {
-            hut = app;
+            _app = app;
             pInner = block.pInner;
             if (_context == null) {
                 _context = new ContextFlags();
@@ -122,7 +122,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         internal unsafe Block( Block block, IDomain app)
         {
-            hut = app;
+            _app = app;
             pInner = block.pInner;
             if (block._context == null) {
                 block._context = new ContextFlags();
@@ -136,14 +136,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe Block(CProgramBlock* ptr, IDomain app, ContextFlags context) {
             pInner = ptr;
-            hut = app;
+            _app = app;
             _context = new ContextFlags(context);
         }
 
         internal unsafe Block( CProgramBlock* ptr, IDomain app, ConfigType config )
         {
             pInner = ptr;
-            hut = app;
+            _app = app;
             if (_context == null) {
                 _context = new ContextFlags();
             }
@@ -155,7 +155,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe Block(CProgramBlock* ptr, IDomain app) {
             pInner = ptr;
-            hut = app;
+            _app = app;
         }
         #endregion
 
@@ -336,7 +336,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 CProgramBlock* pBlock = pInner;
-                return new UserDefinitionsList(hut, pBlock,
+                return new UserDefinitionsList(_app, pBlock,
                     (CWordArray*)((byte*)pBlock + 340));
             }
 
@@ -390,7 +390,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             try {
                 context = new ContextFlags(this.Context);
                 context.Configuration = config;
-                return new InputList(hut, this, context, includeParameters);
+                return new InputList(_app, this, context, includeParameters);
             } finally {
                 IDisposable disposable = context as IDisposable;
                 if (disposable != null) {
@@ -442,7 +442,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             try {
                 context = new ContextFlags(this.Context);
                 context.Configuration = config;
-                return new OutputList(hut, this, context, includeHiddenPorts);
+                return new OutputList(_app, this, context, includeHiddenPorts);
             } finally {
                 IDisposable disposable = context as IDisposable;
                 if (disposable != null) {
@@ -493,7 +493,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             try {
                 context = new ContextFlags(this.Context);
                 context.Configuration = config;
-                return new ParameterList(hut, this, context);
+                return new ParameterList(_app, this, context);
             } finally {
                 IDisposable disposable = context as IDisposable;
                 if (disposable != null) {
@@ -602,10 +602,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual unsafe void set_IsAssigned(ConfigType config, [MarshalAs(UnmanagedType.U1)]bool value) {
             CProgramBlock_SetAssigned(pInner, (ConfigurationTypeLegacy)config, value ? 1 : 0);
             if (config == ConfigType.Normal_Configuration) {
-                CFCAdminDoc_SetModified(hut.GetDocument(), 1);
+                CFCAdminDoc_SetModified(_app.GetDocument(), 1);
 
             }
-			((Domain)hut).NotifyBlockAssignmentChanged(BlockName);
+			((Domain)_app).NotifyBlockAssignmentChanged(BlockName);
         }
 
 
@@ -720,7 +720,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                return new BlockInput(pNative, hut, this, _context);
+                return new BlockInput(pNative, _app, this, _context);
             }
             return null;    // Not found
         }
@@ -746,7 +746,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     _context = new ContextFlags();
                 }
                 ContextFlags context = _context;
-                return new BlockOutput(pNative, hut, this, context);
+                return new BlockOutput(pNative, _app, this, context);
             }
             return null;    // Not found
         }
@@ -757,7 +757,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                return new BlockInput(input, hut, this, _context);
+                return new BlockInput(input, _app, this, _context);
             }
             return null;
         }
@@ -833,8 +833,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     return (!IsFixedExecution() && !IsMainline());
 
                 case ConfigType.OnlineCfg1:
-                    CFCAdminDoc* pDoc = hut.GetDocument();
-                    if (((Domain)hut).CurrentControllerState.State == DeviceState.Resolved
+                    CFCAdminDoc* pDoc = _app.GetDocument();
+                    if (((Domain)_app).CurrentControllerState.State == DeviceState.Resolved
                         && *((byte*)pDoc + 352) >= 3)
                     {
                         return (!IsFixedExecution() && !IsMainline());
@@ -856,7 +856,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
             *((int*)((byte*)tBlock + 336)) = 1;
 
-			((Domain)hut).Security.PurchaseBlock(this.BlockNumber);
+			((Domain)_app).Security.PurchaseBlock(this.BlockNumber);
 		}
 
 		/// <summary>
@@ -944,7 +944,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 _context = null;
             }
 
-            hut = null;
+            _app = null;
             pInner = null;
         }
 
