@@ -125,7 +125,7 @@ Public Class ConfigureInputControl
     ''' -1 is a sentinel so that the first SelectInput call with a real config type reloads the
     ''' block list. Initialize(app) passes the same -1.
     ''' </summary>
-    Private _config As ConfigType = CType(-1, ConfigType)
+    Private _config As ConfigType = ConfigType.NA
     Private _thisPort As IBlockIO
     Private _assignedBlock As String
     Private _assignedPortNumber As Integer
@@ -146,7 +146,7 @@ Public Class ConfigureInputControl
     ''' </summary>
     ''' <param name="app">An initialized, valid application</param>
     Public Sub Initialize(app As IApplication)
-        Me.Initialize(app, CType(-1, ConfigType))
+        Me.Initialize(app, ConfigType.NA)
     End Sub
 
     ''' <summary>

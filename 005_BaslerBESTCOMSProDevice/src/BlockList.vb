@@ -404,7 +404,7 @@ Friend NotInheritable Class BlockList
                 Dim blockNumber As Short = _blockNumList(_index)
                 ' A ConfigurationType of -1 means no filter. Any other value yields only
                 ' blocks assigned in that configuration.
-                If _flags.ConfigurationType <> CType(-1, ConfigType) Then Return GetConfiguredEntry(blockNumber)   'get a specific configuration from the list
+                If _flags.ConfigurationType <> ConfigType.NA Then Return GetConfiguredEntry(blockNumber)   'get a specific configuration from the list
                 Dim block As IBlock = Nothing
                 _blockDict.TryGetValue(blockNumber, block)
                 Return block

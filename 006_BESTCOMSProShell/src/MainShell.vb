@@ -34,7 +34,7 @@ Partial Friend Class MainShell
     Private _availablePlugins As PluginCollection
     Private _initialStartup As Boolean = True
     Private _forceMLSelect As Boolean
-    Private ReadOnly _connList As ConnectionMethod = CType(0, ConnectionMethod)
+    Private ReadOnly _connList As ConnectionMethod = ConnectionMethod.None
     Private _lastWindowState As FormWindowState
     Private _fileToOpen As String = String.Empty
     Private ReadOnly log As Logger = Logger.GetLogger("MainShell")

@@ -21,7 +21,7 @@ Friend Class ReportViewer
     ''' The version of the configuration being used.
     ''' </summary>
     ''' ----------------------------------------------------------------------------
-    Public Property ConfigurationType As ConfigType = CType(-1, ConfigType)
+    Public Property ConfigurationType As ConfigType = ConfigType.NA
 
     ''' ------------------------------------------------------------------------------
     ''' <summary>

@@ -8,7 +8,7 @@ Friend Class SettingsReport
     ''' <summary>
     ''' Defaults to -1 cast to ConfigType, which Fill receives unchanged if never set.
     ''' </summary>
-    Public Property ConfigurationType As ConfigType = CType(-1, ConfigType)
+    Public Property ConfigurationType As ConfigType = ConfigType.NA
 
     Public Property Device As Basler.BESTCOMSPro.Device.IDevice
 

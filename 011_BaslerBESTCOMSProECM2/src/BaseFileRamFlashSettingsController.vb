@@ -64,11 +64,11 @@ Public MustInherit Class BaseFileRamFlashSettingsController
 
         ' -1 is the "no configuration" sentinel used throughout this class. GetDomainProperty
         ' also writes -1 when the key is absent.
-        Dim _cfgstateBeforeUpdate As ConfigType = CType(-1, ConfigType)
+        Dim _cfgstateBeforeUpdate As ConfigType = ConfigType.NA
         GetDomainProperty(Me.PropertyBagID, _cfgstateBeforeUpdate)
         ' GetDefaultConfig can itself return -1, so the screen may start with no configuration
         ' selected.
-        If _cfgstateBeforeUpdate = CType(-1, ConfigType) Then
+        If _cfgstateBeforeUpdate = ConfigType.NA Then
             _cfgstateBeforeUpdate = GetDefaultConfig() ' other wise, find a default config that applies to all of the blocks
         End If
 
@@ -94,9 +94,9 @@ Public MustInherit Class BaseFileRamFlashSettingsController
             ' inactive.
             GetFileRamFlashUC().ClearValues()
 
-            Dim _cfgstateBeforeUpdate As ConfigType = CType(-1, ConfigType)
+            Dim _cfgstateBeforeUpdate As ConfigType = ConfigType.NA
             GetDomainProperty(Me.PropertyBagID, _cfgstateBeforeUpdate)
-            If _cfgstateBeforeUpdate = CType(-1, ConfigType) Then
+            If _cfgstateBeforeUpdate = ConfigType.NA Then
                 _cfgstateBeforeUpdate = GetDefaultConfig() ' other wise, find a default config that applies to all of the blocks
             End If
 
@@ -163,7 +163,7 @@ Public MustInherit Class BaseFileRamFlashSettingsController
         ' When connected, the priority is SETTINGS, then LOGIC, then FLASH. The loop stops at
         ' the first block found in SETTINGS. For example, blocks [LOGIC-only, SETTINGS] give
         ' SETTINGS. Blocks in no configuration give -1.
-        Dim _configState As ConfigType = CType(-1, ConfigType)
+        Dim _configState As ConfigType = ConfigType.NA
 
         If MyBase.App.IsConnected Then
             Dim _settingBlocks As Integer = 0
@@ -227,7 +227,7 @@ Public MustInherit Class BaseFileRamFlashSettingsController
         cfgType = _framUC.ConfigurationType  'get this to be the currently selected configuration type
 
         ' A selection of -1 counts as not found, even though the control exists.
-        Return (cfgType <> CType(-1, ConfigType))
+        Return (cfgType <> ConfigType.NA)
 
     End Function
 
@@ -297,7 +297,7 @@ Public MustInherit Class BaseFileRamFlashSettingsController
         If MyBase.App.PropertyBag.Keys.Contains(Id) Then
             Cfg = CType(MyBase.App.PropertyBag(Id), ConfigType)
         Else
-            Cfg = CType(-1, ConfigType)
+            Cfg = ConfigType.NA
         End If
 
     End Sub
@@ -386,7 +386,7 @@ Public MustInherit Class BaseFileRamFlashSettingsController
                 End If
 
                 ' The default may still be -1, and that value is then stored as well.
-                If _reset OrElse _cfgState = CType(-1, ConfigType) Then
+                If _reset OrElse _cfgState = ConfigType.NA Then
                     _cfgState = GetDefaultConfig()
                 End If
 

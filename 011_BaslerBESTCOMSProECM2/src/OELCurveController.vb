@@ -37,7 +37,7 @@ Public Class OELCurveController
 	''' -1 is not a real configuration type, so the first valid screen update always reloads the
 	''' curves.
 	''' </summary>
-	Private _lastConfigType As ConfigType = CType(-1, ConfigType)
+	Private _lastConfigType As ConfigType = ConfigType.NA
 
 	Protected Overrides Sub InitializeController(app As IApplication, viewName As String, viewNameSuffix As String, viewText As String)
 		MyBase.InitializeController(app, viewName, viewNameSuffix, viewText)

@@ -41,7 +41,7 @@ Public NotInheritable Class DocumentFactory
         End If
 
         Dim doc As IEventDocument
-        Dim logType As LoggerType = CType(-1, LoggerType)
+        Dim logType As LoggerType = LoggerType.NA
         Select Case type
             Case IEventDocument.EventDataType.SSEBlockEvent
                 If WhiteNoiseDocument.IsValid(fileNameAndPath) Then

@@ -64,7 +64,7 @@ Public Class ExecutionController
             ' An unknown suffix is logged, not thrown. The screen continues with configuration
             ' type -1, which matches no case elsewhere.
             Case Else
-                _configurationType = CType(-1, ConfigType)
+                _configurationType = ConfigType.NA
                 _app.AddEventToEventQueue(String.Format("Unknown Configuration Type - {0}", viewnamesuffix))
         End Select
 

@@ -235,7 +235,7 @@ Public Class ExecutionView
     ''' <returns>configtype of referenced configuration.</returns>
     Friend Function GetReferencedConfigType() As ConfigType
         ' -1 marks that no reference button is checked.
-        Dim ct As ConfigType = CType(-1, ConfigType)
+        Dim ct As ConfigType = ConfigType.NA
         If uiFlash.Checked Then
             ct = ConfigType.Flash
         ElseIf uiFile.Checked Then
