@@ -455,11 +455,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
             var deviceReadData = _domain.ReadMemory(buffEnd, tailLength);
             if (deviceReadData.Status == ConnectStatus.Success)
             {
-                foreach (var byte2 in deviceReadData.Buffer)
+                foreach (var tailByte in deviceReadData.Buffer)
                 {
                     // Any non-zero byte means the tail was written at some point. A failed read is
                     // treated as not wrapped.
-                    if (byte2 != 0)
+                    if (tailByte != 0)
                     {
                         return true;
                     }
