@@ -39,8 +39,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             // half-built list does not stay registered.
             try {
                 this._config = this._context.Configuration;
-                int num = *(int*)((byte*)this.pInner + 16);
-                this._blockCount = num;
+                this._blockCount = *(int*)((byte*)this.pInner + 16);
                 flag = true;
             } finally {
                 if (!flag) {
@@ -63,8 +62,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 }
                 this._context.Configuration = config;
                 this._config = config;
-                int num = *(int*)((byte*)this.pInner + 16);
-                this._blockCount = num;
+                this._blockCount = *(int*)((byte*)this.pInner + 16);
                 flag = true;
             } finally {
                 if (!flag) {
@@ -89,8 +87,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 }
                 this._context.Configuration = ConfigType.NA;
                 this._config = ConfigType.NA;
-                int num = *(int*)((byte*)this.pInner + 16);
-                this._blockCount = num;
+                this._blockCount = *(int*)((byte*)this.pInner + 16);
                 flag = true;
             } finally {
                 if (!flag) {
