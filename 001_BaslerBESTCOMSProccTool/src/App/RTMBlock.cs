@@ -59,13 +59,13 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 			}
 
 			if (_enableInput != null && ((BlockInput)_enableInput).IsAssigned(ConfigType.Default)) {
-				int num = 0;
+				int enabledCount = 0;
 				foreach (RTMChannel ch in _channels) {
 					if (ch.Enabled) {
-						num++;
+						enabledCount++;
 					}
 				}
-				NumberSignals = num;
+				NumberSignals = enabledCount;
 
 				_enableInput.AssignLogicTrue(ConfigType.Default);
 			}
@@ -241,24 +241,24 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 		/// </summary>
 		internal int NumberSignals {
 			get {
-				int num = 0;
+				int count = 0;
 				if (_numberSignals != null) {
 					if (get_IsAssigned(ConfigType.Default)) {
-						num = _numberSignals.GetCurrentValue(ConfigType.Default).IntegerValue;
+						count = _numberSignals.GetCurrentValue(ConfigType.Default).IntegerValue;
 					} else {
-						num = _numberSignals.get_Assignment(ConfigType.Default).Value.IntegerValue;
+						count = _numberSignals.get_Assignment(ConfigType.Default).Value.IntegerValue;
 					}
-					if (num < 0) {
-						num = 0;
+					if (count < 0) {
+						count = 0;
 					}
 				}
 
 				int max = _maxChannels;
-				if (num > max) {
-					num = max;
+				if (count > max) {
+					count = max;
 				}
 
-				return num;
+				return count;
 			}
 			set {
 				// Written only when the block is assigned and the value actually differs, which
@@ -267,8 +267,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 					try {
 						Assignment asg = _numberSignals.get_Assignment(ConfigType.Default);
 						if (asg != null && asg.Value.IntegerValue != value) {
-							var sendValue = value;
-							asg.Update(sendValue.ToString(), _numberSignals.DisplayBase);
+							asg.Update(value.ToString(), _numberSignals.DisplayBase);
 							_numberSignals.UpdateAssignment(asg, ConfigType.Default);
 						}
 					} catch (AssignmentException ae) {
