@@ -702,11 +702,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         public static bool Is16BitDataType(IODataType dataType)
         {
-            int num = (int)dataType;
+            int typeNumber = (int)dataType;
             bool result;
-            if (num != 0)
+            if (typeNumber != 0)
             {
-                if (num <= 1 || num > 3)
+                if (typeNumber <= 1 || typeNumber > 3)
                 {
                     result = false;
                     return result;
@@ -731,11 +731,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public static bool Is32BitDataType(IODataType dataType)
         {
-            int num = (int)dataType;
+            int typeNumber = (int)dataType;
             int result;
-            if (num != 0)
+            if (typeNumber != 0)
             {
-                if (num <= 1 || num > 3)
+                if (typeNumber <= 1 || typeNumber > 3)
                 {
                     result = 1;
                     return result != 0;
