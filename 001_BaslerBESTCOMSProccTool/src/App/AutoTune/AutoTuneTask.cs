@@ -475,11 +475,11 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
                     int countOffset = _bufferStart;
                     int newCount = _bufferPtr - countOffset;
                     
-                    DeviceReadData buffer2 = _arguments.GetDomain().ReadMemory(countOffset, newCount);
-                    s = buffer2.Status;
+                    DeviceReadData wrappedData = _arguments.GetDomain().ReadMemory(countOffset, newCount);
+                    s = wrappedData.Status;
                     
                     if (s == Communications.ConnectStatus.Success) { 
-                      dataPoints.Append(buffer2);
+                      dataPoints.Append(wrappedData);
                     }
                   }
                 }
