@@ -45,7 +45,7 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
         /// <summary>
         /// Backing field for _device; all driver calls go through the _device property.
         /// </summary>
-        private USBIOCOMInterOp.USBIOInterface3Class withEventsField__device;
+        private USBIOCOMInterOp.USBIOInterface3Class _deviceField;
         private readonly bool _handleReadComplete;
 
 
@@ -57,18 +57,18 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
         {
             get 
             {
-                return withEventsField__device; 
+                return _deviceField; 
             }
             set
             {
-                withEventsField__device = value;
-                if (withEventsField__device != null)
+                _deviceField = value;
+                if (_deviceField != null)
                 {
-                    withEventsField__device.ReadComplete += ReadComplete_Handler;
-                    withEventsField__device.WriteComplete += WriteComplete_Handler;
-                    withEventsField__device.WriteStatusAvailable += WriteStatusAvailable_Handler;
-                    withEventsField__device.PnPAddNotification += PnPAddNotification_Handler;
-                    withEventsField__device.PnPRemoveNotification += PnPRemoveNotification_Handler;
+                    _deviceField.ReadComplete += ReadComplete_Handler;
+                    _deviceField.WriteComplete += WriteComplete_Handler;
+                    _deviceField.WriteStatusAvailable += WriteStatusAvailable_Handler;
+                    _deviceField.PnPAddNotification += PnPAddNotification_Handler;
+                    _deviceField.PnPRemoveNotification += PnPRemoveNotification_Handler;
                 }
             }
         } 
