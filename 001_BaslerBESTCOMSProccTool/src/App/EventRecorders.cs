@@ -872,7 +872,6 @@ namespace Basler.BESTCOMSPro.ccTool.App
 				Assignment assign = _assignmentList[config];
 				// Do not allow input override if unassigned to ensure unassigned value
 				base.UpdateAssignment( assign, config, true );
-				this.Context.DisableAssignmentChangeNotification = false;
 			}
 			catch (KeyNotFoundException knfe )
 			{

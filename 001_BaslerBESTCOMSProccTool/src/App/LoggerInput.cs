@@ -103,9 +103,6 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // re-enables notifications on that path.
                 Assignment assignment = _assignmentList[config];
                 UpdateAssignment(assignment, config, true);
-                // If UpdateAssignment throws, this line is skipped and the finally block
-                // re-enables notifications.
-                this.Context.DisableAssignmentChangeNotification = false;
             }
             catch (KeyNotFoundException e)
             {
@@ -115,6 +112,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
             finally
             {
+                // Notifications are enabled again on every path, also when UpdateAssignment throws.
                 this.Context.DisableAssignmentChangeNotification = false;
             }
         }
