@@ -6,7 +6,7 @@ Friend Class SettingsReport
 #Region "Properties"
 
     ''' <summary>
-    ''' Defaults to -1 cast to ConfigType, which Fill receives unchanged if never set.
+    ''' Defaults to ConfigType.NA (-1), which Fill receives unchanged if never set.
     ''' </summary>
     Public Property ConfigurationType As ConfigType = ConfigType.NA
 

@@ -745,8 +745,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return new BlockOutput(pNative, _app, this, context);
+                return new BlockOutput(pNative, _app, this, _context);
             }
             return null;    // Not found
         }
