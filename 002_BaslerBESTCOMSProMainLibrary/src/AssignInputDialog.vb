@@ -85,7 +85,7 @@ Public Class AssignInputDialog
 
         ' Captured before the dialog opens, while the port still has its original display base, so
         ' that the OK handler can put engineering units back afterwards.
-        _wasEngUnits = (inputPort.DisplayBase = NumberBaseType.cnEngineeringUnits)
+        _wasEngUnits = (inputPort IsNot Nothing AndAlso inputPort.DisplayBase = NumberBaseType.cnEngineeringUnits)
 
         Return MyBase.ShowDialog(owner)
     End Function
@@ -182,11 +182,13 @@ Public Class AssignInputDialog
                     Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 End If
             Else
-                _port.UpdateAssignment(newAssignment, _config, False, IgnoreDynamicAssignmentWarning)
+                If _port IsNot Nothing Then
+                    _port.UpdateAssignment(newAssignment, _config, False, IgnoreDynamicAssignmentWarning)
 
-                'Restore engineering units if we are not changing assignment type
-                If _wasEngUnits AndAlso _port.DisplayBase <> NumberBaseType.cnEngineeringUnits Then
-                    _port.DisplayBase = NumberBaseType.cnEngineeringUnits
+                    'Restore engineering units if we are not changing assignment type
+                    If _wasEngUnits AndAlso _port.DisplayBase <> NumberBaseType.cnEngineeringUnits Then
+                        _port.DisplayBase = NumberBaseType.cnEngineeringUnits
+                    End If
                 End If
 
                 ' The dialog closes as OK only after the port has been updated.

@@ -160,4 +160,23 @@ Public Class SettingsScreenTests
         End Using
         Assert.Equal("GENSIM", enable.get_Assignment(ConfigType.File).BlockName)
     End Sub
+
+    <Fact>
+    Public Sub TheAssignDialogOpensForAPortTheBlockLacks()
+        Dim shown As EventHandler = Nothing
+        shown = Sub()
+                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is AssignInputDialog AndAlso f.Visible)
+                    If dialog Is Nothing Then Return
+                    RemoveHandler Application.Idle, shown
+                    CType(dialog.Controls.Find("Cancel_Button", True).Single(), Button).PerformClick()
+                End Sub
+        AddHandler Application.Idle, shown
+        Try
+            Using dialog As New AssignInputDialog()
+                Assert.Equal(DialogResult.Cancel, dialog.ShowDialog(Nothing, _app, "AVR", 999, PortType.Input, ConfigType.File))
+            End Using
+        Finally
+            RemoveHandler Application.Idle, shown
+        End Try
+    End Sub
 End Class
