@@ -221,12 +221,12 @@ Public Class AssignmentControl
     Private Sub LoadPorts(ByVal blockNumber As Integer)
         Dim outputBlock As Block = _app.BlockList(_config).FindBlock(blockNumber)
         If outputBlock IsNot Nothing Then
-            Call (From port In outputBlock.OutputList Order By port.IONumber Select port).ToList()
+            Dim sortedPorts As System.Collections.IEnumerable = (From port In outputBlock.OutputList Order By port.IONumber Select port).ToList()
 
             ' Batches the list rebuild into one repaint.
             uiPortList.BeginUpdate()
             uiPortList.Items.Clear()
-            For Each p As BlockOutput In outputBlock.OutputList
+            For Each p As BlockOutput In sortedPorts
                 If p IsNot Nothing Then
                     Dim newPort As New ListViewItem() With {.Text = p.ShortName}
                     newPort.Tag = p
