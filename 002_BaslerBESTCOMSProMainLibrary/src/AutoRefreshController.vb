@@ -88,9 +88,9 @@ Public Class AutoRefreshController
                 Next
 
                 Me._autoRefreshCounter += 1
-                ' Keeps the counter between 1 and 99 after the first pass.
-                If _autoRefreshCounter = 100 Then
-                    _autoRefreshCounter = 1
+                ' Wraps the counter back to 0 only at Integer.MaxValue, so it never overflows.
+                If _autoRefreshCounter = Integer.MaxValue Then
+                    _autoRefreshCounter = 0
                 End If
             End If
         Finally
