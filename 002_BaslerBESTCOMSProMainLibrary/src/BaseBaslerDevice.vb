@@ -398,7 +398,7 @@ Public MustInherit Class BaseBaslerDevice
                 If Connection.Valid Then
                     ' View-memory-only mode skips the table load (Connect runs within the
                     ' domain's Initialize already) and opens the memory view.
-                    If ConnectionParms.ViewMemoryOnly Then
+                    If Connection.ConnectionParms.ViewMemoryOnly Then
                         App.ProcessShellCommand(ShellCommands.Command.OpenStandAloneMemoryView, Nothing)
                     Else
                         ' On failure the plugin is closed first, and then
@@ -413,6 +413,9 @@ Public MustInherit Class BaseBaslerDevice
                             RaiseEvent InitializationComplete(Me, New System.ComponentModel.CancelEventArgs With {.Cancel = True})
                         End If
                     End If
+                Else
+                    ShowConnectionErrorMessage()
+                    RaiseEvent InitializationComplete(Me, New System.ComponentModel.CancelEventArgs With {.Cancel = True})
                 End If
             Else
                 ' The user sees the error box before listeners receive the cancelled
@@ -823,7 +826,7 @@ Public MustInherit Class BaseBaslerDevice
             'Open the file
             Select Case Connection.ConnectionParms.ConnectionCommand
                 Case ConnectionCommand.ShowConfigurationFileDialog, ConnectionCommand.Open, ConnectionCommand.OpenOfflineFile
-                    log.InfoFormat("OpenConfigurationFile - {0}", ConnectionParms.FileName)
+                    log.InfoFormat("OpenConfigurationFile - {0}", Connection.ConnectionParms.FileName)
                     OpenConfigurationFile()
             End Select
 
@@ -847,7 +850,7 @@ Public MustInherit Class BaseBaslerDevice
                     ' VB "And" does not short-circuit, so both tests always run. The error
                     ' appears only for non-file connections whose loader did not stop in the
                     ' NotConfigured state.
-                    If Not ConnectionParms.ConnectionMethod = ConnectionMethod.File And _
+                    If Not Connection.ConnectionParms.ConnectionMethod = ConnectionMethod.File And _
                        Not dlg.State = Basler.BESTCOMSPro.ccTool.LoaderState.NotConfigured Then
                         ShowConnectionErrorMessage()
                     End If
@@ -877,7 +880,7 @@ Public MustInherit Class BaseBaslerDevice
         ' True.
         Dim args As New OpenConfigArgs With {.result = False}
 
-        Dim shortName As String = IO.Path.GetFileName(ConnectionParms.FileName)
+        Dim shortName As String = IO.Path.GetFileName(Connection.ConnectionParms.FileName)
         Using Wait As New Utilities.WaitView(Owner)
             Wait.Initialize(MLString.ml_string(870, "Loading..."), String.Format(MLString.ml_string(871, "Loading {0}..."), shortName), "*EMPTY*", False, 100, 1, True, AddressOf OpenTheFile, args)
             Wait.UseWaitCursor = True
@@ -901,7 +904,7 @@ Public MustInherit Class BaseBaslerDevice
     Private Sub OpenTheFile(ByVal closeFormDelegate As Utilities.WaitView.CloseFormDelegate, ByVal waitview As IStatusView, ByVal args As Object)
         ' args is always the OpenConfigArgs built in OpenConfigurationFile. Any other type
         ' makes TryCast return Nothing and this line throw.
-        TryCast(args, OpenConfigArgs).result = ccToolDomain.OpenConfigFile(ConnectionParms.FileName)
+        TryCast(args, OpenConfigArgs).result = ccToolDomain.OpenConfigFile(Connection.ConnectionParms.FileName)
         closeFormDelegate.Invoke()
     End Sub
 

@@ -1,6 +1,8 @@
 Imports Basler.BESTCOMSPro.ccTool.App
 Imports Basler.BESTCOMSPro.MainLibrary
 Imports Basler.BESTCOMSPro.Utilities
+Imports System.Windows.Forms
+Imports Basler.BESTCOMSPro.Communications
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -17,5 +19,29 @@ Public Class DomainTests
         ChoosingFile(file, Sub() app.ProcessShellCommand(ShellCommands.Command.SaveFileAs))
         Dim reopened As New TestDomain(file)
         Assert.Equal("77", reopened.BlockList(ConfigType.File).GetBlock("AVR").FindInput("SETPOINT").get_Assignment(ConfigType.File).StringValue)
+    End Sub
+
+    ''' <summary>Connecting over a connection that is not valid tells the user and reports the start as ended.</summary>
+    <Fact>
+    Public Sub ConnectingOverAConnectionThatIsNotValidTellsTheUser()
+        Dim told As Boolean = False
+        Dim handler As EventHandler = Nothing
+        handler = Sub()
+                      Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
+                      If box IsNot Nothing Then
+                          RemoveHandler Application.Idle, handler
+                          told = True
+                          box.Close()
+                      End If
+                  End Sub
+        AddHandler Application.Idle, handler
+        Try
+            ' No host is given, so the connection made from these parameters is not valid.
+            Dim app As New TestDomain(New ConnectionParameters With {.ConnectionMethod = ConnectionMethod.Ethernet, .ModBusAddress = 1, .Valid = True})
+            Assert.True(told)
+            Assert.True(app.Reported)
+        Finally
+            RemoveHandler Application.Idle, handler
+        End Try
     End Sub
 End Class

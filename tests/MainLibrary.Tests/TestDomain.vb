@@ -23,6 +23,15 @@ Friend Class TestDomain
         If Not _opened Then Throw New InvalidOperationException("settings file not opened")
     End Sub
 
+    ''' <summary>Connects with the given parameters as the shell's Connect does; Reported tells whether the device said it had ended.</summary>
+    Friend Sub New(ByVal parms As IConnectionParms)
+        MyBase.New(LoggedOnTool(), Nothing)
+        ConnectionParms = parms
+        ProcessShellCommand(ShellCommands.Command.Initialize)
+    End Sub
+
+    Friend ReadOnly Property Reported As Boolean
+
     ''' <summary>ccTool with a user logged on at a level that may change settings.</summary>
     Friend Shared Function LoggedOnTool() As Basler.BESTCOMSPro.ccTool.Shell.IccTool
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
@@ -42,6 +51,7 @@ Friend Class TestDomain
 
     Private Sub _device_InitializationComplete(ByVal sender As Object, ByVal e As ComponentModel.CancelEventArgs) Handles _device.InitializationComplete
         _opened = Not e.Cancel
+        _Reported = True
     End Sub
 
     Public Overrides ReadOnly Property ProgramData As IProgramData
