@@ -472,7 +472,7 @@ Public MustInherit Class BaseController
        End Function
 
        Public Sub CopyTo(ByVal controllers() As BaseController, ByVal index As Integer)
-           MyBase.CopyTo(controllers, index)
+           Dictionary.Values.CopyTo(controllers, index)
        End Sub
 
 #End Region
