@@ -784,7 +784,12 @@ Public MustInherit Class BasePackageController
             ' first match is parsed.
             If Path.GetFileName(tempFile) = MANIFEST_FILENAME Then
                 isValidPackage = True
-                bRet = ParseManifestFile(tempFile)
+                Try
+                    bRet = ParseManifestFile(tempFile)
+                Catch ex As Exception
+                    log.Error(ex)
+                    bRet = False
+                End Try
                 Exit For
             End If
         Next
@@ -908,7 +913,7 @@ Public MustInherit Class BasePackageController
     End Function
 
     Private Sub FinalizePackageFile(ByRef package As PackageFile)
-        Dim p As String = _metaData.Product.ToUpper
+        Dim p As String = If(_metaData.Product, String.Empty).ToUpper
     End Sub
 
     Private Function GetPackageNameAndPath() As String
@@ -983,14 +988,20 @@ Public MustInherit Class BasePackageController
 
         Using docReader As New XmlTextReader(data)
             Dim fileFound As Boolean = False
-            Do While docReader.Read
+            Dim alreadyAdvanced As Boolean = False
+            Do While alreadyAdvanced OrElse docReader.Read
+                alreadyAdvanced = False
                 If Not bRet Then Exit Do
                 Select Case docReader.NodeType
                     Case XmlNodeType.Element
                         Select Case docReader.Name
                             ' The first file element fills this file. Later file elements met
-                            ' while parsing it are handled as sub files by AddFileAttributes.
-                            Case "file" : bRet = Me.AddFileAttributes(docReader, pathName, file, fileFound)
+                            ' while parsing it are handled as sub files by AddFileAttributes,
+                            ' whose ReadOuterXml already moves to the next node.
+                            Case "file"
+                                alreadyAdvanced = fileFound
+                                bRet = Me.AddFileAttributes(docReader, pathName, file, fileFound)
+                                alreadyAdvanced = alreadyAdvanced AndAlso Not docReader.EOF
                             ' Enum.Parse is case-sensitive and throws on an unknown name, so
                             ' "firmware" or a new type name fails here instead of yielding
                             ' Unknown.
@@ -1030,7 +1041,7 @@ Public MustInherit Class BasePackageController
                         End Select
                     Case XmlNodeType.Comment
                         ' Comments accumulate across the element, one per line.
-                        file.Comments += docReader.ReadString.Trim + vbCrLf
+                        file.Comments += docReader.Value.Trim + vbCrLf
                 End Select
             Loop
             docReader.Close()
@@ -1050,7 +1061,9 @@ Public MustInherit Class BasePackageController
             ' With no resolver, DTDs and external entities referenced by the manifest are not
             ' fetched.
             docReader.XmlResolver = Nothing
-            Do While docReader.Read
+            Dim alreadyAdvanced As Boolean = False
+            Do While alreadyAdvanced OrElse docReader.Read
+                alreadyAdvanced = False
                 If Not bRet Then Exit Do
                 Select Case docReader.NodeType
                     Case XmlNodeType.Element
@@ -1058,6 +1071,7 @@ Public MustInherit Class BasePackageController
                             Case "package"
                             Case "metadata"
                                 Using stringReader As New StringReader(docReader.ReadOuterXml())
+                                    alreadyAdvanced = Not docReader.EOF
                                     If Not ParseMetadataXmlData(stringReader) Then
                                         bRet = False
                                     End If
@@ -1066,6 +1080,7 @@ Public MustInherit Class BasePackageController
                                 ' Each top-level file element is parsed from its own copy of
                                 ' the XML, and nested file elements inside it become SubFiles.
                                 Using stringReader As New StringReader(docReader.ReadOuterXml())
+                                    alreadyAdvanced = Not docReader.EOF
                                     ' The file name is stripped to leave the extraction folder
                                     ' with its trailing separator. For example,
                                     ' C:\Temp\App\DevicePackage\metadata.xml gives
@@ -1143,7 +1158,7 @@ Public MustInherit Class BasePackageController
                     Case XmlNodeType.Comment
                         ' Unlike file comments, each metadata comment replaces the previous
                         ' one, so only the last is kept.
-                        metadata.Comments = docReader.ReadString.Trim + vbCrLf
+                        metadata.Comments = docReader.Value.Trim + vbCrLf
                 End Select
             Loop
             docReader.Close()
