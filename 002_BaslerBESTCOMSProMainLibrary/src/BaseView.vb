@@ -229,7 +229,7 @@ Public Class BaseView
 
     ''' <summary>
     ''' This does nothing if an earlier handler already cancelled. Any exception in this handler
-    ''' is discarded, and the close then goes ahead unless Cancel was already set.
+    ''' is logged, and the close then goes ahead unless Cancel was already set.
     ''' </summary>
     Private Sub BaseView_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Try
@@ -251,6 +251,7 @@ Public Class BaseView
                 End If
             End If
         Catch ex As Exception
+            EventUtils.AddExceptionToEventLog(ex, True)
         End Try
     End Sub
 
@@ -315,13 +316,14 @@ Public Class BaseView
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub RestoreViewState()
-        ' This only rewinds the saved snapshot to position 0. Nothing happens without both a
-        ' dock manager and a snapshot.
+        ' This rewinds the saved snapshot to position 0 and loads it back. Nothing happens
+        ' without both a dock manager and a snapshot.
         If _dockManager IsNot Nothing AndAlso _defaultDockState IsNot Nothing Then
             SuspendLayout()
             ' Make sure Stream's seek location is at the beginning 
             _defaultDockState.Flush()
             _defaultDockState.Seek(0, System.IO.SeekOrigin.Begin)
+            _dockManager.RestoreLayoutFromStream(_defaultDockState)
             ResumeLayout()
         End If
     End Sub
@@ -627,11 +629,11 @@ Public Class BaseView
             ' Must be overridden in each view - add values to be persisted to the dictionary.
             SerializeWorkspace(settings)
             ' Add Document (main) View to XML
-            writer.WriteLine(String.Format("<View id=""{0}"" type=""{1}"">", GetPersistString(), Me.ViewType))
+            writer.WriteLine(String.Format("<View id=""{0}"" type=""{1}"">", System.Security.SecurityElement.Escape(GetPersistString()), Me.ViewType))
             ' Convert our dictionary entries into the appropriate XML structure
             If settings.Count > 0 Then
                 For Each setting As KeyValuePair(Of String, String) In settings
-                    writer.WriteLine(String.Format("<Property name=""{0}"" value=""{1}"" />", setting.Key, setting.Value))
+                    writer.WriteLine(String.Format("<Property name=""{0}"" value=""{1}"" />", System.Security.SecurityElement.Escape(setting.Key), System.Security.SecurityElement.Escape(setting.Value)))
                 Next
             End If
 

@@ -253,5 +253,18 @@ namespace DevExpress.XtraBars.Docking
                 new XAttribute("Visibility", p.Visibility), new XAttribute("Width", p.Width), new XAttribute("Height", p.Height))));
             doc.Save(stream);
         }
+
+        /// <summary>Gives each panel that SaveLayoutToStream wrote, found by its id, its side, visibility and size back.</summary>
+        public void RestoreLayoutFromStream(Stream stream)
+        {
+            foreach (var e in XElement.Load(stream).Elements("Panel"))
+            {
+                var p = Panels.FirstOrDefault(x => x.ID == Guid.Parse((string)e.Attribute("ID")));
+                if (p == null) continue;
+                p.Dock = (DockingStyle)Enum.Parse(typeof(DockingStyle), (string)e.Attribute("Dock"));
+                p.Size = new Size((int)e.Attribute("Width"), (int)e.Attribute("Height"));
+                p.Visibility = (DockVisibility)Enum.Parse(typeof(DockVisibility), (string)e.Attribute("Visibility"));
+            }
+        }
     }
 }
