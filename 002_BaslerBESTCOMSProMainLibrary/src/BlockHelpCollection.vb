@@ -241,7 +241,7 @@ Public Class BlockHelpCollection
 				If fileType.ToUpper() = "DRAWING" OrElse fileType.ToUpper() = DEFAULT_CULTURE.ToUpper() Then
 					' Versions compare as version*1000+revision, e.g. 2.5 gives 2005, which is
 					' below 3000 for 3.0.
-					For Each aFile As BlockHelpFile In From kvp In _files Where kvp.Value.Version * 1000 + kvp.Value.Revision < version * 1000 + revision Select kvp.Value
+					For Each aFile As BlockHelpFile In From kvp In _files Where kvp.Value.Version * 1000 + kvp.Value.Revision < version * 1000 + revision Order By kvp.Value.Version * 1000 + kvp.Value.Revision Select kvp.Value
 						If Not String.IsNullOrEmpty(aFile.GetFileNameAndType(fileType)) Then
 							filename = aFile.GetFileNameAndType(fileType)
 						End If
