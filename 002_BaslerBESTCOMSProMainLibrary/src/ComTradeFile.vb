@@ -5,13 +5,13 @@ Imports Basler.BESTCOMSPro.Utilities
 ''' </summary>
 Public Class ComTradeFile
     ''' <summary>
-    ''' Replace removes every occurrence of the extension text, not only the trailing one. For
+    ''' Only the trailing extension is removed, not other occurrences of its text. For
     ''' example, "fault.cfg" becomes "fault" plus ext, so the .hdr, .cfg and .dat files share
     ''' one base name.
     ''' </summary>
     Protected Shared Function SetExtension(ByVal filename As String, ByVal ext As String) As String
         Dim currentExt = IO.Path.GetExtension(filename)
-        If Not String.IsNullOrEmpty(currentExt) Then filename = filename.Replace(currentExt, String.Empty)
+        If Not String.IsNullOrEmpty(currentExt) Then filename = filename.Substring(0, filename.Length - currentExt.Length)
         Return filename & ext
     End Function
     ''' <summary>
@@ -172,11 +172,11 @@ Public Class ComTradeFile
                     sw.Write(analogText.ToString)
                     sw.WriteLine(LineFrequency)
                     sw.WriteLine(1) '1 sample rate only
-                    sw.WriteLine(CStr(SampleRateHz) & "," & CStr(PointCount))   'calc now
+                    sw.WriteLine(SampleRateHz.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CStr(PointCount))   'calc now
 
                     ' Both time lines carry the same moment.
-                    sw.WriteLine(DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff"))
-                    sw.WriteLine(DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff"))
+                    sw.WriteLine(DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
+                    sw.WriteLine(DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
                     sw.WriteLine(FileType)
                     ' Must equal the factor used when the .dat timestamps are written. The cfg
                     ' overload of Data.Save reads this same field.

@@ -1,3 +1,5 @@
+Imports System.Globalization
+Imports System.Threading
 Imports Basler.BESTCOMSPro.ccTool.App
 Imports Basler.BESTCOMSPro.MainLibrary
 Imports Basler.BESTCOMSPro.Utilities
@@ -43,5 +45,26 @@ Public Class DomainTests
         Finally
             RemoveHandler Application.Idle, handler
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A COMTRADE configuration (.cfg) saved in a folder whose name holds ".cfg", under a culture writing "," as its
+    ''' decimal mark and "." between the parts of a date, keeps its comma-separated fields and its date format.
+    ''' </summary>
+    <Fact>
+    Public Sub ComtradeConfigurationKeepsItsFormatUnderAnyCulture()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".cfg")
+        Directory.CreateDirectory(folder)
+        Dim config As New ComTradeFile.Config With {.SampleRateSec = 0.0003F, .PointCount = 10, .DataDate = New Date(2026, 12, 17, 4, 5, 6, 7)}
+        Dim culture As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+        Try
+            Assert.True(config.Save(Path.Combine(folder, "record.cfg"), New List(Of ComTradeFile.ConfigChannel) From {New ComTradeFile.ConfigChannel With {.Name = "Vab", .Units = "V"}}))
+        Finally
+            Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Dim lines As String() = File.ReadAllLines(Path.Combine(folder, "record.cfg"))
+        Assert.Contains(config.SampleRateHz.ToString(CultureInfo.InvariantCulture) & ",10", lines)
+        Assert.Contains("17/12/2026,04:05:06.007", lines)
     End Sub
 End Class
