@@ -8,6 +8,8 @@ Partial Class AssignmentControl
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
+            End If
+            If disposing Then
                 LocalDispose()
             End If
         Finally

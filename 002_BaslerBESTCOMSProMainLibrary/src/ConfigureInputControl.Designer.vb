@@ -8,6 +8,8 @@ Partial Class ConfigureInputControl
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
+            End If
+            If disposing Then
                 LocalDispose()
             End If
         Finally
