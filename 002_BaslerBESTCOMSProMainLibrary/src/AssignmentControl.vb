@@ -301,7 +301,7 @@ Public Class AssignmentControl
 
                     ' Places the dialog 20 pixels past the control's right edge and keeps its Y;
                     ' with X = 100 and Width = 370 the dialog goes to X = 490.
-                    _helpDialog.SetDesktopLocation(Me.Location.X + Me.Width + 20, _helpDialog.Location.Y)
+                    _helpDialog.SetDesktopLocation(Me.PointToScreen(System.Drawing.Point.Empty).X + Me.Width + 20, _helpDialog.Location.Y)
                 End If
             End If
         End If

@@ -254,10 +254,9 @@ Public Class ConfigureInputControl
     ''' <tags>release_4.0 bestcomspro sel_tab dff_ctrl dragdrop</tags>
     Public Sub SelectInput(port As IBlockIO, config As ConfigType, Optional newAssignment As Assignment = Nothing)
 
-        ' While this is True, the port list handlers do not raise AssignmentChanged or
-        ' AssignmentSelected for the selections made below. Only those two handlers check it;
-        ' uiHexValueControl_ValueChanged does not. It is reset only inside the port IsNot Nothing
-        ' branch.
+        ' While this is True, the port list and constant value handlers do not raise
+        ' AssignmentChanged or AssignmentSelected for the selections made below. It is reset at
+        ' the end of this method, whether or not a port is given.
         _initializing = True
 
         Me._thisPort = port
@@ -383,6 +382,8 @@ Public Class ConfigureInputControl
                     End If
             End Select
 
+            lblReadOnly.Visible = False
+            lblStateRestrictions.Visible = False
             If Me._config = ConfigType.Online Then
                 ' Only in online mode does a security level below 3 lock an Output port completely
                 ' and show the read-only label. Other cases fall through to the state restriction
@@ -393,7 +394,7 @@ Public Class ConfigureInputControl
                     'Added logic to disable the port list if the device is not in operating (online) state
                 Else
                     lblReadOnly.Visible = False
-                    ' The state label is only made visible here; this method never hides it again.
+                    ' The state label is hidden above and only made visible again here.
                     If IsBlock_ListEnabled = False Then
                         lblStateRestrictions.Visible = True
                     End If
@@ -411,8 +412,8 @@ Public Class ConfigureInputControl
                 Me.uiAssignmentGroup.Visible = True
             End If
 
-            _initializing = False
         End If 'else no port is selected
+        _initializing = False
     End Sub
 
 
@@ -675,7 +676,7 @@ Public Class ConfigureInputControl
             _helpDialog.Show(Me, _app, _assignedBlock)
             ' This places the dialog 20 pixels right of the control's right edge and keeps its
             ' current Y. For example, X 100 and width 300 give 420.
-            _helpDialog.SetDesktopLocation(Me.Location.X + Me.Width + 20, _helpDialog.Location.Y)
+            _helpDialog.SetDesktopLocation(Me.PointToScreen(System.Drawing.Point.Empty).X + Me.Width + 20, _helpDialog.Location.Y)
         End If
 
     End Sub
@@ -742,10 +743,12 @@ Public Class ConfigureInputControl
     End Sub
 
     ''' <summary>
-    ''' This is raised on every value change, including those caused by Initialize calls during
+    ''' This is raised on every value change, except those caused by Initialize calls during
     ''' SelectInput.
     ''' </summary>
     Private Sub uiHexValueControl_ValueChanged() Handles uiHexValueControl.ValueChanged
-        RaiseEvent AssignmentChanged(Me.GetAssignment)
+        If Not _initializing Then
+            RaiseEvent AssignmentChanged(Me.GetAssignment)
+        End If
     End Sub
 End Class
