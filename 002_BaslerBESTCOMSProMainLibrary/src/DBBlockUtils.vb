@@ -125,7 +125,7 @@ Public Class DBBlockUtils
             Return String.Empty
         Else
             ' The wired-to block is looked up by the assignment's BlockName, not its number.
-            Return _app.BlockList(configType).GetBlock(asgmnt.BlockName).GetPort(asgmnt.PortNumber, asgmnt.PortType).Name
+            Return GetBlockPortName(configType, asgmnt.BlockName, asgmnt.PortNumber, asgmnt.PortType)
         End If
     End Function
     Public Function IsAssigned(configType As ConfigType, blocknum As Integer) As Boolean
@@ -235,9 +235,13 @@ Public Class DBBlockUtils
     End Function
 
     Public Function GetBlockPortNumber(cfgType As ConfigType, blkName As String, portName As String, biotype As PortType) As Integer
-        Dim blkio = _app.BlockList(cfgType).GetBlock(blkName).GetPort(portName, biotype)
+        Dim blk = _app.BlockList(cfgType).GetBlock(blkName)
+        If blk Is Nothing Then
+            Return -1
+        End If
+        Dim blkio = blk.GetPort(portName, biotype)
         If blkio Is Nothing Then
-            ' -1 means the port name was not found on the block.
+            ' -1 means the block or the port name on it was not found.
             Return -1
         Else
             Return blkio.Port.PortNumber
