@@ -555,6 +555,7 @@ Public NotInheritable Class DB_Data
                 tmpBlockIO.BlockName = asgnItem.BlockName
                 tmpBlockIO.BlockNumber = asgnItem.BlockNumber
                 tmpBlockIO.Version = asgnItem.BlockVersion
+                tmpBlockIO.PortName = asgnItem.PortName
                 tmpBlockIO.PortNumber = asgnItem.PortNumber
                 tmpBlockIO.PortType = CType(asgnItem.PortType, PortType)
 
