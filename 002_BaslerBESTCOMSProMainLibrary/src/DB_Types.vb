@@ -423,15 +423,16 @@ Public NotInheritable Class DB_AssignmentListItem
         _app = app
     End Sub
     ''' <summary>
-    ''' Returns a shallow copy. BlockIO, the per-config dictionary and the application reference
-    ''' stay shared with this item. Only the two lists are new, and they still hold the same element
-    ''' objects, so changing an element through either copy shows in both.
+    ''' Returns a shallow copy. BlockIO and the application reference stay shared with this item.
+    ''' Only the two lists and the per-config dictionary are new, and they still hold the same
+    ''' element objects, so changing an element through either copy shows in both.
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
         Dim newone As New DB_AssignmentListItem(_app)
         Dim cp As DB_AssignmentListItem = DirectCast(MemberwiseClone(), DB_AssignmentListItem)
         cp._alternateAssgnments = New List(Of DB_BlockIO)
         cp._Properties = New List(Of DB_UIAssignmentProperty)
+        cp._dictAssgnments = New Dictionary(Of ConfigType, DB_BlockIO)(_dictAssgnments)
 
         cp.AlternateAssignments.Clear()
         cp.Properties.Clear()
@@ -468,8 +469,9 @@ Public NotInheritable Class DB_AssignmentListItem
             If b.Type = AssignmentType.Undefined Then
                 Return Nothing
             End If
-            ' The clone's BlockIO is the same object as this item's BlockIO, so these values also
-            ' show through this item.
+            ' The clone gets its own copy of BlockIO, so these values do not show through this
+            ' item.
+            clsb._BlockIO = CType(BlockIO.Clone(), DB_BlockIO)
             clsb.BlockIO.SetProperties(b)
             Return clsb
         Catch ex As Exception

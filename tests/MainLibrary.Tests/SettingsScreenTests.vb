@@ -179,4 +179,25 @@ Public Class SettingsScreenTests
             RemoveHandler Application.Idle, shown
         End Try
     End Sub
+
+    ''' <summary>An assignment list item converted to the port it is wired to still names its own port.</summary>
+    <Fact>
+    Public Sub ConvertingAnAssignmentListItemLeavesTheItem()
+        Dim setpoint As IBlockIO = _avr.FindInput("SETPOINT")
+        Dim item As New DB_AssignmentListItem(_app)
+        item.BlockIO.SetProperties(setpoint)
+        Assert.NotNull(item.ConvertAssignment(ConfigType.File))
+        Assert.Equal(CInt(_avr.BlockNumber), item.BlockIO.BlockNumber)
+        Assert.Equal(CInt(setpoint.IONumber), item.BlockIO.PortNumber)
+    End Sub
+
+    ''' <summary>A screen's copy of an assignment list item, disposed with the screen, leaves the item's current assignments.</summary>
+    <Fact>
+    Public Sub DisposingACopyOfAnAssignmentListItemLeavesTheItem()
+        Dim item As New DB_AssignmentListItem(_app)
+        Dim current As New DB_BlockIO(_app)
+        item.SetCurrentAssignment(ConfigType.File, current)
+        CType(item.Clone(), DB_AssignmentListItem).Dispose()
+        Assert.Same(current, item(ConfigType.File))
+    End Sub
 End Class
