@@ -405,7 +405,11 @@ Public Class DXBlock
     End Sub
 
     Public Overridable Sub UpdateValue(asgnTarget As Assignment, val As String, baseType As Basler.BESTCOMSPro.Utilities.NumberBaseType, Optional ByVal sender As Object = Nothing)
-        Dim blkio As IBlockIO = _app.BlockList(ConfigurationType).GetBlock(asgnTarget.BlockNumber).GetPort(asgnTarget.PortNumber, asgnTarget.PortType)
+        Dim blk As IBlock = _app.BlockList(ConfigurationType).GetBlock(asgnTarget.BlockNumber)
+        Dim blkio As IBlockIO = Nothing
+        If blk IsNot Nothing Then
+            blkio = blk.GetPort(asgnTarget.PortNumber, asgnTarget.PortType)
+        End If
         If blkio IsNot Nothing Then
             ' No block key or port index is known here, so the hook receives String.Empty and -1.
             If UpdateValueF(String.Empty, -1, val, sender) Then
