@@ -94,7 +94,7 @@ Public Class DXPropertyTextDecorations
         Dim count As Integer = 0
         For Each o In objs
             Dim arr() As String = o.Split("|"c)
-            Dim objtp As DXPropertyTextDecorations = New DXPropertyTextDecorations(Me.Caption, Me.Units, Me.Prefix, Me.Suffix)
+            Dim objtp As DXPropertyTextDecorations = New DXPropertyTextDecorations(Me.Caption, Me.Units, Me.Suffix, Me.Prefix)
             If arr.Count >= 4 Then
                 objtp.Suffix = arr(3)
             End If
