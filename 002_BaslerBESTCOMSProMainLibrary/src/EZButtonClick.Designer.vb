@@ -24,7 +24,8 @@ Partial Class EZButtonClick
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(EZButtonClick))
         Me.uiButton = New System.Windows.Forms.Button()
-        Me.uiButtonToolTip = New System.Windows.Forms.ToolTip()
+        Me.components = New System.ComponentModel.Container()
+        Me.uiButtonToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.SuspendLayout()
         '
         'uiButton
