@@ -97,7 +97,7 @@ Public Class EZButtonClick : Inherits EZSettingsControl
     <Description("SizeToContents")> _
     <Category("Basler Properties")> _
     <Localizable(False)> _
-    <DefaultValue(False)> _
+    <DefaultValue(True)> _
     Public Property SizeToContents() As Boolean
         Get
             Return _sizeToContents
