@@ -150,6 +150,7 @@ Public Class EZComboBox
     Private Sub SetListDataValue(ByVal val As String)
         ' Stays False unless an item matches.
         _valid = False
+        If val Is Nothing Then val = String.Empty
         If String.IsNullOrEmpty(val) = False Then
             Try
                 If Mask >= 0 Then
@@ -376,6 +377,7 @@ Public Class EZComboBox
     End Property
 
     Dim _showCaption As Boolean = True
+    Dim _listTop As Integer = -1
     ''' <summary>'showcaption
     ''' </summary>
 	<Browsable(True), _
@@ -392,6 +394,7 @@ Public Class EZComboBox
 
             If _showCaption Then
                 uiCaption.Visible = True
+                If _listTop >= 0 Then uiList.Top = _listTop
                 ' Fixed height that leaves room for the caption above the list.
                 Height = 54
 
@@ -399,6 +402,7 @@ Public Class EZComboBox
                 uiCaption.Visible = False
                 ' The list takes the caption's place at the top, and the control shrinks to the
                 ' list height plus 2.
+                If _listTop < 0 Then _listTop = uiList.Top
                 uiList.Top = 1
                 Height = uiList.Size.Height + 2
             End If
