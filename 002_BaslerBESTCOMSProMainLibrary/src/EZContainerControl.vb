@@ -176,7 +176,10 @@ Public Class EZContainerControl
     End Sub
 
     Protected Overridable Sub ApplyResizeAllControlsMaxWidth()
-        ' With no children, no width is changed.
+        ' Without the resize property, or with no children, no width is changed.
+        If Not IsPropDefined(prop_resizeallcontrolstomaxwidth) Then
+            Return
+        End If
         Dim MaxWidth As Integer = -1
         For Each ctrl As Control In GetControls()
             If ctrl.Width > MaxWidth Then

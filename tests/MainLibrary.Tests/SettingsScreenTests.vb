@@ -200,4 +200,14 @@ Public Class SettingsScreenTests
         CType(item.Clone(), DB_AssignmentListItem).Dispose()
         Assert.Same(current, item(ConfigType.File))
     End Sub
+
+    <Fact>
+    Public Sub FlowContainerKeepsTheWidthsOfItsControls()
+        Using flow As New EZContainerFlowLeftToRight()
+            flow.AddControl(New Panel With {.Width = 50})
+            flow.AddControl(New Panel With {.Width = 120})
+            flow.InitComplete()
+            Assert.Equal({50, 120}, flow.GetControls().Select(Function(c) c.Width))
+        End Using
+    End Sub
 End Class
