@@ -173,7 +173,7 @@ Friend Class EZDXFormula
         For Each match As Text.RegularExpressions.Match In regexp
             Dim idtext As String = match.Value.Replace(Me.Token_BindingID, String.Empty)
             Dim val As String = Me.GetBlockIOValue(Me._dbdata.GetBlockIO(CInt(idtext), Me._cfgType))
-            name = name.Replace(match.Value, val)
+            name = System.Text.RegularExpressions.Regex.Replace(name, System.Text.RegularExpressions.Regex.Escape(match.Value) & "(?![0-9])", val.Replace("$", "$$"))
         Next
         Return (name)
     End Function
@@ -252,17 +252,19 @@ Friend Class EZDXFormulaParser
 
         res = ParseFactor(expr)
 
-        If expr.Length <> 0 Then
+        While expr.Length <> 0
             If expr(0) = posSign Then
                 expr = expr.Substring(1, expr.Length - 1)
-                optval = ParseExpr(expr)
+                optval = ParseFactor(expr)
                 res = res + optval
             ElseIf expr(0) = negSign Then
                 expr = expr.Substring(1, expr.Length - 1)
-                optval = ParseExpr(expr)
+                optval = ParseFactor(expr)
                 res = res - optval
+            Else
+                Exit While
             End If
-        End If
+        End While
         Return res
 
     End Function
@@ -276,17 +278,19 @@ Friend Class EZDXFormulaParser
         Dim optval As Double
 
         res = ParseTerm(expr)
-        If expr.Length <> 0 Then
+        While expr.Length <> 0
             If expr(0) = "*"c Then
                 expr = expr.Substring(1, expr.Length - 1)
-                optval = ParseFactor(expr)
+                optval = ParseTerm(expr)
                 res = res * optval
             ElseIf expr(0) = "/"c Then
                 expr = expr.Substring(1, expr.Length - 1)
-                optval = ParseFactor(expr)
+                optval = ParseTerm(expr)
                 res = res / optval
+            Else
+                Exit While
             End If
-        End If
+        End While
         Return res
 
     End Function

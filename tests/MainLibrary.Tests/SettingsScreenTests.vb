@@ -100,6 +100,16 @@ Public Class SettingsScreenTests
     End Sub
 
     <Fact>
+    Public Sub FormulaOfTheBindingWorksLeftToRight()
+        ' 123/3/41-1+1 is 1; grouped from the right it would be 123/(3/41)-(1+1).
+        Dim view As BaseView = OpenScreen(
+            New Object() {"UIBindingFormulas", 1, "Chain", "[val]/[param]/[param]-[param]+[param]"},
+            New Object() {"UIBindingProperties", 1, 1, CInt(DXBindingPropertyTypeEnum.BindingFormula), -1, "", "1,3,41,1,1"})
+        Assert.Equal("1", TextOf(view, "uiSetpoint").Text)
+        view.Close()
+    End Sub
+
+    <Fact>
     Public Sub ValueOutsideTheNumericRangeIsNotWritten()
         Dim view As BaseView = OpenScreen(New Object() {"UIBindingProperties", 1, 1, CInt(DXBindingPropertyTypeEnum.NumericRange), -1, "", "0,200"})
         Type(view, TextOf(view, "uiSetpoint"), "250")
