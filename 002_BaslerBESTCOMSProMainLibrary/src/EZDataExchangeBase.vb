@@ -286,7 +286,7 @@ Public MustInherit Class EZDataExchangeBase
 
             Return strValue
         Catch ex As Exception
-
+            EventUtils.AddExceptionToEventLog(ex, True)
         End Try
 
         ' Any failure in reading, converting or formatting yields String.Empty.
