@@ -402,14 +402,14 @@ Public Class EZDataExchangeSettings
         ' An Assignment value takes the assignment write path. Any other value is converted
         ' with CStr and written as a constant.
         If TypeOf (val) Is Assignment Then
-            UpdateBlockPort_Assignment(CType(val, Assignment), ctrl.Name, ctrl)
+            Return UpdateBlockPort_Assignment(CType(val, Assignment), ctrl.Name, ctrl)
         Else
-            UpdateBlockPort_Constant(CStr(val), ctrl.Name, ctrl)
+            Return UpdateBlockPort_Constant(CStr(val), ctrl.Name, ctrl)
         End If
     End Function
 
     Protected Overridable Function PropertyDataChanged_Value(ByVal val As Object, ByVal uiElementName As String) As Boolean
-        UpdateBlockPort_Constant(CStr(val), uiElementName, Nothing)
+        Return UpdateBlockPort_Constant(CStr(val), uiElementName, Nothing)
     End Function
 
     Private Function UpdateBlockPort_Assignment(ByVal asgn As Assignment, ByVal uiElementName As String, ByVal sender As Object) As Boolean
