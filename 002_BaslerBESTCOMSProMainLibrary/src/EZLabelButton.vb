@@ -61,9 +61,10 @@ Public Class EZLabelButton
         End Get
         Set(ByVal Value As Color)
             _bordercolor = Value
-            ' The color is written to the button even while ControlBorder is False, which makes
-            ' the border visible again.
-            Me.uiButton.FlatAppearance.BorderColor = Value
+            ' The color is written to the button only while ControlBorder is True.
+            If (_controlborder) Then
+                Me.uiButton.FlatAppearance.BorderColor = Value
+            End If
         End Set
     End Property
 
