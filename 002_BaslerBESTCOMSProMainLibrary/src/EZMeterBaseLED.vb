@@ -197,9 +197,9 @@ Public MustInherit Class EZMeterBaseLED
                         Dim lr As New LEDRange(parts(0), parts(1))
                         LEDRanges.Add(lr)
                     Case 3 'numeric range
-                        ' The first number becomes Lower and the second Upper, so an entry written
-                        ' with the larger number first matches no value.
-                        Dim lr As New LEDRange(CDbl(parts(0)), CDbl(parts(1)), parts(2))
+                        ' The first number becomes Upper and the second Lower, so an entry written
+                        ' with the smaller number first matches no value.
+                        Dim lr As New LEDRange(CDbl(parts(1)), CDbl(parts(0)), parts(2))
                         LEDRanges.Add(lr)
                 End Select
             Next

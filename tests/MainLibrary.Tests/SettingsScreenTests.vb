@@ -220,4 +220,13 @@ Public Class SettingsScreenTests
             Assert.Equal({50, 120}, flow.GetControls().Select(Function(c) c.Width))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LedShowsTheColourOfTheRangeTheValueIsIn()
+        Using led As New EZMeterLEDNormal With {.LEDRangeText = "10,0,Green"}
+            led.SetValue("5")
+            Dim shapes As Microsoft.VisualBasic.PowerPacks.ShapeContainer = led.Controls.Find("ShapeContainer1", True).OfType(Of Microsoft.VisualBasic.PowerPacks.ShapeContainer)().Single()
+            Assert.True(shapes.Shapes.OfType(Of Microsoft.VisualBasic.PowerPacks.Shape)().Single(Function(sh) sh.Name = "uiLedBrightGreen").Visible)
+        End Using
+    End Sub
 End Class
