@@ -127,8 +127,8 @@ Partial Public Class EZMeterControl
     ''' </summary>
     ReadOnly Property IsEnabled() As Boolean
         Get
-            ' This is True when either flag is set.
-            Return Me._enabled Or MyBase.Enabled()
+            ' This is True only when both flags are set.
+            Return Me._enabled AndAlso MyBase.Enabled()
         End Get
     End Property
 
@@ -261,9 +261,10 @@ Partial Public Class EZMeterControl
             ' The dialog opens only in developer mode and is modal. Any error, including a missing
             ' form, is swallowed.
             If _app.ProgramData.InDeveloperMode = True Then
-                Dim ctrlinfo As New ControlInfoView()
-                ctrlinfo.uiInfo.Text = DB_TableUtils.GetControlInfo(_app, _app.GetDatabase(), Me, Me.GetControlForm(Me).Name)
-                ctrlinfo.ShowDialog()
+                Using ctrlinfo As New ControlInfoView()
+                    ctrlinfo.uiInfo.Text = DB_TableUtils.GetControlInfo(_app, _app.GetDatabase(), Me, Me.GetControlForm(Me).Name)
+                    ctrlinfo.ShowDialog()
+                End Using
             End If
         Catch ex As Exception
             ' eat it
