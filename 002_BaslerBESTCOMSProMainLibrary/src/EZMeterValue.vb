@@ -43,7 +43,7 @@ Public Class EZMeterValue
     <Category("Basler Properties")> _
     <Browsable(True)> _
     <Localizable(False)>
-    <System.ComponentModel.DefaultValue(False)> _
+    <System.ComponentModel.DefaultValue(True)> _
     Public Property ShowUnits() As Boolean
         Set(ByVal Value As Boolean)
             uiUnit.Visible = Value
