@@ -20,7 +20,9 @@ Public Class EZMeterVerticalProgressBar
     Public Overrides Sub Init(ByVal iapp As IApplication, ByVal proplst As System.Collections.Generic.List(Of DXMeterProperty))
         MyBase.Init(iapp, proplst)
 
-        Me.Caption = Me.Prop_TextDecoration.Caption
+        If (Me.Prop_TextDecoration IsNot Nothing) Then
+            Me.Caption = Me.Prop_TextDecoration.Caption
+        End If
 
 
         If (Me.Prop_NumericRange IsNot Nothing) Then
@@ -45,12 +47,12 @@ Public Class EZMeterVerticalProgressBar
             End If
             Dim fval As Double = CDbl(val) - ValOffset
             fval = fval * PBScale
-            ' Values outside the range are clamped to the bar ends. CInt throws when fval is
-            ' infinite, NaN or beyond Integer range, and the bar then keeps its last value.
+            ' Values outside the range are clamped to the bar ends. The comparison is made on the
+            ' Double, so infinite or very large values clamp too, and NaN maps to the top end.
             Try
-                If (CInt(fval) < uiBar.Minimum) Then
+                If (fval < uiBar.Minimum) Then
                     uiBar.Value = uiBar.Minimum
-                ElseIf (CInt(fval) > uiBar.Maximum) Then
+                ElseIf (fval > uiBar.Maximum OrElse Double.IsNaN(fval)) Then
                     uiBar.Value = uiBar.Maximum
                 Else
                     uiBar.Value = CInt(fval)

@@ -229,4 +229,13 @@ Public Class SettingsScreenTests
             Assert.True(shapes.Shapes.OfType(Of Microsoft.VisualBasic.PowerPacks.Shape)().Single(Function(sh) sh.Name = "uiLedBrightGreen").Visible)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub BarMeterWithoutCaptionShowsTheValue()
+        Using meter As New EZMeterVerticalProgressBar()
+            meter.Init(_app, New List(Of DXMeterProperty) From {New DXMeterProperty(DXPropertyType.NumericRange, "0,10", "")})
+            meter.SetValue("5")
+            Assert.Equal(50000, meter.Controls.Find("uiBar", True).OfType(Of ProgressBar)().Single().Value)
+        End Using
+    End Sub
 End Class
