@@ -158,7 +158,7 @@ Public Class EZMultiselect
     ''' </summary>
     Public Overrides Sub DXSetValue(vals As String, Optional ByVal context As String = "")
         'val is type string. For the checkbox type, the string consists of '|'s seperating the df ID's
-        Dim arvals() = vals.Split("|")
+        Dim arvals() = vals.Split(New Char() {"|"c, ","c}, StringSplitOptions.RemoveEmptyEntries)
 
         Dim sellist As New List(Of Integer)
         For Each val As String In arvals
@@ -182,8 +182,10 @@ Public Class EZMultiselect
                 Dim lst As List(Of DB_NameDataPair) = CType(val, List(Of DB_NameDataPair))
                 For Each itm In lst
                     Dim msitm As New MultiSelectItem(CInt(itm.Data), itm.Name)
-                    uiMultiSelect.uiListAvailable.Items.Add(msitm)
+                    avail.Add(msitm)
                 Next
+                uiMultiSelect.ClearAll()
+                uiMultiSelect.SetAvailable(avail)
             Case EZSettingProperties.EZPROP_DEFAULTVALUE
                 'Set/Get the selected list 
                 'Take the data values 

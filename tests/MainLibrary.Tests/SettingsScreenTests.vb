@@ -238,4 +238,20 @@ Public Class SettingsScreenTests
             Assert.Equal(50000, meter.Controls.Find("uiBar", True).OfType(Of ProgressBar)().Single().Value)
         End Using
     End Sub
+
+    Private Shared Function Pairs(ParamArray names As String()) As List(Of DB_NameDataPair)
+        Return names.Select(Function(n, i) New DB_NameDataPair With {.Name = n, .Data = CStr(i + 1)}).ToList()
+    End Function
+
+    <Fact>
+    Public Sub MultiselectTakesBackTheValueItReports()
+        Using ms As New EZMultiselect()
+            ms.DXApplyProperty(EZSettingProperties.EZPROP_ENUMVALUES, Pairs("A", "B", "C"))
+            ms.DXApplyProperty(EZSettingProperties.EZPROP_ENUMVALUES, Pairs("A", "B", "C"))
+            Assert.Equal(3, ms.GetAvailable().Count)
+            ' The control reports two selected items as "1,2".
+            ms.DXSetValue("1,2")
+            Assert.Equal({1, 2}, ms.GetSelectedData())
+        End Using
+    End Sub
 End Class
