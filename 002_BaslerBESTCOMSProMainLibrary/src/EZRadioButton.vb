@@ -129,7 +129,7 @@ Public Class EZRadioButton
     Public Function GetData(id As Integer) As String
 
         Try
-            Dim rb = GetSelectedRadioButtonControl()
+            Dim rb = GetRadioButtonByIndex(id)
             If rb IsNot Nothing Then
                 Return GetRadioButtonData(rb)
             End If
@@ -220,6 +220,14 @@ Public Class EZRadioButton
     Private Sub CreateRadioButtons()
         ' The font is read before Clear, which also removes the template button from the panel.
         Dim fnt As Drawing.Font = uiRBTemplate.Font
+        For i As Integer = uiFlow.Controls.Count - 1 To 0 Step -1
+            Dim oldrb As Windows.Forms.RadioButton = TryCast(uiFlow.Controls(i), Windows.Forms.RadioButton)
+            If oldrb IsNot Nothing AndAlso oldrb IsNot uiRBTemplate Then
+                RemoveHandler oldrb.CheckedChanged, AddressOf uiRBControl_CheckedChanged
+                RemoveHandler oldrb.KeyDown, AddressOf uiRBControl_KeyDown
+                oldrb.Dispose()
+            End If
+        Next
         uiFlow.Controls.Clear()
         Dim idx As Integer = 0
         For Each ndp As DB_NameDataPair In _ndplst
@@ -233,13 +241,11 @@ Public Class EZRadioButton
             uiFlow.Controls.Add(rb)
 
             If _rbctrlspercolumn > 0 Then
-                If idx > 0 Then
-                    ' A flow break goes on each button whose index is a positive multiple of
-                    ' perColumn + 1. For example, with 3 per column the breaks fall at index 4 and
-                    ' 8.
-                    If idx Mod (_rbctrlspercolumn + 1) = 0 Then
-                        uiFlow.SetFlowBreak(rb, True)
-                    End If
+                ' A flow break goes after each button whose position (index + 1) is a
+                ' multiple of perColumn. For example, with 3 per column the breaks fall at
+                ' index 2 and 5.
+                If (idx + 1) Mod _rbctrlspercolumn = 0 Then
+                    uiFlow.SetFlowBreak(rb, True)
                 End If
             End If
 

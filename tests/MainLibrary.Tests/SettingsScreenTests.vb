@@ -254,4 +254,14 @@ Public Class SettingsScreenTests
             Assert.Equal({1, 2}, ms.GetSelectedData())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RadioButtonColumnsHoldTheSetCount()
+        Using rb As New EZRadioButton With {.RadioControlsPerColumn = 3}
+            rb.DXApplyProperty(EZSettingProperties.EZPROP_ENUMVALUES, Pairs("A", "B", "C", "D", "E", "F", "G"))
+            Dim flow As FlowLayoutPanel = rb.Controls.Find("uiFlow", True).OfType(Of FlowLayoutPanel)().Single()
+            Dim breaks As Integer() = Enumerable.Range(0, 7).Where(Function(i) flow.GetFlowBreak(flow.Controls("rb_" & i))).ToArray()
+            Assert.Equal({2, 5}, breaks)
+        End Using
+    End Sub
 End Class
