@@ -72,9 +72,9 @@ Friend NotInheritable Class EZScreenDefBuilder
                         End If
                     Next screendefctl
                 Loop
-                ' Walks every control on the form, depth first.
-                InitEnd(frm.Controls)
             Next
+            ' Walks every control on the form, depth first.
+            InitEnd(frm.Controls)
         Catch ex As Exception
             Utilities.EventUtils.AddException(ex)
         End Try
