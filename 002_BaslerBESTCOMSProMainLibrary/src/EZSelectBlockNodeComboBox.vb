@@ -101,6 +101,11 @@ Partial Public Class EZSelectBlockNodeComboBox
             Case EZPropertyID.ValueAsgnList
                 ' Items are cloned so the Visible flags and current assignments changed by
                 ' ReLoadEZList stay local to this control.
+                If _asgnlist IsNot Nothing Then
+                    For Each oldAsi As DB_AssignmentListItem In _asgnlist
+                        oldAsi.Dispose()
+                    Next
+                End If
                 _asgnlist = (CType(val, IEnumerable(Of DB_AssignmentListItem))).Select(Function(item) CType(item.Clone, DB_AssignmentListItem)).ToList
                 BindEZList()
             Case EZPropertyID.Prop_TextDecoration_Caption
@@ -118,11 +123,11 @@ Partial Public Class EZSelectBlockNodeComboBox
 
         Try
             If port IsNot Nothing Then
-                ' Parameter ports get only the warning. _dbBlockio keeps the port from the
-                ' previous call, and the reload and direction checks below use that port.
+                ' Parameter ports get only the warning, and the refresh stops there.
                 If port.Type = PortType.Parameter Then
                     _lastValue = String.Empty
                     Me.ShowWarning(uiList, "Control is not valid for Parameters")
+                    Exit Sub
                 Else
                     ' The port's properties are loaded into _dbBlockio, which drives the direction
                     ' checks in ReLoadEZList and below.
@@ -166,13 +171,14 @@ Partial Public Class EZSelectBlockNodeComboBox
                 Next
 
                 If Not nameFound Then
-                    ' No connected output is in the list. _lastValue is left as it was, so a later
-                    ' match on that same item raises no change event.
+                    ' No connected output is in the list. _lastValue is cleared, so a later
+                    ' match on that same item raises the change event.
                     Me.uiList.SelectedIndex = -1
+                    _lastValue = String.Empty
                     RaiseEvent DXSetBindingNotFound(notFoundName)
                 End If
             Else
-                Dim foundAsgn As DB_AssignmentListItem = FindOutputInList(port.Assignment)
+                Dim foundAsgn As DB_AssignmentListItem = FindOutputInList(If(port IsNot Nothing, port.Assignment, Nothing))
                 If foundAsgn IsNot Nothing Then
                     ' Here the selection is set on every refresh, but the change event fires only
                     ' when the ID changes.
@@ -185,7 +191,7 @@ Partial Public Class EZSelectBlockNodeComboBox
                 Else
                     ' Reset clears _lastValue, so the next match always raises the change event.
                     Me.Reset()
-                    Dim notFoundName As String = _dbBlockUtils.GetAssignmentName(Me.CfgType, port.Assignment)
+                    Dim notFoundName As String = If(port IsNot Nothing, _dbBlockUtils.GetAssignmentName(Me.CfgType, port.Assignment), String.Empty)
                     RaiseEvent DXSetBindingNotFound(notFoundName)
                 End If
             End If
