@@ -66,7 +66,10 @@ Public Class EZSelectBlockNodeTall : Inherits EZSelectBlockNodeBase
             ' 230. It widens only past MinimumSize.Width (200) and never narrows.
             Dim w As Integer = CInt(CalculateTextWidth(value)) + 50
             If w > Me.MinimumSize.Width Then
-                Me.Width = w
+                Me.MinimumSize = New Size(w, Me.MinimumSize.Height)
+                If Me.Width < w Then
+                    Me.Width = w
+                End If
             End If
 
         End Set
