@@ -7,6 +7,9 @@ Partial Class EZSettingsControl
             MyBase.Dispose(disposing)
             If (disposing) Then
                 'Free other state (managed objects).
+                If components IsNot Nothing Then
+                    components.Dispose()
+                End If
                 If _ctrlinfo IsNot Nothing Then
                     _ctrlinfo.Dispose()
                 End If
