@@ -510,9 +510,10 @@ Public Class EZSettingsControl
         ' Works only in developer mode. App stays Nothing until DXInitControl runs, so a
         ' request before that does nothing.
         If Me.App IsNot Nothing AndAlso Me.App.ProgramData.InDeveloperMode Then
-            Dim f As New ControlInfoView
-            f.uiInfo.Text = DB_TableUtils.GetControlInfo(Me.App, Me.App.GetDatabase, Me, GetControlForm(Me).Name)
-            f.ShowDialog()
+            Using f As New ControlInfoView
+                f.uiInfo.Text = DB_TableUtils.GetControlInfo(Me.App, Me.App.GetDatabase, Me, GetControlForm(Me).Name)
+                f.ShowDialog()
+            End Using
         End If
     End Sub
 
@@ -662,8 +663,8 @@ Public Class EZSettingsControl
         ' to False.
         If (_ShowErrBorder And Not _disableErrorBorderDraw) Then
             ' The border is drawn only when there is no IgnoreBinding property, or when that
-            ' property says to ignore.
-            If Prop_IgnoreBinding Is Nothing OrElse Prop_IgnoreBinding.Ignore = True Then
+            ' property says not to ignore.
+            If Prop_IgnoreBinding Is Nothing OrElse Prop_IgnoreBinding.Ignore = False Then
                 ' A padding of 2 keeps docked child controls off the 1-pixel border drawn
                 ' along the client edge.
                 Me.Padding = New Padding(2)
