@@ -272,8 +272,8 @@ Public Class EZSwitchControl : Inherits EZSettingsControl
         'switch states are either true (on) or false (off)
         If Not _dxSetValueFlag AndAlso CanSave() Then
             Dim rtn As String
-            ' Open saves Boolean.FalseString and Closed saves Boolean.TrueString.
-            If Me._state = SwitchState.Open Then
+            ' Open saves Boolean.FalseString and Closed saves Boolean.TrueString, reversed when InvertLogic is set.
+            If (Me._state = SwitchState.Open) Xor _invertlogic Then
                 rtn = [Boolean].FalseString
             Else
                 rtn = [Boolean].TrueString

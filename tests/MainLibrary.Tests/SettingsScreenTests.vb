@@ -264,4 +264,19 @@ Public Class SettingsScreenTests
             Assert.Equal({2, 5}, breaks)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub InvertedSwitchSavesTheValueItShows()
+        Dim saved As String = Nothing
+        Using sw As New EZSwitchControl With {.InvertLogic = True, .DXCanSave = True}
+            sw.DXInitControl(_app, ConfigType.File, Function(v As String, c As Control)
+                                                        saved = v
+                                                        Return True
+                                                    End Function, Nothing)
+            sw.DXSetValue("True")
+            sw.DXEventUpdateComplete()
+            sw.SaveData()
+        End Using
+        Assert.Equal("True", saved)
+    End Sub
 End Class
