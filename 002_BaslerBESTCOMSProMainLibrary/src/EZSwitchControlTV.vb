@@ -56,6 +56,7 @@ Public Class EZSwitchControlTV
       _tmrAction.Enabled = False
       'Perform toggle state
       ToggleStateProperty()
+      Me.Refresh()
       'State has now changed
       'Toggle Digital pulse Trigger
       If InvertLogic = False Then
