@@ -173,7 +173,11 @@ Public Class EZTextBoxBase
 
     Overrides Sub DXShowWarningIfBlank(show As Boolean)
         MyBase.DXShowWarningIfBlank(show)
-        ShowWarning(Me.uiBaseText, MLString.ml_string(336, "missing value"))
+        If show Then
+            ShowWarning(Me.uiBaseText, MLString.ml_string(336, "missing value"))
+        Else
+            ShowWarning(Me.uiBaseText, String.Empty)
+        End If
     End Sub
 
     ''' <summary>
