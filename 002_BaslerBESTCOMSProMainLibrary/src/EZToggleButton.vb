@@ -21,7 +21,9 @@ Partial Public Class EZToggleButton
     Protected Property ActionDelay As Integer
         Set(ByVal value As Integer)
             _ActionDelay = value
-            _tmrPerformAction.Interval = value
+            If value <> 0 Then
+                _tmrPerformAction.Interval = value
+            End If
         End Set
         Get
             Return _ActionDelay
