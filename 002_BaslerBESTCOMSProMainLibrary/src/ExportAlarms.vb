@@ -58,9 +58,9 @@ Public Class ExportAlarms
 
             'Write the AlarmStructureML table
             writer.WriteLine("AlarmStructureML table (language, start, end)")
-            ' This requires the ALRM_STRC_ML table to have been found by LoadAlarmDescriptions;
-            ' otherwise _mlStructureTable is Nothing here.
-            For Each structureEntry In _mlStructureTable.Entries
+            ' When LoadAlarmDescriptions did not find the ALRM_STRC_ML table, _mlStructureTable
+            ' is Nothing here and no entries are listed.
+            For Each structureEntry In If(_mlStructureTable IsNot Nothing, _mlStructureTable.Entries, New List(Of AlarmStructureMLTable.Entry))
                 writer.WriteLine(String.Format("{0}{1}, {2:X}, {3:X}", vbTab, structureEntry.Language, structureEntry.StartAddress, structureEntry.EndAddress))
             Next
 
@@ -111,13 +111,13 @@ Public Class ExportAlarms
                                      ctrlTable.BufferStartAddress,
                                      ctrlTable.BufferEndAddress,
                                      ctrlTable.QueuePointer,
-                                     (ctrlTable.QueuePointer - ctrlTable.BufferStartAddress) \ ctrlTable.EntrySize)
+                                     If(ctrlTable.EntrySize > 0, ((ctrlTable.QueuePointer - ctrlTable.BufferStartAddress) \ ctrlTable.EntrySize).ToString(), String.Empty))
                     writer.WriteLine(String.Empty)
 
                     ' BufferEndAddress is exclusive, so the whole log ring is read in one request
                     ' starting at its first byte.
                     Dim alarmQueue As DeviceReadData = _connection.ReadDevice(ctrlTable.BufferStartAddress, (ctrlTable.BufferEndAddress - ctrlTable.BufferStartAddress))
-                    If alarmQueue IsNot Nothing AndAlso alarmQueue.Count > 0 AndAlso alarmQueue.Count Mod alarmControlTable.ByteCount = 0 Then
+                    If alarmQueue IsNot Nothing AndAlso alarmQueue.Count > 0 AndAlso ctrlTable.EntrySize > 0 AndAlso alarmQueue.Count Mod ctrlTable.EntrySize = 0 Then
                         Dim index As Integer = 0, cnt As Integer = 0
 
                         'The structure of alarm queue table is sorted in reverse chronological order (The latest alarm happens first).
@@ -177,7 +177,7 @@ Public Class ExportAlarms
         Dim currentLanguage As String = System.Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName
         ' Structures are cached per language, so a second export in the same language skips the
         ' device reads.
-        If Not _alarmStructures.ContainsKey(currentLanguage) Then
+        If _mlStructureTable IsNot Nothing AndAlso Not _alarmStructures.ContainsKey(currentLanguage) Then
             ' Language is compared with the two-letter ISO name, such as "en", after trailing null
             ' characters were trimmed in Parse.
             Dim mlStructureTableEntry As AlarmStructureMLTable.Entry = _mlStructureTable.Entries.Where(
