@@ -344,6 +344,9 @@ Public NotInheritable Class FileExportEventsDocComtrade
         SaveComtradeHdrFile(fileName, headerData)
         Dim config As ComTradeFile.Config
         config = SaveComtradeCfgFile(fileName, eventDoc, units)
+        If config Is Nothing Then
+            Return
+        End If
         SaveComtradeDataFile(fileName, config, eventDoc)
     End Sub
 
