@@ -194,13 +194,15 @@ Public Class FindDialog
     Private Sub btnFind_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFind.Click
         ' The combo holds only display text, so the window is recovered from that text.
         ' GetDisplayText and GetAvailableWindowsEnum must stay in step for this to work.
-        _selectedWindow = GetAvailableWindowsEnum(cboWindow.SelectedItem.ToString)
+        If cboWindow.SelectedItem IsNot Nothing Then
+            _selectedWindow = GetAvailableWindowsEnum(cboWindow.SelectedItem.ToString)
+        End If
 
         Dim currentNode As DevExpress.XtraTreeList.Nodes.TreeListNode = tlstBlocks.FocusedNode
         If currentNode IsNot Nothing Then
             ' Execution views locate blocks only. For a port node the parent block is used, and
             ' PortNumber and PortType keep whatever values they held before.
-            If IsExecutionView(cboWindow.SelectedItem.ToString) Then
+            If IsExecutionView(GetDisplayText(_selectedWindow)) Then
                 _findType = IFindInWindowApp.FindType.Block
                 If currentNode.Level = 0 Then
 
@@ -412,6 +414,7 @@ Public Class FindDialog
         txtSearch.Visible = False
 
         Try
+            Try
             For Each theBlock As Block In _app.BlockList
                 Dim _isSelectionAvailable As Boolean = False
 
@@ -482,7 +485,9 @@ Public Class FindDialog
                 End If
             Next
 
-            tlstBlocks.EndUnboundLoad()
+            Finally
+                tlstBlocks.EndUnboundLoad()
+            End Try
 
             tlstBlocks.BeginSort()
             ' The list is sorted by block name, so typed search focuses the first match

@@ -1,3 +1,4 @@
+Imports System.Threading.Tasks
 Imports System.Windows.Forms
 Imports Basler.BESTCOMSPro.ccTool.App
 Imports Basler.BESTCOMSPro.MainLibrary
@@ -278,5 +279,22 @@ Public Class SettingsScreenTests
             sw.SaveData()
         End Using
         Assert.Equal("True", saved)
+    End Sub
+
+    ''' <summary>Find in a window the dialog does not offer (Mainline Execution, not a FCIM or BCM device) finds the focused block there.</summary>
+    <Fact>
+    Public Sub FindInAWindowTheDialogDoesNotOfferFindsTheFocusedBlock()
+        Dim shown As EventHandler = Nothing
+        shown = Sub()
+                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is FindDialog AndAlso f.Visible)
+                    If dialog Is Nothing Then Return
+                    RemoveHandler Application.Idle, shown
+                    Dim find As Button = CType(dialog.Controls.Find("btnFind", True).Single(), Button)
+                    CType(If(find.Enabled, find, dialog.Controls.Find("btnCancel", True).Single()), Button).PerformClick()
+                End Sub
+        AddHandler Application.Idle, shown
+        Dim info As IFindInWindowApp.FindInfo = CType(_app, IFindInWindowApp).FindDialog(IFindInWindowApp.AvailableWindows.Mainline_Execution_View)
+        Assert.Equal("BCM00", info.BlockName)
+        Assert.Equal("MainlineExecutionController", info.ControllerNameAndType)
     End Sub
 End Class
