@@ -197,9 +197,10 @@ Partial Friend Class FirmwareUploadDialog
                 End If
 
             Case OperationPhase.Complete
-                ' The stopwatch is stopped on every Complete report, not only the first, so later
-                ' ticks never use it.
+                ' The stopwatch and timer are stopped on every Complete report, not only the first,
+                ' so later ticks never use it.
                 If _sw IsNot Nothing Then
+                    _rebootTimer.Stop()
                     _sw.Stop()
                     _sw = Nothing
                 End If
@@ -500,11 +501,13 @@ Partial Friend Class FirmwareUploadDialog
 
                     If abort Then
                         log.Verbose("Firmware Upload was Aborted")
-                        ' Only a device error code is copied. An abort caused by the busy flag
-                        ' alone leaves ErrorCode as it was.
+                        ' A device error code is copied. An abort without any error code is marked
+                        ' as cancelled so it is never reported as a completed upload.
                         If statusResponse IsNot Nothing AndAlso statusResponse.ErrorCode <> FirmwareUploadErrorCode.NoError Then
                             _result.ErrorCode = CByte(statusResponse.ErrorCode)
                             _result.ErrorText = String.Format(MLString.ml_string(87, "***ERROR*** {0}"), statusResponse.ErrorText)
+                        ElseIf _result.ErrorCode = 0 Then
+                            _result.ErrorCode = CByte(FirmwareUploadErrorCode.OperationCancelled)
                         End If
                     End If
                 Catch ex As Exception
