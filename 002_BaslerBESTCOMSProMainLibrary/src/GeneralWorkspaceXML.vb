@@ -45,11 +45,12 @@ Public Class GeneralWorkspaceXML
         End If
 
         ' The writer overwrites with the default encoding of StreamWriter.
-        Dim Writer As New StreamWriter(filename)
+        Using Writer As New StreamWriter(filename)
         Dim Reader As XmlSerializer = New XmlSerializer(Me.GetType)
         ' Write the properties of this object as XML to the stream.
         Reader.Serialize(Writer, Me)
         Writer.Close()
+        End Using
     End Sub
 
     ''' <summary>
@@ -59,13 +60,14 @@ Public Class GeneralWorkspaceXML
         ' check if file exists, it may be the 1st time user runs BESTCOMS
         If System.IO.File.Exists(filename) Then
             Dim Reader As XmlSerializer = New XmlSerializer(Me.GetType)
-            Dim Writer As New StreamReader(filename)
+            Using Writer As New StreamReader(filename)
             Dim RetrievedObject As New GeneralWorkspaceXML()
             RetrievedObject = CType(Reader.Deserialize(Writer), GeneralWorkspaceXML)
             Writer.Close()
             ' The values are copied into this instance rather than replacing it, so references
             ' held by callers see the loaded layout.
             Me.Clone(RetrievedObject)
+            End Using
         End If
     End Sub
 
