@@ -236,17 +236,21 @@ Public Class HexValueControl
 
             Select Case uiType.SelectedIndex
                 Case 0
-                    ' Decimal mask depends on the port's data type, so this needs a port.
-                    Select Case _port.DataType
-                        Case Utilities.IODataType.DNPRangeScalingFactor, Utilities.IODataType.FloatingPoint
-                            uiValue.Properties.Mask.EditMask = "\d*"                             ' FloatingPoint or DNPRangeScalingFactor IODataType in Decimal
-                        Case Utilities.IODataType.AsciiCharacter
-                            uiValue.Properties.Mask.EditMask = "[-+]?[0-9]*\R.?[0-9]?+([eE][-+]?[0-9]+)?"
-                        Case Utilities.IODataType.SByte, Utilities.IODataType.Byte, Utilities.IODataType.Integer, Utilities.IODataType.Ascii
-                            uiValue.Properties.Mask.EditMask = "[-]?\d+" ' SByte, Byte or Integer or Ascii IODataTYpe in Decimal
-                        Case Else
-                            uiValue.Properties.Mask.EditMask = String.Format("[-]?\d*\{0}?\d+", .Culture.NumberFormat.NumberDecimalSeparator)
-                    End Select
+                    ' Decimal mask depends on the port's data type; without a port the general decimal mask is used.
+                    If _port Is Nothing Then
+                        uiValue.Properties.Mask.EditMask = String.Format("[-]?\d*\{0}?\d+", .Culture.NumberFormat.NumberDecimalSeparator)
+                    Else
+                        Select Case _port.DataType
+                            Case Utilities.IODataType.DNPRangeScalingFactor, Utilities.IODataType.FloatingPoint
+                                uiValue.Properties.Mask.EditMask = "[-+]?[0-9]*\R.?[0-9]?+([eE][-+]?[0-9]+)?" ' FloatingPoint or DNPRangeScalingFactor IODataType in Decimal
+                            Case Utilities.IODataType.AsciiCharacter
+                                uiValue.Properties.Mask.EditMask = "\d*"
+                            Case Utilities.IODataType.SByte, Utilities.IODataType.Byte, Utilities.IODataType.Integer, Utilities.IODataType.Ascii
+                                uiValue.Properties.Mask.EditMask = "[-]?\d+" ' SByte, Byte or Integer or Ascii IODataTYpe in Decimal
+                            Case Else
+                                uiValue.Properties.Mask.EditMask = String.Format("[-]?\d*\{0}?\d+", .Culture.NumberFormat.NumberDecimalSeparator)
+                        End Select
+                    End If
                 Case 1 ' Hexadecimal
                     uiValue.Properties.Mask.EditMask = "[0-9A-Fa-f]+"
                 Case 2 ' Binary

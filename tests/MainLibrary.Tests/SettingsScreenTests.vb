@@ -297,4 +297,13 @@ Public Class SettingsScreenTests
         Assert.Equal("BCM00", info.BlockName)
         Assert.Equal("MainlineExecutionController", info.ControllerNameAndType)
     End Sub
+
+    ''' <summary>The assign dialog's constant (SETPOINT's), in decimal, shows its value in the value box.</summary>
+    <Fact>
+    Public Sub AConstantInDecimalShowsItsValue()
+        Using control As New HexValueControl()
+            control.Initialize(New Assignment(_avr.FindInput("SETPOINT").get_Assignment(ConfigType.File)), ConfigType.File)
+            Assert.Equal("123", control.Controls.Find("uiValue", True).Single().Text)
+        End Using
+    End Sub
 End Class

@@ -189,6 +189,9 @@ namespace DevExpress.XtraEditors.Mask
         public bool SaveLiteral { get; set; } = true;
         public CultureInfo Culture { get; set; } = CultureInfo.CurrentCulture;
 
+        /// <summary>The mask as a .NET pattern: "\R." is the culture's decimal separator, and a quantified "?" ("x?+") is "x*".</summary>
+        string NetPattern => EditMask.Replace(@"\R.", System.Text.RegularExpressions.Regex.Escape(Culture.NumberFormat.NumberDecimalSeparator)).Replace("?+", "*");
+
         /// <summary>True when the (whole) text fits the mask; an empty text passes when IgnoreMaskBlank.</summary>
         public bool IsValid(string text)
         {
@@ -197,7 +200,7 @@ namespace DevExpress.XtraEditors.Mask
             {
                 case MaskType.Numeric: return decimal.TryParse(text, NumberStyles.Number, Culture, out _);
                 case MaskType.RegEx:
-                case MaskType.Regular: return string.IsNullOrEmpty(EditMask) || System.Text.RegularExpressions.Regex.IsMatch(text, "^(?:" + EditMask + ")$");
+                case MaskType.Regular: return string.IsNullOrEmpty(EditMask) || System.Text.RegularExpressions.Regex.IsMatch(text, "^(?:" + NetPattern + ")$");
                 case MaskType.DateTime:
                 case MaskType.DateTimeAdvancingCaret: return DateTime.TryParse(text, Culture, DateTimeStyles.None, out _);
                 default: return true;
