@@ -397,10 +397,11 @@ Partial Public Class MainMDIView
     End Sub
 
     Private Sub uiMeteringDockPanel_ContentRemoved(ByVal sender As Object, ByVal e As WeifenLuo.WinFormsUI.Docking.DockContentEventArgs) Handles uiMeteringDockPanel.ContentRemoved
-        ' _activeMeteringView is not cleared here, so it still refers to the last activated view,
-        ' which may be Nothing.
+        ' _activeMeteringView refers to the last activated view, which may be Nothing. It is
+        ' cleared once the removed content is that view.
         RaiseEvent ViewDeActivated(_activeMeteringView, TreeViewCollection.TreeViewLoadType.Metering)
         RaiseEvent ViewClosed(e.Content, TreeViewCollection.TreeViewLoadType.Metering)
+        If e.Content Is _activeMeteringView Then _activeMeteringView = Nothing
     End Sub
 
     ''' <summary>
@@ -481,10 +482,11 @@ Partial Public Class MainMDIView
     End Sub
 
     Private Sub uiSettingsDockPanel_ContentRemoved(ByVal sender As Object, ByVal e As WeifenLuo.WinFormsUI.Docking.DockContentEventArgs) Handles uiSettingsDockPanel.ContentRemoved
-        ' _activeSettingsView is not cleared here, so it still refers to the last activated view,
-        ' which may be Nothing.
+        ' _activeSettingsView refers to the last activated view, which may be Nothing. It is
+        ' cleared once the removed content is that view.
         RaiseEvent ViewDeActivated(_activeSettingsView, TreeViewCollection.TreeViewLoadType.Settings)
         RaiseEvent ViewClosed(e.Content, TreeViewCollection.TreeViewLoadType.Settings)
+        If e.Content Is _activeSettingsView Then _activeSettingsView = Nothing
     End Sub
 
     Private Sub uiSettingsDockPanel_DocStateClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiSettingsExplorer.DockStateClosed
