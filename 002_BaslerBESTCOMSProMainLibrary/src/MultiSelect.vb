@@ -347,6 +347,11 @@ Public Class MultiSelect
                 End If
             ElseIf IdxCurr = 0 Then
                 'Currently the first selected, move down
+                If uiListSelected.Items.Count < 2 Then
+                    'Only one item selected, it cannot be second
+                    MakeSecondSelected = False
+                    Exit Function
+                End If
                 MoveDown(IdxCurr)
             End If
             IdxCurr = FindSelected(Name)

@@ -306,4 +306,15 @@ Public Class SettingsScreenTests
             Assert.Equal("123", control.Controls.Find("uiValue", True).Single().Text)
         End Using
     End Sub
+
+    ''' <summary>The only selected item of a multi-select list cannot be made the second: the call returns False.</summary>
+    <Fact>
+    Public Sub TheOnlySelectedItemIsNotMadeSecond()
+        Using list As New MultiSelect()
+            list.AddSelected(1, "A")
+            Dim result As Task(Of Boolean) = Task.Run(Function() list.MakeSecondSelected("A"))
+            Assert.True(result.Wait(10000), "MakeSecondSelected did not return")
+            Assert.False(result.Result)
+        End Using
+    End Sub
 End Class
