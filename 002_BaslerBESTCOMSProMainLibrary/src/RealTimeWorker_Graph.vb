@@ -46,25 +46,26 @@ Public Class RealTimeWorker_Graph
 #Region "Protected Methods"
 
     ''' <summary>
-    ''' Points from every mapping go into one list, which is flushed when x is a nonzero
+    ''' Points of each mapping go into their own list, which is flushed when x is a nonzero
     ''' multiple of SampleSize. With 10, the first flush holds x 0 to 10 and later ones 10
     ''' samples each. If SampleSize is 0 or less, nothing is sent.
     ''' </summary>
     Protected Overrides Function DoWork(ByVal objUser As Object) As Integer
-        Dim PointsToSample As New List(Of ZGphPoint)
+        Dim PointsToSample As New Dictionary(Of Integer, List(Of ZGphPoint))
         For x As Integer = 0 To MaxPoints - 1
             If (Me.InterruptionRequested) Then Exit For
             For Each itm As RTData In _dataEx.RTMData()
-                PointsToSample.AddRange(GetData(x, itm.Key))
+                If Not PointsToSample.ContainsKey(itm.Key) Then PointsToSample(itm.Key) = New List(Of ZGphPoint)
+                PointsToSample(itm.Key).AddRange(GetData(x, itm.Key))
             Next
             If (SampleSize > 0) Then
-                If (x Mod SampleSize = 0) And (x <> 0) Then
-                    Dim v As New List(Of ZGphPoint)
-                    v.AddRange(PointsToSample)
+                If ((x Mod SampleSize = 0) And (x <> 0)) Or (x = MaxPoints - 1) Then
                     For Each itm As RTData In _dataEx.RTMData()
                         ' check cancel here
                         If (Me.InterruptionRequested) Then Exit For
-                        ' Every mapping receives the same list instance.
+                        ' Every mapping receives its own list.
+                        Dim v As New List(Of ZGphPoint)
+                        If PointsToSample.ContainsKey(itm.Key) Then v.AddRange(PointsToSample(itm.Key))
                         itm.Values = v
                         _dataEx.UpdateControl(itm.Key)
                     Next

@@ -67,4 +67,20 @@ Public Class DomainTests
         Assert.Contains(config.SampleRateHz.ToString(CultureInfo.InvariantCulture) & ",10", lines)
         Assert.Contains("17/12/2026,04:05:06.007", lines)
     End Sub
+
+    ''' <summary>Each graph of a real-time graph worker gets every point of its own mapping, the last partial batch too.</summary>
+    <Fact>
+    Public Sub EachGraphGetsAllItsOwnPoints()
+        Dim exchange As New RTDataExchange()
+        Dim received As New Dictionary(Of Integer, List(Of Single))
+        For Each key As Integer In {1, 2}
+            received(key) = New List(Of Single)
+            exchange.AddMapping(key, Nothing, Nothing, Sub(data) received(data.Key).AddRange(CType(data.Values, List(Of ZGphPoint)).Select(Function(p) p.X)))
+        Next
+        Dim worker As New RealTimeWorker_Graph(exchange, 25, 10, 0, True)
+        worker.StartWorkerSynchronous()
+        For Each key As Integer In {1, 2}
+            Assert.Equal(Enumerable.Range(0, 25).Select(Function(i) CSng(i)), received(key))
+        Next
+    End Sub
 End Class
