@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Basler.BESTCOMSPro.Utilities.Worker
 
 ''' <summary>
-''' Worker that waits for the given delay.
+''' Worker that waits for the given delay, then runs the callback.
 ''' </summary>
 Public Class RealTimeWorker_Timer
     Inherits WorkerBase(Of Object, Integer, Integer)
@@ -13,20 +13,21 @@ Public Class RealTimeWorker_Timer
 
 #Region "Constructors"
     ''' <summary>
-    ''' MyBase receives Nothing in place of callback.
+    ''' MyBase receives the callback.
     ''' </summary>
     Public Sub New(ByVal callback As MethodInvoker, Optional ByVal delay As Integer = 0)
-        MyBase.New(Nothing)
+        MyBase.New(callback)
         _delay = delay
     End Sub
 #End Region
 
 #Region "Protected Methods"
     Protected Overrides Function DoWork(ByVal objUser As Object) As Integer
-        ' A delay of 0 or less returns at once. Either way DoWork returns 0.
+        ' A delay of 0 or less runs the callback at once. Either way DoWork returns 0.
         If _delay > 0 Then
             System.Threading.Thread.Sleep(_delay)
         End If
+        If objUser IsNot Nothing Then DirectCast(objUser, MethodInvoker).Invoke()
 
     End Function
 #End Region

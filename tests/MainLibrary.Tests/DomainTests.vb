@@ -83,4 +83,13 @@ Public Class DomainTests
             Assert.Equal(Enumerable.Range(0, 25).Select(Function(i) CSng(i)), received(key))
         Next
     End Sub
+
+    ''' <summary>The timer worker runs its callback when the delay ends.</summary>
+    <Fact>
+    Public Sub TheTimerWorkerRunsItsCallbackAfterTheDelay()
+        Dim called As Boolean = False
+        Dim worker As New RealTimeWorker_Timer(Sub() called = True, 10)
+        worker.StartWorkerSynchronous()
+        Assert.True(called)
+    End Sub
 End Class
