@@ -105,7 +105,7 @@ Public Class RuleManager(Of T)
                        Optional chkbreakifTrue As Boolean = False, Optional chkbreakifFalse As Boolean = False, Optional ByVal objtag As Object = Nothing)
         ' Re-adding an existing id replaces the whole rule, so its State, message and break
         ' flags start over.
-        Dim r = New Rule(ruleid, fncheckrule, fnprocessrule, chkbreakifTrue, chkbreakifFalse, Nothing)
+        Dim r = New Rule(ruleid, fncheckrule, fnprocessrule, chkbreakifTrue, chkbreakifFalse, objtag)
         If rules.ContainsKey(ruleid) Then
             rules.Remove(ruleid)
         End If
