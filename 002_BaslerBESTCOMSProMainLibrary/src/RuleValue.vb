@@ -98,7 +98,7 @@ Friend Class RuleValue(Of T)
             ElseIf _HasLastValue = True And _HasValue = False Then
                 Return True
             End If
-            Return Not _LastValue.Equals(_Value)
+            Return Not Object.Equals(_LastValue, _Value)
         End Get
     End Property
     ''' <summary>
