@@ -131,19 +131,20 @@ Public Class ScreenTester
     End Sub
 
     Private Sub uiStart_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiStart.Click
-        ' Reset because the previous run counted the field down to zero; an unparsable entry falls
-        ' back to 10.
+        ' Reset because the previous run counted the field down to zero; an unparsable or
+        ' non-positive entry falls back to 10.
         _testIterations = 10
-        If IsNumeric(uiIterations.Text) Then
+        If IsNumeric(uiIterations.Text) AndAlso CInt(uiIterations.Text) > 0 Then
             _testIterations = CInt(uiIterations.Text)
         End If
-        If IsNumeric(uiOpenTime.Text) Then
+        If IsNumeric(uiOpenTime.Text) AndAlso CInt(uiOpenTime.Text) > 0 Then
             ' CInt rounds fractional seconds, so 2.6 becomes 3; 10 seconds gives an interval of
             ' 10000 ms.
             _testCycle = TimeSpan.FromSeconds(CInt(uiOpenTime.Text))
         End If
         uiIterations.Enabled = False
         uiOpenTime.Enabled = False
+        uiStart.Enabled = False
         uiProgressBar.Maximum = _testIterations
         uiProgressBar.Visible = True
         _testTimer.Interval = CInt(_testCycle.TotalMilliseconds)
@@ -188,6 +189,7 @@ Public Class ScreenTester
             Else
                 uiIterations.Enabled = True
                 uiOpenTime.Enabled = True
+                uiStart.Enabled = True
                 _testTimer.Enabled = False
                 uiProgressBar.Visible = False
                 RemoveHandler _testTimer.Tick, AddressOf _testTimer_Tick
