@@ -81,7 +81,7 @@ Friend Class SimpleFileTransferView
             If allowRollOver Then
                 If remainingAmount < stepValue Then
                     ' Perform a partial step because the step overshoots the maximum
-                    uiProgress.Value += remainingAmount - remainingAmount
+                    uiProgress.Value += remainingAmount
                 Else
                     uiProgress.Value += stepValue
                 End If
@@ -264,6 +264,10 @@ Friend Class SimpleFileTransferView
         If Me.InvokeRequired Then
             Me.Invoke(New ProgressDelegate(AddressOf PerformProgressStep), stepValue)
         Else
+            ' An omitted argument (-1) steps by the bar's configured Step.
+            If stepValue = -1 Then
+                stepValue = uiProgress.Step
+            End If
             PerformProgressStep(stepValue, False)
         End If
     End Sub
