@@ -65,7 +65,7 @@ Public Class TopoSortDialog
 
         ' The position in the sorted list becomes the execution order, starting at 0.
         For i As Integer = 0 To myBlockList.Count - 1
-            Dim target = _app.BlockList.Where(Function(blk) blk.BlockName = myBlockList(i)).Select(Function(blk) blk).FirstOrDefault()
+            Dim target = _app.BlockList.Where(Function(blk) blk IsNot Nothing AndAlso blk.BlockName = myBlockList(i)).Select(Function(blk) blk).FirstOrDefault()
             If target IsNot Nothing Then
                 DirectCast(target, ccTool.App.Block).SetExecutionOrder(_config, i)
             End If
