@@ -104,7 +104,7 @@ Public NotInheritable Class UserDescriptionsReport
                     parts = line.Split(New String() {DSC_NAME_DELIMITER}, StringSplitOptions.None)
                     ' Lines without the "===" delimiter split into one part and are skipped,
                     ' so blank or malformed lines are ignored instead of failing the import.
-                    If parts.Count > 1 Then dscDict.Add(parts(0), parts(1))
+                    If parts.Count > 1 Then dscDict(parts(0)) = parts(1)
                 Next
                 lines = Nothing
             End If

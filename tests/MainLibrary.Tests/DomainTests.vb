@@ -23,6 +23,38 @@ Public Class DomainTests
         Assert.Equal("77", reopened.BlockList(ConfigType.File).GetBlock("AVR").FindInput("SETPOINT").get_Assignment(ConfigType.File).StringValue)
     End Sub
 
+    ''' <summary>Import User Descriptions takes a file naming an item on two lines; the later line wins.</summary>
+    <Fact>
+    Public Sub ImportedDescriptionsTakeTheLaterLineOfARepeatedName()
+        Dim app As New TestDomain(StandIn.SettingsFile)
+        ' The domain's main view, which the import refreshes, made as a plugin's start completes.
+        app.DatabaseFile = TestDomain.MakeDatabase()
+        GetType(BaseDomain).GetMethod("OnInitializationComplete", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(app, {False, False})
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".txt")
+        IO.File.WriteAllLines(file, {"AVR===Regulator", "ENABLE===Old", "ENABLE===Enable input"})
+        ' The user confirms the import (Yes), then chooses the file in the open dialog.
+        Dim answer As EventHandler = Nothing
+        answer = Sub()
+                     Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso TypeOf f.AcceptButton Is Button)
+                     If dialog Is Nothing Then Return
+                     Dim name As ComboBox = dialog.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                     If name IsNot Nothing Then
+                         RemoveHandler Application.Idle, answer
+                         name.Text = file
+                     End If
+                     CType(dialog.AcceptButton, Button).PerformClick()
+                 End Sub
+        AddHandler Application.Idle, answer
+        Try
+            app.ProcessShellCommand(ShellCommands.Command.ImportUserDescriptions)
+        Finally
+            RemoveHandler Application.Idle, answer
+        End Try
+        Dim avr As IBlock = app.BlockList(ConfigType.File).GetBlock("AVR")
+        Assert.Equal("Regulator", avr.get_UserDescription(ConfigType.File))
+        Assert.Equal("Enable input", avr.FindInput("ENABLE").get_UserDescription(ConfigType.File))
+    End Sub
+
     ''' <summary>Connecting over a connection that is not valid tells the user and reports the start as ended.</summary>
     <Fact>
     Public Sub ConnectingOverAConnectionThatIsNotValidTellsTheUser()
