@@ -102,7 +102,7 @@ Friend Class WorkspaceView
     Private Sub uiSelectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiSelect.Click
         ' Any action other than Open shows a save dialog.
         If _action = WorkspaceAction.Open Then
-            Using openDlg As New OpenFileDialog() With {.Filter = DLG_FILTER, .Title = MLString.ml_string(469, "Open BESTspace™"), .FileName = Path.GetFileName(uiFilename.Text), .InitialDirectory = Path.GetDirectoryName(_fileName)}
+            Using openDlg As New OpenFileDialog() With {.Filter = DLG_FILTER, .Title = MLString.ml_string(469, "Open BESTspace™"), .FileName = Path.GetFileName(uiFilename.Text), .InitialDirectory = If(String.IsNullOrEmpty(_fileName), _InitialDirectory, Path.GetDirectoryName(_fileName))}
                 If openDlg.ShowDialog = DialogResult.OK Then
                     ' Cancelling or an empty choice leaves the previous path in place.
                     If Not String.IsNullOrEmpty(openDlg.FileName) Then
@@ -112,7 +112,7 @@ Friend Class WorkspaceView
                 End If
             End Using
         Else
-            Using saveDlg As New SaveFileDialog() With {.Filter = DLG_FILTER, .Title = MLString.ml_string(236, "Save BESTspace™"), .FileName = Path.GetFileName(uiFilename.Text), .InitialDirectory = Path.GetDirectoryName(_fileName)}
+            Using saveDlg As New SaveFileDialog() With {.Filter = DLG_FILTER, .Title = MLString.ml_string(236, "Save BESTspace™"), .FileName = Path.GetFileName(uiFilename.Text), .InitialDirectory = If(String.IsNullOrEmpty(_fileName), _InitialDirectory, Path.GetDirectoryName(_fileName))}
                 If saveDlg.ShowDialog = DialogResult.OK Then
                     If Not String.IsNullOrEmpty(saveDlg.FileName) Then
                         _fileName = saveDlg.FileName
