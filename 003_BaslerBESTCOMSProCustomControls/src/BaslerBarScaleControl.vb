@@ -146,9 +146,9 @@ Public Class BaslerBarScaleControl
         ' Major Ticks
         Dim majorTickSpacing As Single = clientWidth / (Me.MajorTickCount - 1)
         Dim majorTickLength As Single = clientHeight / 2
-        ' The result is rounded to an Integer. With 0..100 and 6 ticks the increment is 20. With 4
-        ' ticks it is 33.33, stored as 33.
-        Dim majorTickIncrement As Integer = (Me.MaxValue - Me.MinValue) / (Me.MajorTickCount - 1)
+        ' The result is kept as a Double. With 0..100 and 6 ticks the increment is 20. With 4
+        ' ticks it is 33.33.
+        Dim majorTickIncrement As Double = (Me.MaxValue - Me.MinValue) / (Me.MajorTickCount - 1)
 
         ' Minor Ticks
         Dim minorTickSpacing As Single = majorTickSpacing / (Me.MinorTickCount + 1)
@@ -167,16 +167,16 @@ Public Class BaslerBarScaleControl
             End Using
         End Using
 
-        Using pen As New Pen(Me.ForeColor)
+        Using pen As New Pen(Me.ForeColor), labelBrush As New SolidBrush(ForeColor)
             Dim majorStart As New PointF(Me.Padding.Left, barScale.Bottom)
             Dim majorEnd As New PointF(Me.Padding.Left, barScale.Bottom + majorTickLength)
 
-            For i As Integer = 1 To Me.MajorTickCount + 1
+            For i As Integer = 1 To Me.MajorTickCount
                 e.Graphics.DrawLine(pen, majorStart, majorEnd)
 
-                Dim format As New StringFormat()
-                ' Ticks from MajorTickCount onward are right-aligned, so their labels end at the
-                ' tick instead of running off the right edge.
+                Using format As New StringFormat()
+                ' The last tick is right-aligned, so its label ends at the tick instead of running
+                ' off the right edge.
                 If (i < Me.MajorTickCount) Then
                     format.Alignment = StringAlignment.Near
                     format.LineAlignment = StringAlignment.Center
@@ -186,12 +186,13 @@ Public Class BaslerBarScaleControl
                 End If
 
                 Dim tickLabel As String = MinValue + (i - 1) * majorTickIncrement
-                e.Graphics.DrawString(tickLabel, Font, New SolidBrush(ForeColor), majorEnd, format)
+                e.Graphics.DrawString(tickLabel, Font, labelBrush, majorEnd, format)
+                End Using
 
                 ' Minor ticks start from this major tick and step right toward the next one.
                 Dim minorStart As PointF = New PointF(majorStart.X, majorStart.Y)
                 Dim minorEnd As PointF = New PointF(majorEnd.X, barScale.Bottom + minorTickLength)
-                For j As Integer = 1 To Me.MinorTickCount
+                For j As Integer = 1 To If(i < Me.MajorTickCount, Me.MinorTickCount, 0)
                     minorStart.X = minorStart.X + minorTickSpacing
                     minorEnd.X = minorEnd.X + minorTickSpacing
                     e.Graphics.DrawLine(pen, minorStart, minorEnd)
