@@ -79,11 +79,11 @@ Public Class BaslerCheckBox
     Private _enterKeyPressed As Boolean = False
     Private _userProgrammableDescription As String = ""
     Private _oldState As Boolean
-    Private _enableCheckedChanged As Boolean
+    Private _enableCheckedChanged As Boolean = True
     Private _columnNumber As Integer = 1
 
     ''' <summary>
-    ''' The field starts False, so CheckedChanged is not raised until this property is set True.
+    ''' The field starts True, so CheckedChanged is raised until this property is set False.
     ''' </summary>
     <ComponentModel.Browsable(True)> _
     <ComponentModel.DefaultValue(True)> _

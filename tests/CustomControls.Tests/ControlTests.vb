@@ -24,6 +24,16 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub CheckedChangedHandlersRunWithoutBeingEnabledFirst()
+        Using box As New BaslerCheckBox()
+            Dim raised As Integer = 0
+            AddHandler box.CheckedChanged, Sub(sender, e) raised += 1
+            box.Checked = True
+            Assert.Equal(1, raised)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DisplayValueConvertsToBaseUnitsAndBack()
         Dim special As INumericControl.SpecialConversionDelegate =
             Function(name, e) If(e.FromBaseUnits, e.Value / 1000, e.Value * 1000)
