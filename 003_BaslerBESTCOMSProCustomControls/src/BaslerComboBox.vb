@@ -189,7 +189,9 @@ Partial Public Class BaslerComboBox
             Dim maxWidth As Integer = _comboBoxMinWidth
             For Loop1 As Integer = 0 To Me.Items.Count - 1
 
-                stringSize = Me.CreateGraphics.MeasureString(Me.Items.Item(Loop1).ToString, Font)
+                Using g As Graphics = Me.CreateGraphics
+                    stringSize = g.MeasureString(Me.Items.Item(Loop1).ToString, Font)
+                End Using
                 ' Example: a measured width of 130.4 converts to 130, plus 25 gives 155. CType
                 ' rounds the Single rather than truncating it.
                 width = CType(stringSize.Width, Integer) + 25
