@@ -131,13 +131,15 @@ Public Class BaslerComboBoxAndLabel
             ' The result is never below the minimum width, and an empty list leaves exactly the
             ' minimum.
             Dim maxLength As Integer = _comboBoxMinWidth
+            Using g As System.Drawing.Graphics = Me.CreateGraphics()
             For i As Integer = 0 To Me.ComboBox.Items.Count - 1
-                Dim fontSize As SizeF = Me.CreateGraphics().MeasureString(Me.ComboBox.Items(i).ToString(), Me.Font)
+                Dim fontSize As SizeF = g.MeasureString(Me.ComboBox.Items(i).ToString(), Me.Font)
                 ' The extra 25 pixels leave room for the drop-down button. Example: text measuring
                 ' 120.4 gives 120 + 25 = 145.
                 Dim itemWidth As Int32 = CInt(fontSize.Width) + 25
                 maxLength = Math.Max(maxLength, itemWidth)
             Next
+            End Using
             Me.ComboBox.Width = maxLength
             Me.ResizeControl()
         End If
@@ -409,7 +411,9 @@ Public Class BaslerComboBoxAndLabel
 
     Private Sub ResizeControl()
         Dim stringSize As SizeF
-        stringSize = Me.CreateGraphics().MeasureString(_description, Me.Font)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics()
+            stringSize = g.MeasureString(_description, Me.Font)
+        End Using
         ' Width is the larger of the combo width plus 10 and the label text width plus 1. Height
         ' is unchanged. Example: combo 145 gives 155, text 180.6 gives 182, so the width is 182.
         Me.Size = New Size(Math.Max((Me.uiComboBox.Width + 10), CType(stringSize.Width, Int32) + 1), Me.Height)
