@@ -222,7 +222,7 @@ Public Class BaslerLEDControl
     Public Property LEDFixedSize() As Boolean = True
 
     <Category("Basler Properties") _
-        , DefaultValue(True) _
+        , DefaultValue(False) _
      > _
     Public Property DisableUpdates() As Boolean = False
 
@@ -268,7 +268,7 @@ Public Class BaslerLEDControl
         If InvokeRequired Then
             ' Invoke blocks until the UI thread has run the update and hands its result back to
             ' the caller.
-            Return CBool(Invoke(New SetLEDStateDelegate(AddressOf SetLEDState), state))
+            Return CBool(Invoke(New Func(Of Boolean)(Function() SetLEDState(state, override))))
         End If
 
         If state = 0 Then
