@@ -95,6 +95,7 @@ Public Class BaslerLine
             End If
         End If
 
+        MyBase.OnResize(e)
 
         DrawLine()
     End Sub
@@ -134,7 +135,7 @@ Public Class BaslerLine
                     If (_showArrows) Then
                         ' The shaft is inset 4 pixels at each end. The arrow tips sit 1 pixel in
                         ' from the edge.
-                        myGraph.DrawLine(myPen, penWidthInt + 4, 4, penWidthInt + 4, _length + 4)
+                        myGraph.DrawLine(myPen, CInt((penWidthInt + 9) / 2), 4, CInt((penWidthInt + 9) / 2), _length + 4)
                         Me.Size = New Size(penWidthInt + 9, _length + 9)
 
                         Dim width As Integer = Me.Width - 1
@@ -156,7 +157,7 @@ Public Class BaslerLine
                     End If
                 Else
                     If (_showArrows) Then
-                        myGraph.DrawLine(myPen, 4, penWidthInt + 4, _length + 4, penWidthInt + 4)
+                        myGraph.DrawLine(myPen, 4, CInt((penWidthInt + 9) / 2), _length + 4, CInt((penWidthInt + 9) / 2))
                         Me.Size = New Size(_length + 9, penWidthInt + 9)
 
                         Dim width As Integer = Me.Width - 1
