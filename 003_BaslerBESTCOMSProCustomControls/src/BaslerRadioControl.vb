@@ -169,6 +169,7 @@ Public Class BaslerRadioControl
         'size of the string, not the entire control, and of course a radio 
         'group graphic is also attached, so groups cannot occupy 100% width.
         Me.Width = CInt(textSize.Width) + 24
+        g.Dispose()
     End Sub
 
 End Class
