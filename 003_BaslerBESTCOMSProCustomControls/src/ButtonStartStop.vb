@@ -17,6 +17,7 @@ Public Class ButtonStartStop
     Private _delayedEnabledStatusText As String
     Private _delayTimeout As Integer
     Private _stoppedText As String
+    Private _delayRunning As Boolean = False
 
     ' Run code after tunc up update, because once the time is up it causes and exception by drawing the status to the screen
     ' even thought on a thread.
@@ -71,6 +72,7 @@ Public Class ButtonStartStop
 
     Public Sub EnableButton(enable As Boolean)
 
+        _delayRunning = False
         If enable Then
             uiStatus.Image = Nothing
             uibtnStartStop.ImageIndex = 1
@@ -103,8 +105,10 @@ Public Class ButtonStartStop
         Refresh()
     End Sub
     Private Sub ChangeEnable()
+        If _delayRunning Then Return
         If CInt(Me.Tag) = 0 Then
             If _delayedEnabledFn IsNot Nothing Then
+                _delayRunning = True
                 EnableDelay()
                 ' fn is polled on this background thread, so it must not touch controls; results
                 ' come back through BeginInvoke.
@@ -155,15 +159,25 @@ Public Class ButtonStartStop
     ''' BeginInvoke returns at once, so the worker thread ends without waiting on the UI thread.
     ''' </summary>
     Private Sub EnableStartButton()
+        If Me.IsDisposed OrElse Me.Disposing OrElse Not Me.IsHandleCreated Then Return
         If Me.InvokeRequired Then
-            BeginInvoke(New MethodInvoker(AddressOf EnableStartButton))
+            Try
+                BeginInvoke(New MethodInvoker(AddressOf EnableStartButton))
+            Catch ex As InvalidOperationException
+                ' The control was closed while the delay was polling.
+            End Try
         Else
             EnableButton(True)
         End If
     End Sub
     Private Sub EnableStopButton()
+        If Me.IsDisposed OrElse Me.Disposing OrElse Not Me.IsHandleCreated Then Return
         If Me.InvokeRequired Then
-            BeginInvoke(New MethodInvoker(AddressOf EnableStopButton))
+            Try
+                BeginInvoke(New MethodInvoker(AddressOf EnableStopButton))
+            Catch ex As InvalidOperationException
+                ' The control was closed while the delay was polling.
+            End Try
         Else
             EnableButton(False)
         End If
