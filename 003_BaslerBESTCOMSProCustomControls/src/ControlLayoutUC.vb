@@ -172,8 +172,8 @@ Public Class ControlLayoutUC
             ' Keep track of the number of controls displayed.
             Dim controlindex As Integer = 0
 
-            ' Go through each visible control and set its breaks
-            For Each ctrl In _ctrls.Where(Function(ctl) ctl.Visible).Select(Function(ctl) ctl)
+            ' Go through each control Render shows and set its breaks
+            For Each ctrl In _ctrls.Take(DisplayCount)
 
                 ' Clears any break left from an earlier layout type before setting it again.
                 uiFlow.SetFlowBreak(ctrl, False)

@@ -34,6 +34,19 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub LayoutRenderedBeforeItsFormIsShownSizesItsControls()
+        Using form As New Form(), layout As New ControlLayoutUC With {.DisplayCount = 2, .ControlHeight = 60}
+            form.Controls.Add(layout)
+            Dim first As New Panel(), second As New Panel()
+            layout.AddControl(first)
+            layout.AddControl(second)
+            layout.Render()
+            Assert.Equal(60, first.Height)
+            Assert.Equal(60, second.Height)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DisplayValueConvertsToBaseUnitsAndBack()
         Dim special As INumericControl.SpecialConversionDelegate =
             Function(name, e) If(e.FromBaseUnits, e.Value / 1000, e.Value * 1000)
