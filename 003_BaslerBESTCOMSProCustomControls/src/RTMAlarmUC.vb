@@ -39,7 +39,9 @@ Public Class RTMAlarmUC
                 ' Stops at index 1 so index 0, the template label added first by the designer, is
                 ' never removed and stays available for copying.
                 For i As Integer = uiLayout.Controls.Count - 1 To 1 Step -1
+                    Dim ctl As Control = uiLayout.Controls(i)
                     uiLayout.Controls.RemoveAt(i)
+                    ctl.Dispose()
                 Next
                 uiLayout.ResumeLayout()
             End If
@@ -56,7 +58,7 @@ Public Class RTMAlarmUC
     Public Function CreateAlarm(name As String, idx As Integer) As Label
         If Me.InvokeRequired Then
             Dim callInfo As New CreateAlarmDelegate(AddressOf CreateAlarm)
-            Me.Invoke(callInfo, name, idx)
+            Return DirectCast(Me.Invoke(callInfo, name, idx), Label)
         End If
         Dim lbl As New Label
         Dim tmpLbl As Label = Me.uiLabelTemplate
