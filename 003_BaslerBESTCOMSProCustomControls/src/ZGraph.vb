@@ -257,7 +257,7 @@ Public Class ZGraph
         Return Not (uiGph.GraphPane.Fill.Color = Color.White)
     End Function
     Public Function IsGraphEmpty() As Boolean
-        Return ZGphUtils.GetCurveList(uiGph, True).Count > 0
+        Return ZGphUtils.GetCurveList(uiGph, True).Count = 0
     End Function
     'used to resize cursors if the user has made changes to the graph, 
     'such as changing the x or y scale
@@ -601,7 +601,7 @@ Public Class ZGraph
         Dim retVal As Single = 0
         For Each c As ZedGraph.CurveItem In colc
 
-            If CSng(c.Points(c.Points.Count - 1).X) > retVal Then
+            If c.Points.Count > 0 AndAlso CSng(c.Points(c.Points.Count - 1).X) > retVal Then
                 retVal = CSng(c.Points(c.Points.Count - 1).X)
             End If
 
