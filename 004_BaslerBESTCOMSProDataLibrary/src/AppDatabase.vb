@@ -396,12 +396,14 @@ Public Class AppDatabase
                 CheckConnection()
                 Using cmd As New SqlServerCe.SqlCeCommand(dataViewCommand, Connection)
                     reader = cmd.ExecuteReader
-                    While reader.Read
-                        ' Dictionary.Add throws ArgumentException when two rows share a
-                        ' SettingName, so names must be unique in the table.
-                        AppSettings.Add(reader("SettingName").ToString, reader("Value").ToString)
+                    Using reader
+                        While reader.Read
+                            ' Dictionary.Add throws ArgumentException when two rows share a
+                            ' SettingName, so names must be unique in the table.
+                            AppSettings.Add(reader("SettingName").ToString, reader("Value").ToString)
 
-                    End While
+                        End While
+                    End Using
                 End Using
             End If
             If AppSettings.ContainsKey(settingName) Then
@@ -461,21 +463,22 @@ Public Class AppDatabase
         Dim sqlSettingName As String = If(settingName, String.Empty).Replace("'", "''")
         Dim query As String = ReadAllDataFromTableWhereCommand("AppSettings", String.Format("SettingName='{0}'", sqlSettingName))
         Using cmd As New SqlServerCe.SqlCeCommand(query, Connection)
-            Dim reader As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
-            While reader.Read
-                readFirst = True
-                actualValue = reader("Value").ToString
+            Using reader As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
+                While reader.Read
+                    readFirst = True
+                    actualValue = reader("Value").ToString
 
-            End While
+                End While
+            End Using
         End Using
         'New or different  Value need a database event
         valueChanged = True
 
         If readFirst Then
-            ' The stored value is compared with the quote-doubled value, and an empty stored value
-            ' is always rewritten. A non-empty match is the only path that skips both the write
-            ' and the notification.
-            If Not String.IsNullOrEmpty(actualValue) AndAlso actualValue = value Then
+            ' The stored value, quote-doubled, is compared with the quote-doubled value, and an
+            ' empty stored value is always rewritten. A non-empty match is the only path that
+            ' skips both the write and the notification.
+            If Not String.IsNullOrEmpty(actualValue) AndAlso actualValue.Replace("'", "''") = value Then
                 valueChanged = False
             Else
                 query = String.Format("Update AppSettings set Value = '{0}' where SettingName='{1}'", value, sqlSettingName)
@@ -569,10 +572,12 @@ Public Class AppDatabase
         CheckConnection()
         Using cmd As New SqlServerCe.SqlCeCommand(dataViewCommand, Connection)
             reader = cmd.ExecuteReader
-            While reader.Read
-                result = reader("Value").ToString
+            Using reader
+                While reader.Read
+                    result = reader("Value").ToString
 
-            End While
+                End While
+            End Using
         End Using
 
         ' The default rule is the same as for app settings: a missing setting with a non-empty
@@ -604,18 +609,20 @@ Public Class AppDatabase
         CheckConnection()
         Using cmd As New SqlServerCe.SqlCeCommand(dataViewCommand, Connection)
             reader = cmd.ExecuteReader
-            While reader.Read
-                actualValue = reader("Value").ToString
-                readFirst = True
+            Using reader
+                While reader.Read
+                    actualValue = reader("Value").ToString
+                    readFirst = True
 
-            End While
+                End While
+            End Using
         End Using
         dataViewCommand = String.Empty
         If readFirst Then
             ' An empty stored value is always rewritten. An equal non-empty value leaves
             ' dataViewCommand empty, so no query runs and success stays True.
             If Not String.IsNullOrEmpty(actualValue) Then
-                If actualValue = value Then
+                If actualValue.Replace("'", "''") = value Then
                     'no change no action
                 Else
                     dataViewCommand = String.Format("Update SystemSettings set Value = '{0}' where SettingName='{1}'", value, sqlSettingName)
@@ -688,7 +695,7 @@ Public Class AppDatabase
     ''' <returns>true if success</returns>
     ''' <remarks>object to read or save settings values from the appsettings database. object properties must be set and retrieved by ()</remarks>
     Public Function ReadClassSettings(obj As Object, objType As Type) As Boolean
-        ReadSaveClassSettings(obj, objType, AppSettingsAction.Load)
+        Return ReadSaveClassSettings(obj, objType, AppSettingsAction.Load)
 
     End Function
 
@@ -701,7 +708,7 @@ Public Class AppDatabase
     ''' <returns>true if success</returns>
     ''' <remarks>object to read or save settings values from the appsettings database. object properties must be set and retrieved by ()</remarks>
     Public Function SaveClassSettings(obj As Object, objType As Type) As Boolean
-        ReadSaveClassSettings(obj, objType, AppSettingsAction.Save)
+        Return ReadSaveClassSettings(obj, objType, AppSettingsAction.Save)
 
     End Function
 
@@ -833,6 +840,7 @@ Public Class AppDatabase
             Trace.WriteLine(String.Format("Error ReadSaveClassSettings: {0}", ex.Message))
             Return False
         End Try
+        Return True
     End Function
 #End Region
 #Region "Observer Pattern"

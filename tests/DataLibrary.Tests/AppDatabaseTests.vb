@@ -44,4 +44,20 @@ Public Class AppDatabaseTests
         AppDatabase.Cleanup()
         Assert.Equal("42", AppDatabase.ReadSettingShared(name))
     End Sub
+
+    Private Class InitialsSettings
+        <AppSettings(AppSettingsEnum.USER_INITIALS, "")>
+        Public Property Initials As String
+    End Class
+
+    <Fact>
+    Public Sub ClassSettingsAreSavedAndReadBackWithSuccess()
+        Dim value As String = "CS " & Guid.NewGuid().ToString()
+        Using db As New AppDatabase()
+            Assert.True(db.SaveClassSettings(New InitialsSettings With {.Initials = value}, GetType(InitialsSettings)))
+            Dim read As New InitialsSettings()
+            Assert.True(db.ReadClassSettings(read, GetType(InitialsSettings)))
+            Assert.Equal(value, read.Initials)
+        End Using
+    End Sub
 End Class
