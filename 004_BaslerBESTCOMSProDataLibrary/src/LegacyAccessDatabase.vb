@@ -62,6 +62,10 @@ Public Class LegacyAccessDatabase
         Try
             ' Open Connection with the mdb file
             _databaseNamenPath = databaseNamenPath
+            If _connection IsNot Nothing Then
+                _connection.Dispose()
+                _connection = Nothing
+            End If
 
 
             _connection = New OleDbConnection(
