@@ -439,7 +439,12 @@ Public Class MainDatabaseFileHandler
             ' GetTempFileName has already created an empty file at this path, so the copy must be
             ' allowed to overwrite it or File.Copy would throw.
             _databaseNamenPath = Path.GetTempFileName()
-            File.Copy(databaseNamenPath, _databaseNamenPath, True)
+            Try
+                File.Copy(databaseNamenPath, _databaseNamenPath, True)
+            Catch
+                File.Delete(_databaseNamenPath)
+                Throw
+            End Try
             ' Some attributres could cause errors
             If (File.GetAttributes(_databaseNamenPath) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
                 ' The copy keeps the source attributes. A read-only installed file would give a
