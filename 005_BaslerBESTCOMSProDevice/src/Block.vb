@@ -826,7 +826,7 @@ Friend Class Block
         End If
 
         Dim NewStrategy As UInt16 = strategy
-        While Not NewStrategy.TestBit(15 - slotNumber)
+        While NewStrategy <> 0 AndAlso Not NewStrategy.TestBit(15 - slotNumber)
             NewStrategy = NewStrategy.RotateLeft(1)
         End While
 

@@ -173,4 +173,17 @@ Public Class DeviceTests
         End Try
     End Sub
 
+    ''' <summary>Moving a block that has no execution strategy yet (0) to a slot ends, leaving it 0.</summary>
+    <Fact>
+    Public Sub SlotOfABlockWithoutStrategyIsSet()
+        Dim states As List(Of LoaderState) = Nothing
+        Using device As BaslerDevice = Load(LayOutMemory(RequiredTables), states)
+            ' SOURCE has no record in EXE RAM.
+            Dim source As IBlock = device.GetBlock("SOURCE")
+            Assert.Equal(0US, source.ExecutionStrategy(ConfigType.RAM))
+            Dim setting As Task(Of UShort) = Task.Run(Function() source.SetExecutionSlot(ConfigType.RAM, 3))
+            Assert.True(setting.Wait(TimeSpan.FromSeconds(20)), "setting the slot did not end")
+            Assert.Equal(0US, setting.Result)
+        End Using
+    End Sub
 End Class
