@@ -95,7 +95,7 @@ Friend Class BlockConnection
             End If
 
             ' Parse turns a False here into Nothing.
-            If (currentPosition + currentOffset) > deviceDataCount Then
+            If (currentPosition + currentOffset) >= deviceDataCount Then
                 Return False
             End If
 
