@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class AppConfigTable
                   Exit While
                End If
             End While
-            If validSeries = False Then
+            If validSeries = False OrElse curr_position = 0 Then
                Exit While
             End If
          End While

@@ -98,7 +98,7 @@ Friend NotInheritable Class ExecutionStrategyTable
                     End If
                 End While
 
-                If Not continueReading Then
+                If Not continueReading OrElse currentPosition = 0 Then
                     Exit While
                 End If
 

@@ -127,6 +127,25 @@ Public Class DeviceTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Tables whose length is not a whole number of records (here 4 bytes after the last record of
+    ''' ACT RAM and of EXE RAM) are read to their last whole record.
+    ''' </summary>
+    <Fact>
+    Public Sub TablesWithAShortTailAfterTheirLastRecordAreRead()
+        Dim memory As MemoryConnection = LayOutMemory(RequiredTables)
+        memory.UInt32(&H100 + 20 * 3 + 16, &H600 + 14 + 4)   ' ACT RAM (the fourth record): GATE's record and 4 bytes
+        memory.UInt32(&H100 + 20 * 4 + 16, &H700 + 8 + 4)    ' EXE RAM (the fifth record): GATE's record and 4 bytes
+        Dim states As List(Of LoaderState) = Nothing
+        Dim loading As Task(Of BaslerDevice) = Task.Run(Function() Load(memory, states))
+        Assert.True(loading.Wait(TimeSpan.FromSeconds(20)), "the load did not end")
+        Using device As BaslerDevice = loading.Result
+            Assert.Equal("Complete", String.Join(",", states))
+            Assert.Equal(258, device.GetBlock(3).BlockInputs.GetPort(1)(ConfigType.RAM).BlockNumber)
+            Assert.Equal(&H8000US, device.GetBlock(3).ExecutionStrategy(ConfigType.RAM))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TableOfTablesWithoutARequiredTableEndsTheLoadInError()
         Dim states As List(Of LoaderState) = Nothing
