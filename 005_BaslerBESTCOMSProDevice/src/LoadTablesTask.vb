@@ -913,6 +913,11 @@ Friend NotInheritable Class LoadTablesTask : Implements ILoadTablesTask
                     _ramExeTable = Nothing
                 End If
 
+                If _ramMainlineTable IsNot Nothing Then
+                    _ramMainlineTable.Dispose()
+                    _ramMainlineTable = Nothing
+                End If
+
                 If _flashACT IsNot Nothing Then
                     _flashACT.Dispose()
                     _flashACT = Nothing
@@ -926,6 +931,11 @@ Friend NotInheritable Class LoadTablesTask : Implements ILoadTablesTask
                 If _flashExeTable IsNot Nothing Then
                     _flashExeTable.Dispose()
                     _flashExeTable = Nothing
+                End If
+
+                If _flashMainlineTable IsNot Nothing Then
+                    _flashMainlineTable.Dispose()
+                    _flashMainlineTable = Nothing
                 End If
 
                 If _configFileDevice IsNot Nothing Then
