@@ -82,7 +82,8 @@ Class UserAreaTable
     End Property
 
     ''' <summary>
-    ''' Set only when an unrecognised byte ends parsing; otherwise it keeps its previous value.
+    ''' Set only when an unrecognised byte or a chunk that parses nothing ends parsing;
+    ''' otherwise it keeps its previous value.
     ''' </summary>
     Friend ReadOnly Property LastAddress() As UInteger
         Get
@@ -129,6 +130,7 @@ Class UserAreaTable
             While (physicalAddress < Me.EndAddress)
                 Dim bufferOffset As Integer = 0
                 Dim exitFlag As Boolean = True
+                Dim chunkStartAddress As UInteger = physicalAddress
                 ' Each chunk is the smaller of the remaining bytes and 2400; for example, 3072
                 ' bytes are read as 2400 and then 672.
                 requestBytes = Me.EndAddress - physicalAddress
@@ -238,8 +240,9 @@ Class UserAreaTable
                         Exit While
                     End If
                 End While
-                ' Make additional device reads
-                If Not exitFlag Then
+                ' Make additional device reads; a chunk that parses nothing would only be read again
+                If physicalAddress = chunkStartAddress Then _lastAddress = physicalAddress
+                If Not exitFlag OrElse physicalAddress = chunkStartAddress Then
                     Exit While
                 End If
             End While

@@ -146,6 +146,19 @@ Public Class DeviceTests
         End Using
     End Sub
 
+    ''' <summary>A drawing area padded with &amp;HFF to its end is read.</summary>
+    <Fact>
+    Public Sub DrawingAreaPaddedToItsEndIsRead()
+        Dim memory As MemoryConnection = LayOutMemory(RequiredTables)
+        memory.Bytes(&H808, Enumerable.Repeat(&HFF, 256 - 8).ToArray())
+        Dim states As List(Of LoaderState) = Nothing
+        Dim loading As Task(Of BaslerDevice) = Task.Run(Function() Load(memory, states))
+        Assert.True(loading.Wait(TimeSpan.FromSeconds(20)), "the load did not end")
+        Using device As BaslerDevice = loading.Result
+            Assert.Equal("Complete", String.Join(",", states))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TableOfTablesWithoutARequiredTableEndsTheLoadInError()
         Dim states As List(Of LoaderState) = Nothing
