@@ -170,6 +170,7 @@ Friend MustInherit Class BaseDeviceTable
 
     Public Overridable Function GetRawTableData() As IEnumerable(Of Byte)
         ' Reads the device again on every call before returning the data.
+        If _dataList IsNot Nothing Then _dataList.Clear()
         Load()
 
         If _dataList Is Nothing Then
