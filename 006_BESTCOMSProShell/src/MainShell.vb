@@ -240,8 +240,10 @@ Partial Friend Class MainShell
         If ShellUtils.ShellData.RunLastFile Then
             Beep()
 
-            ' Path is hardcoded here as the MRUMenu is not initialized when this code is run.
-            MRUMenuClickHandler(1, "C:\LastFile.ccf")
+            ' File1 under the MRU menu's registry key is the last file of the previous run (LastMRUPath
+            ' is only its folder). A missing file is dropped from the MRU list.
+            Dim lastFile As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\" & _mruMenu.RegistryKeyName, "File1", Nothing))
+            If Not String.IsNullOrEmpty(lastFile) Then MRUMenuClickHandler(_mruMenu.FindFilenameNumber(lastFile), lastFile)
         End If
 
         ' display the activate controller form after the logon form if it is not activated.
@@ -1296,6 +1298,8 @@ Partial Friend Class MainShell
 
                         Catch ex As Exception
                             log.Error(ex)
+                        Finally
+                            If TypeOf obj Is IDisposable Then DirectCast(obj, IDisposable).Dispose()
                         End Try
                     End If
 
