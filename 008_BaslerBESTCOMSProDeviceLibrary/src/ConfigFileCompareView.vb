@@ -193,8 +193,8 @@ Public Class ConfigFileCompareView
         Using fileDlg As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog() With {.InitialDirectory = GetInitialFolder(), .Title = dlgTitle, .Filter = filterString}
             If fileDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 strPath = fileDlg.FileName
-                ' The next dialog starts from this path.
-                UserSettings.Get.Core.LastConfigFilePath = Path.GetFullPath(fileDlg.FileName)
+                ' The next dialog starts from this file's folder.
+                UserSettings.Get.Core.LastConfigFilePath = Path.GetDirectoryName(Path.GetFullPath(fileDlg.FileName))
             End If
         End Using
 
