@@ -305,7 +305,7 @@ Friend Class DifferenceReportController
                 Dim blockName As String = DirectCast(column.View.GetDataRow(0), ConfigDifferences.PortDifferencesRow).BlockName
 
                 For Each port As ConfigDifferences.PortDifferencesRow In (From p As ConfigDifferences.PortDifferencesRow In ConfigDifferences.PortDifferences
-                                                                          Where p.BlockNumber = blockNumber
+                                                                          Where p.BlockNumber = blockNumber And p.BlockName = blockName
                                                                           Select p)
                     Dim showEditor = False
                     ' Block description columns leave showEditor False, so those ports are
@@ -408,6 +408,8 @@ Friend Class DifferenceReportController
         Using log.VerboseCall
             ' Each load builds fresh DeviceData and devices from the file names and
             ' connections currently set in the view.
+            If _leftDevice IsNot Nothing Then _leftDevice.Dispose()
+            If _rightDevice IsNot Nothing Then _rightDevice.Dispose()
             _leftDevice = New DifferenceReportModel.DeviceData With {
                 .Device = New BConfig.BaslerDevice,
                 .ConnectionType = _view.LeftConnectionType,
@@ -829,7 +831,7 @@ Friend Class DifferenceReportController
                 ' block ports are matched.
                 Dim sourceBlock = (From st1 As Settings.BlockPortsRow In sourceDevice.Settings.BlockPorts Join st2 As Settings.PortContextRow In sourceDevice.Settings.PortContext
                                    On st1.BlockNumber Equals st2.BlockNumber And st1.PortNumber Equals st2.PortNumber And st1.PortType Equals st2.PortType
-                                   Where st1.BlockNumber = tempPort.AssignedBlockNumber And st1.PortName = tempBlockPorts And st1.PortType = PortType.serial And st2.Context = targetDevice.ConfigurationType Select st1).Any
+                                   Where st1.BlockNumber = tempPort.AssignedBlockNumber And st1.PortName = tempBlockPorts And st1.PortType = PortType.serial And st2.Context = sourceDevice.ConfigurationType Select st1).Any
                 If Not sourceBlock Then
                     Dim directionSide As DeviceSide = If(direction = CopyDirection.CopyRight, DeviceSide.DeviceLeft, DeviceSide.DeviceRight)
                     Dim blockName As String = targetDevice.Device.GetBlock(tempPort.AssignedBlockNumber).BlockName
@@ -980,7 +982,7 @@ Friend Class DifferenceReportController
             filter += MLString.Ml_string(117, "Controller Configuration File (*.ccf)|*.ccf")
 
             Dim caption As String = MLString.Ml_string(145, "Save Configuration File")
-            Dim commandArgs As New FileUtils.FileDialogArguments With {.InitialDirectory = System.IO.Path.GetFullPath(deviceData.Device.Filename),
+            Dim commandArgs As New FileUtils.FileDialogArguments With {.InitialDirectory = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(deviceData.Device.Filename)),
                                                                 .Filter = filter,
                                                                 .Title = caption, .FileName = System.IO.Path.GetFileName(deviceData.Device.Filename)}
 
