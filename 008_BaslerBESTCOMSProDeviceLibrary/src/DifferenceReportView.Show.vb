@@ -61,8 +61,7 @@ Partial Friend Class DifferenceReportView
         ' used to identify a block.
         Dim row As Integer = Me.ConfigDifferences.BlockDifferences.ToList.FindIndex(Function(b) b.BlockNumber = blockNumber AndAlso b.BlockName = blockName)
         Dim handle As Integer = Me.uiReportData.GetRowHandle(row)
-        Dim visibleRow As Integer = Me.uiReportData.GetVisibleRowHandle(handle)
-        Return Me.uiReportData.GetMasterRowExpanded(visibleRow)
+        Return Me.uiReportData.GetMasterRowExpanded(handle)
     End Function
 
     Friend Sub UpdateCaptions(leftControllerType As String, rightControllerType As String)
