@@ -51,7 +51,7 @@ Module MLString
     End Sub
 
     Public Function ml_string(ByVal StringID As Int32, Optional ByVal Text As String = "") As String
-        Return ml_resource(StringID)
+        Return If(ml_resource(StringID), Text)
     End Function
 
 #Region " MultiLanguage resource string items should appear in MultiLang.resx as ""_####.Text""."

@@ -28,11 +28,8 @@ Friend Module MLString
         Thread.CurrentThread.CurrentUICulture = ci
     End Sub
 
-    ''' <summary>
-    ''' Text is ignored; the lookup uses only StringID.
-    ''' </summary>
     Public Function ml_string(ByVal StringID As Integer, Optional ByVal Text As String = "") As String
-        Return ml_resource(StringID)
+        Return If(ml_resource(StringID), Text)
     End Function
 
     Public Function ml_resource(ByVal StringID As Integer) As String

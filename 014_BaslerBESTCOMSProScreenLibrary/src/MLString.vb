@@ -64,8 +64,7 @@ Friend Module MLString
 
     'String Resource
     Public Function ml_string(ByVal StringID As Integer, Optional ByVal Text As String = "") As String
-        ' The result comes only from the resource file, keyed by StringID.
-        Return ml_resource(StringID)
+        Return If(ml_resource(StringID), Text)
     End Function
 
     Public Function ml_resource(ByVal StringID As Integer) As String
