@@ -231,7 +231,7 @@ Friend Class PropertiesControl
         If startIndex >= 0 Then
             uiProperties.SelectionBackColor = SystemColors.Highlight
 
-            Dim length As Integer = txtFind.Text.Length()
+            Dim length As Integer = txtFind.Text.Trim.Length()
             uiProperties.Select(startIndex, length)
             ' Start the next search just past this match so repeated clicks step through the
             ' occurrences; a match at 10 for "abc" makes the next search start at 13.
