@@ -444,6 +444,7 @@ Friend Class TextReportGenerator
                leftDevice.ProductInfo.FormattedBootVersion(False).Equals(rightDevice.ProductInfo.FormattedBootVersion(False)) AndAlso
                leftDevice.ProductInfo.GetBootVersionDate().Equals(rightDevice.ProductInfo.GetBootVersionDate()) Then
 
+                AddSection(output, rows)
                 Return
             End If
 

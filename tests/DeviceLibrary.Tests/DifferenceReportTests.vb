@@ -88,6 +88,17 @@ Public Class DifferenceReportTests
         End Try
     End Sub
 
+    ''' <summary>The verbose report lists differing controller types of devices whose firmware is the same.</summary>
+    <Fact>
+    Public Sub VerboseReportListsADifferentControllerType()
+        Dim text As String = Report(Fixture, Sub(generator, model)
+                                                 model.RightDevice.Device.ProductInfo.GetType().GetField("_controllerType", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(model.RightDevice.Device.ProductInfo, "SFC")
+                                                 generator.IsCompactFormat = False
+                                             End Sub)
+        Assert.Contains("Controller Type", text)
+        Assert.Contains("SFC", text)
+    End Sub
+
     ''' <summary>The report window's grid lists the compared blocks, each side's values in its row.</summary>
     <Fact>
     Public Sub ReportGridListsTheBlocksOfBothFiles()
