@@ -160,7 +160,7 @@ Public Class AsyncManagerPool
         Try
             WorkerIsDone(e)
 
-            _results.Add(e.Identity, e)
+            _results(e.Identity) = e
 
             'stop dependent work
             For Each dependency As AcyncMgrDependency In _dependencies

@@ -28,6 +28,22 @@ Public Class WorkerTests
         End Function
     End Class
 
+    ''' <summary>Waits until its gate is open, then returns its argument.</summary>
+    Private Class GateWorker
+        Inherits WorkerBase(Of Integer, Integer, Integer)
+
+        Public ReadOnly Gate As New ManualResetEventSlim()
+
+        Public Sub New()
+            MyBase.New(0)
+        End Sub
+
+        Protected Overrides Function DoWork(value As Integer) As Integer
+            Gate.Wait()
+            Return value
+        End Function
+    End Class
+
     Private Shared Function Run(count As Integer, Optional stopAfter As Integer = -1) As Tuple(Of List(Of Integer), WorkerDoneEventArgs(Of Integer))
         Dim progress As New List(Of Integer)
         Dim done As WorkerDoneEventArgs(Of Integer) = Nothing
@@ -93,6 +109,31 @@ Public Class WorkerTests
         End Using
         Assert.Equal(2, results("first"))
         Assert.Equal(3, results("second"))
+    End Sub
+
+    ''' <summary>A worker run again while another is still busy starts its dependent worker again.</summary>
+    <Fact>
+    Public Sub PoolStartsTheDependentWorkerEachTimeTheFirstCompletes()
+        Dim dependentDone As New SemaphoreSlim(0)
+        Dim longWork As New GateWorker(), shortWork As New GateWorker()
+        SynchronizationContext.SetSynchronizationContext(Nothing)
+        Using pool As New AsyncManagerPool()
+            pool.AddWorker("long", longWork)
+            pool.AddWorker("short", shortWork)
+            pool.AddWorker("dependent", New CountWorker(1))
+            pool.AddDependency("short", "dependent", DependencyType.StartWorker2WhenComplete_Async)
+            AddHandler pool.WorkIsDone, Sub(s, e)
+                                            If e.Identity = "dependent" Then dependentDone.Release()
+                                        End Sub
+            pool.StartWork("long")
+            shortWork.Gate.Set()
+            pool.StartWork("short")
+            Assert.True(dependentDone.Wait(10000))
+            pool.StartWork("short")
+            Dim again As Boolean = dependentDone.Wait(10000)
+            longWork.Gate.Set()
+            Assert.True(again)
+        End Using
     End Sub
 
     ''' <summary>File > Open Configuration shows the wait view, its two messages readable, while its work loads the file.</summary>
