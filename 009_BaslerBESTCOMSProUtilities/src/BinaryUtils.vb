@@ -81,7 +81,7 @@ Public NotInheritable Class BinaryUtils
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function StringToHex(ByVal value As String) As String
-        Return Hex(value)
+        Return BitConverter.ToString(AsciiToByteArray(value)).Replace("-", String.Empty)
     End Function
 
     ''' <summary>
@@ -773,12 +773,12 @@ Public NotInheritable Class BinaryUtils
                                         Optional ByVal destIndex As Integer = 0) As Byte()
         Dim newBuffer() As Byte
         ReDim newBuffer(newSize - 1)
-        ' Exactly newSize elements are copied, so oldBuffer needs at least srcIndex + newSize
-        ' elements or Array.Copy throws ArgumentException. For example, a 10-byte buffer with
+        ' Exactly newSize - destIndex elements are copied, so oldBuffer needs at least srcIndex +
+        ' newSize - destIndex elements or Array.Copy throws ArgumentException. For example, a 10-byte buffer with
         ' newSize 4 and srcIndex 6 gives its last four bytes.
         Array.Copy(sourceArray:=oldBuffer, sourceIndex:=srcIndex, _
                    destinationArray:=newBuffer, destinationIndex:=destIndex, _
-                   length:=newSize)
+                   length:=newSize - destIndex)
         Return newBuffer
     End Function
 
