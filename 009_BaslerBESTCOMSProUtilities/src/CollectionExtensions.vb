@@ -50,7 +50,7 @@ End Function
 ''' </remarks>
 <Runtime.CompilerServices.Extension()>
 Public Function ToByte(ByVal source As IEnumerable(Of Byte), ByVal offset As Integer) As Byte
-    If offset < 0 OrElse offset > source.Count() Then
+    If offset < 0 OrElse offset >= source.Count() Then
         Throw New ArgumentException(MLString.ml_string(226, "Offset and length were out of bounds for the array or count is greater than the number of elements from index to the end of the source collection"))
     End If
 
@@ -72,7 +72,7 @@ End Function
 ''' </remarks>
 <CLSCompliant(False), Runtime.CompilerServices.Extension()>
 Public Function ToSByte(ByVal source As IEnumerable(Of Byte), ByVal offset As Integer) As SByte
-    If offset < 0 OrElse offset > source.Count() Then
+    If offset < 0 OrElse offset >= source.Count() Then
         Throw New ArgumentException(MLString.ml_string(226, "Offset and length were out of bounds for the array or count is greater than the number of elements from index to the end of the source collection"))
     End If
 
