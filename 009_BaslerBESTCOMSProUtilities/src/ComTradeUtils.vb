@@ -39,7 +39,7 @@ Public NotInheritable Class ComTradeUtils
     Protected Shared Function SetExtension(ByVal filename As String, ByVal ext As String) As String
         Dim prevExt As String = System.IO.Path.GetExtension(filename)
         If Not String.IsNullOrEmpty(prevExt) Then
-            filename = filename.Replace(prevExt, String.Empty)
+            filename = filename.Substring(0, filename.Length - prevExt.Length)
         End If
         filename += ext
         Return filename
@@ -230,9 +230,9 @@ Public NotInheritable Class ComTradeUtils
                     ' Line Frequency, Nominal Frequency, Number of Groups, etc...
                     sw.WriteLine(Me.LineFrequency)
                     sw.WriteLine(1)
-                    sw.WriteLine(Me.SampleRateHz & "," & Me.PointCount)
-                    sw.WriteLine(Me.DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff"))
-                    sw.WriteLine(Me.DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff"))
+                    sw.WriteLine(Me.SampleRateHz.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & Me.PointCount)
+                    sw.WriteLine(Me.DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
+                    sw.WriteLine(Me.DataDate.ToString("dd/MM/yyyy,HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
                     sw.WriteLine(Me.FileType)
                     sw.WriteLine(Me.TimeStampFactor)
                 End Using
@@ -275,9 +275,11 @@ Public NotInheritable Class ComTradeUtils
                         Next
                     End Using
                 End Using
+                Return True
             Catch ex As Exception
-
+                EventUtils.AddExceptionToEventLog(ex, False)
             End Try
+            Return False
         End Function
 
         Public Delegate Function GetChannelDataDelegate(ByVal chl As Integer, ByVal i As Integer, ByRef datapoint As Double, ByRef endofdata As Boolean, ByVal userObject As Object) As Boolean

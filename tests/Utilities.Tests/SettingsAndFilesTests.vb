@@ -88,4 +88,22 @@ Public Class SettingsAndFilesTests
         Assert.Equal("1.00.00", VersionUtils.FormatProdVerForBasler(info, False))
     End Sub
 
+    ''' <summary>Export > COMTRADE in a German culture, to a folder whose name holds ".cfg".</summary>
+    <Fact>
+    Public Sub ComtradeConfigIsWrittenWhereAskedWithInvariantNumbers()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".cfg")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Directory.CreateDirectory(folder)
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Dim cfg As New ComTradeUtils.ConfigFile With {.SampleRateSec = 2.0F, .PointCount = 3, .DataDate = New DateTime(2020, 2, 29, 13, 45, 10)}
+            Assert.True(cfg.Save(Path.Combine(folder, "event.cfg"), New List(Of ComTradeUtils.ConfigChannel)))
+            Dim lines As String() = File.ReadAllLines(Path.Combine(folder, "event.cfg"))
+            Assert.Equal({"0.5,3", "29/02/2020,13:45:10.000"}, {lines(4), lines(5)})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
