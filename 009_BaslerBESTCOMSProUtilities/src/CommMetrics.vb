@@ -339,6 +339,8 @@ Public Class CommMetrics
     Public Sub Reset()
         _txBytes = -1
         _txPackets = -1
+        _rxBytes = -1
+        _rxPackets = -1
         _totalBytes = -1
         _totalPackets = -1
         _totalErrorPackets = -1
@@ -366,9 +368,16 @@ Public Class CommMetrics
 #Region "Private Methods"
 
     Private Sub UpdateTotals()
-        _totalBytes = TxBytes + RxBytes
-        _totalPackets = TxPackets + RxPackets
+        _totalBytes = SumOfSet(TxBytes, RxBytes)
+        _totalPackets = SumOfSet(TxPackets, RxPackets)
     End Sub
+
+    Private Shared Function SumOfSet(ByVal a As Long, ByVal b As Long) As Long
+        If a < 0 AndAlso b < 0 Then
+            Return -1
+        End If
+        Return Math.Max(a, 0) + Math.Max(b, 0)
+    End Function
 
 #End Region
 

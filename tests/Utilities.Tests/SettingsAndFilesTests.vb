@@ -106,4 +106,16 @@ Public Class SettingsAndFilesTests
         End Try
     End Sub
 
+    ''' <summary>The communication metrics screen: Reset clears every counter, and a side not counted yet adds nothing.</summary>
+    <Fact>
+    Public Sub MetricTotalsCountOnlyTrafficSinceTheReset()
+        Dim metrics As New CommMetrics()
+        metrics.TxBytes = 8
+        Assert.Equal(8, metrics.TotalBytes)
+        metrics.RxBytes = 100
+        metrics.Reset()
+        metrics.TxBytes = 5
+        Assert.Equal(5, metrics.TotalBytes)
+    End Sub
+
 End Class
