@@ -63,7 +63,7 @@ Public Class CommandLineParser
         'If a parameter is still set to non-nothing, then add it to dictionary as a flag
         If Not parameter Is Nothing Then
             ' A switch at the end of the list with no value is stored as "True".
-            _parameters.Add(parameter, Boolean.TrueString)
+            _parameters(parameter) = Boolean.TrueString
         End If
     End Sub
 
@@ -75,6 +75,11 @@ Public Class CommandLineParser
     ''' ------------------------------------------------------------------------------
     Public Sub New(arg As String)
         ParseString(arg)
+
+        'If a parameter is still set to non-nothing, then add it to dictionary as a flag
+        If Not parameter Is Nothing Then
+            _parameters(parameter) = Boolean.TrueString
+        End If
     End Sub
 #End Region
 
@@ -101,15 +106,15 @@ Public Class CommandLineParser
             'Add the parameter to the dictionary
             If Not parameter Is Nothing Then
                 ' A pending switch with no value becomes the flag "True" once the next switch
-                ' arrives. Add throws ArgumentException if the same name was already stored.
-                _parameters.Add(parameter, Boolean.TrueString)
+                ' arrives. A value already stored under the same name is replaced.
+                _parameters(parameter) = Boolean.TrueString
             End If
 
             parameter = m.Groups("name").Value
             ' Quotes are trimmed from both ends, so "'abc'" gives abc. A value made only of quotes
             ' counts as none and leaves the switch pending.
             If Not m.Groups("value").Value.Trim(trimChars) = String.Empty Then
-                _parameters.Add(parameter, m.Groups("value").Value.Trim(trimChars))
+                _parameters(parameter) = m.Groups("value").Value.Trim(trimChars)
                 parameter = Nothing
             End If
         Else

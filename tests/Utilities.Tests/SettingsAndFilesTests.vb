@@ -118,4 +118,11 @@ Public Class SettingsAndFilesTests
         Assert.Equal(5, metrics.TotalBytes)
     End Sub
 
+    ''' <summary>A start whose command line names a switch twice takes the last one.</summary>
+    <Fact>
+    Public Sub CommandLineTakesASwitchGivenTwice()
+        Dim commandLine As New CommandLineParser(New ObjectModel.ReadOnlyCollection(Of String)({"-f:A.bpf", "-f:B.bpf"}))
+        Assert.Equal("B.bpf", commandLine("f"))
+    End Sub
+
 End Class
