@@ -159,17 +159,17 @@ Public NotInheritable Class FileExport
 
             For i As Integer = 0 To colCount - 1
                 file.Write(colSep)
-                file.Write(grid.Columns.Item(i).HeaderText)
+                file.Write(CsvFileUtils.QuoteField(grid.Columns.Item(i).HeaderText, colSep))
             Next
             file.Write(file.NewLine)
 
             For Each row As DataGridViewRow In grid.Rows()
                 ' The row header fills the first column. This is why the header line above
                 ' starts with an empty field.
-                file.Write(row.HeaderCell.Value)
+                file.Write(CsvFileUtils.QuoteField(Convert.ToString(row.HeaderCell.Value), colSep))
                 For i As Integer = 0 To colCount - 1
                     file.Write(colSep)
-                    file.Write(row.Cells(i).Value)
+                    file.Write(CsvFileUtils.QuoteField(Convert.ToString(row.Cells(i).Value), colSep))
                 Next
                 file.Write(file.NewLine)
             Next

@@ -31,7 +31,7 @@ Public NotInheritable Class CsvFileUtils
             'write the heading row
             Dim columnCount As Integer = table.Columns.Count
             For i As Integer = 0 To columnCount - 1
-                writer.Write(table.Columns(i))
+                writer.Write(QuoteField(table.Columns(i).ToString, separator))
                 If i < columnCount - 1 Then
                     writer.Write(separator)
                 End If
@@ -42,7 +42,7 @@ Public NotInheritable Class CsvFileUtils
             For Each row As DataRow In table.Rows
                 For i As Integer = 0 To columnCount - 1
                     If Not Convert.IsDBNull(row(i)) Then
-                        writer.Write(row(i).ToString)
+                        writer.Write(QuoteField(row(i).ToString, separator))
                     End If
                     If i < columnCount - 1 Then
                         writer.Write(separator)
@@ -56,6 +56,14 @@ Public NotInheritable Class CsvFileUtils
         End Using
 
     End Sub
+
+    'Encloses a field in quotes, doubling inner quotes, when it holds the separator, a quote or a line break.
+    Public Shared Function QuoteField(ByVal value As String, ByVal separator As String) As String
+        If value.Contains(separator) OrElse value.Contains("""") OrElse value.Contains(vbCr) OrElse value.Contains(vbLf) Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
+    End Function
 
 #End Region
 
