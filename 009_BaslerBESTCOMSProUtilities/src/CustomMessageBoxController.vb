@@ -48,7 +48,7 @@ Public NotInheritable Class CustomMessageBoxController
                 End If
             Else
                 ' Use the custom message box in order to display collapsable message details
-                Dim messageBox As New CustomMessageBox
+                Using messageBox As New CustomMessageBox
                 messageBox.Initialize(message, messageDetails, caption, buttons, icon, wrapMessageDetails, sizeToFitDetails)
                 messageBox.BringToFront()
                 If owner Is Nothing Then
@@ -56,6 +56,7 @@ Public NotInheritable Class CustomMessageBoxController
                 Else
                     Return messageBox.ShowDialog(owner)
                 End If
+                End Using
             End If
         End If
     End Function
