@@ -29,6 +29,7 @@ Public NotInheritable Class FileUtils
             fstream.Write(data, 0, data.Length)  ' Write the data to file.
             ' The stream is closed before the timestamps are set.
             DisposeFileStream(fstream)
+            fstream = Nothing
             File.SetLastWriteTime(fileNameAndPath, System.DateTime.Now)
             File.SetLastAccessTime(fileNameAndPath, System.DateTime.Now)
         Catch ex As Exception
@@ -59,6 +60,7 @@ Public NotInheritable Class FileUtils
         ' Returns False only when the user cancels the dialog. Write errors are rethrown after
         ' the message box, so the Catch never returns a value.
         Dim operationSucceeded As Boolean = True
+        Dim writer As StreamWriter = Nothing
 
         ' Setup defaults if no values are passed in
         If filter = "*EMPTY*" Then
@@ -85,7 +87,10 @@ Public NotInheritable Class FileUtils
 
                 Dim result As DialogResult = sfd.ShowDialog()
                 ' On cancel nothing is written and fileNameAndPath keeps its empty value.
-                If result <> DialogResult.OK Then Return False
+                If result <> DialogResult.OK Then
+                    sfd.Dispose()
+                    Return False
+                End If
                 ' This is written back through the ByRef parameter so the caller learns the
                 ' chosen path.
                 fileNameAndPath = sfd.FileName
@@ -93,7 +98,7 @@ Public NotInheritable Class FileUtils
             End If
 
             ' Write the text to the file
-            Dim writer As StreamWriter = File.CreateText(fileNameAndPath)
+            writer = File.CreateText(fileNameAndPath)
             ' File.CreateText, on the line above, truncates an existing file or creates a new
             ' one and writes UTF-8.
             writer.Write(text)
@@ -107,6 +112,12 @@ Public NotInheritable Class FileUtils
             ' By now fileNameAndPath holds the dialog choice, so the title names the file that
             ' failed.
             System.Windows.Forms.MessageBox.Show(ex.Message, String.Format(MLString.ml_string(68, "Error Writing Text To File:  {0}"), fileNameAndPath), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If writer IsNot Nothing Then
+                Try
+                    writer.Dispose()
+                Catch
+                End Try
+            End If
             operationSucceeded = False
             Throw
         End Try
@@ -140,7 +151,10 @@ Public NotInheritable Class FileUtils
                 Dim result As DialogResult = ofd.ShowDialog()
                 ' Cancelling returns an empty string, the same result as an empty file, and
                 ' leaves fileNameAndPath unchanged.
-                If result <> DialogResult.OK Then Return String.Empty   ' User cancelled the operation
+                If result <> DialogResult.OK Then
+                    ofd.Dispose()
+                    Return String.Empty   ' User cancelled the operation
+                End If
                 fileNameAndPath = ofd.FileName
                 ofd.Dispose()
             End If
@@ -220,9 +234,9 @@ Public NotInheritable Class FileUtils
     ''' </summary>
     Public Shared Sub AppendLineToFile(ByVal line As String, ByVal fileNameAndPath As String)
 
-        Dim writer As StreamWriter = File.AppendText(fileNameAndPath)
-        writer.WriteLine(line)
-        DisposeStreamWriter(writer)
+        Using writer As StreamWriter = File.AppendText(fileNameAndPath)
+            writer.WriteLine(line)
+        End Using
 
         File.SetLastWriteTime(fileNameAndPath, System.DateTime.Now)
         File.SetLastAccessTime(fileNameAndPath, System.DateTime.Now)
@@ -233,9 +247,9 @@ Public NotInheritable Class FileUtils
     ''' </summary>
     Public Shared Sub AppendTextToFile(ByVal text As String, ByVal fileNameAndPath As String)
 
-        Dim writer As StreamWriter = File.AppendText(fileNameAndPath)
-        writer.Write(text)
-        DisposeStreamWriter(writer)
+        Using writer As StreamWriter = File.AppendText(fileNameAndPath)
+            writer.Write(text)
+        End Using
 
         File.SetLastWriteTime(fileNameAndPath, System.DateTime.Now)
         File.SetLastAccessTime(fileNameAndPath, System.DateTime.Now)
