@@ -95,19 +95,21 @@ Public NotInheritable Class FormUtils
         Dim x As Integer = 0
         Dim y As Integer = 0
 
-        ' They are stored in absolute address using Location. This will calculate the temp address
-        x += CInt(owner.Location.X + (owner.ClientSize.Width / 2) - (child.ClientSize.Width / 2))
-        y += CInt(owner.Location.Y + (owner.ClientSize.Height / 2) - (child.ClientSize.Height / 2))
+        ' Location is relative to the parent for nested containers, so it is converted to screen
+        ' coordinates. This will calculate the temp address
+        Dim ownerLocation As Point = If(owner.Parent Is Nothing, owner.Location, owner.Parent.PointToScreen(owner.Location))
+        x += CInt(ownerLocation.X + (owner.ClientSize.Width / 2) - (child.ClientSize.Width / 2))
+        y += CInt(ownerLocation.Y + (owner.ClientSize.Height / 2) - (child.ClientSize.Height / 2))
 
         ' If the absolute value is less than 0 then use the absolute address of the owner
         If x < 0 Then
             ' A child wider or taller than its owner can get a negative position, which is
             ' aligned to the owner's edge instead. Example: an owner at x 10 with client width
             ' 300 and a child width of 500 gives -90, so x becomes 10.
-            x = owner.Location.X
+            x = ownerLocation.X
         End If
         If y < 0 Then
-            y = owner.Location.Y
+            y = ownerLocation.Y
         End If
 
         ' Use the temp address to set the location value.
@@ -187,7 +189,9 @@ Public NotInheritable Class FormUtils
     ''' <returns>Font, used only with the dialog title </returns>
     Public Shared Function GetTitleFont() As Font
         ' 8.25 + 4 = 12.25 points.
-        Return GetFont(GetNormalFont(), 4)
+        Using normal As Font = GetNormalFont()
+            Return GetFont(normal, 4)
+        End Using
     End Function
 
     ''' <summary>
@@ -196,7 +200,9 @@ Public NotInheritable Class FormUtils
     ''' </summary>
     Public Shared Function GetMeterFont() As Font
         ' 8.25 + 1.5 = 9.75 points.
-        Return GetFont(GetNormalFont(), 1.5F)
+        Using normal As Font = GetNormalFont()
+            Return GetFont(normal, 1.5F)
+        End Using
 
     End Function
 
@@ -216,7 +222,9 @@ Public NotInheritable Class FormUtils
     Public Shared Function GetHeadingFont() As Font
 
         ' 8.25 + 2 = 10.25 points. GetContainerFont returns the same size.
-        Return GetFont(GetNormalFont, 2)
+        Using normal As Font = GetNormalFont()
+            Return GetFont(normal, 2)
+        End Using
 
     End Function
 

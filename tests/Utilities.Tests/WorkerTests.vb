@@ -136,6 +136,22 @@ Public Class WorkerTests
         End Using
     End Sub
 
+    ''' <summary>A wait view owned by a screen inside the main window opens centred over that screen.</summary>
+    <Fact>
+    Public Sub TheWaitViewOpensCentredOverTheScreenThatOwnsIt()
+        Using main As New Windows.Forms.Form With {.StartPosition = Windows.Forms.FormStartPosition.Manual, .Location = New Drawing.Point(100, 80), .Size = New Drawing.Size(900, 700)},
+              screen As New Windows.Forms.UserControl With {.Location = New Drawing.Point(300, 200), .Size = New Drawing.Size(400, 300)},
+              wait As New Windows.Forms.Form With {.Size = New Drawing.Size(200, 100)}
+            main.Controls.Add(screen)
+            main.Show()
+            Windows.Forms.Application.DoEvents()
+            FormUtils.CenterChildInOwner(wait, screen)
+            Dim expected As Drawing.Point = screen.PointToScreen(New Drawing.Point((screen.ClientSize.Width - wait.ClientSize.Width) \ 2, (screen.ClientSize.Height - wait.ClientSize.Height) \ 2))
+            Assert.InRange(wait.Left, expected.X - 1, expected.X + 1)
+            Assert.InRange(wait.Top, expected.Y - 1, expected.Y + 1)
+        End Using
+    End Sub
+
     ''' <summary>File > Open Configuration shows the wait view, its two messages readable, while its work loads the file.</summary>
     <Fact>
     Public Sub TheWaitViewShowsItsMessagesWholeWhileItsWorkRuns()
