@@ -23,8 +23,8 @@ Public Class MRUMenuDX
 #Region "Properties"
     Protected _mruItemsList As List(Of MruMenuDXItem)
     ''' <summary>
-    ''' Starts at 4, so a registry load started from Init reads File1..File4 unless the key stores
-    ''' its own "max".
+    ''' Starts at 4. Init sets it to its maxEntries argument before a registry load, so that load
+    ''' reads that many files unless the key stores its own "max".
     ''' </summary>
     Protected _maxEntries As Int32 = 4
     Protected _registryKeyName As String
@@ -93,6 +93,7 @@ Public Class MRUMenuDX
         Me._showClearMRUListItem = showClearMRUListItem
         Me._imageIndex = imageIndex
         Me._mruItemsList = New List(Of MruMenuDXItem)
+        Me._maxEntries = maxEntries
         If registryKeyName IsNot Nothing Then
             Me._registryKeyName = registryKeyName
             If loadFromRegistry Then
@@ -106,6 +107,9 @@ Public Class MRUMenuDX
         ' This runs after the registry load, so the maxEntries argument replaces any "max" value
         ' read from the key.
         Me._maxEntries = maxEntries
+        While Me._mruItemsList.Count > Me._maxEntries
+            Me.RemoveFile((Me._mruItemsList.Count - 1), False)
+        End While
         ' Builds the menu strings once, because loading adds entries without refreshing the menu.
         Me.RefreshMRUMenuList()
     End Sub
@@ -346,9 +350,9 @@ Public Class MRUMenuDX
                     ' directory at the beginning of the list.
                     Dim diff As Int32 = 0
                     Dim longest As Int32 = 0
-                    ' The range includes index, so the file name itself can count as the longest
+                    ' The range stops before index, so only directories can count as the longest
                     ' element. Strict > keeps the first of equal-length elements.
-                    For i = 0 To index
+                    For i = 0 To index - 1
 
                         If elements(i).Length > diff Then
                             longest = i
@@ -422,7 +426,7 @@ Public Class MRUMenuDX
         If Me._mruItemsList.Count > 0 Then
             ' First see if it is already in the _mruItemsList.
             For index As Int32 = 0 To Me._mruItemsList.Count - 1
-                If Me._mruItemsList(index).Filename = filename Then
+                If String.Compare(Me._mruItemsList(index).Filename, filename, StringComparison.CurrentCultureIgnoreCase) = 0 Then
                     ' The fullfileName is already present in the _mruItemsList. 
                     ' Move this _mruItemsList entry to the top.
                     Me.SetFirstFile(index)

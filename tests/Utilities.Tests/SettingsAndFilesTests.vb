@@ -125,4 +125,13 @@ Public Class SettingsAndFilesTests
         Assert.Equal("B.bpf", commandLine("f"))
     End Sub
 
+    ''' <summary>File > recent files: a deep path of short folders with a longer file name is shortened.</summary>
+    <Fact>
+    Public Sub RecentFileOfADeepPathIsShortened()
+        Dim shorten = Threading.Tasks.Task.Run(Function() MRUMenuDX.ShortenPathname("/a/b/c/d/e/f/g/h/i/j/file.bpf", 16))
+        Assert.True(shorten.Wait(5000))
+        Assert.EndsWith("file.bpf", shorten.Result)
+        Assert.True(shorten.Result.Length <= 16, shorten.Result)
+    End Sub
+
 End Class
