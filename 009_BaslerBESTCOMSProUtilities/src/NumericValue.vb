@@ -36,7 +36,7 @@ Public Class NumericValue
                 _intValue = 0
                 _floatValue = BitConverter.ToSingle(BitConverter.GetBytes(value), 0)
             Case Else
-                _intValue = CInt(value)
+                _intValue = BitConverter.ToInt32(BitConverter.GetBytes(value), 0)
                 _floatValue = 0
         End Select
     End Sub

@@ -134,4 +134,12 @@ Public Class SettingsAndFilesTests
         Assert.True(shorten.Result.Length <= 16, shorten.Result)
     End Sub
 
+    ''' <summary>A 32-bit logic constant with the top bit set, as an event's input assignments show it.</summary>
+    <Fact>
+    Public Sub LogicConstantWithTheTopBitSetShowsInHex()
+        Dim value As New NumericValue(&HFFFF0000UI, IODataType.Logic_32)
+        value.Context.DisplayBase = NumberBaseType.Hexadecimal
+        Assert.Equal("FFFF0000", value.StringValue(Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
 End Class
