@@ -498,6 +498,13 @@ Public Class PageSetupDialog
 
     End Sub
 
+    Private Sub PageSetupDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Any close other than OK puts the stored printer back.
+        If Me.DialogResult <> DialogResult.OK Then
+            _printSettings.PrinterName = UserSettings.Get().GlobalPrintSettings.PrinterName
+        End If
+    End Sub
+
     Private Sub uiScaleMode_SelectedIndexChanged(sender As Object, e As EventArgs) Handles uiScaleMode.SelectedIndexChanged
         Dim val As Boolean = False
 
