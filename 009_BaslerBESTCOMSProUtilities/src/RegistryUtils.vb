@@ -16,6 +16,7 @@ Public NotInheritable Class RegistryUtils
         Dim soft As RegistryKey = Registry.CurrentUser.OpenSubKey(keyLocation, True)
         If soft Is Nothing Then soft = Registry.CurrentUser.CreateSubKey(keyLocation)
         soft.SetValue(keyName, settingValue)
+        soft.Close()
     End Sub
 
     Public Shared Function GetSetting(sectionName As String, keyName As String) As String
@@ -34,6 +35,7 @@ Public NotInheritable Class RegistryUtils
         Catch
             SaveSetting(sectionName, keyName, String.Empty)
         End Try
+        If soft IsNot Nothing Then soft.Close()
         Return setting
     End Function
 
