@@ -72,13 +72,17 @@ Public NotInheritable Class ResourceUtilities
         Dim assemblyName As String = GetAssemblyName(assem)
         Dim embStream As IO.Stream = assem.GetManifestResourceStream(String.Format("{0}.{1}", assemblyName, resourceName))
         Dim oFile As IO.File
-        Dim oFileStream As IO.FileStream = oFile.Create(fileName)
-        Dim nLen As Integer = CInt(embStream.Length)
-        Dim data(nLen) As Byte
-        embStream.Read(data, 0, nLen)
-        oFileStream.Write(data, 0, nLen)
-        oFileStream.Close()
-        embStream.Close()
+        Dim oFileStream As IO.FileStream = Nothing
+        Try
+            oFileStream = oFile.Create(fileName)
+            Dim nLen As Integer = CInt(embStream.Length)
+            Dim data(nLen) As Byte
+            embStream.Read(data, 0, nLen)
+            oFileStream.Write(data, 0, nLen)
+        Finally
+            If oFileStream IsNot Nothing Then oFileStream.Close()
+            If embStream IsNot Nothing Then embStream.Close()
+        End Try
     End Sub
 
 End Class
