@@ -180,7 +180,10 @@ Public Class Scheduler
         ' paused.
         If Jobs.Count > 0 Then
             Paused = False
+            Return True
         End If
+
+        Return False
 
     End Function
 
@@ -352,11 +355,11 @@ Public Class Scheduler
                     Try
                         ' Iterating the copy lets the pass run without the lock, so
                         ' submissions during a pass do not throw.
+                        CheckRunHighPriorityJobs()
                         For Each job As IJob In Jobs
 
-                            ' High-priority jobs are checked before every normal job, N times
-                            ' per pass with N normal jobs, and never when there are no normal
-                            ' jobs.
+                            ' High-priority jobs are checked once at the start of each pass and
+                            ' again before every normal job.
                             CheckRunHighPriorityJobs()
 
                             ' With LastExecution at 10:00:00 and a 5 s Interval, the job runs
@@ -371,6 +374,8 @@ Public Class Scheduler
                             End If
 
                         Next
+                    Catch ex As Exception
+                        log.Error(ex)
                     Finally
                     End Try
                 End If
@@ -420,6 +425,7 @@ Public Class Scheduler
             If disposing Then
                 'cancel the base thread
                 PauseScheduler()
+                Enabled = False
 
                 'join thread
                 If _thread IsNot Nothing Then
