@@ -47,7 +47,7 @@ Public NotInheritable Class SerializationUtils
                 Dim ms As New MemoryStream(ZipTools.DecompressByteArray(data))
                 fs = ms
             Else
-                fs = New FileStream(fullFileName, FileMode.Open)    'file Stream
+                fs = New FileStream(fullFileName, FileMode.Open, FileAccess.Read)    'file Stream
             End If
             Return formatter.Deserialize(fs)                        'Deserialize object from stream
         Catch exception As SerializationException
@@ -70,7 +70,7 @@ Public NotInheritable Class SerializationUtils
         Dim xmlSerialize As New XmlSerializer(type)
         Dim fs As System.IO.FileStream = Nothing
         Try
-            fs = New System.IO.FileStream(filename, System.IO.FileMode.Open)
+            fs = New System.IO.FileStream(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Return xmlSerialize.Deserialize(fs)
         Catch ex As Exception
             Throw
@@ -148,7 +148,7 @@ Public NotInheritable Class SerializationUtils
             XmlSerializeToIOStream(ms, obj)
 
             ' Convert stream to string
-            Dim objXmlString As String = System.Text.Encoding.ASCII.GetString(ms.ToArray)
+            Dim objXmlString As String = System.Text.Encoding.UTF8.GetString(ms.ToArray)
 
             ' Store into key in registry
             SaveSetting(appName, section, key, objXmlString)
@@ -213,7 +213,7 @@ Public NotInheritable Class SerializationUtils
         Dim ms As System.IO.MemoryStream = Nothing
 
         Try
-            ms = New System.IO.MemoryStream(System.Text.Encoding.ASCII.GetBytes(xmlString))
+            ms = New System.IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(xmlString))
             Return XmlDeserializeFromIOStream(ms, objType)
         Catch
             Throw New Exception(String.Format("Object '{0}' could not be XML deserialized from Windows Registry", objType.Name))

@@ -176,7 +176,7 @@ Public NotInheritable Class ZGphUtilsRptIO
 
         Dim stream As Stream = Nothing
         Try
-            stream = New FileStream(fullFileName, FileMode.Open)
+            stream = New FileStream(fullFileName, FileMode.Open, FileAccess.Read)
             returnObj = formatter.Deserialize(stream)
         Catch ex As Runtime.Serialization.SerializationException
 
