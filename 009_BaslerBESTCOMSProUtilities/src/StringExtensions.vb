@@ -141,7 +141,7 @@ Public Module StringExtensions
                 ' Widens the window by overFlowChars, capped at the last index, and searches
                 ' only that extra stretch for a break.
                 length = Math.Min(length + overFlowChars, input.Length - 1)
-                lastSpace = input.LastIndexOfAny(New Char() {"-"c, " "c}, length, overFlowChars)
+                lastSpace = input.LastIndexOfAny(New Char() {"-"c, " "c}, length, Math.Min(overFlowChars, length + 1))
             End If
 
             ' With no break character in range, input that fits within maxChars +
