@@ -46,9 +46,9 @@ Public Module TimeSpanExtensions
             End If
         Else
             If span.Minutes > 0 Then
-                result = String.Format("{0}, {1}", String.Format(HOURS_FORMAT, span.Hours), String.Format(MINUTES_FORMAT, span.Minutes))
+                result = String.Format("{0}, {1}", String.Format(HOURS_FORMAT, span.Days * 24 + span.Hours), String.Format(MINUTES_FORMAT, span.Minutes))
             Else
-                result = String.Format(HOURS_FORMAT, span.Hours)
+                result = String.Format(HOURS_FORMAT, span.Days * 24 + span.Hours)
             End If
         End If
 

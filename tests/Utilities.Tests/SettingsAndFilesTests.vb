@@ -142,4 +142,10 @@ Public Class SettingsAndFilesTests
         Assert.Equal("FFFF0000", value.StringValue(Globalization.CultureInfo.InvariantCulture))
     End Sub
 
+    ''' <summary>Time remaining of a firmware upload longer than a day.</summary>
+    <Fact>
+    Public Sub ElapsedTimeOverADayCountsAllItsHours()
+        Assert.Equal("26 hours, 5 minutes", New TimeSpan(1, 2, 5, 0).ToElapsedTimeString())
+    End Sub
+
 End Class
