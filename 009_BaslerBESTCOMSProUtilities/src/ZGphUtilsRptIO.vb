@@ -59,7 +59,7 @@ Public NotInheritable Class ZGphUtilsRptIO
         For Each gph As ZedGraphControl In gphs
             Dim gphTitle As New XRLabel()
 
-            If String.IsNullOrEmpty(titleArray) Then
+            If String.IsNullOrEmpty(titleArray) OrElse forTitleIndex >= title.Length Then
                 gphTitle.Text = gph.GraphPane.Title.Text
             Else
                 gphTitle.Text = title(forTitleIndex)
@@ -94,6 +94,7 @@ Public NotInheritable Class ZGphUtilsRptIO
         Next
 
         rep.ShowPreviewDialog()
+        rep.Dispose()
     End Sub
 
     ''' <summary>
