@@ -74,7 +74,7 @@ Friend NotInheritable Class ZipTools
         Dim bos As New MemoryStream()
 
         Try
-            bis = New FileStream(fileName, FileMode.Open)
+            bis = New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
             Dim bytf() As Byte = New Byte(CInt(bis.Length - 1)) {}
             bis.Read(bytf, 0, bytf.Length)
