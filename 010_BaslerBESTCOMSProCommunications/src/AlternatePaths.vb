@@ -97,7 +97,7 @@ Friend Class AlternatePaths
         For i As Integer = 0 To uiAvailable.Items.Count - 1
             Dim ModBusEntry As ModBusAddressEntry
             ' Matches either the display text or, for numeric input, the entry's Address.
-            If uiAvailable.Items.Item(i).ToString = uiControllerAddress.Text OrElse (IsNumeric(uiControllerAddress.Text) AndAlso DirectCast(uiAvailable.Items.Item(i), ModBusAddressEntry).Address = CInt(uiControllerAddress.Text)) Then
+            If uiAvailable.Items.Item(i).ToString = uiControllerAddress.Text OrElse (IsIntegerText(uiControllerAddress.Text) AndAlso DirectCast(uiAvailable.Items.Item(i), ModBusAddressEntry).Address = CInt(uiControllerAddress.Text)) Then
                 'Add this item to the select list and remove it from the avail list
                 ModBusEntry = DirectCast(uiAvailable.Items.Item(i), ModBusAddressEntry)
                 ModBusEntry.SelectedAsAlternatePath = True
@@ -114,7 +114,7 @@ Friend Class AlternatePaths
 
         ' The numeric path runs only when no available entry matched.
         If Not refreshThread Then
-            If IsNumeric(uiControllerAddress.Text) Then
+            If IsIntegerText(uiControllerAddress.Text) Then
                 Dim found As Boolean = False
 
                 ' An address that is already selected is not added twice; the textbox is just
@@ -148,6 +148,17 @@ Friend Class AlternatePaths
         'Enable the OK button if there is at least one item in the select list
         uiOKBtn.Enabled = uiSelected.Items.Count > 0
     End Sub
+
+    'True when the text is numeric and converts to an Integer without overflow
+    Private Function IsIntegerText(ByVal text As String) As Boolean
+        If Not IsNumeric(text) Then Return False
+        Try
+            Dim value As Integer = CInt(text)
+            Return True
+        Catch ex As OverflowException
+            Return False
+        End Try
+    End Function
 
     Private Sub uiRemoveBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiRemoveBtn.Click
         If uiSelected.SelectedItem IsNot Nothing Then
@@ -193,6 +204,7 @@ Friend Class AlternatePaths
                         ' survives the search.
                         If bFound = False Then
                             _connParms.ConnectionHost.ModBusList.Add(DirectCast(uiSelected.Items.Item(idx1), ModBusAddressEntry))
+                            _connParms.ConnectionHost.NumberModBusAddress += 1
                         End If
                     Next
                     'Build available list

@@ -1084,7 +1084,7 @@ Public Class ConnectDialog
         If se IsNot Nothing Then
             _connectionParms.ModBusAddress = se.Address
             _connectionParms.ModBusModuleDescription = se.ToString
-        ElseIf IsNumeric(uiAddress.Text) AndAlso (CInt(uiAddress.Text) > 0 And CInt(uiAddress.Text) <= 255) Then
+        ElseIf IsNumeric(uiAddress.Text) AndAlso Math.Abs(CDbl(uiAddress.Text)) < 256 AndAlso (CInt(uiAddress.Text) > 0 And CInt(uiAddress.Text) <= 255) Then
             _connectionParms.ModBusAddress = CInt(uiAddress.Text)
             _connectionParms.ModBusModuleDescription = uiAddress.Text
         ElseIf Not suppressAddressValidation Then

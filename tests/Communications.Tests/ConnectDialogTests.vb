@@ -53,4 +53,28 @@ Public Class ConnectDialogTests
         End Using
     End Sub
 
+    ''' <summary>An address beyond the Integer range typed in the alternate paths dialog is not added, and Add does not throw.</summary>
+    <Fact>
+    Public Sub AlternatePathAddressBeyondIntegerIsNotAdded()
+        HostListTests.EmptyHostTables()
+        Dim parms As New ConnectionParameters()
+        DirectCast(parms, IConnectionParms).ConnectionHost = New EthernetHost With {.Description = "device", .IPAddressText = "127.0.0.1", .Protocol = EthernetProtocol.TCP}
+        Dim failure As Exception = Nothing
+        Using dlg As New AlternatePaths()
+            AddHandler dlg.Shown, Sub()
+                                      dlg.uiControllerAddress.Text = "99999999999"
+                                      Try
+                                          dlg.uiAddBtn.PerformClick()
+                                      Catch ex As Exception
+                                          failure = ex
+                                      End Try
+                                      dlg.uiCancel.PerformClick()
+                                  End Sub
+            dlg.ShowDialog(parms)
+
+            Assert.Null(failure)
+            Assert.Empty(dlg.uiSelected.Items)
+        End Using
+    End Sub
+
 End Class
