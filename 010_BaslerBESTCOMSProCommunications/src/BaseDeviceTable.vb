@@ -130,8 +130,9 @@ Public MustInherit Class BaseDeviceTable : Implements IDeviceTable, IDisposable
     End Sub
 
     Public Overridable Sub Parse(buffer As DeviceReadData) Implements IDeviceTable.Parse
-        ' Appends rather than replaces, so each successful Load adds another copy of the table
-        ' to ByteList.
+        ' Replaces rather than appends, so after each successful Load ByteList holds one copy
+        ' of the table.
+        ByteList.Clear()
         ByteList.AddRange(buffer.Buffer)
     End Sub
 
@@ -139,8 +140,8 @@ Public MustInherit Class BaseDeviceTable : Implements IDeviceTable, IDisposable
     ''' Load Raw Table Data
     ''' </summary>
     Public Overridable Function GetRawTableData() As List(Of Byte) Implements IDeviceTable.GetRawTableData
-        ' Performs a fresh device read on every call, so the returned list grows by one table
-        ' each time.
+        ' Performs a fresh device read on every call, so the returned list holds the latest
+        ' copy of the table.
         Load()
 
         If _dataList Is Nothing Then

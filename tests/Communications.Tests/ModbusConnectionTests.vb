@@ -83,4 +83,16 @@ Public Class ModbusConnectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LoadingATableAgainKeepsOneCopyOfIt()
+        Using device As New FakeDevice(False), connection As ModbusConnection = Connect(device, EthernetProtocol.TCP)
+            Dim table As New GenericTable()
+            table.Initialize(connection)
+            table.Load(&H300UI, 16)
+            table.Load(&H300UI, 16)
+
+            Assert.Equal(device.Memory.Skip(&H300).Take(16), table.ByteList)
+        End Using
+    End Sub
+
 End Class
