@@ -605,7 +605,7 @@ Public Class ConnectDialog
     ''' </summary>
     Private Sub uiComPort_Refresh(sender As System.Object, e As System.EventArgs)
 
-        Dim sPort As String = uiComPort.SelectedItem.ToString
+        Dim sPort As String = If(uiComPort.SelectedItem IsNot Nothing, uiComPort.SelectedItem.ToString, String.Empty)
 
         uiComPort.Items.Clear()
 
@@ -1103,7 +1103,7 @@ Public Class ConnectDialog
                 For Each s As IHost In _hostList
                     If s.Description = uiEthernetHostName.SelectedItem.ToString Then
                         Dim p As EthernetHost = TryCast(s, EthernetHost)
-                        If p Is Nothing Then Exit For
+                        If p Is Nothing Then Continue For
                         p.Port = Convert.ToInt32(uiPort.EditValue)
                         _connectionParms.EthernetConnection.Host = p.IPAddressText
                         _connectionParms.EthernetConnection.IPAddress = p.IPAddressText
@@ -1125,7 +1125,7 @@ Public Class ConnectDialog
                 End If
 
             Case ConnectionMethod.Serial
-                _connectionParms.SerialConnection.ComPort = uiComPort.SelectedItem.ToString
+                _connectionParms.SerialConnection.ComPort = If(uiComPort.SelectedItem IsNot Nothing, uiComPort.SelectedItem.ToString, String.Empty)
                 _connectionParms.SerialConnection.BaudRate = Convert.ToInt32(uiBaudRate.SelectedItem.ToString)
                 _connectionParms.SerialConnection.DataBits = Convert.ToInt32(uiDataBits.SelectedItem.ToString)
                 _connectionParms.SerialConnection.Parity = CType(System.Enum.Parse(GetType(Parity), uiParity.SelectedItem.ToString), Parity)
