@@ -79,6 +79,7 @@ Public Class ConnectionParameters
             ' and later edits to one list do not change the other.
             .AlternatePaths.AddRange(Me.AlternatePaths)
             .BridgeNumber = Me.BridgeNumber
+            .BridgeTableAddress = Me.BridgeTableAddress
             .ConnectionCommand = Me.ConnectionCommand
             .ConnectionHost = Me.ConnectionHost
             .ConnectionMethod = Me.ConnectionMethod

@@ -95,4 +95,10 @@ Public Class ModbusConnectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CloneKeepsTheBridgeTableAddress()
+        Dim parms As New ConnectionParameters With {.IsBridgeConnect = True, .BridgeNumber = 2, .BridgeTableAddress = &H4000UI}
+
+        Assert.Equal(&H4000UI, DirectCast(parms.Clone(), ConnectionParameters).BridgeTableAddress)
+    End Sub
 End Class
