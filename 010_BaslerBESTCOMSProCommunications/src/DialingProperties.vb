@@ -22,12 +22,6 @@ Friend Class DialingProperties
             uiLongOutside.Text = thisDP.LongOutsideLine
             uiDialAsLong.Checked = thisDP.DialAllAsLong
         Else
-            ' The missing current location is logged only when there is another location to fall
-            ' back to.
-            If (uiLocation.Items.Count > 0) Then
-                EventUtils.AddEventToEventLog(ml_string(61, "missing dialing properties"))
-                uiLocation.SelectedIndex = 0
-            End If
             uiAreaCode.Text = String.Empty
             uiCountryCode.Text = String.Empty
             uiHasCallWait.Checked = False
@@ -35,6 +29,12 @@ Friend Class DialingProperties
             uiLocalOutside.Text = String.Empty
             uiLongOutside.Text = String.Empty
             uiDialAsLong.Checked = False
+            ' The missing current location is logged only when there is another location to fall
+            ' back to.
+            If (uiLocation.Items.Count > 0) Then
+                EventUtils.AddEventToEventLog(ml_string(61, "missing dialing properties"))
+                uiLocation.SelectedIndex = 0
+            End If
         End If
 
     End Sub
