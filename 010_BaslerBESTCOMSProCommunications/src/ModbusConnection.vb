@@ -470,7 +470,12 @@ Public Class ModbusConnection
             ' legacy bridge.
             lstatus = ReadMemoryBridgeLegacy(master, readAddress, readCount, dataPtr)
         Else
-            lstatus = ReadMemoryBridgeNew(master, readAddress, readCount, dataPtr)
+            Try
+                lstatus = ReadMemoryBridgeNew(master, readAddress, readCount, dataPtr)
+            Catch ex As TimeoutException
+                log.Error(ex)
+                lstatus = ConnectStatus.CONNECT_DGM_TIMEOUT
+            End Try
         End If
 
         'ReadMemoryBridge() may read more data than requested (e.g., 1 byte requested will result in reading 4 bytes).
@@ -505,7 +510,7 @@ Public Class ModbusConnection
     Private Function WriteMemoryBridge(ByVal master As IDeviceConnection, ByVal address As UInt32, ByVal deviceData As DeviceWriteData) As Boolean
         Dim ret As Boolean = False
         _retries = 0
-        Dim dataList As List(Of Byte) = deviceData.GetBytes(_bridgeTables.IsLittleEndian()).ToList()
+        Dim dataList As List(Of Byte) = deviceData.GetBytes(If(_bridgeTables IsNot Nothing, _bridgeTables.IsLittleEndian(), master.IsLittleEndian)).ToList()
 
         If Not (EventUtils.DebugCommunications) AndAlso EventUtils.DebugBridgeCommunications Then
             log.DebugFormat("WriteMemoryBridge: startAddr=0x{0:X}, byteCount={1}", address, dataList.Count)
@@ -885,14 +890,14 @@ Public Class ModbusConnection
             While status = ConnectStatus.CONNECT_STATUS_SUCCESS AndAlso numWords > 0
                 'Size is the number of bytes we are going to write to the bridge. 
                 Dim size As UInt32 = CUInt(If(numWords > DPM_MAX_DATA_SIZE, DPM_MAX_DATA_SIZE, numWords))
-                Dim addressBank1 As UInt16 = CUShort(writeAddress / 65536)
-                Dim addressBank2 As UInt16 = CUShort((writeAddress + (size * SizeOfUShort)) / 65536)
+                Dim addressBank1 As UInt16 = CUShort(writeAddress \ 65536)
+                Dim addressBank2 As UInt16 = CUShort((writeAddress + (size * SizeOfUShort)) \ 65536)
 
                 'Size is the number of bytes left in Bank1
                 'If the number of bytes we want to write to the bridge crosses the bank boundary
                 'only attempt to write the bytes within bank1 during this loop
                 If addressBank2 > addressBank1 Then
-                    size = CUInt(((addressBank2 * 65536) - writeAddress) / 2)
+                    size = CUInt(((addressBank2 * 65536) - writeAddress) \ 2)
                 End If
 
                 'FormatDPM tells bridge to write data to the device it is communicating with
@@ -1035,6 +1040,7 @@ Public Class ModbusConnection
                 Dim ReadData As Tuple(Of ConnectStatus, IEnumerable(Of Byte)) = RequestData(master, readAddr, ReadSize)
 
                 If ReadData.Item1 <> ConnectStatus.CONNECT_STATUS_SUCCESS Then
+                    ret = ReadData.Item1
                     Exit While
 
                 Else
@@ -1125,8 +1131,8 @@ Public Class ModbusConnection
     ''' Error words end the loop with a status. Any other value is polled again until
     ''' DPM_TIMEOUT (5 s) passes, and then a TimeoutException is thrown rather than a status
     ''' returned. On the write path, WriteMemoryBridge's Catch turns that exception into
-    ''' CONNECT_DPM_ERROR_1. On the read path, nothing up to ReadDevice or ReadBridge catches
-    ''' it.
+    ''' CONNECT_DPM_ERROR_1. On the read path, ReadMemoryBridge turns it into
+    ''' CONNECT_DGM_TIMEOUT.
     ''' </summary>
     Private Function WaitForControlStatus(ByVal master As IDeviceConnection, ByVal address As UInt32, _
                                           ByVal tableCommand As BridgeTable) As ConnectStatus
@@ -1337,6 +1343,9 @@ Public Class ModbusConnection
         If ret = ConnectStatus.CONNECT_STATUS_SUCCESS Then
             Dim ReturnVal As Tuple(Of ConnectStatus, DGM_ReplyBuffer) = ReadReplyBuffer(master)
             ret = ReturnVal.Item1
+            If ret = ConnectStatus.CONNECT_STATUS_SUCCESS AndAlso ReturnVal.Item2.Valid = False Then
+                ret = ConnectStatus.CONNECT_STATUS_ERROR
+            End If
 
             If ret = ConnectStatus.CONNECT_STATUS_SUCCESS Then
                 writeBytes.Clear()
@@ -2046,6 +2055,7 @@ Public Class ModbusConnection
             If _connectionHost.HostType = HostType.Remote Then
                 'Make sure we have a tcp/ip connection first
                 Dim master As IDeviceConnection = GetMaster()
+                If master IsNot Nothing Then _remoteKeepAliveTimer.Enabled = True
             End If
 
             If _connParms.IsBridgeConnect Then
@@ -2101,6 +2111,7 @@ Public Class ModbusConnection
                     End If
                 End SyncLock
             End If
+            If _remoteKeepAliveTimer IsNot Nothing Then _remoteKeepAliveTimer.Enabled = False
         End Using
     End Sub
 
@@ -2505,7 +2516,7 @@ Public Class ModbusConnection
         Dim lastOk As Integer = _currentAltBridge
         _currentAltBridge += 1
 
-        While _currentAltBridge < _connectionHost.ModBusList.Count - 1
+        While _currentAltBridge < _connectionHost.ModBusList.Count
             If _connectionHost.ModBusList(_currentAltBridge).SelectedAsAlternatePath = True Then
                 retVal = True
 
@@ -2556,7 +2567,9 @@ Public Class ModbusConnection
         Try
             ' Read any register just to keep the link going 
             Dim master As IDeviceConnection = GetMaster()
-            ReadTableOfTablesRequest(master)
+            SyncLock master
+                ReadTableOfTablesRequest(master)
+            End SyncLock
             Me._remoteKeepAliveTimer.Interval = REMOTE_KEEPALIVE_TIME
         Catch ex As Exception
             log.Error(ex)
@@ -2613,7 +2626,7 @@ Public Class ModbusConnection
                 currentStartAddress += Convert.ToUInt32(readMem.Data.Count)
                 currentByteCount += readMem.Data.Count
 
-                _metrics.ConnLastLLReadTotal += currentByteCount
+                _metrics.ConnLastLLReadTotal += readMem.Data.Count
                 _metrics.ConnSizeOfLastLLRead = bytesToRead
                 _metrics.ConnSizeOfLastRead = bytesToRead
                 _metrics.ConnLLReadCount += 1
@@ -2915,7 +2928,7 @@ Public Class ModbusConnection
     ''' address and protocol, and USB hosts on the same GUID. Each instance that takes a
     ''' connection adds 1 to its ConnectionCount, and Disconnect disposes the connection when
     ''' the count drops below 1. A new connection is created only while Valid is True, and a
-    ''' closed or invalid one is disposed and replaced.
+    ''' closed or invalid one is replaced, and disposed once no other instance holds it.
     ''' </summary>
     Private Function GetMaster() As IDeviceConnection
 
@@ -3029,11 +3042,17 @@ Public Class ModbusConnection
                 If _currentMaster.IsValid = False OrElse _currentMaster.IsOpen = False Then
                     'if the connection is invalid, get rid of it
                     Using log.VerboseCall()
-                        DisposeMaster(_currentMaster)
+                        _currentMaster.ConnectionCount -= 1
+                        If _currentMaster.ConnectionCount < 1 Then
+                            DisposeMaster(_currentMaster)
+                        Else
+                            _connectionList.RemoveAll(Function(entry) entry.Value Is _currentMaster)
+                        End If
                         log.Verbose("Current connection is not valid. Create new connection")
                         _currentMaster = New DeviceConnection(_connectionHost, _receiveTimeout)
                         If _currentMaster IsNot Nothing AndAlso _currentMaster.IsValid Then
                             _currentMaster.ConnectionCount = 1
+                            _connectionList.Add(New KeyValuePair(Of IConnectionParms, IDeviceConnection)(_connParms, _currentMaster))
                             _newMasters += 1
                         Else
                             DisposeMaster(_currentMaster)

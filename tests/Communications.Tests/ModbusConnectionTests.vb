@@ -101,4 +101,14 @@ Public Class ModbusConnectionTests
 
         Assert.Equal(&H4000UI, DirectCast(parms.Clone(), ConnectionParameters).BridgeTableAddress)
     End Sub
+
+    ''' <summary>A read split into requests of 240 bytes reports the bytes it read, not a running sum of them.</summary>
+    <Fact>
+    Public Sub SplitReadReportsTheBytesRead()
+        Using device As New FakeDevice(False), connection As ModbusConnection = Connect(device, EthernetProtocol.TCP)
+            Assert.Equal(500, connection.ReadDevice(&H1000, 500).Count)
+
+            Assert.Equal(500, connection.Metrics.ConnLastLLReadTotal)
+        End Using
+    End Sub
 End Class
