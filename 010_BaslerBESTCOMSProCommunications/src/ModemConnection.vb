@@ -18,6 +18,7 @@ Imports Basler.BESTCOMSPro.Utilities
 ''' </remarks>
 Friend Class ModemConnection
     Inherits DisposableSerialPort
+    Implements IDisposable
 
 #Region "Declarations"
 
@@ -643,7 +644,7 @@ Friend Class ModemConnection
 
 #Region " IDisposable Support "
 
-    Overloads Sub Dispose()
+    Overloads Sub Dispose() Implements IDisposable.Dispose
         ' Disconnection runs first, then base disposal. Each failure is logged so that the other
         ' step still runs.
         If Not DisposedValue Then
