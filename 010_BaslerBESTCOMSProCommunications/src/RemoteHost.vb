@@ -136,11 +136,11 @@ Friend Class RemoteHost
 
                     If Found Then
                         ' Create the dialing numer
-                        CreateDialingNumber(appDatabase)
+                        Dim dialingNumber As String = CreateDialingNumber(appDatabase)
 
                         ' The modem always runs at 9600 baud here, regardless of any stored
                         ' baud setting.
-                        modem = New ModemConnection(PhoneNumber, comPortUsing)
+                        modem = New ModemConnection(dialingNumber, comPortUsing)
                         modem.BaudRate = 9600
                         ' The read timeout is set only after the modem has connected.
                         If modem.DoModemConnection Then
@@ -298,6 +298,8 @@ Friend Class RemoteHost
         Try
 
             Dim entry = DialingProperty.GetCurrentDialProperty
+            ' Without a dialing location the number is dialed as entered.
+            If entry Is Nothing Then Return PhoneNumber
             ' W makes the modem wait for a dial tone before dialing.
             localDialNumStr.Append("W") ' Always wait for the answer.
 
@@ -654,6 +656,9 @@ Friend Class SerialHost
             Next
 
             If Found Then
+                If serialPort IsNot Nothing Then
+                    serialPort.Dispose()
+                End If
                 serialPort = New DisposableSerialPort(ComPort)
                 serialPort.BaudRate = BaudRate
                 serialPort.DataBits = DataBits
@@ -670,6 +675,9 @@ Friend Class SerialHost
         Catch ex As Exception
             ' A port whose open failed is dropped, so it is not wrapped in a Modbus master.
             EventUtils.AddExceptionToEventLog(ex)
+            If serialPort IsNot Nothing Then
+                serialPort.Dispose()
+            End If
             serialPort = Nothing
         End Try
         If serialPort IsNot Nothing Then
@@ -697,6 +705,7 @@ Friend Class SerialHost
             querystr = "Delete From SerialHostDevices"
             appDatabase.ExecuteQuery(querystr)
         End Using
+        Return True
     End Function
 
 
