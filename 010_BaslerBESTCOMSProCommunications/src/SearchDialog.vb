@@ -133,7 +133,7 @@ Friend Class SearchDialog
     Private Sub _asyncManager_WorkerProgress(ByVal sender As Object, ByVal e As Utilities.Events.WorkerProgressEventArgs(Of SearchThreadProgress)) Handles _asyncManager.WorkerProgress
         If uiProgressBar.InvokeRequired Then
             'This is a call back from a background thread so invoke the delegate to increment the progress bar.
-            uiProgressBar.Invoke(New incrementProgressDel(AddressOf uiProgressBar.Increment), e.ProgressData)
+            uiProgressBar.Invoke(New Action(Of SearchThreadProgress)(AddressOf incrementProgress), e.ProgressData)
         Else
             'This is a call from the main thread already so just update the progress bar.
             incrementProgress(e.ProgressData)
