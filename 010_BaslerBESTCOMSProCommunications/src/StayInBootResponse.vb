@@ -66,9 +66,9 @@ Friend Class StayInBootResponse
     End Sub
     Public ReadOnly Property MessageFrame As Byte() Implements Modbus.Message.IModbusMessage.MessageFrame
         Get
-            ' Returns a copy of the first four received bytes. Valid only after Initialize.
-            Dim bytes As Byte() = New Byte(3) {}
-            Array.Copy(_frame, bytes, 4)
+            ' Returns a copy of up to the first four received bytes. Valid only after Initialize.
+            Dim bytes As Byte() = New Byte(Math.Min(3, _frame.Length - 1)) {}
+            Array.Copy(_frame, bytes, bytes.Length)
 
             Return bytes
         End Get
