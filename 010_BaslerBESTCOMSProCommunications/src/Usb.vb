@@ -22,6 +22,7 @@ Friend Class Usb
     ''' CheckConnectionState, so code here must not assume it is always present.
     ''' </summary>
     Private _usb As BESTCOMSPro.PhysicalLayer.Usb
+    Private _readTimeout As Integer?
     Private _isOpen As Boolean
     Private _disconnecting As Boolean
 #End Region
@@ -71,6 +72,9 @@ Friend Class Usb
             End If
             ' Reset the usb.
             _usb.Initialize()
+            If _readTimeout.HasValue Then
+                _usb.Timeout = TimeSpan.FromMilliseconds(_readTimeout.Value)
+            End If
         End Using
     End Sub
 
@@ -98,9 +102,8 @@ Friend Class Usb
     End Property
 
     ''' <summary>
-    ''' Without a device object the getter returns 0 and the setter does nothing. A timeout set
-    ''' earlier is not reapplied by this class when Disconnect drops the device object and a new
-    ''' one is created later.
+    ''' Without a device object the getter returns 0. A timeout set earlier is kept and reapplied
+    ''' when Disconnect drops the device object and a new one is created later.
     ''' </summary>
     Public Property ReadTimeout As Integer Implements Modbus.IO.IStreamResource.ReadTimeout
         Get
@@ -112,6 +115,7 @@ Friend Class Usb
             Return timeout
         End Get
         Set(ByVal value As Integer)
+            _readTimeout = value
             If _usb IsNot Nothing Then
                 _usb.Timeout = TimeSpan.FromMilliseconds(value)
             End If
@@ -176,10 +180,12 @@ Friend Class Usb
 
         Try
             CheckConnectionState()
-            ' When the connect attempt did not succeed, the bytes are dropped without raising
-            ' an error.
+            ' When the connect attempt did not succeed, the bytes are not sent and an error
+            ' is raised.
             If _isOpen = True Then
                 _usb.Write(buffer, offset, count)
+            Else
+                Throw New System.IO.IOException("USB device is not connected.")
             End If
         Catch ex As Exception
             ' Any write failure disconnects, so the next call starts again from a new device
@@ -187,6 +193,7 @@ Friend Class Usb
             log.Error(ex)
             ' Stream is broken. Disconnect so we won't try again.
             Disconnect()
+            Throw
         End Try
     End Sub
 
