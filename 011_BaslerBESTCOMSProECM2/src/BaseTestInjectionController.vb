@@ -99,9 +99,10 @@ Public Class BaseTestInjectionController
 
             If Not ConfigurationType.Equals(ConfigType.FLASH) Then
                 If _switchTestBlock.DoesBlockExist(ConfigurationType) Then
-                    ' Syncs the block to the current configuration before its ports and
+                    ' Syncs both blocks to the current configuration before their ports and
                     ' assignments are read.
                     _switchTestBlock.ConfigurationType = ConfigurationType
+                    _sseBlock.ConfigurationType = ConfigurationType
 
                     Dim INT_SIG As IBlockIO = _switchTestBlock.GetPort(SwitchTestBlock.PortKeys.INT_SIG)
                     Dim _testintSIG As Assignment = _switchTestBlock.GetAssignment(SwitchTestBlock.PortKeys.INT_SIG)
