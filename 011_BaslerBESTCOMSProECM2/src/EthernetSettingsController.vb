@@ -92,8 +92,10 @@ Public Class EthernetSettingsController
           Refresh()
         End If
       Catch ex As Exception
-        ' Failures are only logged here. No message is shown.
+        ' Failures are logged here and reported to the user.
         Utilities.EventUtils.AddExceptionToEventLog(ex)
+        message = MLString.ml_string(259, "There was a communication error loading or saving the Configuration Information.")
+        Utilities.CustomMessageBoxController.ShowMessage(_view, message, "", MLString.ml_string(256, "Change Configuration"), MessageBoxButtons.OK, MessageBoxIcon.Error)
       Finally
         _app.Connection.ToggleCommunications(True)
       End Try
