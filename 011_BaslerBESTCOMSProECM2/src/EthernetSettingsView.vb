@@ -56,6 +56,7 @@ Public Class EthernetSettingsView
         uiSave.Enabled = Not config.IsReadOnly
     End Sub
     Private Sub uiSave_Click(sender As System.Object, e As System.EventArgs) Handles uiSave.Click
+        If _config Is Nothing Then Return
         With _config
             .IP_Address = uiIpAddress.IP_Address
             .GatewayAddress = uiGatewayAddress.IP_Address

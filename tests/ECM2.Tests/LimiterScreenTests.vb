@@ -33,4 +33,16 @@ Public Class LimiterScreenTests
         view.Close()
     End Sub
 
+    ''' <summary>Save on the Ethernet settings screen before any configuration entry is loaded leaves the screen as it is.</summary>
+    <Fact>
+    Public Sub EthernetSaveBeforeAnEntryIsLoadedDoesNothing()
+        Using view As New Basler.BESTCOMSPro.ECM2.EthernetSettingsView()
+            view.Show()
+            Dim save As Button = view.Controls.Find("uiSave", True).OfType(Of Button)().Single()
+            save.PerformClick()
+
+            Assert.True(view.Visible)
+        End Using
+    End Sub
+
 End Class
