@@ -30,7 +30,7 @@ Partial Class PssLimiterControl
         Dim maxW As Integer = GetMaxTableWidth(uiTbl1, uiTbl3, uiTbl5)
         SetTableWidths(maxW, uiTbl1, uiTbl3, uiTbl5)
 
-        maxW = GetMaxTableWidth(uiTbl7, uiTbl9, uiTbl1)
+        maxW = GetMaxTableWidth(uiTbl7, uiTbl9, uiTbl11)
         SetTableWidths(maxW, uiTbl7, uiTbl9, uiTbl11)
 
     End Sub
