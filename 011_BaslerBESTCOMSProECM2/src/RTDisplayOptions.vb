@@ -386,7 +386,7 @@ Friend Class RTDisplayOptions
     Private Sub uiXMin_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles uiXMin.Validating
         Try
             ' A blank limit is allowed and means no limit, in line with ValidateMinMax.
-            If String.IsNullOrEmpty(uiXMin.Text.Trim) Then Return
+            If String.IsNullOrEmpty(uiXMin.Text.Trim) Then ShowError(uiXMin, String.Empty) : Return
             If Not IsNumeric(CType(sender, Control).Text) Then
                 e.Cancel = True
                 ShowError(CType(sender, Control), _invalidNumberText)
@@ -404,7 +404,7 @@ Friend Class RTDisplayOptions
     Private Sub uiXMax_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles uiXMax.Validating
         Try
             ' Same rules as uiXMin_Validating.
-            If String.IsNullOrEmpty(uiXMax.Text.Trim) Then Return
+            If String.IsNullOrEmpty(uiXMax.Text.Trim) Then ShowError(uiXMax, String.Empty) : Return
             If Not IsNumeric(CType(sender, Control).Text) Then
                 e.Cancel = True
                 ShowError(CType(sender, Control), _invalidNumberText)
@@ -422,11 +422,14 @@ Friend Class RTDisplayOptions
     End Sub
 #End Region
 
-    Private Sub uiBlackBackgrounds_CheckedChanged(sender As Object, e As EventArgs) Handles uiBlackBackgrounds.CheckedChanged
+    Private Sub uiBlackBackgrounds_CheckedChanged(sender As Object, e As EventArgs) Handles uiBlackBackgrounds.CheckStateChanged
         If (_initialized) Then
             ' After the first user change the box becomes two-state, so Indeterminate can only
             ' come from the caller passing -1.
             uiBlackBackgrounds.ThreeState = False
+            If uiBlackBackgrounds.CheckState = CheckState.Indeterminate Then
+                uiBlackBackgrounds.CheckState = CheckState.Unchecked
+            End If
         End If
 
 
