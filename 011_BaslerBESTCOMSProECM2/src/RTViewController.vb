@@ -304,9 +304,10 @@ Partial Public Class RTViewController
 
                     _rtmview.uiLayout.Render()
 
-                    ' Compared with the saved value, which is only overwritten below, so a changed
+                    ' Compared with the saved value before it is overwritten, so a changed
                     ' duration is detected here.
                     If Not _OptionsCaptureDuration.Equals(UserSettings.Get.RealTimeMonitor.CaptureDurationMinutes) Then
+                        UserSettings.Get().RealTimeMonitor.CaptureDurationMinutes = _OptionsCaptureDuration
                         InitGraphsHScroll()
                     End If
 
@@ -1156,7 +1157,9 @@ Partial Public Class RTViewController
             Dim cfg As MainLibrary.ComTradeFile.Config = SaveComtradeCfgFile(fileName)
 
             ' save the data file
-            SaveComtradeDataFile(fileName, cfg)
+            If cfg IsNot Nothing Then
+                SaveComtradeDataFile(fileName, cfg)
+            End If
         End If
     End Sub
     Private Sub SaveComtradeHdrFile(ByVal fname As String, ByVal data As Dictionary(Of String, String))
@@ -1195,6 +1198,7 @@ Partial Public Class RTViewController
             End With
             Return cdat
         Catch ex As Exception
+            Log.Error(ex)
         End Try
         Return Nothing
     End Function
@@ -1233,7 +1237,7 @@ Partial Public Class RTViewController
     Private Function GetComTradeChannelData(ByVal chl As Integer, ByVal i As Integer, ByRef data As Double, ByRef eod As Boolean, ByVal userObj As Object) As Boolean
         Try
             ' A missing table or channel column reports end of data instead of failing.
-            If _dt Is Nothing OrElse _dt.Columns.Count < chl + 1 OrElse i > _dt.Rows.Count Then
+            If _dt Is Nothing OrElse _dt.Columns.Count < chl + 1 OrElse i >= _dt.Rows.Count Then
                 eod = True
                 Return True
             End If
