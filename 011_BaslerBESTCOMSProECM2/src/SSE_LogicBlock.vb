@@ -273,7 +273,7 @@ Friend Class SSE_LogicBlock
     Public Sub Abort()
         ' Abort is raised before the trigger drops, so the test stops on abort rather than on loss
         ' of trigger.
-        UpdateBoolean(SSE_KEY, SSE_LogicBlockKeys.AbortOutput, True.ToString())
+        TurnAbortOn()
         _tracker.StopTest()
         SetTrigger(False)
     End Sub
@@ -410,10 +410,10 @@ Friend Class SSE_LogicBlock
                     Dim allocatedBufSize As Integer = CInt(devData.ReadUInt32(6) - currChanBuffAdd)
                     ' The sample count is capped at 65536, at 16 bytes per sample. Example: 1000
                     ' samples gives 16000 bytes, so 8000 bytes used reads as 50 %.
-                    ' allocatedBufSize only decides whether a percentage is returned; it is not
-                    ' the divisor.
+                    ' allocatedBufSize and chanBufSize decide whether a percentage is returned;
+                    ' only chanBufSize is the divisor.
                     Dim chanBufSize As Integer = Min(WhiteNoiseSampleCount, UShort.MaxValue + 1) * 16
-                    If allocatedBufSize > 0 Then
+                    If allocatedBufSize > 0 AndAlso chanBufSize > 0 Then
                         Return (100 * usedBufSize) \ chanBufSize
                     End If
                 End If
