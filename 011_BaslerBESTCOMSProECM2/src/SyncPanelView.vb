@@ -96,8 +96,13 @@ Public Class SyncPanelView
 
             'Apply plot settings if they change
             uiSyncGph.ShowLabels = uiPointValueCheck.Checked
-            ' CInt throws on empty or non-numeric text; uiNumPoints caps its value at 100.
-            uiSyncGph.NumPoints = CInt(uiNumPoints.Text)
+            ' CInt throws on empty or non-numeric text, which leaves the current number of points;
+            ' uiNumPoints caps its value at 100.
+            Try
+                uiSyncGph.NumPoints = CInt(uiNumPoints.Text)
+            Catch ex As InvalidCastException
+            Catch ex As OverflowException
+            End Try
 
         End If
     End Sub
