@@ -52,9 +52,8 @@ Public Class TimeRespView
     Friend Sub SetScreenEnabled(ByVal enable As Boolean)
         uiSignalInputGrp.Enabled = enable
         uiTSGrp.Enabled = enable
-        ' This enables Options for any test type, while UpdateTestTypeControls enables it only for
-        ' swept sine.
-        uiOptions.Enabled = enable
+        ' This enables Options only for swept sine, the same as UpdateTestTypeControls does.
+        uiOptions.Enabled = enable AndAlso GetTestType() = TimeResponseType.TRSineSwept
 
         ' Processes pending window messages so the new enabled state paints at once; queued clicks
         ' can also run here.
