@@ -88,7 +88,7 @@ Module Utils
     End Function
 
     ''' <summary>
-    ''' Returns the first custom attribute found on the enum field whose value equals keyId. Returns
+    ''' Returns the first custom attribute of attrType found on the enum field whose value equals keyId. Returns
     ''' Nothing when no field matches or when an exception has been logged.
     ''' </summary>
     Friend Function GetEnumAttribute(ByVal keyId As Integer, ByVal objEnumType As Type, ByVal attrType As Type) As Attribute
@@ -97,7 +97,7 @@ Module Utils
             ' Look for our attribute in the field objects
             ' custom attributes.
             For Each fld As Reflection.FieldInfo In objEnumType.GetFields(Reflection.BindingFlags.Static Or Reflection.BindingFlags.GetField Or Reflection.BindingFlags.Public)
-                For Each attr As Attribute In fld.GetCustomAttributes(True)
+                For Each attr As Attribute In fld.GetCustomAttributes(attrType, True)
                     Dim id As Integer = fld.GetValue(Nothing)
                     If keyId = id Then
                         Return attr
@@ -124,9 +124,9 @@ Module Utils
 
             For Each ctrl As Control In dest.Controls
 
-                Dim v1 As Integer = ctrl.Tag
-                Dim v2 As Integer = cntrl.Tag
-                If CStr(cntrl.Tag) = CStr(ctrl.Tag) Then
+                Dim v1 As Object = ctrl.Tag
+                Dim v2 As Object = cntrl.Tag
+                If cntrl.Tag IsNot Nothing AndAlso CStr(cntrl.Tag) = CStr(ctrl.Tag) Then
                     If type = 0 Then
                         ctrl.Text = cntrl.Text
                     Else

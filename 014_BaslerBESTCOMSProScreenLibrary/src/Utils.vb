@@ -158,12 +158,12 @@ Public NotInheritable Class Utils
         ' Only direct children are compared; nested controls are not visited.
         For Each ctrl As Control In source.Controls()
             For Each ctrl2 As Control In dest.Controls
-                Dim val1 As Integer = CType(ctrl2.Tag, Integer)
-                Dim val2 As Integer = CType(ctrl.Tag, Integer)
+                Dim val1 As Object = ctrl2.Tag
+                Dim val2 As Object = ctrl.Tag
 
                 ' Controls pair up when their Tags match as strings. If tags repeat, every
                 ' matching pair is copied, and the last match wins.
-                If CStr(ctrl.Tag) = CStr(ctrl2.Tag) Then
+                If ctrl.Tag IsNot Nothing AndAlso CStr(ctrl.Tag) = CStr(ctrl2.Tag) Then
                     'exchange the value
                     If type = 0 Then
                         ctrl2.Text = ctrl.Text   'source to destination
