@@ -58,8 +58,8 @@ Public NotInheritable Class EventFileExport
         eventDoc.ThrowIfNull("eventDoc")
         ThrowIfNullOrEmpty(fileName, "fileName")
 
-        ' Throws if Channels is Nothing, which happens when the document holds no event.
-        If eventDoc.Channels.Count > 0 Then
+        ' Channels is Nothing when the document holds no event.
+        If eventDoc.Channels IsNot Nothing AndAlso eventDoc.Channels.Count > 0 Then
             ' Takes the text after the last dot, lowercased. An extension matching no case
             ' writes nothing and shows no message.
             Select Case fileName.Substring(fileName.LastIndexOf("."c) + 1).ToLower()
