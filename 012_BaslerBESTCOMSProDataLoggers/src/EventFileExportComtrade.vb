@@ -33,8 +33,8 @@ Public NotInheritable Class EventFileExportComtrade
     hdrData.Add("Created", String.Concat(vbTab & ": ", DateTime.Now.ToString))
     SaveComtradeHdrFile(fileName, hdrData)
 
-    ' SaveComtradeCfgFile returns Nothing when building or saving the configuration throws; that
-    ' error is only logged, not raised here.
+    ' SaveComtradeCfgFile logs and rethrows any error from building or saving the configuration,
+    ' so the data file is not written in that case.
     Dim cfg = SaveComtradeCfgFile(fileName, eventDoc, units)
     SaveComtradeDataFile(fileName, cfg, eventDoc)
   End Sub
@@ -77,6 +77,7 @@ Public NotInheritable Class EventFileExportComtrade
       Return cfg
     Catch ex As Exception
       log.Error(ex)
+      Throw
     End Try
     Return Nothing
   End Function
