@@ -70,8 +70,8 @@ Friend Class EventProperties
   Private Sub Export()
     'Export fremwork file
     Dim fileName = uiHeader.Text
-    Dim comments = ""
-    FileUtils.CreateTextFile(fileName, comments)
+    Dim comments = uiComments.Text
+    FileUtils.CreateTextFile(fileName & comments)
     _dirty = False
   End Sub
 
@@ -95,6 +95,7 @@ Friend Class EventProperties
     ' Only OK updates these; Cancel leaves the prior comments and flag untouched.
     _dirty = (_comments <> uiComments.Text)
     _comments = uiComments.Text
+    Me.DialogResult = System.Windows.Forms.DialogResult.OK
     Me.Close()
   End Sub
 
