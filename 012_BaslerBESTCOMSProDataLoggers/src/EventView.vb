@@ -245,7 +245,7 @@ Partial Friend Class EventView
 
             .SetOption(GraphOption.XAxisShowDates, uiShowDates.Checked, False)
             .SetOption(GraphOption.ShowGridLines, Not uiHideGridLines.Checked, False)
-            .SetOption(GraphOption.ScaleLinesIndependently, Not uiScaleChannelsIndependently.Checked, False)
+            .SetOption(GraphOption.ScaleLinesIndependently, uiScaleChannelsIndependently.Checked, False)
 
         End With
 
