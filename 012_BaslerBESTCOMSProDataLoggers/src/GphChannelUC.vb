@@ -1168,7 +1168,7 @@ Partial Friend Class GphChannelUC
 
             If foundOnlyCursor1 Then
                 c = CurveList.GetItem(lineId)
-            ElseIf CurveList.HasCursor1(cursor2LineId) Then
+            ElseIf CurveList.HasCursor2(cursor2LineId) Then
                 ' BEAN-4676. If the cursor1 was moved out of the view to the right the C1 lable disappears.
                 ' If the cursor1 isn't found in the collection then HasCursor1 will return previous line id.
                 ' Looks like neither Cursor1 nor Cursor2 are found in the collection.
@@ -2414,7 +2414,7 @@ Partial Friend Class GphChannelUC
                 RemoveTriggerLabel()
 
                 ' display a trigger position indicator above the trigger line
-                Dim triggerShapeTop As New TextObj("T", triggerPositionX + 0.5, 1, CoordType.XChartFractionY2Scale, AlignH.Left, AlignV.Bottom)
+                Dim triggerShapeTop As New TextObj("T", triggerPositionX + 0.5, 1, CoordType.AxisXY2Scale, AlignH.Left, AlignV.Bottom)
                 triggerShapeTop.ZOrder = ZOrder.H_BehindAll
                 triggerShapeTop.FontSpec.Border.IsVisible = False
                 triggerShapeTop.FontSpec.Fill.IsVisible = False
@@ -2424,7 +2424,7 @@ Partial Friend Class GphChannelUC
                 uiGph.GraphPane.GraphObjList.Add(triggerShapeTop)
 
                 ' display an indicator under the trigger line
-                Dim triggerShapeBottom As New TextObj("T", triggerPositionX + 0.5, 0, CoordType.XChartFractionY2Scale, AlignH.Left, AlignV.Top)
+                Dim triggerShapeBottom As New TextObj("T", triggerPositionX + 0.5, 0, CoordType.AxisXY2Scale, AlignH.Left, AlignV.Top)
                 triggerShapeBottom.ZOrder = ZOrder.H_BehindAll
                 triggerShapeBottom.FontSpec.Border.IsVisible = False
                 triggerShapeBottom.FontSpec.Fill.IsVisible = False

@@ -172,6 +172,33 @@ Public Class EventDocumentTests
         End Try
     End Sub
 
+    ''' <summary>The "T" marks of an event recording's trigger line stand on the chart, beside the line (2 samples of 2 ms: 4 ms).</summary>
+    <Fact>
+    Public Sub TriggerMarksStandAtTheTriggerLine()
+        Dim graphOptions = Basler.ConfigSettings.UserSettings.Get().GraphOptions
+        Dim showTrigger As Boolean = graphOptions.ShowTriggerPosition
+        graphOptions.ShowTriggerPosition = True
+        ' A TINT time of 1 ms puts the trigger (2 samples of 2 ms) at 4 ms.
+        Dim core = Basler.ConfigSettings.UserSettings.Get().Core
+        Dim tint As Double = core.TINTusec
+        core.TINTusec = 1000
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        DocumentFactory.ShowDocument(WriteTextLog("Triggered: "), Nothing, IEventDocument.EventDataType.EventRecorder)
+        Dim view As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+        Try
+            Dim pane As ZedGraph.GraphPane = FindGraph(view).GraphPane
+            Dim marks = pane.GraphObjList.OfType(Of ZedGraph.TextObj)().Where(Function(o) CStr(o.Tag) = "Trigger1").ToList()
+            Assert.Equal(2, marks.Count)
+            Dim lineX As Single = pane.GeneralTransform(4.0, 0, ZedGraph.CoordType.AxisXYScale).X
+            Assert.All(marks, Sub(m) Assert.InRange(m.Location.Transform(pane).X, lineX, pane.Chart.Rect.Right))
+        Finally
+            view.Close()
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+            graphOptions.ShowTriggerPosition = showTrigger
+            core.TINTusec = tint
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ClosingADataLogViewLogsNoError()
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
