@@ -89,6 +89,17 @@ Friend Class PhaseCompensationControl
         timeConstants.Phase4.Lag = CDbl(uiPhs4Lag.Text)
     End Sub
 
+    Private Function TimeConstantsAreNumeric() As Boolean
+        For Each value As String In {uiPhs1Lead.Text, uiPhs1Lag.Text, uiPhs2Lead.Text, uiPhs2Lag.Text, _
+                                     uiPhs3Lead.Text, uiPhs3Lag.Text, uiPhs4Lead.Text, uiPhs4Lag.Text}
+            If Not IsNumeric(value) Then
+                MessageBox.Show("Each lead and lag time constant must be a number.")
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
     Private Sub UpdateTimeConstantsOnScreen(constants As TimeConstants)
         uiPhs1Lead.DeviceData = constants.Phase1.Lead.ToString
         uiPhs1Lag.DeviceData = constants.Phase1.Lag.ToString
@@ -111,6 +122,7 @@ Friend Class PhaseCompensationControl
 
     Private Sub uiPlot_Click(sender As Object, e As System.EventArgs) Handles uiPlot.Click
         ' Push the screen values into the controller first so the plot shows what the user typed.
+        If Not TimeConstantsAreNumeric() Then Return
         UpdateTimeConstantsInController()
         _controller.OnShowPlots()
     End Sub
@@ -128,6 +140,7 @@ Friend Class PhaseCompensationControl
 
     Private Sub uiSaveFile_Click(sender As Object, e As System.EventArgs) Handles uiSaveFile.Click
         ' Copy the screen values in first so the file gets what is shown, not the last loaded set.
+        If Not TimeConstantsAreNumeric() Then Return
         UpdateTimeConstantsInController()
         _controller.SaveTimeConstantsToFile()
     End Sub
@@ -138,6 +151,7 @@ Friend Class PhaseCompensationControl
 
 
     Private Sub uiSaveToPSS_Click(sender As Object, e As System.EventArgs) Handles uiSaveToPSS.Click
+        If Not TimeConstantsAreNumeric() Then Return
         UpdateTimeConstantsInController()
         _controller.SaveTimeConstantsToPSS()
     End Sub

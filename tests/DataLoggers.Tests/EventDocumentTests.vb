@@ -312,6 +312,57 @@ Public Class EventDocumentTests
         Assert.True(inside, seen)
     End Sub
 
+    ''' <summary>An SSE plot text file as SEBlockEvent.SaveTextFile writes it, under the given name, with the given block line.</summary>
+    Private Function WriteSsePlot(name As String, blockLine As String) As String
+        Dim fileName As String = Path.Combine(_folder, name)
+        File.WriteAllLines(fileName, {
+            "[SSE Plot]",
+            blockLine,
+            "ControllerID=1A2B",
+            "",
+            "[Data]",
+            "FREQUENCY" & vbTab & "AMPLITUDE1" & vbTab & vbTab & "PHASE1" & vbTab & vbTab,
+            "1.0e+000" & vbTab & "2.5e+000" & vbTab & "-1.0e+001" & vbTab,
+            "1.0e+001" & vbTab & "1.5e+000" & vbTab & "-4.5e+001" & vbTab})
+        Return fileName
+    End Function
+
+    Private Const SSE_BLOCK_LINE As String = "Block: SSE1" & vbTab & "Start Time: 12/01/2026 10:20:30.500  " & vbTab & "End Time: 12/01/2026 10:21:00.000  "
+
+    ''' <summary>
+    ''' Opens the SSE plot in its view and returns the view's phase compensation control.
+    ''' </summary>
+    Private Function ShowSsePlotsPhaseCompensation() As Control
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        Try
+            DocumentFactory.ShowDocument(WriteSsePlot("plot.txt", SSE_BLOCK_LINE), Nothing, IEventDocument.EventDataType.SSEBlockEvent)
+        Finally
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+        Return Application.OpenForms(Application.OpenForms.Count - 1).Controls.Find("uiPhaseCompensationControl", True).Single()
+    End Function
+
+    ''' <summary>Runs a button's click handler as a click does, whether or not the button is on screen.</summary>
+    Private Shared Sub Click(control As Control, handler As String)
+        Try
+            control.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {control, EventArgs.Empty})
+        Catch ex As Reflection.TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Sub
+
+    ''' <summary>Plot with a time constant box cleared shows a message (closed by the class's timer) instead of failing.</summary>
+    <Fact>
+    Public Sub PlotWithAnEmptyTimeConstantDoesNotFail()
+        Dim phaseComp As Control = ShowSsePlotsPhaseCompensation()
+        Try
+            phaseComp.Controls.Find("uiPhs2Lag", True).Single().Text = ""
+            Click(phaseComp, "uiPlot_Click")
+        Finally
+            phaseComp.FindForm().Close()
+        End Try
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
