@@ -175,9 +175,10 @@ Friend Class PhaseCompensationController
     '''   Loads time constants from a file. </summary>
     Public Function LoadTimeConstantsFromFile() As TimeConstants Implements IPhaseCompensationController.LoadTimeConstantsFromFile
 
-        ' If the dialog is cancelled or the file is gone, this stores Nothing as the current
-        ' time constants.
-        Me.TimeConstants = ReadTimeConstantsFromFile()
+        ' If the dialog is cancelled or the file is gone, the current time constants are
+        ' kept.
+        Dim constants As TimeConstants = ReadTimeConstantsFromFile()
+        If constants IsNot Nothing Then Me.TimeConstants = constants
 
         Return Me.TimeConstants
     End Function

@@ -363,6 +363,20 @@ Public Class EventDocumentTests
         End Try
     End Sub
 
+    ''' <summary>Cancelling the file dialog of Open (the class's timer closes it) keeps the time constants shown.</summary>
+    <Fact>
+    Public Sub CancelledTimeConstantsOpenKeepsTheShownConstants()
+        Dim phaseComp As Control = ShowSsePlotsPhaseCompensation()
+        Try
+            Dim lead As Control = phaseComp.Controls.Find("uiPhs1Lead", True).Single()
+            Dim shown As String = lead.Text
+            Click(phaseComp, "uiOpenFile_Click")
+            Assert.Equal(shown, lead.Text)
+        Finally
+            phaseComp.FindForm().Close()
+        End Try
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
