@@ -293,6 +293,7 @@ Friend Class SEBlockEvent
                 LineCounter += 1
                 Dim beginIndex As Integer = line.IndexOf(BLOCK_HEADER) + BLOCK_HEADER.Length
                 Dim endIndex As Integer = line.IndexOf(START_TIME_HEADER)
+                If endIndex < 0 Then endIndex = line.Length
                 ' The block name is the trimmed text between BLOCK_HEADER and START_TIME_HEADER on
                 ' the same line, as written by SaveTextFile.
                 BlockName = line.Substring(beginIndex, endIndex - beginIndex).Trim

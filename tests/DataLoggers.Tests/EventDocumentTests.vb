@@ -377,6 +377,22 @@ Public Class EventDocumentTests
         End Try
     End Sub
 
+    ''' <summary>A block line without its times: the name is still read, and the data once the user reads on.</summary>
+    <Fact>
+    Public Sub SsePlotWhoseBlockLineHasNoTimesOpens()
+        Dim fileName As String = WriteSsePlot("plot.txt", "Block: SSE1")
+        Dim answerYes As EventHandler = Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).SelectMany(Function(f) f.Controls.OfType(Of Button)).Where(Function(b) b.Text = "Yes").ToList().ForEach(Sub(b) b.PerformClick())
+        AddHandler Application.Idle, answerYes
+        Try
+            Using doc As IEventDocument = DocumentFactory.OpenDocument(fileName, IEventDocument.EventDataType.SSEBlockEvent)
+                Assert.Equal("SSE1", doc.BlockName)
+                Assert.Equal({-10.0F, -45.0F}, doc.Channels(2).ChannelData)
+            End Using
+        Finally
+            RemoveHandler Application.Idle, answerYes
+        End Try
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
