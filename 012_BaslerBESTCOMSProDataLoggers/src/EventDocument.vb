@@ -291,9 +291,8 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
                 ' Set the filpath
                 Me.FileNameAndPath = fileNameAndPath
 
-                Dim ext As String = Path.GetExtension(fileNameAndPath)
+                Dim ext As String = Path.GetExtension(fileNameAndPath).ToLowerInvariant()
 
-                ' The comparison is case-sensitive, so ".TXT" is read as an archive.
                 If ext = ".txt" Then
                     ' Open text file, do not use archive serialization
                     OpenTextFile(fileNameAndPath, type)
@@ -320,9 +319,8 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
         Using log.VerboseCall()
             If (Not String.IsNullOrWhiteSpace(fileNameAndPath)) Then
 
-                Dim ext As String = Path.GetExtension(fileNameAndPath)
-                ' Case-sensitive like the open path, and it must agree with it so a saved
-                ' ".txt" reopens as text.
+                Dim ext As String = Path.GetExtension(fileNameAndPath).ToLowerInvariant()
+                ' Must agree with the open path so a saved ".txt" reopens as text.
                 If (ext = ".txt") Then
                     ' Text/CSV File
                     SaveTextFile(fileNameAndPath)

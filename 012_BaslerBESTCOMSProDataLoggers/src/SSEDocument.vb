@@ -171,7 +171,7 @@ Friend Class SSEDocument
 
                 ' Any extension other than ".txt", including no extension, is read as a binary
                 ' archive.
-                Select Case Path.GetExtension(fileNameAndPath)
+                Select Case Path.GetExtension(fileNameAndPath).ToLowerInvariant()
                     Case ".txt"
                         OpenTextFile(fileNameAndPath)
 
@@ -201,7 +201,7 @@ Friend Class SSEDocument
             If Not String.IsNullOrWhiteSpace(fileNameAndPath) Then
 
                 ' Any extension other than ".txt" is written as a binary archive.
-                Select Case Path.GetExtension(fileNameAndPath)
+                Select Case Path.GetExtension(fileNameAndPath).ToLowerInvariant()
                     Case ".txt"
                         SaveTextFile(fileNameAndPath)
 
@@ -314,6 +314,7 @@ Friend Class SSEDocument
 
                 ' read the channel information
                 ar.Read(Me._channelCount)
+                DirectCast(Me._event, BaseEvent).EventChannels.Clear()
                 ' A stored count of zero or less reads no channel records.
                 For index As Integer = 1 To _channelCount Step 1
                     Dim ch = New SSEEventChannel()

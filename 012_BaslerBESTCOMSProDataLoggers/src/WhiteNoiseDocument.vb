@@ -91,10 +91,8 @@ Friend Class WhiteNoiseDocument : Inherits SSEDocument
    ''' <remarks></remarks>
    Public Shared Function IsValid(fileNameAndPath As String) As Boolean
       Dim rtnVal As Boolean = False
-      Dim fileType As String = Path.GetExtension(fileNameAndPath)
+      Dim fileType As String = Path.GetExtension(fileNameAndPath).ToLowerInvariant()
 
-      ' The extension comparison is exact, so any other spelling, such as ".TXT", takes the
-      ' binary branch.
       If fileType = ".txt" Then
          Using reader As StreamReader = New StreamReader(fileNameAndPath)
             Dim tag As String = String.Empty

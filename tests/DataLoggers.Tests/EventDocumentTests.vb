@@ -393,6 +393,27 @@ Public Class EventDocumentTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SsePlotTextNamedInCapitalsOpensAsText()
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(WriteSsePlot("PLOT.TXT", SSE_BLOCK_LINE), IEventDocument.EventDataType.SSEBlockEvent)
+            Assert.Equal("SSE1", doc.BlockName)
+            Assert.Equal({1.0F, 10.0F}, doc.Channels(0).ChannelData)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataLogTextNamedInCapitalsOpensAndExportsAsText()
+        Dim text As String = Path.Combine(_folder, "LOG.TXT")
+        File.Move(WriteTextLog("Data Logged: "), text)
+        Dim exported As String = Path.Combine(_folder, "EXPORT.TXT")
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(text, IEventDocument.EventDataType.DataLogger)
+            Assert.Equal({4.75F, 8.0F}, doc.Channels.Select(Function(c) c.ChannelData.Last()))
+            EventFileExport.SaveEventDocument(doc, exported)
+        End Using
+        ' Exported as Text, the file is the text form, block name first.
+        Assert.StartsWith("DL1", File.ReadAllLines(exported)(0))
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
