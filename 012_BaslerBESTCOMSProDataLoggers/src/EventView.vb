@@ -451,19 +451,19 @@ Partial Friend Class EventView
     End Sub
 
     Private Sub uiLineTypeNone_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeNone.CheckedChanged
-        uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.None, True)
+        If uiLineTypeNone.Checked Then uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.None, True)
     End Sub
 
     Private Sub uiLineTypeStep_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeStep.CheckedChanged
-        uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.Step, True)
+        If uiLineTypeStep.Checked Then uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.Step, True)
     End Sub
 
     Private Sub uiLineTypeInterpolated_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeInterpolated.CheckedChanged
-        uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.Interpolate, True)
+        If uiLineTypeInterpolated.Checked Then uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.Interpolate, True)
     End Sub
 
     Private Sub uiLineTypeSmooth_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeSmooth.CheckedChanged
-        uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.Smooth, True)
+        If uiLineTypeSmooth.Checked Then uiEventControl.SetOption(GraphOption.ConnectingLineType, Line.LineType.Smooth, True)
     End Sub
 
     Private Sub uiAutoFitxAxis_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiAutoFitxAxis.ItemClick

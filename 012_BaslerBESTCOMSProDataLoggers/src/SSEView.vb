@@ -183,19 +183,19 @@ Friend Class SSEView
     End Sub
 
     Private Sub uiLineTypeNone_CheckedChanged(sender As Object, e As ItemClickEventArgs) Handles uiLineTypeNone.CheckedChanged
-        uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.None, True)
+        If uiLineTypeNone.Checked Then uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.None, True)
     End Sub
 
     Private Sub uiLineTypeInterpolated_CheckedChanged(sender As Object, e As ItemClickEventArgs) Handles uiLineTypeInterpolated.CheckedChanged
-        uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.Normal, True)
+        If uiLineTypeInterpolated.Checked Then uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.Normal, True)
     End Sub
 
     Private Sub uiLineTypeStep_CheckedChanged(sender As Object, e As ItemClickEventArgs) Handles uiLineTypeStep.CheckedChanged
-        uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.Step, True)
+        If uiLineTypeStep.Checked Then uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.Step, True)
     End Sub
 
     Private Sub uiLineTypeSmooth_CheckedChanged(sender As Object, e As ItemClickEventArgs) Handles uiLineTypeSmooth.CheckedChanged
-        uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.Smooth, True)
+        If uiLineTypeSmooth.Checked Then uiSSEControl.SetOption(GraphOption.ConnectingLineType, ZGphUtils.Line.LineType.Smooth, True)
     End Sub
 
     Private Sub uiHideGridLines_CheckedChanged(sender As Object, e As ItemClickEventArgs) Handles uiHideGridLines.CheckedChanged
