@@ -20,6 +20,8 @@ Friend Class SelEditSSEController
 
     Private ReadOnly _data As DataTable
 
+    Private _exchangeOk As Boolean = True
+
     Private ReadOnly log As Logger = Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.SelEditSSEController")
 
 #End Region
@@ -53,7 +55,7 @@ Friend Class SelEditSSEController
 
     Protected Overrides Function GetData() As Boolean
         DoDataExchange(DataExchange.Load)
-        Return True
+        Return _exchangeOk
     End Function
 
     Public Function GetDataTable() As DataTable
@@ -102,7 +104,7 @@ Friend Class SelEditSSEController
 
     Protected Overrides Function SaveData() As Boolean
         DoDataExchange(DataExchange.Save)
-        Return True
+        Return _exchangeOk
     End Function
 
     Private Sub ColorButtonClick(sender As Object, e As EventArgs)
@@ -123,6 +125,7 @@ Friend Class SelEditSSEController
 
     Private Sub DoDataExchange(direction As DataExchange)
 
+        _exchangeOk = True
         Try
             If direction = DataExchange.Load Then
                 ' Grid rows start at 1, so grid row i holds DataRow i-1. Save uses the same
@@ -147,9 +150,10 @@ Friend Class SelEditSSEController
                 Next
             End If
         Catch x As Exception
-            ' Errors are only logged. GetData and SaveData return True even when the exchange
+            ' Errors are logged, and GetData and SaveData return False when the exchange
             ' stopped partway.
             log.Error(x)
+            _exchangeOk = False
         End Try
 
     End Sub
