@@ -96,6 +96,7 @@ Friend Class TestView
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Using log.VerboseCall()
             ' Cleared first so a failed load does not offer to save the previous document.
+            If _eventDoc IsNot Nothing Then _eventDoc.Dispose()
             _eventDoc = Nothing
 
             Dim filePath As String = String.Empty
