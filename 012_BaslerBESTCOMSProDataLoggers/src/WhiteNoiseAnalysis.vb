@@ -110,7 +110,7 @@ Friend Class WhiteNoiseAnalysis
 
     Private Function LowPassFilter(samples As IEnumerable(Of Complex), cutoffFrequency As Integer, bins_Hz As Double) As IEnumerable(Of Complex)
         Using log.VerboseCall()
-            Dim ret As IEnumerable(Of Complex) = samples.Take(CInt(cutoffFrequency * bins_Hz))
+            Dim ret As IEnumerable(Of Complex) = samples.Take(CInt(cutoffFrequency / bins_Hz))
             Return ret
         End Using
     End Function
@@ -204,6 +204,10 @@ Friend Class WhiteNoiseAnalysis
             End While
 
             log.VerboseFormat("Performed {0} FFTs", fftCount)
+
+            If fftCount <= 0 Then
+                Return ret
+            End If
 
             'Take the average
             For i = 0 To sum.Count - 1
@@ -334,6 +338,7 @@ Friend Class WhiteNoiseAnalysis
 
             Dim sum As List(Of Complex) = Enumerable.Repeat(Complex.Zero, fftSampleSize).ToList()
             Dim window As IEnumerable(Of Double) = LoadWindow(properties.FourierWindowType(), fftSampleSize)
+            Try
             While fftIndexer + fftSampleSize <= input.Count
                 If Not IsPowerOfTwo(Math.Min(fftSampleSize, input.Count - fftIndexer)) Then
                     Exit While
@@ -352,8 +357,10 @@ Friend Class WhiteNoiseAnalysis
                 fftIndexer += fftStepSize
                 fftCount += 1
             End While
-            ' Stage1's consuming loop ends only after this call.
-            _transferFunctions.CompleteAdding()
+            Finally
+                ' Stage1's consuming loop ends only after this call.
+                _transferFunctions.CompleteAdding()
+            End Try
             Return fftCount
         End Using
     End Function
@@ -407,8 +414,11 @@ Friend Class WhiteNoiseAnalysis
             ' Every filter task must finish before CompleteAdding, because adding to a
             ' completed collection throws and Stage2 stops consuming once it is completed and
             ' empty.
-            Task.WaitAll(tasks.ToArray())
-            _filteredTransferFunctions.CompleteAdding()
+            Try
+                Task.WaitAll(tasks.ToArray())
+            Finally
+                _filteredTransferFunctions.CompleteAdding()
+            End Try
         End Using
     End Sub
 
