@@ -120,7 +120,7 @@ Friend Class WhiteNoiseAnalysisOptionControl
     Private Sub LoadWindow()
         uiWindow.Items.Clear()
         uiWindow.ComboBox.DataSource = System.Enum.GetNames(GetType(WhiteNoiseResponseProperties.WindowType))
-        If Properties.FourierWindowType < 0 OrElse Properties.FourierWindowType > System.Enum.GetNames(GetType(WhiteNoiseResponseProperties.WindowType)).Count() Then
+        If Properties.FourierWindowType < 0 OrElse Properties.FourierWindowType >= System.Enum.GetNames(GetType(WhiteNoiseResponseProperties.WindowType)).Count() Then
             Properties.FourierWindowType = WhiteNoiseResponseProperties.WindowType.Rectangular
         End If
 
@@ -135,14 +135,20 @@ Friend Class WhiteNoiseAnalysisOptionControl
     End Sub
 
     Private Sub uiApply_Click(sender As Object, e As EventArgs) Handles uiApply.Click
+        Dim minFrequency As Double
+        Dim maxFrequency As Double
+        If Not Double.TryParse(uiMinFrequency.Text, minFrequency) OrElse Not Double.TryParse(uiMaxFrequency.Text, maxFrequency) Then
+            Return
+        End If
+
         With Properties
             .FourierSampleSize = CType(uiTransformSize.SelectedItem, Integer)
             .FourierStepSize = CType(uiTransformStep.SelectedItem, Integer)
             .FourierWindowType = CType(uiWindow.SelectedIndex, WhiteNoiseResponseProperties.WindowType)
 
             .FrequencyRangeEnabled = uiEnableFrequencyRange.Checked
-            .FrequencyRangeMin = CType(uiMinFrequency.Text, Double)
-            .FrequencyRangeMax = CType(uiMaxFrequency.Text, Double)
+            .FrequencyRangeMin = minFrequency
+            .FrequencyRangeMax = maxFrequency
 
             .MedianFilterEnabled = uiEnableMedianFilter.Checked
             If uiLocation.SelectedIndex = 0 Then
