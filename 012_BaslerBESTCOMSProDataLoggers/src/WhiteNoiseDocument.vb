@@ -101,9 +101,9 @@ Friend Class WhiteNoiseDocument : Inherits SSEDocument
             reader.BaseStream.Position = reader.BaseStream.Length '    last position
 
             ' The save always ends with a blank line and then the 17-character tag, so the tag
-            ' line falls inside the last 40 bytes. A file shorter than 40 bytes gives a
-            ' negative position, which the stream rejects with an exception.
-            reader.BaseStream.Position -= 40 ' 40 characters before end of file
+            ' line falls inside the last 40 bytes. A file shorter than 40 bytes is read from
+            ' its start.
+            reader.BaseStream.Position = Math.Max(0L, reader.BaseStream.Position - 40) ' 40 characters before end of file
             ' The first line read may be partial. Only the last complete line is kept and
             ' compared.
             Do Until reader.EndOfStream
@@ -116,9 +116,8 @@ Friend Class WhiteNoiseDocument : Inherits SSEDocument
             Dim ar As Archive = New Archive(fs, ArchiveOp.Load)
             ' The tag is all ASCII, so this is 17 bytes.
             Dim byteCount As Integer = StringUtils.UTF8StringToByteArray(WHITE_NOISE_TAG).Count
-            ' VB sizes arrays by their upper bound, so this holds byteCount + 1 bytes. Only the
-            ' first byteCount are filled.
-            Dim tccByteArray(byteCount) As Byte
+            ' VB sizes arrays by their upper bound, so this holds exactly byteCount bytes.
+            Dim tccByteArray(byteCount - 1) As Byte
 
             ' Serialize writes the tag bytes last, so they sit at the very end of a binary
             ' file.

@@ -414,6 +414,15 @@ Public Class EventDocumentTests
         Assert.StartsWith("DL1", File.ReadAllLines(exported)(0))
     End Sub
 
+    <Fact>
+    Public Sub SsePlotTextShorterThanTheWhiteNoiseTagSearchOpensEmpty()
+        Dim fileName As String = Path.Combine(_folder, "short.txt")
+        File.WriteAllLines(fileName, {"[SSE Plot]"})
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(fileName, IEventDocument.EventDataType.SSEBlockEvent)
+            Assert.Equal(0, doc.GetChannelCount())
+        End Using
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
