@@ -120,6 +120,7 @@ Friend Class WhiteNoiseResponseDownLoader
 
     Private Sub Consume(waitView As IStatusView, doc As WhiteNoiseDocument, token As Threading.CancellationToken)
         Using (log.VerboseCall())
+            Try
             While Not Buffers.IsCompleted
                 ' Will block waiting for data to be added to the buffer.
                 Using producer = Buffers.GetConsumingEnumerable(token).GetEnumerator
@@ -137,10 +138,12 @@ Friend Class WhiteNoiseResponseDownLoader
                     End While
                 End Using
             End While
+            Finally
             ' After cancellation, data decoded so far is discarded rather than left partial.
             If token.IsCancellationRequested Then
                 doc.RawDataCollection.Clear()
             End If
+            End Try
         End Using
     End Sub
 
