@@ -98,8 +98,9 @@ Friend Class AlarmsDialog
     End Property
 
     Public Shared Sub RefreshAlarms()
-        If _frm IsNot Nothing Then
-            _frm.DoRefreshAlarms()
+        Dim frm As AlarmsDialog = _frm
+        If frm IsNot Nothing Then
+            frm.DoRefreshAlarms()
         End If
     End Sub
 
@@ -144,6 +145,10 @@ Friend Class AlarmsDialog
     End Sub
 
     Private Sub loadAlarms_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _loadAlarms.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            EventUtils.AddExceptionToEventLog(e.Error, True)
+            Exit Sub
+        End If
         UpdateDataSource(CType(e.Result, DataTable))
     End Sub
 
@@ -235,10 +240,12 @@ Friend Class AlarmsDialog
             Dim plugIn As IDevicePlugin = TryCast(kvp.Value, IDevicePlugin)
             If plugIn IsNot Nothing AndAlso plugIn.PluginState = PluginState.Valid AndAlso plugIn.Domain.IsConnected Then
 
-                ' Each controller subscribes to OnNewAlarm at most once per dialog instance. The
+                ' Each controller subscribes to OnNewAlarm at most once per dialog instance, the
+                ' handler an earlier instance added being removed first. The
                 ' key is the ID as eight uppercase hex digits, for example 255 becomes "000000FF".
                 If Not _activeHandlers.Contains(plugIn.Domain.ProductInfo.ControllerID.ToString("X8", CultureInfo.InvariantCulture)) Then
                     _activeHandlers.Add(plugIn.Domain.ProductInfo.ControllerID.ToString("X8", CultureInfo.InvariantCulture))
+                    RemoveHandler plugIn.Domain.OnNewAlarm, AddressOf RefreshAlarms
                     AddHandler plugIn.Domain.OnNewAlarm, AddressOf RefreshAlarms
                 End If
 
