@@ -125,7 +125,7 @@ Public Class PluginCollection
                         plugin.SupportedLanguages.Add(New SupportedLanguageItem(language, isInstalled))
                     Next
                 Catch ex As Exception
-                    ' Nothing to do
+                    log.WarnFormat("Could not read the supported languages of plugin '{0}': {1}", plugin.DeviceName, ex)
                 End Try
             Next
         End Using
