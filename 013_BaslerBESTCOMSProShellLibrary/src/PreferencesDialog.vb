@@ -129,7 +129,7 @@ Partial Public Class PreferencesDialog
             _commnicationReadTimeout = 0
         End If
 
-        If Not Integer.TryParse(ReadAppSetting(AppSettingsEnum.CommDefaultAddressBridgeTOT, "B0000"), _defaultAddrBridgeTOT) Then
+        If Not Integer.TryParse(ReadAppSetting(AppSettingsEnum.CommDefaultAddressBridgeTOT, "B0000"), System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, _defaultAddrBridgeTOT) Then
             _defaultAddrBridgeTOT = 0
         End If
 
@@ -278,7 +278,7 @@ Partial Public Class PreferencesDialog
         End Select
         uiCommRetries.Text = _communicationRetries.ToString()
         uiCommTimeout.Text = _commnicationReadTimeout.ToString()
-        uiDefaultBridgeAddr.Text = _defaultAddrBridgeTOT.ToString()
+        uiDefaultBridgeAddr.Text = _defaultAddrBridgeTOT.ToString("X")
 
         'Graph
         uiDisplayChnlNames.Checked = _displayChnlNames

@@ -43,4 +43,15 @@ Public Class PreferencesTests
         Assert.False(CBool(AppDatabase.ReadSystemSettingShared(SystemSettingEnum.uiActivationMessageVisibility, Boolean.FalseString)))
     End Sub
 
+    ''' <summary>The stored bridge address is hex text (the default B0000); OK keeps it, not 0.</summary>
+    <Fact>
+    Public Sub StoredBridgeAddressIsKept()
+        AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.CommDefaultAddressBridgeTOT, "B0000")
+
+        ShowAndConfirm(Sub(find)
+                       End Sub)
+
+        Assert.Equal("B0000", AppDatabase.ReadSettingShared(AppSettingsEnum.CommDefaultAddressBridgeTOT))
+    End Sub
+
 End Class
