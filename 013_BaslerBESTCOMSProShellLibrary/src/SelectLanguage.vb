@@ -77,7 +77,6 @@ Public Class SelectLanguage
         LoadSettings()
 
         ' Show dialog if needed
-        If StartupMode = enumStartupMode.UseDefaultCulture Then StartupMode = enumStartupMode.ShowDialog
         If ForceShow OrElse StartupMode = enumStartupMode.ShowDialog Then
             ' The form has no control box, so only OK, Enter or a double-click on the list closes
             ' it. It also closes by itself when no cultures are found.
@@ -100,7 +99,7 @@ Public Class SelectLanguage
             End If
         End If
         ' This runs on every path, including when the dialog was not shown.
-        SelectedLanguage.SelectedCulture = Me.SelectedCulture
+        SelectedLanguage.SelectedCulture = Thread.CurrentThread.CurrentUICulture
     End Sub
 
     Public Shared Function IsMultiLanguageEnabled() As Boolean

@@ -83,4 +83,46 @@ Public Class StartTests
         Assert.False(plugin.GetLanguageDetails("fr").IsInstalled)
     End Sub
 
+    ''' <summary>
+    ''' The user picks French and "Use Default Language" in the language dialog and saves; at the
+    ''' next start the dialog is not shown again and the program's threads take the default language.
+    ''' </summary>
+    <Fact>
+    Public Sub DefaultLanguageChosenIsKeptAtTheNextStart()
+        ' The dialog lists the cultures whose folders are beside the program.
+        Dim folder As String = Path.Combine(Path.GetDirectoryName(GetType(SelectLanguage).Assembly.Location), "fr")
+        Dim made As Boolean = Not Directory.Exists(folder)
+        Directory.CreateDirectory(folder)
+        Dim ui As Globalization.CultureInfo = Thread.CurrentThread.CurrentUICulture
+        Dim shown As New List(Of SelectLanguage)
+        Dim choose As EventHandler = Sub(sender, e)
+                                         Dim dialog = System.Windows.Forms.Application.OpenForms.OfType(Of SelectLanguage)().FirstOrDefault()
+                                         If dialog Is Nothing OrElse shown.Contains(dialog) Then Return
+                                         shown.Add(dialog)
+                                         Dim list = CType(dialog.Controls.Find("uiCulturesList", True).Single(), System.Windows.Forms.ListBox)
+                                         list.SelectedIndex = list.FindStringExact(New Globalization.CultureInfo("fr").NativeName)
+                                         CType(dialog.Controls.Find("uiDefault", True).Single(), System.Windows.Forms.RadioButton).Checked = True
+                                         CType(dialog.Controls.Find("uiOK", True).Single(), System.Windows.Forms.Button).PerformClick()
+                                     End Sub
+        AddHandler System.Windows.Forms.Application.Idle, choose
+        Try
+            Using dialog As New SelectLanguage()
+                dialog.LoadSettingsAndShow(True)
+            End Using
+            ' The next start begins in the default language.
+            Thread.CurrentThread.CurrentUICulture = ui
+            Using dialog As New SelectLanguage()
+                dialog.LoadSettingsAndShow(False)
+            End Using
+
+            Assert.Equal(1, shown.Count)
+            Assert.Equal(ui, SelectedLanguage.SelectedCulture)
+        Finally
+            RemoveHandler System.Windows.Forms.Application.Idle, choose
+            Thread.CurrentThread.CurrentUICulture = ui
+            SelectedLanguage.SelectedCulture = ui
+            If made Then Directory.Delete(folder)
+        End Try
+    End Sub
+
 End Class
