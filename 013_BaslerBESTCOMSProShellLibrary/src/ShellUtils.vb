@@ -84,8 +84,9 @@ Public NotInheritable Class ShellUtils
         End If
 
         If _compareConfigFileDialog IsNot Nothing Then
-            _compareConfigFileDialog.Close()
-            _compareConfigFileDialog.Dispose()
+            Dim compareView As ConfigFileCompareView = _compareConfigFileDialog
+            compareView.Close()
+            compareView.Dispose()
             _compareConfigFileDialog = Nothing
         End If
 
