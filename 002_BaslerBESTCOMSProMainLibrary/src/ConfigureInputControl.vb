@@ -393,7 +393,6 @@ Public Class ConfigureInputControl
                     lblReadOnly.Visible = True
                     'Added logic to disable the port list if the device is not in operating (online) state
                 Else
-                    lblReadOnly.Visible = False
                     ' The state label is hidden above and only made visible again here.
                     If IsBlock_ListEnabled = False Then
                         lblStateRestrictions.Visible = True
