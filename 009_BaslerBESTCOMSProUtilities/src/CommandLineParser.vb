@@ -60,11 +60,7 @@ Public Class CommandLineParser
             System.Diagnostics.Trace.WriteLine(arg)
         Next
 
-        'If a parameter is still set to non-nothing, then add it to dictionary as a flag
-        If Not parameter Is Nothing Then
-            ' A switch at the end of the list with no value is stored as "True".
-            _parameters(parameter) = Boolean.TrueString
-        End If
+        AddPendingFlag()
     End Sub
 
     ''' <summary>
@@ -76,14 +72,19 @@ Public Class CommandLineParser
     Public Sub New(arg As String)
         ParseString(arg)
 
-        'If a parameter is still set to non-nothing, then add it to dictionary as a flag
-        If Not parameter Is Nothing Then
-            _parameters(parameter) = Boolean.TrueString
-        End If
+        AddPendingFlag()
     End Sub
 #End Region
 
 #Region "Functions"
+
+    Private Sub AddPendingFlag()
+        'If a parameter is still set to non-nothing, then add it to dictionary as a flag
+        If Not parameter Is Nothing Then
+            ' A switch at the end of the list with no value is stored as "True".
+            _parameters(parameter) = Boolean.TrueString
+        End If
+    End Sub
 
     ''' ----------------------------------------------------------------------------
     ''' <summary>
