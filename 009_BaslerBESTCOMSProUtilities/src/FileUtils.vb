@@ -60,7 +60,6 @@ Public NotInheritable Class FileUtils
         ' Returns False only when the user cancels the dialog. Write errors are rethrown after
         ' the message box, so the Catch never returns a value.
         Dim operationSucceeded As Boolean = True
-        Dim writer As StreamWriter = Nothing
 
         ' Setup defaults if no values are passed in
         If filter = "*EMPTY*" Then
@@ -98,13 +97,13 @@ Public NotInheritable Class FileUtils
             End If
 
             ' Write the text to the file
-            writer = File.CreateText(fileNameAndPath)
-            ' File.CreateText, on the line above, truncates an existing file or creates a new
-            ' one and writes UTF-8.
-            writer.Write(text)
+            Using writer As StreamWriter = File.CreateText(fileNameAndPath)
+                ' File.CreateText, on the line above, truncates an existing file or creates a new
+                ' one and writes UTF-8.
+                writer.Write(text)
+            End Using
             ' The writer is flushed and closed before the timestamps are set, so no buffered
-            ' write lands after them.
-            DisposeStreamWriter(writer)
+            ' write lands after them; a failed write closes it too.
 
             File.SetLastWriteTime(fileNameAndPath, System.DateTime.Now)
             File.SetLastAccessTime(fileNameAndPath, System.DateTime.Now)
@@ -112,12 +111,6 @@ Public NotInheritable Class FileUtils
             ' By now fileNameAndPath holds the dialog choice, so the title names the file that
             ' failed.
             System.Windows.Forms.MessageBox.Show(ex.Message, String.Format(MLString.ml_string(68, "Error Writing Text To File:  {0}"), fileNameAndPath), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            If writer IsNot Nothing Then
-                Try
-                    writer.Dispose()
-                Catch
-                End Try
-            End If
             operationSucceeded = False
             Throw
         End Try
