@@ -79,7 +79,6 @@ Public NotInheritable Class EventFileExportComtrade
       log.Error(ex)
       Throw
     End Try
-    Return Nothing
   End Function
 
   ''' <summary> Creates a config channel from event channel. </summary>
