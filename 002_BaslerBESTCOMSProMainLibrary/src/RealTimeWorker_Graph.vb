@@ -47,8 +47,8 @@ Public Class RealTimeWorker_Graph
 
     ''' <summary>
     ''' Points of each mapping go into their own list, which is flushed when x is a nonzero
-    ''' multiple of SampleSize. With 10, the first flush holds x 0 to 10 and later ones 10
-    ''' samples each. If SampleSize is 0 or less, nothing is sent.
+    ''' multiple of SampleSize, and at the last x. With 10, the first flush holds x 0 to 10 and
+    ''' later ones 10 samples each. If SampleSize is 0 or less, nothing is sent.
     ''' </summary>
     Protected Overrides Function DoWork(ByVal objUser As Object) As Integer
         Dim PointsToSample As New Dictionary(Of Integer, List(Of ZGphPoint))
