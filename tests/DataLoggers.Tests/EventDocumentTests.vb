@@ -80,16 +80,7 @@ Public Class EventDocumentTests
     Public Sub SsePlotImportedFromTextIsSavedAndOpened()
         ' An SSE plot text file as SEBlockEvent.SaveTextFile writes it: the frequencies and one
         ' gain/phase pair.
-        Dim text As String = Path.Combine(_folder, "plot.txt")
-        File.WriteAllLines(text, {
-            "[SSE Plot]",
-            "Block: SSE1" & vbTab & "Start Time: 12/01/2026 10:20:30.500  " & vbTab & "End Time: 12/01/2026 10:21:00.000  ",
-            "ControllerID=1A2B",
-            "",
-            "[Data]",
-            "FREQUENCY" & vbTab & "AMPLITUDE1" & vbTab & vbTab & "PHASE1" & vbTab & vbTab,
-            "1.0e+000" & vbTab & "2.5e+000" & vbTab & "-1.0e+001" & vbTab,
-            "1.0e+001" & vbTab & "1.5e+000" & vbTab & "-4.5e+001" & vbTab})
+        Dim text As String = WriteSsePlot("plot.txt", SSE_BLOCK_LINE)
         Dim saved As String = Path.Combine(_folder, "plot.sse")
         Using doc As IEventDocument = DocumentFactory.OpenDocument(text, IEventDocument.EventDataType.SSEBlockEvent)
             doc.SaveDocument(saved)
