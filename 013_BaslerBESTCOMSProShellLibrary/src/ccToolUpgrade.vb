@@ -76,7 +76,9 @@ Friend NotInheritable Class ccToolUpgrade
 
         ' Only the old tool's registry data depends on this key; the folders above and the path
         ' settings below are written even when it is absent.
-        If My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}") IsNot Nothing Then
+        Dim oldKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}")
+        If oldKey IsNot Nothing Then
+          oldKey.Close()
           UpdateEthernetHosts(MyDatabase)
           UpdateRemoteHosts(MyDatabase)
           UpdateCurrentLocations(MyDatabase)
@@ -253,14 +255,15 @@ Friend NotInheritable Class ccToolUpgrade
     Dim builder As StringBuilder
 
     Try
-      Dim hostKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\{KEY_NAME}")
+      Using hostKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\{KEY_NAME}")
       If hostKey IsNot Nothing Then
         Dim numHosts As Integer = Convert.ToInt32(hostKey.GetValue(NUMBER_HOSTS_KEY, 0))
 
         ' Host IDs are the registry indexes 1 to NumberHosts. A missing subkey or value throws,
-        ' which ends the import of this host and all later ones; rows already inserted stay.
+        ' which is logged and ends the import of this host only; rows already inserted stay.
         For hostNumber As Integer = 1 To numHosts
-          Dim host As RegistryKey = hostKey.OpenSubKey($"{SUBKEY_NAME}#{hostNumber}")
+          Try
+          Using host As RegistryKey = hostKey.OpenSubKey($"{SUBKEY_NAME}#{hostNumber}")
 
           builder = New StringBuilder
 
@@ -296,13 +299,19 @@ Friend NotInheritable Class ccToolUpgrade
             builder.Append("GETDATE(), GETDATE())")
             database.ExecuteQuery(builder.ToString)
           Next
+          End Using
+          Catch ex As Exception
+            log.Warn(ex)
+          End Try
 
         Next
 
       End If
+      End Using
 
     Catch ex As Exception
       'No ethernet hosts where found.  Just skip the host
+      log.Warn(ex)
     End Try
 
   End Sub
@@ -315,12 +324,13 @@ Friend NotInheritable Class ccToolUpgrade
     Dim builder As StringBuilder
 
     Try
-      Dim remoteKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\PhoneList")
+      Using remoteKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\PhoneList")
       If remoteKey IsNot Nothing Then
         Dim numHosts As Integer = Convert.ToInt32(remoteKey.GetValue(NUMBER_RHOSTS_KEY, 0))
 
         For hostNumber As Integer = 1 To numHosts
-          Dim remoteHost As RegistryKey = remoteKey.OpenSubKey($"PhoneList#{hostNumber}")
+          Try
+          Using remoteHost As RegistryKey = remoteKey.OpenSubKey($"PhoneList#{hostNumber}")
 
           builder = New StringBuilder
 
@@ -339,12 +349,18 @@ Friend NotInheritable Class ccToolUpgrade
           builder.Append("GETDATE(), GETDATE())")
 
           database.ExecuteQuery(builder.ToString)
+          End Using
+          Catch ex As Exception
+            log.Warn(ex)
+          End Try
         Next
 
       End If
+      End Using
 
     Catch ex As Exception
       'No phone numbers were found.  Just skip the remote hosts
+      log.Warn(ex)
     End Try
 
   End Sub
@@ -357,12 +373,13 @@ Friend NotInheritable Class ccToolUpgrade
     Dim builder As StringBuilder
 
     Try
-      Dim locationKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\DialProp")
+      Using locationKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\DialProp")
       If locationKey IsNot Nothing Then
         Dim numLocations As Integer = Convert.ToInt32(locationKey.GetValue(NUMBER_CURLOC_KEY, 0))
 
         For locationNumber As Integer = 1 To numLocations
-          Dim location As RegistryKey = locationKey.OpenSubKey($"DialProp#{locationNumber}")
+          Try
+          Using location As RegistryKey = locationKey.OpenSubKey($"DialProp#{locationNumber}")
 
           builder = New StringBuilder
 
@@ -383,12 +400,18 @@ Friend NotInheritable Class ccToolUpgrade
           builder.Append("GETDATE(), GETDATE())")
 
           database.ExecuteQuery(builder.ToString)
+          End Using
+          Catch ex As Exception
+            log.Warn(ex)
+          End Try
         Next
 
       End If
+      End Using
 
     Catch ex As Exception
       'No locations were found.  Ignore the locations
+      log.Warn(ex)
     End Try
 
   End Sub
@@ -404,7 +427,7 @@ Friend NotInheritable Class ccToolUpgrade
     Dim value As String = String.Empty
 
     Try
-      Dim userRegKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\User")
+      Using userRegKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\User")
       If userRegKey IsNot Nothing Then
         Dim values() As String = userRegKey.GetValueNames()
 
@@ -421,6 +444,7 @@ Friend NotInheritable Class ccToolUpgrade
         Next
 
       End If
+      End Using
 
     Catch ex As Exception
       ' The first failure abandons the remaining values of this key; the warning names the last
@@ -429,7 +453,7 @@ Friend NotInheritable Class ccToolUpgrade
     End Try
 
     Try
-      Dim userRegKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\UserInitials")
+      Using userRegKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey($"{_oldRegistryKey}\UserInitials")
       If userRegKey IsNot Nothing Then
         Dim values() As String = userRegKey.GetValueNames()
 
@@ -446,6 +470,7 @@ Friend NotInheritable Class ccToolUpgrade
         Next
 
       End If
+      End Using
 
     Catch ex As Exception
       log.WarnFormat("Unable to copy setting {0} with value {1}", name, value)
@@ -481,8 +506,7 @@ Friend NotInheritable Class ccToolUpgrade
 
       If Not String.IsNullOrEmpty(alarmSourcePath) Then
         'We found a legacy alarm file so go ahead and wrap it with our access layer
-        Dim LegacyDb = New LegacyAccessDatabase(alarmSourcePath)
-        Dim AlarmDatabase = New AppDatabase
+        Using LegacyDb = New LegacyAccessDatabase(alarmSourcePath), AlarmDatabase = New AppDatabase
         Dim commandString As String
 
         'Copy over the controller types
@@ -540,6 +564,7 @@ Friend NotInheritable Class ccToolUpgrade
         Dim alarmMap As New System.Data.Common.DataColumnMapping("OverrideNumber", "OverrideNum")
         commandString = "Select *, 0 as SortID from Log"
         AlarmDatabase.InsertRecords("AlarmLog", LegacyDb.ReadData(commandString), {alarmMap})
+        End Using
 
       End If
     Catch ex As Exception

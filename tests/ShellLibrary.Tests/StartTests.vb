@@ -1,6 +1,7 @@
 Imports System.Collections.ObjectModel
 Imports System.Threading
 Imports Basler.BESTCOMSPro.Communications
+Imports Basler.BESTCOMSPro.DataLibrary
 Imports Basler.BESTCOMSPro.ShellLibrary
 Imports Basler.BESTCOMSPro.Utilities
 Imports Microsoft.Win32
@@ -67,6 +68,38 @@ Public Class StartTests
         Assert.True(starts(0).NewInstance)
         Assert.False(starts(1).NewInstance)
         Assert.Equal({"-f", "unit 1.bpf"}, starts(1).Args)
+    End Sub
+
+    ''' <summary>
+    ''' The first start imports the old tool's Ethernet hosts from its registry key: a host whose IP address is
+    ''' missing is left out, and the host after it still comes in.
+    ''' </summary>
+    <Fact>
+    Public Sub OldToolsHostAfterAnIncompleteOneIsImported()
+        Const oldKey As String = "Software\Basler Electric\CCTool"
+        Dim name As String = Guid.NewGuid().ToString()
+        Using hosts As RegistryKey = Registry.CurrentUser.CreateSubKey(oldKey & "\Hosts"),
+              incomplete As RegistryKey = hosts.CreateSubKey("Host#1"),
+              host As RegistryKey = hosts.CreateSubKey("Host#2")
+            hosts.SetValue("NumberHosts", 2)
+            incomplete.SetValue("HostName", "no address")
+            host.SetValue("HostName", name)
+            host.SetValue("IPAddress", &H100007F)  ' 127.0.0.1 as the old tool stored it
+            host.SetValue("NumModbusAddress", 0)
+        End Using
+        Try
+            Using db As New AppDatabase()
+                Dim upgrade As Type = GetType(ShellUtils).Assembly.GetType(GetType(ShellUtils).Namespace & ".ccToolUpgrade")
+                upgrade.GetMethod("UpdateEthernetHosts", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {db})
+                Using reader = db.ReadData($"SELECT IP_Address FROM EthernetHosts WHERE Description = '{name}'")
+                    Assert.True(reader.Read())
+                    Assert.Equal("127.0.0.1", reader("IP_Address").ToString().Trim())
+                End Using
+                db.ExecuteQuery($"DELETE FROM EthernetHosts WHERE Description = '{name}'")
+            End Using
+        Finally
+            Registry.CurrentUser.DeleteSubKeyTree(oldKey)
+        End Try
     End Sub
 
     <Fact>
