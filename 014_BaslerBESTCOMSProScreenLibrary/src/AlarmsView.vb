@@ -161,6 +161,10 @@ Friend Class AlarmsView
     Private Sub loadAlarms_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _loadAlarms.RunWorkerCompleted
         ' Reading e.Result rethrows any exception from DoWork, wrapped in a
         ' TargetInvocationException.
+        If e.Error IsNot Nothing Then
+            Log.Error(e.Error)
+            Exit Sub
+        End If
         UpdateDataSource(e.Result)
     End Sub
 
