@@ -265,6 +265,9 @@ Public Class AppConfigController
 
             If _refreshGridWorker IsNot Nothing AndAlso _refreshGridWorker.IsWorkerBusy Then
                 _refreshGridWorker.StopWorkerAndWait()
+            End If
+            If _refreshGridWorker IsNot Nothing Then
+                _refreshGridWorker.Dispose()
                 _refreshGridWorker = Nothing
             End If
 
@@ -454,7 +457,7 @@ Public Class AppConfigController
                         ' '%, UD1,%' matches it without matching on the "UD1" prefix of "UD12".
                         ' This needs stored lists to use ", " as the separator, as
                         ' ApplyViewFilters writes them.
-                        filter.AppendFormat("', ' + [{0}] + ',' LIKE '%, {1},%' OR ", column, usd)
+                        filter.AppendFormat("', ' + [{0}] + ',' LIKE '%, {1},%' OR ", column, usd.Replace("'", "''"))
 
                     Next
 
@@ -478,7 +481,7 @@ Public Class AppConfigController
 
                     For Each usd As String In _view.FilterList
 
-                        filter.AppendFormat("', ' + [{0}] + ',' LIKE '%, {1},%' OR ", column, usd)
+                        filter.AppendFormat("', ' + [{0}] + ',' LIKE '%, {1},%' OR ", column, usd.Replace("'", "''"))
 
                     Next
 
@@ -843,7 +846,7 @@ Public Class AppConfigController
             ' Port column visibility is read from Views(1), which exists only once a detail view
             ' has been created. For that reason the last master row is expanded for a moment when
             ' the main view is alone.
-            If TypeOf _view.uiData.Views(1) Is GridView Then
+            If _view.uiData.Views.Count > 1 AndAlso TypeOf _view.uiData.Views(1) Is GridView Then
                 For Each gc As GridColumn In (TryCast(_view.uiData.Views(1), GridView)).Columns
                     _ioColumnsVisible(gc.FieldName) = gc.Visible
                 Next
@@ -1925,7 +1928,7 @@ Public Class AppConfigController
         'Update the Block Config grid to show the new config file name
         If Not _ramConfigName.Equals(_app.RAMConfigName) OrElse
             Not _flashConfigName.Equals(_app.FlashConfigName) OrElse
-            Not _fileConfigName.Equals(_app.FileConfigName) Then
+            Not String.Equals(_fileConfigName, _app.FileConfigName) Then
             ' The stored names start empty, so the first differing name from _app triggers a label
             ' update.
             _view.UpdateConfigFileNames()
@@ -1947,7 +1950,7 @@ Public Class AppConfigController
 
             If Not _ramConfigName.Equals(_app.RAMConfigName) OrElse
                 Not _flashConfigName.Equals(_app.FlashConfigName) OrElse
-                Not _fileConfigName.Equals(_app.FileConfigName) Then
+                Not String.Equals(_fileConfigName, _app.FileConfigName) Then
 
                 _view.UpdateConfigFileNames()
 
