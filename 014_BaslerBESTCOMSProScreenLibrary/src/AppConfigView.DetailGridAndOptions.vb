@@ -227,7 +227,7 @@ Partial Public Class AppConfigView
 
         ' This is the baseline. The column checks below only ever set Cancel to True, so they can
         ' tighten this result but never reopen an editor.
-        e.Cancel = (IsEditable = False) OrElse (_currentHitInfo.InRowCell = False)
+        e.Cancel = (IsEditable = False) OrElse (_currentHitInfo Is Nothing) OrElse (_currentHitInfo.InRowCell = False)
 
         Dim lView As GridView = TryCast(sender, GridView)
         If (lView Is Nothing = False) Then

@@ -69,7 +69,7 @@ Partial Public Class AppConfigView
                     Select Case column.FieldName
                         Case AppConfigController.MainColumns.File_Input.ToString(), AppConfigController.MainColumns.Flash_Input.ToString(), AppConfigController.MainColumns.RAM_Input.ToString()
                             If Not GetSpecialCaptionDetail(column).Equals(column.Caption) Then
-                                column.Caption = GetSpecialCaptionMaster(column)
+                                column.Caption = GetSpecialCaptionDetail(column)
                                 column.BestFit()
                             End If
                     End Select
@@ -295,7 +295,7 @@ Partial Public Class AppConfigView
     Private Sub uiDataGridView_ShowingEditor(sender As Object, e As CancelEventArgs) Handles uiDataGridView.ShowingEditor
         ' Editing needs an editable view and a last mouse-down inside a row cell. _currentHitInfo
         ' is set by the detail grid's MouseDown.
-        e.Cancel = Not IsEditable OrElse Not _currentHitInfo.InRowCell
+        e.Cancel = Not IsEditable OrElse _currentHitInfo Is Nothing OrElse Not _currentHitInfo.InRowCell
 
         Dim view As GridView = TryCast(sender, GridView)
         If Not view Is Nothing Then
