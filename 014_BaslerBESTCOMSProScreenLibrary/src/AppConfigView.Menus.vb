@@ -427,7 +427,9 @@ Partial Public Class AppConfigView
 
             ' If no block matches the name, curBlock is Nothing.
             curBlock = TryCast(_controller.ACTUtils.GetBlock(blockName), Block)
-            _controller.DisplayBlockHelp(curBlock.BlockName)
+            If curBlock IsNot Nothing Then
+                _controller.DisplayBlockHelp(curBlock.BlockName)
+            End If
         End If
     End Sub
 
@@ -566,9 +568,9 @@ Partial Public Class AppConfigView
             mView = TryCast(uiData.FocusedView, GridView)
             blockName = mView.GetRowCellValue(_currentHitInfo.RowHandle, AppConfigController.IOColumns.Main_Block_Name.ToString).ToString
             curPortNumber = CInt(mView.GetRowCellValue(_currentHitInfo.RowHandle, AppConfigController.IOColumns.PortNumber.ToString))
-            ' The port is always looked up as an input. If nothing is found, the dialog is not
+            ' The port is looked up by the row's port type. If nothing is found, the dialog is not
             ' shown.
-            curIO = TryCast(_controller.ACTUtils.GetInput(blockName, curPortNumber), BlockIO)
+            curIO = TryCast(_controller.ACTUtils.GetPort(blockName, curPortNumber, AppConfigController.GetBlockIOType(mView.GetRowCellValue(_currentHitInfo.RowHandle, AppConfigController.IOColumns.PortType.ToString).ToString)), BlockIO)
 
             If curIO IsNot Nothing Then
 
@@ -752,6 +754,10 @@ Partial Public Class AppConfigView
                         Exit Sub
                 End Select
 
+                If _currentHitInfo.Column.FieldName = AppConfigController.MainColumns.Flash_User_Description.ToString Then
+                    sourceDescriptionColumn = _currentHitInfo.Column.FieldName
+                End If
+
                 _controller.ACTUtils.SetUserDescription(destConfigType, blockName, curPortNumber, curPortType, mView.GetRowCellValue(_currentHitInfo.RowHandle, sourceDescriptionColumn).ToString)
 
                 ' Only the focused row is updated after the description is set.
@@ -768,6 +774,10 @@ Partial Public Class AppConfigView
                     Case Else
                         Exit Sub
                 End Select
+
+                If _currentHitInfo.Column.FieldName = AppConfigController.MainColumns.Flash_User_Description.ToString Then
+                    sourceDescriptionColumn = _currentHitInfo.Column.FieldName
+                End If
 
                 ' The overload without port arguments sets the description of the block itself.
                 _controller.ACTUtils.SetUserDescription(destConfigType, blockName, mView.GetRowCellValue(_currentHitInfo.RowHandle, sourceDescriptionColumn).ToString)

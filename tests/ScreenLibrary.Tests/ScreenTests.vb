@@ -215,6 +215,37 @@ Public Class ScreenTests
         controller.Destroy()
     End Sub
 
+    ''' <summary>Engineering Units chosen on a block's output row opens the dialog for that output, not for the input of the same number.</summary>
+    <Fact>
+    Public Sub EngineeringUnitsOnAnOutputRowAreTheOutputs()
+        Dim controller As AppConfigController = OpenScreen(Of AppConfigController)(New DeviceAppDomain(), "AppConfigView")
+        Dim view As Control = controller.View
+        view.Show()
+        Dim blocks As DevExpress.XtraGrid.Views.Grid.GridView = CType(CType(view.Controls.Find("uiData", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim avr As Integer = Enumerable.Range(0, blocks.RowCount).Single(Function(i) CStr(blocks.GetRowCellValue(i, "Block_Name")) = "AVR")
+        blocks.ExpandMasterRow(avr, 0)
+        Application.DoEvents()
+        Dim ports As DevExpress.XtraGrid.Views.Grid.GridView = CType(blocks.GetDetailView(avr, 0), DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim output As Integer = Enumerable.Range(0, ports.RowCount).Single(Function(i) CStr(ports.GetRowCellValue(i, "PortType")) = "Output")
+
+        ' A right click in the output's File Input cell, then the menu's Engineering Units.
+        Dim surface As DataGridView = CType(GetType(DevExpress.XtraGrid.Views.Base.BaseView).GetField("Surface", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(ports), DataGridView)
+        ports.Focus()
+        Dim column As DataGridViewColumn = surface.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) TypeOf c.Tag Is DevExpress.XtraGrid.Columns.GridColumn AndAlso CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = "File_Input")
+        Dim cell As Drawing.Rectangle = surface.GetCellDisplayRectangle(column.Index, output, False)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(surface, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + 5, cell.Y + 5, 0)})
+        Dim port As String = Nothing
+        WhenShown("EngineeringUnitsDialog",
+            Sub(dialog)
+                port = dialog.Controls.Find("lblPort", True).Single().Text
+                dialog.Close()
+            End Sub)
+        CType(view.GetType().GetProperty("mnuEngineeringUnits", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), ToolStripMenuItem).PerformClick()
+
+        Assert.Equal("Output: " & vbTab & CStr(ports.GetRowCellValue(output, "Input_Output_Name")), port)
+        controller.Destroy()
+    End Sub
+
     <Fact>
     Public Sub AnUnassignedInputShowsAConstantOfZero()
         Dim app As New DeviceAppDomain()
