@@ -487,14 +487,15 @@ Partial Public Class AppConfigView
             ' The expanded blocks are captured before printing, so the Finally block can
             ' restore the user's expansion after ExpandAllDetailGrids has opened every row.
             Dim expandedBlocks As String = GetExpandedBlocks()
+            Dim refreshMode As RamRefreshModes = RamRefreshModes.None
             Try
                 _app.IsPrinting = True
                 _controller.AllowGridRefresh = False
                 RaiseEvent ReportProgress(Me, New IPrintable.Progress With {.State = IPrintable.Status.InProgress, .Message = MLString.ml_string(1329, "Printing Application Configuration View")})
-                Dim refreshMode As RamRefreshModes = RamRefreshMode
+                refreshMode = RamRefreshMode
                 ' Live RAM refresh is switched off while the document is built, so values
-                ' cannot change between rows of the report. The same mode is reattached after
-                ' CreateDocument.
+                ' cannot change between rows of the report. The same mode is reattached when
+                ' printing ends.
                 If refreshMode = RamRefreshModes.Full OrElse refreshMode = RamRefreshModes.Selected Then
                     AttachRamRefreshUpdates(RamRefreshModes.None)
                 End If
@@ -509,9 +510,6 @@ Partial Public Class AppConfigView
                 End If
                 link.Component = uiData
                 link.CreateDocument()
-                If refreshMode = RamRefreshModes.Full OrElse refreshMode = RamRefreshModes.Selected Then
-                    AttachRamRefreshUpdates(refreshMode)
-                End If
             Catch ex As Exception
                 MyBase.Log.Error(ex)
                 Dim message As String = MLString.ml_string(1330, "An error occurred generating the Application Configuration report.")
@@ -521,6 +519,9 @@ Partial Public Class AppConfigView
                 ' True whatever it was before printing.
                 _app.IsPrinting = False
                 ExpandSelectedBlocks(expandedBlocks)
+                If refreshMode = RamRefreshModes.Full OrElse refreshMode = RamRefreshModes.Selected Then
+                    AttachRamRefreshUpdates(refreshMode)
+                End If
                 _controller.AllowGridRefresh = True
             End Try
         End Using
