@@ -270,9 +270,9 @@ Friend Class AppConfigViewRepository
                                     ' Only rows whose RAM value or refresh state differs are
                                     ' rewritten and flagged. A flag set here stays set until
                                     ' UpdateViewData clears it.
-                                    If Not (appPort.RamValue.StringValue.Equals(portRow(IOColumns.RAM_Value.ToString)) AndAlso appPort.RamValueRefreshState.Equals(portRow(IOColumns.RAM_Value_Selected.ToString))) Then
+                                    If Not (appPort.RamValue.StringValue.Equals(portRow(IOColumns.RAM_Value.ToString)) AndAlso appPort.RamValueRefreshState.ToString.Equals(portRow(IOColumns.RAM_Value_Selected.ToString))) Then
                                         portRow(IOColumns.RAM_Value.ToString) = appPort.RamValue.StringValue
-                                        portRow(IOColumns.RAM_Value_Selected.ToString) = appPort.RamValueRefreshState
+                                        portRow(IOColumns.RAM_Value_Selected.ToString) = appPort.RamValueRefreshState.ToString
                                         Me._newDataAvailable = True
                                     End If
                                 End If
@@ -281,8 +281,7 @@ Friend Class AppConfigViewRepository
                         Next
                     Else
                         ' With no candidate rows there is nothing to apply, so any earlier pending
-                        ' flag is dropped.
-                        Me._newDataAvailable = False
+                        ' flag is kept.
                     End If
                 End If
 
