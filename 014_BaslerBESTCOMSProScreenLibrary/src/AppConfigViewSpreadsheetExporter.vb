@@ -238,13 +238,13 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
                 Case AppConfigController.MainColumns.File_User_Description
                     wkSheet.Column(10).Hidden = Not columnVisible
                 Case AppConfigController.MainColumns.Flash_Input
-                    wkSheet.Column(7).Hidden = Not columnVisible
+                    wkSheet.Column(7).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.MainColumns.Flash_User_Description
-                    wkSheet.Column(8).Hidden = Not columnVisible
+                    wkSheet.Column(8).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.MainColumns.RAM_Input
-                    wkSheet.Column(5).Hidden = Not columnVisible
+                    wkSheet.Column(5).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.MainColumns.RAM_User_Description
-                    wkSheet.Column(6).Hidden = Not columnVisible
+                    wkSheet.Column(6).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.MainColumns.User_Definitions
                     wkSheet.Column(4).Hidden = Not columnVisible
             End Select
@@ -352,21 +352,21 @@ Friend Class AppConfigViewSpreadsheetExporter : Implements IDisposable
                 Case AppConfigController.IOColumns.File_User_Description
                     wkSheet.Column(15).Hidden = Not columnVisible
                 Case AppConfigController.IOColumns.Flash_Input
-                    wkSheet.Column(11).Hidden = Not columnVisible
+                    wkSheet.Column(11).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.Flash_User_Description
-                    wkSheet.Column(12).Hidden = Not columnVisible
+                    wkSheet.Column(12).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.Mod_File
                     wkSheet.Column(16).Hidden = Not columnVisible
                 Case AppConfigController.IOColumns.Mod_Flash
-                    wkSheet.Column(13).Hidden = Not columnVisible
+                    wkSheet.Column(13).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.Mod_RAM
-                    wkSheet.Column(10).Hidden = Not columnVisible
+                    wkSheet.Column(10).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.RAM_Input
-                    wkSheet.Column(8).Hidden = Not columnVisible
+                    wkSheet.Column(8).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.RAM_User_Description
-                    wkSheet.Column(9).Hidden = Not columnVisible
+                    wkSheet.Column(9).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.RAM_Value
-                    wkSheet.Column(7).Hidden = Not columnVisible
+                    wkSheet.Column(7).Hidden = Not columnVisible OrElse Not _app.IsConnected
                 Case AppConfigController.IOColumns.User_Definitions
                     wkSheet.Column(6).Hidden = Not columnVisible
             End Select

@@ -246,6 +246,29 @@ Public Class ScreenTests
         controller.Destroy()
     End Sub
 
+    ''' <summary>A spreadsheet exported with no device connected keeps the RAM and Flash columns, which have nothing to show, hidden.</summary>
+    <Fact>
+    Public Sub AnExportWithNoDeviceHidesTheRamAndFlashColumns()
+        Dim controller As AppConfigController = OpenScreen(Of AppConfigController)(New DeviceAppDomain(), "AppConfigView")
+        Dim view As Control = controller.View
+        view.Show()
+        Dim workbook As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        WhenShown("DialogForm",
+            Sub(dialog)
+                dialog.Controls.OfType(Of ComboBox)().Single(Function(box) box.GetType() Is GetType(ComboBox) AndAlso box.Text = "").Text = workbook
+                dialog.Controls.OfType(Of Button)().Single(Function(button) button.Text = "Save").PerformClick()
+            End Sub)
+        CType(view.GetType().GetProperty("uiExport", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), DevExpress.XtraBars.BarButtonItem).PerformClick()
+        controller.Destroy()
+
+        Using book As New OfficeOpenXml.ExcelPackage(New FileInfo(workbook))
+            Dim blocks As OfficeOpenXml.ExcelWorksheet = book.Workbook.Worksheets("Blocks"), ports As OfficeOpenXml.ExcelWorksheet = book.Workbook.Worksheets("Ports")
+            Assert.All(Enumerable.Range(5, 4), Sub(column) Assert.True(blocks.Column(column).Hidden, "Blocks column " & column))
+            Assert.All(Enumerable.Range(7, 7), Sub(column) Assert.True(ports.Column(column).Hidden, "Ports column " & column))
+        End Using
+        File.Delete(workbook)
+    End Sub
+
     <Fact>
     Public Sub AnUnassignedInputShowsAConstantOfZero()
         Dim app As New DeviceAppDomain()
