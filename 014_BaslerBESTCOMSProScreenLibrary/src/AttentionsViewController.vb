@@ -89,9 +89,18 @@ Public Class AttentionsViewController
         ' cleared.
         StopAutoRefresh()
 
+        If _timer IsNot Nothing Then
+            _timer.Stop()
+            _timer.Dispose()
+            _timer = Nothing
+        End If
+
         _attentions = Nothing
         _view = Nothing
         If _dictSaveJobs IsNot Nothing Then
+            For Each worker As SaveEventWorker In _dictSaveJobs.Values
+                worker.CancelSave(worker.BlockName)
+            Next
             _dictSaveJobs.Clear()
             _dictSaveJobs = Nothing
         End If
@@ -266,9 +275,11 @@ Public Class AttentionsViewController
             Dim saveJob As SaveEventWorker = TryCast(sender, SaveEventWorker)
             If saveJob IsNot Nothing Then
                 log.VerboseFormat("{0} job is complete", saveJob.BlockName)
-                _view.UpdateBlockSaveState(saveJob.BlockName, AttentionsView.SaveStates.Save)
+                If _view IsNot Nothing Then
+                    _view.UpdateBlockSaveState(saveJob.BlockName, AttentionsView.SaveStates.Save)
+                End If
 
-                ' After Destroy the dictionary is Nothing, so per-job cleanup is skipped, but
+                ' After Destroy the dictionary is Nothing, so the job is only destroyed, and
                 ' the count below is still decremented.
                 If _dictSaveJobs IsNot Nothing Then
                     If saveJob.Action = SaveEventWorker.EventMode.SaveEvent OrElse
@@ -281,6 +292,9 @@ Public Class AttentionsViewController
                     End If
                     RemoveHandler saveJob.WorkerComplete, AddressOf SaveEventWorkerComplete
                     _dictSaveJobs.Remove(saveJob.BlockName)
+                Else
+                    saveJob.Destroy()
+                    RemoveHandler saveJob.WorkerComplete, AddressOf SaveEventWorkerComplete
                 End If
                 saveJob = Nothing
 
@@ -404,6 +418,8 @@ Public Class AttentionsViewController
                 _sw.Stop()
                 _sw = Nothing
             End If
+
+            _resetEvent.Dispose()
         End Sub
 
         Public Sub DoWork()
