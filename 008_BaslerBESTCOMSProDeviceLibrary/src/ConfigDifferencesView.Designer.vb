@@ -22,6 +22,7 @@ Partial Class ConfigDifferencesView
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ConfigDifferencesView))
         Me.uiDifferences = New System.Windows.Forms.RichTextBox()
         Me.uiExport = New System.Windows.Forms.Button()
@@ -29,7 +30,7 @@ Partial Class ConfigDifferencesView
         Me.uiRefresh = New System.Windows.Forms.Button()
         Me.Panel2 = New System.Windows.Forms.Panel()
         Me.Panel3 = New System.Windows.Forms.Panel()
-        Me.BarManager1 = New DevExpress.XtraBars.BarManager()
+        Me.BarManager1 = New DevExpress.XtraBars.BarManager(Me.components)
         Me.Bar2 = New DevExpress.XtraBars.Bar()
         Me.BarSubItem1 = New DevExpress.XtraBars.BarSubItem()
         Me.uiShowDifferencesOnly = New DevExpress.XtraBars.BarCheckItem()
