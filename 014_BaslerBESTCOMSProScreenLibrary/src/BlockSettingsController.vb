@@ -687,6 +687,10 @@ Partial Public Class BlockSettingsController
     Me.GetBlockSettingsControl(cfg).uiDescription.Enabled = False
   End Sub
 
+  Private Sub EnableSummaryControls(cfg As ConfigType)
+    Me.GetBlockSettingsControl(cfg).uiDescription.Enabled = True
+  End Sub
+
   Private Function ShowFullPortNames(cfg As ConfigType) As Boolean
     Return Me.GetBlockSettingsControl(cfg).uiFullPortName.Checked
   End Function
@@ -806,6 +810,8 @@ Partial Public Class BlockSettingsController
     Me.PerformAction_BlockConfigIO(AddressOf Me.SetGridData)
     If Me.IsScreenReadOnly() Then
       Me.PerformAction_BlockConfig(AddressOf Me.DisableSummaryControls)
+    Else
+      Me.PerformAction_BlockConfig(AddressOf Me.EnableSummaryControls)
     End If
     Me.PerformAction_BlockConfig(AddressOf Me.UpdateExecutionControls)
   End Sub
@@ -878,7 +884,7 @@ Partial Public Class BlockSettingsController
       Me._timer.Interval = Convert.ToInt32(Me._interval.TotalMilliseconds)
       SetupRefreshTask(True)
       Me._timer.Start()
-    ElseIf Not enable Then
+    ElseIf Not enable AndAlso Me._refreshEnabled Then
       Me.SetupRefreshTask(False)
       If Me._timer IsNot Nothing Then
         Me._timer.Stop()
