@@ -155,7 +155,7 @@ Public Class ComPortSettingsView
     End Sub
 
     Private Sub uiConfigList_SelectedIndexChanged(sender As Object, e As EventArgs) Handles uiConfigList.SelectedIndexChanged
-        If Not String.IsNullOrEmpty(uiConfigList.SelectedItem.ToString) Then
+        If uiConfigList.SelectedItem IsNot Nothing AndAlso Not String.IsNullOrEmpty(uiConfigList.SelectedItem.ToString) Then
             ' The controller receives the description text, not the ConfigEntry.
             _controller.GetComPortSettings(uiConfigList.SelectedItem.ToString)
         End If
