@@ -69,6 +69,9 @@ Public Class ConfigDifferencesView
 
         ' _plugin is only set when the app implements IDeviceApp; otherwise it is still Nothing
         ' here.
+        If _plugin Is Nothing Then
+            Return
+        End If
         _reportData = _plugin.GetConfigurationDifferences(filter)
         uiDifferences.Text = _reportData
 
