@@ -44,6 +44,7 @@ Public Class ConfigurationMetrics
             Me.LoadMetrics(ConfigType.Flash, 4, nextID)
         End If
 
+        Me.uiModbusMap.DataSource = Nothing
         Me.uiModbusMap.DataSource = Me.metrics
         Me.uiModbusMap.ExpandAll()
         Me.uiModbusMap.BestFitColumns()
