@@ -291,8 +291,9 @@ Public Class ConfigureBlockControl
         For Each entry In assignments
             Dim input As IBlockIO = block.GetInput(entry.Key)
 
-            ' Inputs whose buffer entry is Nothing keep their existing assignment.
-            If entry.Value IsNot Nothing Then
+            ' Inputs whose buffer entry is Nothing keep their existing assignment, and buffered
+            ' names that are not inputs of this block are skipped.
+            If entry.Value IsNot Nothing AndAlso input IsNot Nothing Then
                 input.UpdateAssignment(entry.Value, _config, uiApplyToAll.Checked)
             End If
 
