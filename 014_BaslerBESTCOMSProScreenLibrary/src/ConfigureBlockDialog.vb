@@ -10,7 +10,7 @@ Public Class ConfigureBlockDialog
         _app = app
         owner = DirectCast(owner, Form)
         uiConfigureBlockControl.Initialize(app, config, block.BlockName)
-        Return MyBase.ShowDialog()
+        Return MyBase.ShowDialog(owner)
     End Function
     Private Sub uiBlockHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBlockHelp.Click
         _app.ProcessShellCommand(ShellCommands.Command.ViewHelp, Nothing)
