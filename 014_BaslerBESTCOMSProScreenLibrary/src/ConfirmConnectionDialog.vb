@@ -17,7 +17,7 @@ Public Class ConfirmConnectionDialog
         chkShowitInFuture.Checked = args.ShowInFuture
         _showInFuture = args.ShowInFuture
 
-        MyBase.ShowDialog()
+        MyBase.ShowDialog(owner)
     End Sub
 
     Private Sub btnIdcancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIdcancel.Click
