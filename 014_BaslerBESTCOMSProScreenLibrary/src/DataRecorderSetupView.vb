@@ -164,8 +164,9 @@ Public Class DataRecorderSetupView
             If Not String.IsNullOrEmpty(selectedName) Then
                 For Each node As TreeListNode In uiBlockList.Nodes
                     If TryCast(node.Tag, ILoggerBlock).BlockName = selectedName Then
-                        uiBlockList.SetFocusedNode(node)
                         _selectedByMe = True
+                        uiBlockList.SetFocusedNode(node)
+                        _selectedByMe = False
                         Exit For
                     End If
                 Next
