@@ -123,7 +123,7 @@ Partial Class DiagramSymbols
         '
         'DiagramSymbols
         '
-        Me.AcceptButton = Me.uiCancel
+        Me.AcceptButton = Me.uiOK
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.uiCancel

@@ -339,6 +339,23 @@ Public Class ScreenTests
         Assert.Equal("File", radios.Skip(5).Single(Function(radio) radio.Checked).Text)
     End Sub
 
+    ''' <summary>The symbol picked in the block's Diagram Symbols list is taken when the user presses Enter.</summary>
+    <Fact>
+    Public Sub EnterTakesTheSymbolPickedInTheDiagramSymbolsDialog()
+        Dim app As New DeviceAppDomain()
+        WhenShown("DiagramSymbols",
+            Sub(dialog)
+                Dim symbols As ListBox = CType(dialog.Controls.Find("uiSymbolsList", True).Single(), ListBox)
+                symbols.Focus()
+                symbols.SelectedIndex = 1
+                GetType(Form).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {Keys.Enter})
+            End Sub)
+        Using dialog As New DiagramSymbols()
+            Assert.Equal(DialogResult.OK, dialog.ShowDialog(app, "AVR", SelectedItemTypes.Block, DisplaySymbolType.LightContactor))
+            Assert.Equal(DisplaySymbolType.DFR, dialog.DisplaySymbol)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ModbusSettingsOfAFileWithNoAddressEntryAreNotAvailable()
         Dim controller As New ModbusConfigurationController()
