@@ -196,7 +196,7 @@ Partial Class DiagramView
     Private Sub uiBlockList_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles uiBlockList.CellMouseDown
         ' RowIndex -1 is the column header and is ignored. Making the clicked cell current ensures
         ' the menu action applies to the right-clicked row.
-        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             uiBlockList.CurrentCell = uiBlockList(e.ColumnIndex, e.RowIndex)
             _cellClick = True
         End If
@@ -518,7 +518,7 @@ Partial Class DiagramView
                             Dim token = CancelToken
                             ' Cancellation is checked only between pages. Pages already drawn stay
                             ' in the document, and EndPrint in Finally still runs.
-                            If token.IsCancellationRequested Then Exit For
+                            If Not IsPrintSelectedRegionMode AndAlso token.IsCancellationRequested Then Exit For
 
                             RaiseEvent Progress(Me, New MainLibrary.IPrintable.Progress _
                                                         With {.State = MainLibrary.IPrintable.Status.Pending,
