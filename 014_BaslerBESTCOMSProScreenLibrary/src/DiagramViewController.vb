@@ -550,7 +550,9 @@ Public Class DiagramViewController
         ' is then moved to the cell's column left edge and row top, which is where the context
         ' menu opens.
         Dim result As DataGridView.HitTestInfo = _view.uiBlockList.HitTest(point.X, point.Y)
+        If result.RowIndex < 0 Then Return
         _view.uiBlockList.ClearSelection()
+        _view.uiBlockList.CurrentCell = _view.uiBlockList.Rows(result.RowIndex).Cells(0)
         _view.uiBlockList.Rows(result.RowIndex).Selected = True
 
         point.X = result.ColumnX
@@ -1740,6 +1742,10 @@ Public Class DiagramViewController
             If disposing Then
 
                 LocalDispose()
+
+                If _enableRamRefresh Then
+                    _deviceApp.RamRefreshTask.Detach(Me, Nothing)
+                End If
 
                 If _timer IsNot Nothing Then
                     _timer.Stop()

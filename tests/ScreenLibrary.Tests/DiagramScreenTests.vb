@@ -132,4 +132,22 @@ Public Class DiagramScreenTests
             Assert.InRange(page.Height * .Document.ScaleFactor, 1, .PageSettings.UsablePageSizeInPixels.Height)
         End With
     End Sub
+
+    ''' <summary>A right press on a row of the block list let go beside the columns, off the rows, opens no menu and throws nothing.</summary>
+    <Fact>
+    Public Sub ARightPressOnTheBlockListLetGoOffItsRowsOpensNoMenu()
+        Dim app As New DeviceAppDomain()
+        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
+        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
+                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        controller.View.Show()
+        Dim blocks As DataGridView = CType(controller.View.Controls.Find("uiBlockList", True).Single(), DataGridView)
+        Dim first As Drawing.Rectangle = blocks.GetCellDisplayRectangle(0, 0, False)
+
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(blocks, {New MouseEventArgs(MouseButtons.Right, 1, first.X + 5, first.Y + 5, 0)})
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(blocks, {New MouseEventArgs(MouseButtons.Right, 1, blocks.ClientSize.Width - 3, first.Y + 5, 0)})
+
+        Assert.False(CType(controller.View.GetType().GetProperty("BlockListContextMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(controller.View), ContextMenuStrip).Visible)
+        controller.View.Close()
+    End Sub
 End Class
