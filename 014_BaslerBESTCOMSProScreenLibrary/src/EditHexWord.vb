@@ -168,6 +168,10 @@ Friend Class EditHexWord
             _lastIndex = uiType.SelectedIndex
         Catch ex As Exception
             log.Error(ex)
+            ' Put the selection back to the format of the text; -1 makes the handler only record the index.
+            Dim previousIndex As Integer = _lastIndex
+            _lastIndex = -1
+            uiType.SelectedIndex = previousIndex
         End Try
     End Sub
 
