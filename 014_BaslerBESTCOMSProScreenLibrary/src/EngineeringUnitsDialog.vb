@@ -127,16 +127,24 @@ Public Class EngineeringUnitsDialog
     ''' </summary>
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
         ' _port is set only by the port overload, so a port takes precedence over _engUnits.
-        If _port IsNot Nothing Then
-            UpdateEngUnits()
-        ElseIf _engUnits IsNot Nothing Then
-            ' CInt rounds to even, so "2.5" stores 2; text that is not numeric, or a Precision
-            ' outside 0–255, throws here before DialogResult is set.
-            _engUnits.Offset = CInt(txtOffset.Text)
-            _engUnits.Precision = CByte(txtPrecision.Text)
-            _engUnits.ScaleFactor = CSng(txtScaleFactor.Text)
-            _engUnits.StringUnits = txtUnitsText.Text
-        End If
+        Try
+            If _port IsNot Nothing Then
+                UpdateEngUnits()
+            ElseIf _engUnits IsNot Nothing Then
+                ' CInt rounds to even, so "2.5" stores 2; text that is not numeric, or a Precision
+                ' outside 0–255, is reported and the dialog stays open.
+                Dim offset As Integer = CInt(txtOffset.Text)
+                Dim precision As Byte = CByte(txtPrecision.Text)
+                Dim scaleFactor As Single = CSng(txtScaleFactor.Text)
+                _engUnits.Offset = offset
+                _engUnits.Precision = precision
+                _engUnits.ScaleFactor = scaleFactor
+                _engUnits.StringUnits = txtUnitsText.Text
+            End If
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show(Me, ex.Message)
+            Return
+        End Try
 
         ' OK_Button carries no DialogResult of its own, so the result is set here.
         Me.DialogResult = DialogResult.OK
@@ -162,6 +170,10 @@ Public Class EngineeringUnitsDialog
     '''Copy settings to the constant object
     '''</summary>
     Private Sub UpdateEngUnits()
+        Dim offset As Integer = CInt(txtOffset.Text)
+        Dim precision As Byte = CByte(txtPrecision.Text)
+        Dim scaleFactor As Single = CSng(txtScaleFactor.Text)
+
         ' Same index-plus-one rule; with no item selected, -1 stores 0.
         _port.DefaultDisplayBase = CShort(uiDefaultDisplay.SelectedIndex + 1)
 
@@ -172,9 +184,9 @@ Public Class EngineeringUnitsDialog
         End If
 
         With _port.get_EngineerUnits(_config)
-            .Offset = CInt(txtOffset.Text)
-            .Precision = CByte(txtPrecision.Text)
-            .ScaleFactor = CSng(txtScaleFactor.Text)
+            .Offset = offset
+            .Precision = precision
+            .ScaleFactor = scaleFactor
             .StringUnits = txtUnitsText.Text
         End With
 

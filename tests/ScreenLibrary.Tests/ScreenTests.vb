@@ -71,6 +71,36 @@ Public Class ScreenTests
         Assert.Empty(app.Purchased)
         Assert.Contains("Unable to purchase block", message)
     End Sub
+
+    ''' <summary>
+    ''' An offset that is not a number is told on OK, and the port keeps its display as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub AnOffsetThatIsNotANumberIsToldAndLeavesThePortAsItWas()
+        Dim app As New DeviceAppDomain()
+        Dim port As IBlockIO = app.BlockList.GetBlock("AVR").FindInput("SETPOINT")
+        Dim display = port.get_DisplayBase(ConfigType.File)
+        Dim told As Boolean = False
+        WhenShown("EngineeringUnitsDialog",
+            Sub(dialog)
+                WhenShown("MessageBoxForm",
+                    Sub(box)
+                        told = True
+                        box.Close()
+                    End Sub)
+                CType(dialog.Controls.Find("chkDisplayUnits", True).Single(), CheckBox).Checked = True
+                dialog.Controls.Find("txtOffset", True).Single().Text = "ten"
+                CType(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
+                CType(dialog.Controls.Find("Cancel_Button", True).Single(), Button).PerformClick()
+            End Sub)
+
+        Using dialog As New EngineeringUnitsDialog()
+            dialog.ShowDialog(app, "AVR", port, ConfigType.File)
+        End Using
+
+        Assert.True(told)
+        Assert.Equal(display, port.get_DisplayBase(ConfigType.File))
+    End Sub
     ''' <summary>
     ''' A monitor view kept in the application database (BestcomsPro.dat in the Data folder beside
     ''' the program, here the test host), holding one input port of the settings file's AVR block.
