@@ -197,7 +197,7 @@ Partial Class EvntView
         winsizes.Add(New WindowSize("30 min", TimeSpan.FromMinutes(30)))
         winsizes.Add(New WindowSize("1 hr", TimeSpan.FromHours(1)))
         winsizes.Add(New WindowSize("2 hr", TimeSpan.FromHours(2)))
-        winsizes.Add(New WindowSize("5 hr", TimeSpan.FromHours(6)))
+        winsizes.Add(New WindowSize("5 hr", TimeSpan.FromHours(5)))
         winsizes.Add(New WindowSize("12 hr", TimeSpan.FromHours(12)))
         winsizes.Add(New WindowSize("1 day", TimeSpan.FromDays(1)))
         winsizes.Add(New WindowSize("2 day", TimeSpan.FromDays(2)))
@@ -308,7 +308,7 @@ Partial Class EvntView
         _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Interpolated, False)
         _gcuc.SetOption(GphChannelUCOptionEnum.XAxisShowDates, uiShowDates.Checked, False)
         _gcuc.SetOption(GphChannelUCOptionEnum.ShowGridLines, Not uiHideGridLines.Checked, False)
-        _gcuc.SetOption(GphChannelUCOptionEnum.ScaleLinesIndependently, Not uiScaleChannelsIndependently.Checked, False)
+        _gcuc.SetOption(GphChannelUCOptionEnum.ScaleLinesIndependently, uiScaleChannelsIndependently.Checked, False)
 
         'time window is small by default
         uiViewTimeInfo.Checked = True
@@ -630,19 +630,19 @@ Partial Class EvntView
     ''' unchecked.
     ''' </summary>
     Private Sub uiLineTypeNone_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeNone.CheckedChanged
-        _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.None, True)
+        If uiLineTypeNone.Checked Then _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.None, True)
     End Sub
 
     Private Sub uiLineTypeStep_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeStep.CheckedChanged
-        _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Step, True)
+        If uiLineTypeStep.Checked Then _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Step, True)
     End Sub
 
     Private Sub uiLineTypeInterpolated_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeInterpolated.CheckedChanged
-        _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Interpolated, True)
+        If uiLineTypeInterpolated.Checked Then _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Interpolated, True)
     End Sub
 
     Private Sub uiLineTypeSmooth_CheckedChanged(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles uiLineTypeSmooth.CheckedChanged
-        _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Smooth, True)
+        If uiLineTypeSmooth.Checked Then _gcuc.SetOption(GphChannelUCOptionEnum.ConnectingLineType, ZGphUtils.Line.LineType.Smooth, True)
     End Sub
 #End Region
 
