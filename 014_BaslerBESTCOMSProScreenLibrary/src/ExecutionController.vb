@@ -25,6 +25,7 @@ Public Class ExecutionController
     Private _exeViewUtils As ExeViewUtils ' this handles the View specific functionality
     Private _securityLevel As Integer
     Private disposedValue As Boolean = False        ' To detect redundant calls
+    Private _boldFont As System.Drawing.Font ' bold font shared by changed slot cells
 
 #End Region
 
@@ -138,7 +139,7 @@ Public Class ExecutionController
         _view.HideColumnFromUsers(MainColumns.Editable)
         _view.SetDataGridViewSortOrder(MainColumns.SortOrder, MainColumns.Block_Name)
         _view.AdjustDataGridColumnWidths()
-        _view.SetReferencedConfigType(_configurationType)
+        _view.SetReferencedConfigType(_referencedConfigType)
         _view.SyncModifiedByWithCheckbox() 'sync up the grid view with the block stratagy based on whether we are modified by something else
     End Sub
 
@@ -362,7 +363,10 @@ Public Class ExecutionController
                         ' red when the reference is File and no file name is loaded.
                         If _iExecutionStrategy(colNumber) <> _iConfigExecutionStrategy(colNumber) OrElse (_referencedConfigType = ConfigType.Settings AndAlso String.IsNullOrEmpty(_app.FileConfigName)) Then ' If an execution strategy bit value for any block has changed, set forecolor to red. (if the config type "File" name is blank, the config is compared to nothing so everything gets set red.)
                             e.Appearance.ForeColor = System.Drawing.Color.Red
-                            e.Appearance.Font = New System.Drawing.Font(e.Appearance.Font, FontStyle.Bold)
+                            If _boldFont Is Nothing Then
+                                _boldFont = New System.Drawing.Font(e.Appearance.Font, FontStyle.Bold)
+                            End If
+                            e.Appearance.Font = _boldFont
                         End If
                     End If
 
@@ -661,6 +665,10 @@ Public Class ExecutionController
                 If _configTable IsNot Nothing Then
                     _configTable.Clear()
                     _configTable.Dispose()
+                End If
+                If _boldFont IsNot Nothing Then
+                    _boldFont.Dispose()
+                    _boldFont = Nothing
                 End If
             End If
         End If

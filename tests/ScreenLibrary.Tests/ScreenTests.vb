@@ -346,6 +346,14 @@ Public Class ScreenTests
         controller.View.Close()
     End Sub
 
+    ''' <summary>Exe Flash opens comparing with the reference its view holds, File, not with Flash itself.</summary>
+    <Fact>
+    Public Sub ExeFlashOpensWithTheReferenceItsViewHolds()
+        Dim controller As ExecutionController = OpenScreen(Of ExecutionController)(New DeviceAppDomain(), "ExecutionView", "Flsh")
+        Assert.True(CType(controller.View.Controls.Find("uiFile", True).Single(), RadioButton).Checked)
+        controller.View.Close()
+    End Sub
+
     ''' <summary>The memory view's tabs and display choices and the Mainline Execution view's reference choices and check boxes show their captions whole; its reference chosen is the controller's.</summary>
     <Fact>
     Public Sub TheMemoryAndMainlineViewsShowTheirCaptionsWhole()
