@@ -94,20 +94,21 @@ Friend Class GphChannelMonitorController
 
     Private Delegate Sub DataAvailableDelegate(ByVal lineid As Integer, ByVal pts As List(Of ZGphPoint))
     Private Sub DataAvailable(ByVal lineid As Integer, ByVal pts As List(Of ZGphPoint)) Handles _mdl.DataAvailable
-        If _frm IsNot Nothing Then
+        Dim frm As EvntView = _frm
+        If frm IsNot Nothing Then
             If _MonitoringEnabled = True Then
-                If _frm.IsDisposed = False Then
+                If frm.IsDisposed = False Then
                     ' Points that arrive before FormShown are skipped here. They are still
                     ' picked up, because FormShown calls LoadInitialData when the logger
                     ' already holds data.
                     If isFormShown Then
                         Try
-                            If _frm.InvokeRequired = True Then
+                            If frm.InvokeRequired = True Then
                                 ' Points arrive on the logger's thread. Invoke runs this same
                                 ' method again on the UI thread, where the checks above are
                                 ' repeated before the graph is touched. The logger thread
                                 ' waits until that call finishes.
-                                _frm.Invoke(New DataAvailableDelegate(AddressOf DataAvailable), New Object() {lineid, pts})
+                                frm.Invoke(New DataAvailableDelegate(AddressOf DataAvailable), New Object() {lineid, pts})
                             Else
                                 ' Each line and the logger's buffered history are loaded once,
                                 ' before the first live points are appended. When the logger
