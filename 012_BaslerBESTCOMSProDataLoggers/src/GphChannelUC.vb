@@ -1166,7 +1166,7 @@ Partial Friend Class GphChannelUC
 
             Dim cursor2LineId As Integer
 
-            If foundOnlyCursor1 Then
+            If foundOnlyCursor1 AndAlso cName <> _C2NAME Then
                 c = CurveList.GetItem(lineId)
             ElseIf CurveList.HasCursor2(cursor2LineId) Then
                 ' BEAN-4676. If the cursor1 was moved out of the view to the right the C1 lable disappears.

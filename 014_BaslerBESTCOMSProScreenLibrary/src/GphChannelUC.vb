@@ -1492,9 +1492,9 @@ Friend Class GphChannelUC
             Dim lnInfo As LineInfoListClass.LineInfo = Nothing
             Dim id1, id2 As Integer
 
-            If LnInfoLst.HasCursor1(id1) Then
+            If cName = _C1NAME AndAlso LnInfoLst.HasCursor1(id1) Then
                 lnInfo = LnInfoLst.GetItem(id1)
-            ElseIf LnInfoLst.HasCursor2(id2) Then
+            ElseIf cName = _C2NAME AndAlso LnInfoLst.HasCursor2(id2) Then
                 lnInfo = LnInfoLst.GetItem(id2)
             Else
                 Exit Sub
@@ -2535,7 +2535,7 @@ Friend Class GphChannelUC
                     Dim noScale As Double = -1
                     Utilities.ZGphUtils.Line.MoveAndScaleVertical(uiGph, lnfo.Id.ToString, lnfo.CurYOffset, _YSettings.LineSize, noScale)
                     lnfo.LineGain = noScale
-                    lnfo.MinMax = GetAbsoluteMinMaxFromOffset(lnfo.Points)
+                    If lnfo.Points.Count > 0 Then lnfo.MinMax = GetAbsoluteMinMaxFromOffset(lnfo.Points)
                     lnfo.ZoomScale = noScale
 
                 Else
@@ -2554,11 +2554,12 @@ Friend Class GphChannelUC
                     lnfo.LineGain = lineGain
 
                     ' 6. Normalize line
-                    If hMinMax > Math.Pow(10, -100) Then 'jic
+                    If hMinMax > Math.Pow(10, -100) AndAlso lnfo.Points.Count > 0 Then 'jic
 
 
                         ' MinMax is the largest distance from the first point, rescaled by hMinMax
-                        ' / lineGain. When hMinMax is about zero, MinMax keeps its previous value.
+                        ' / lineGain. When hMinMax is about zero, or the line has no points yet, MinMax keeps
+                        ' its previous value.
                         lnfo.MinMax = GetAbsoluteMinMaxFromOffset(lnfo.Points) * (hMinMax / lineGain)
 
                     End If
@@ -2795,7 +2796,7 @@ Friend Class GphChannelUC
                      New WindowSize("30 min", TimeSpan.FromMinutes(30)),
                      New WindowSize("1 hr", TimeSpan.FromHours(1)),
                      New WindowSize("2 hr", TimeSpan.FromHours(2)),
-                     New WindowSize("5 hr", TimeSpan.FromHours(6)),
+                     New WindowSize("5 hr", TimeSpan.FromHours(5)),
                      New WindowSize("12 hr", TimeSpan.FromHours(12)),
                      New WindowSize("1 day", TimeSpan.FromDays(1)),
                      New WindowSize("2 day", TimeSpan.FromDays(2)),
