@@ -62,7 +62,7 @@ Public Class MainlineExecutionController
     If TypeOf (app) Is IDeviceApp Then _plugin = TryCast(app, IDeviceApp)
     _view = TryCast(View, MainlineExecutionView)
 
-    _mlUtils = _plugin.GetMainlineViewUtils
+    If _plugin IsNot Nothing Then _mlUtils = _plugin.GetMainlineViewUtils
     ' Editing requires security level 2 or higher. SecurityLevelChanged applies the same
     ' threshold again.
     _isEditable = _app.SecurityLevel > 1
