@@ -12,7 +12,7 @@ Public Class MeterClockEditor
         uiDate.MinDate = Convert.ToDateTime("1/1/1900")
         uiDate.Value = rtDate
         uiTime.Value = rtTime
-        Form.CheckForIllegalCrossThreadCalls = False
+        _clockTimer.SynchronizingObject = Me
         ' Elapsed fires every 1000 ms from now until FormClosing.
         _clockTimer.Start()
         Return MyBase.ShowDialog(owner)
@@ -62,12 +62,13 @@ Public Class MeterClockEditor
     End Sub
 
     Private Sub uiUploadData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiUploadData.Click
-        ' Only whole seconds are sent. A failure is logged, and the dialog stays open either way.
+        ' Only whole seconds are sent. A failure is logged and shown, and the dialog stays open either way.
         Dim newTime As New DateTime(uiDate.Value.Year, uiDate.Value.Month, uiDate.Value.Day, uiTime.Value.Hour, uiTime.Value.Minute, uiTime.Value.Second)
         Try
             _app.ProductInfo.ControllerTime = newTime
         Catch ex As Exception
             log.Error(ex)
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class
