@@ -76,8 +76,9 @@ Friend Class MeterInputOutputView
         If _initialized Then
             ' _syncFlag is 1 while the worker runs and 0 when idle. The compare-exchange starts at
             ' most one refresh at a time, because RunWorkerAsync throws while the worker is busy.
-            ' Calls made during a run are dropped, not queued.
-            If Interlocked.CompareExchange(_syncFlag, 1, 0) = 0 Then
+            ' Calls made during a run are dropped, not queued. No refresh starts once the data
+            ' store has been dropped.
+            If _controlData IsNot Nothing AndAlso Interlocked.CompareExchange(_syncFlag, 1, 0) = 0 Then
                 If _worker IsNot Nothing Then
                     _worker.RunWorkerAsync()
                 End If
