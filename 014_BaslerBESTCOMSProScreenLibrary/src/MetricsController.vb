@@ -243,7 +243,9 @@ Public Class MetricsController : Inherits BaseDataController
     ''' next ScreenUpdated, not at this call.
     ''' </summary>
     Private Sub _view_ResetMetrics(ByVal sender As System.Object) Handles _view.ResetMetrics
-        _connection.Metrics.Reset()
+        If _connection IsNot Nothing Then
+            _connection.Metrics.Reset()
+        End If
     End Sub
 
 End Class
