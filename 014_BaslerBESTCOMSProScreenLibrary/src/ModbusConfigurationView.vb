@@ -42,7 +42,13 @@ Public Class ModbusConfigurationView
                 ' Row 0 holds the fixed header labels, so only controls in later rows are removed.
                 ' Walking backwards keeps RemoveAt from shifting controls not yet visited.
                 If .GetRow(.Controls(index)) > 0 Then
+                    Dim removed As Control = .Controls(index)
+                    Dim removedFont As Font = If(TypeOf removed Is Label, removed.Font, Nothing)
                     .Controls.RemoveAt(index)
+                    removed.Dispose()
+                    If removedFont IsNot Nothing Then
+                        removedFont.Dispose()
+                    End If
                 End If
             Next
             If .RowStyles.Count > 1 Then
@@ -157,28 +163,30 @@ Public Class ModbusConfigurationView
     Private Sub ValidateOtherControls(spinCtrl As DevExpress.XtraEditors.SpinEdit)
         Dim unique As Boolean = True
 
-        For Each otherspinEdit As Control In uiModBusList.Controls
-            If TypeOf otherspinEdit Is DevExpress.XtraEditors.SpinEdit Then
-                If otherspinEdit IsNot spinCtrl Then
-                    If CInt(TryCast(otherspinEdit, DevExpress.XtraEditors.SpinEdit).EditValue) = CInt(spinCtrl.EditValue) Then
-                        TryCast(otherspinEdit, DevExpress.XtraEditors.SpinEdit).ErrorText = ERROR_TEXT
-                        unique = False
-                    Else
-                        TryCast(otherspinEdit, DevExpress.XtraEditors.SpinEdit).ErrorText = String.Empty
+        For Each editorCtl As Control In uiModBusList.Controls
+            If TypeOf editorCtl Is DevExpress.XtraEditors.SpinEdit Then
+                Dim editor As DevExpress.XtraEditors.SpinEdit = DirectCast(editorCtl, DevExpress.XtraEditors.SpinEdit)
+                Dim editorUnique As Boolean = True
+                For Each otherspinEdit As Control In uiModBusList.Controls
+                    If TypeOf otherspinEdit Is DevExpress.XtraEditors.SpinEdit AndAlso otherspinEdit IsNot editor Then
+                        If CInt(TryCast(otherspinEdit, DevExpress.XtraEditors.SpinEdit).EditValue) = CInt(editor.EditValue) Then
+                            editorUnique = False
+                        End If
                     End If
+                Next
+
+                ' NewAddress is written only when the value is unique, and Save stays disabled while
+                ' any duplicate remains. The 1 to 247 range means CByte cannot overflow.
+                If editorUnique Then
+                    editor.ErrorText = String.Empty
+                    Dim entry As ModBusConfiguration = TryCast(editor.Tag, ModBusConfiguration)
+                    entry.NewAddress = CByte(editor.EditValue)
+                Else
+                    editor.ErrorText = ERROR_TEXT
+                    unique = False
                 End If
             End If
         Next
-
-        ' NewAddress is written only when the value is unique, so a duplicate never reaches the
-        ' list sent to the devices. The 1 to 247 range means CByte cannot overflow.
-        If unique Then
-            spinCtrl.ErrorText = String.Empty
-            Dim entry As ModBusConfiguration = TryCast(spinCtrl.Tag, ModBusConfiguration)
-            entry.NewAddress = CByte(spinCtrl.EditValue)
-        Else
-            spinCtrl.ErrorText = ERROR_TEXT
-        End If
 
         uiSave.Enabled = unique
 

@@ -188,6 +188,30 @@ Public Class MeteringScreenTests
         screen.View.Close()
     End Sub
 
+    ''' <summary>
+    ''' In Modbus Settings, controller 2 is given a free address, then controller 1's, then controller 1 another
+    ''' free one: the new address of each controller, as Save sends it, is the one its editor shows.
+    ''' </summary>
+    <Fact>
+    Public Sub ModbusSettingsSaveTheAddressesTheEditorsShow()
+        Dim screen As BaseDataController = OpenScreen(_device.Open(change:=True), "ModbusConfigurationController", "ModbusConfigurationView")
+        Dim list As TableLayoutPanel = Find(Of TableLayoutPanel)(screen.View, "uiModBusList")
+        Find(Of CheckBox)(screen.View, "uiEnableUpdate").Checked = True
+        Dim editors As DevExpress.XtraEditors.SpinEdit() = list.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit)().OrderBy(Function(e) list.GetRow(e)).ToArray()
+        Dim first As Integer = CInt(editors(0).EditValue)
+        Dim free As Integer() = Enumerable.Range(1, 247).Where(Function(a) a <> first).Take(2).ToArray()
+
+        editors(1).EditValue = free(0)
+        editors(1).EditValue = first
+        editors(0).EditValue = free(1)
+
+        Assert.True(Find(Of Button)(screen.View, "uiSave").Enabled)
+        For Each editor As DevExpress.XtraEditors.SpinEdit In editors
+            Assert.Equal(CInt(editor.EditValue), CInt(editor.Tag.GetType().GetProperty("NewAddress").GetValue(editor.Tag)))
+        Next
+        screen.View.Close()
+    End Sub
+
     ''' <summary>Every meter of the view is bound to a block output of the device, whose value it shows.</summary>
     <Theory>
     <InlineData("SyncPanelController", "SyncPanelView")>
