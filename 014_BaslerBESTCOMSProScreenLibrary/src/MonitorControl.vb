@@ -1145,6 +1145,7 @@ Friend Class MonitorControl
                     Else
 
                         blk = TryCast(cboAddBlock.SelectedItem, Block)
+                        If (blk Is Nothing) Then Exit Sub
 
 
                         ' If both boxes are checked, all inputs are added first, then all outputs.
