@@ -24,9 +24,9 @@ Friend NotInheritable Class MonitorDataLogger
 
     Public Overrides Sub Destroy()
         MyBase.Destroy()
-        ' Clearing the WithEvents field also detaches the data handler. Other members need the
+        ' Removing the handler detaches the data handler. Other members need the
         ' document afterwards.
-        _monitorDoc = Nothing
+        If _monitorDoc IsNot Nothing Then RemoveHandler _monitorDoc.OnDataPointsAdded, AddressOf OnTaskComplete
     End Sub
 
     Public Overrides Function GetLineColor(lineid As Integer) As Color
