@@ -149,9 +149,9 @@ Public Class MonitorSettingsController
             Dim fi As New IO.FileInfo(fileName)
             Dim extension As String = fi.Extension
 
-            ' The match is case-sensitive, so ".MON" or ".MNX" import nothing. Files picked
-            ' through "All Files" with another extension are also ignored.
-            Select Case extension
+            ' The match ignores case, so ".MON" or ".MNX" import as well. Files picked
+            ' through "All Files" with another extension are ignored.
+            Select Case extension.ToLowerInvariant()
                 Case ".mon"
                     ImportLegacyFormat(fileName)
 
