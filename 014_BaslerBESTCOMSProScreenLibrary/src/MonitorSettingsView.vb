@@ -185,6 +185,7 @@ Public Class MonitorSettingsView
                                                                MessageBoxIcon.Information,
                                                                False,
                                                                True)
+                _selectedMonitorID = String.Empty
             Else
                 If MonitorBL.MonitorViews.TryLockMonitor(uiMonitorList.SelectedValue.ToString()) Then
 

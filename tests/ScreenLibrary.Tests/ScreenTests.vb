@@ -149,6 +149,25 @@ Public Class ScreenTests
         Assert.True(controller.View.ValidateChildren())
         controller.View.Close()
     End Sub
+    ''' <summary>Edit is refused for a view open in the Metering Panel; closing the setup then leaves that view locked.</summary>
+    <Fact>
+    Public Sub MonitorSetupLeavesTheLockOfAViewOpenElsewhere()
+        Dim app As New DeviceAppDomain()
+        Dim viewID As String = SaveMonitor(app, "Open entry")
+        Using db As New AppDatabase()
+            db.ExecuteQuery(String.Format("UPDATE MonitorViews SET EditLock = 1 WHERE ViewID = '{0}'", viewID))
+        End Using
+        Dim controller As MonitorSettingsController = OpenScreen(Of MonitorSettingsController)(app, "MonitorSettingsView")
+        controller.View.Show()
+        CType(controller.View.Controls.Find("uiMonitorList", True).Single(), ListBox).SelectedValue = viewID
+        WhenShown("MessageBoxForm", Sub(box) box.Close())
+        CType(controller.View.Controls.Find("uiEditMonitor", True).Single(), Button).PerformClick()
+        controller.View.Close()
+
+        Using db As New AppDatabase()
+            Assert.True(Convert.ToBoolean(db.GetTable(String.Format("SELECT EditLock FROM MonitorViews WHERE ViewID = '{0}'", viewID)).Rows(0)(0)))
+        End Using
+    End Sub
     <Fact>
     Public Sub SecuritySettingsOfferOnlyThePasswordsUpToTheUsersLevel()
         ' The test domain's user is logged on at the Change level.
