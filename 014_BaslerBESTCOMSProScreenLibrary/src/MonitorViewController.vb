@@ -314,7 +314,7 @@ Public Class MonitorViewController
         Using db As New AppDatabase
             Dim whereClause As String = String.Format("ViewID = '{0}' order by EntryIndex", EscapeSqlValue(_monitorID))
             ' Address is stored as hex digits with no prefix, e.g. "1A" parses to 26.
-            Dim reader As IDataReader = db.ReadData(db.ReadAllDataFromTableWhereCommand("MonitorElements", whereClause))
+            Using reader As IDataReader = db.ReadData(db.ReadAllDataFromTableWhereCommand("MonitorElements", whereClause))
 
             ' Stays True only when the view has no elements; the grid table is then emptied.
             Dim eof As Boolean = True
@@ -354,13 +354,14 @@ Public Class MonitorViewController
                     If Not String.IsNullOrEmpty(unitID) Then
                         ' If several unit rows match, the last one read wins; no match leaves
                         ' EngUnits untouched.
-                        Dim unitReader As IDataReader = db.ReadData(db.ReadAllDataFromTableWhereCommand("EngineeringUnits", String.Format("EngUnitID = '{0}'", EscapeSqlValue(unitID))))
+                        Using unitReader As IDataReader = db.ReadData(db.ReadAllDataFromTableWhereCommand("EngineeringUnits", String.Format("EngUnitID = '{0}'", EscapeSqlValue(unitID))))
                         While unitReader.Read
                             .EngUnits.Offset = Convert.ToInt32(unitReader("Offset").ToString)
                             .EngUnits.Precision = Convert.ToByte(unitReader("Precision").ToString)
                             .EngUnits.ScaleFactor = Convert.ToSingle(unitReader("ScaleFactor").ToString)
                             .EngUnits.StringUnits = unitReader("StringUnits").ToString
                         End While
+                        End Using
                     End If
 
                     ' A port entry is valid only when its block exists and has that port number;
@@ -393,6 +394,7 @@ Public Class MonitorViewController
             If eof Then
                 _dataTable.Rows.Clear()
             End If
+            End Using
         End Using
     End Sub
 
@@ -420,7 +422,7 @@ Public Class MonitorViewController
     Private Sub GetMonitorProperties()
         Using db As New AppDatabase
             Dim whereClause As String = String.Format("ViewID = '{0}'", EscapeSqlValue(_monitorID))
-            Dim reader As IDataReader = db.ReadData(db.ReadAllDataFromTableWhereCommand("MonitorViews", whereClause))
+            Using reader As IDataReader = db.ReadData(db.ReadAllDataFromTableWhereCommand("MonitorViews", whereClause))
 
             While reader.Read
                 _mvcontrollerName = reader("ControllerName").ToString()
@@ -445,6 +447,7 @@ Public Class MonitorViewController
                 End If
                 Exit While
             End While
+            End Using
         End Using
     End Sub
 
@@ -481,6 +484,7 @@ Public Class MonitorViewController
             Dim filename As String = String.Empty
             If Utilities.FileUtils.CreateTextFile(String.Empty, filename, "*EMPTY*", 1, "*EMPTY*", defaultDir) Then
                 _exportFileName = filename
+                _exportCount = 0
             End If
 
             Return _exportFileName
