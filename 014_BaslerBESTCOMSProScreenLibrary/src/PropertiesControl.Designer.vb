@@ -57,7 +57,7 @@ Partial Class PropertiesControl
         'btnHelp
         '
         resources.ApplyResources(Me.btnHelp, "btnHelp")
-        Me.btnHelp.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnHelp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnHelp.Name = "btnHelp"
         '
         'btnOK
