@@ -178,7 +178,7 @@ Friend Class PropertiesControl
     Private Sub HighlightChar(ByVal startIndex As Integer)
         If startIndex >= 0 Then
             uiProperties.SelectionBackColor = SystemColors.Highlight
-            Dim x As Integer = txtFind.Text.Length
+            Dim x As Integer = txtFind.Text.Trim().Length
             uiProperties.[Select](startIndex, x)
             _start = startIndex + x
         Else

@@ -413,6 +413,24 @@ Public Class ScreenTests
         End Using
     End Sub
 
+    ''' <summary>Find Next on a report with a find text ending in a space selects each match of the text without the space, the next one too.</summary>
+    <Fact>
+    Public Sub FindNextSelectsEachMatchOfTheTrimmedFindText()
+        Dim controller As VerifyResolveController = OpenScreen(Of VerifyResolveController)(New DeviceAppDomain(), "VerifyResolveView")
+        controller.View.Show()
+        Dim report As RichTextBox = CType(controller.View.Controls.Find("uiProperties", True).Single(), RichTextBox)
+        Dim findNext As Button = CType(controller.View.Controls.Find("btnFindNext", True).Single(), Button)
+        report.Text = "bcbc"
+        controller.View.Controls.Find("txtFind", True).Single().Text = "bc "
+
+        findNext.PerformClick()
+        Assert.Equal("bc", report.SelectedText)
+        findNext.PerformClick()
+        Assert.Equal(2, report.SelectionStart)
+        Assert.Equal("bc", report.SelectedText)
+        controller.View.Close()
+    End Sub
+
     <Fact>
     Public Sub ModbusSettingsOfAFileWithNoAddressEntryAreNotAvailable()
         Dim controller As New ModbusConfigurationController()
