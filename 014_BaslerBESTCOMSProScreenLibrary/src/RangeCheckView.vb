@@ -166,7 +166,7 @@ Public Class RangeCheckView
         Dim selValue As Integer
 
         If (_loading = False) AndAlso
-           (Integer.TryParse(uiBlockGroup.SelectedValue.ToString, selValue) = True) Then
+           (Integer.TryParse(Convert.ToString(uiBlockGroup.SelectedValue), selValue) = True) Then
             Me.uiRun.Enabled = True
             Me.uiSave.Enabled = True
         End If
@@ -178,10 +178,11 @@ Public Class RangeCheckView
         If (LoadDefaults() = False) Then
             'Show the first item if a group is not already selected.
             uiBlockGroup.SelectedIndex = 0
-            ' Called directly because setting an index that is already selected raises no
-            ' SelectedIndexChanged.
-            ValidateSelection()
         End If
+
+        ' Called directly because setting a value or index that is already selected raises no
+        ' SelectedIndexChanged.
+        ValidateSelection()
 
     End Sub
 
