@@ -30,6 +30,7 @@ Public Class TopoSortDialog
                 If blk.InputCount = 0 Then
                     g(blk.BlockName).isSource = True
                 Else
+                    dependencyBlocks.Clear()
                     For Each blockInput In DirectCast(blk, ccTool.App.Block).InputList
                         If blockInput IsNot Nothing AndAlso blockInput.Assignment IsNot Nothing AndAlso blockInput.Assignment.Type = ccTool.App.AssignmentType.Setting Then
                             dependencyBlocks(blockInput.Assignment.BlockName) = True

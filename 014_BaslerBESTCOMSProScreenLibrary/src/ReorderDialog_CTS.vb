@@ -44,6 +44,7 @@ Friend Class ReorderDialog_CTS
                 If block.InputCount = 0 Then
                     graph(block.BlockName).isSource = True
                 Else
+                    sourceList.Clear()
                     For Each input As IBlockIO In DirectCast(block, Block).InputList
                         If input IsNot Nothing Then
                             Dim asn As Assignment = input.Assignment
