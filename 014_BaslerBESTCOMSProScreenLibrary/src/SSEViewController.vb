@@ -17,6 +17,7 @@ Public Class SSEViewController
     Private _doc As IEventsDocument
     Private ReadOnly _phaseCompApp As IPhaseCompensationApp
     Private _view As Form
+    Private ReadOnly _docs As New Dictionary(Of Form, IEventsDocument)
     Private disposedValue As Boolean
 #End Region
 
@@ -46,6 +47,8 @@ Public Class SSEViewController
         ' The view must exist before it can be attached, so this step comes after
         ' ShowFrequencyResponse.
         doc.Attach(_view)
+        _docs(_view) = doc
+        AddHandler _view.FormClosed, Sub(s As Object, e As FormClosedEventArgs) sseDoc.Dispose()
         ' On close the handler detaches the view, so the document stops referring to a closed
         ' form.
         AddHandler _view.FormClosing, AddressOf FormClosing
@@ -55,8 +58,10 @@ Public Class SSEViewController
 
     Private Sub FormClosing(sender As Object, e As FormClosingEventArgs)
         ' The handler removes itself first, so it runs at most once for this view.
-        RemoveHandler _view.FormClosing, AddressOf FormClosing
-        _doc.Detach(_view)
+        Dim view = DirectCast(sender, Form)
+        RemoveHandler view.FormClosing, AddressOf FormClosing
+        _docs(view).Detach(view)
+        _docs.Remove(view)
     End Sub
 #End Region
 
@@ -282,6 +287,7 @@ Public Class SSEViewController
 #Region "IDisposable Support"
         Protected Overridable Sub Dispose(disposing As Boolean)
             If Not Me.disposedValue Then
+                RemoveHandler _doc.OnNewData, AddressOf OnNewData
             End If
             Me.disposedValue = True
         End Sub
