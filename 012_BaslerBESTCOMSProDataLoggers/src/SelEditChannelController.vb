@@ -21,6 +21,8 @@ Friend Class SelEditChannelController
     ''' <remarks></remarks>
     Private _yScaleList As List(Of String)
 
+    Private _exchangeOk As Boolean = True
+
     Private ReadOnly log As TracerX.Logger = TracerX.Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.SelEditChannelController")
 
 #End Region
@@ -95,7 +97,7 @@ Friend Class SelEditChannelController
     Protected Overrides Function GetData() As Boolean
 
         DoDataExchange(DataExchange.Load)
-        Return True
+        Return _exchangeOk
 
     End Function
 
@@ -190,7 +192,7 @@ Friend Class SelEditChannelController
     Protected Overrides Function SaveData() As Boolean
 
         DoDataExchange(DataExchange.Save)
-        Return True
+        Return _exchangeOk
 
     End Function
 
@@ -220,6 +222,7 @@ Friend Class SelEditChannelController
     End Function
     Private Sub DoDataExchange(direction As DataExchange)
 
+        _exchangeOk = True
         Try
 
             'transfer data between controls and underlying data
@@ -265,9 +268,10 @@ Friend Class SelEditChannelController
             End If
 
         Catch ex As Exception
-            ' Errors are only logged. A failure partway leaves earlier rows exchanged and
-            ' later rows untouched, and GetData and SaveData still return True.
+            ' Errors are logged. A failure partway leaves earlier rows exchanged and later
+            ' rows untouched, and GetData and SaveData return False.
             log.Error(ex)
+            _exchangeOk = False
         End Try
 
     End Sub

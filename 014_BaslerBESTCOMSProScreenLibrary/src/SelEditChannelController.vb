@@ -42,6 +42,7 @@ Friend Class SelEditChannelController
 #Region "Instance Variables"
     Private _data As DataTable = Nothing
     Private _yScaleList As List(Of String)
+    Private _exchangeOk As Boolean = True
     Private ReadOnly log As Basler.TracerX.Logger = Basler.TracerX.Logger.GetLogger("Basler.BESTCOMSPro.ScreenLibrary.SelEditChannelController")
 
 
@@ -91,7 +92,7 @@ Friend Class SelEditChannelController
     ''' <remarks></remarks>
     Protected Overrides Function GetData() As Boolean
         DoDataExchange(DataExchange.Load)
-        Return True
+        Return _exchangeOk
     End Function
 
     Public Function GetDataTable() As DataTable
@@ -172,7 +173,7 @@ Friend Class SelEditChannelController
     ''' <returns>False if data not saved</returns>
     Protected Overrides Function SaveData() As Boolean
         DoDataExchange(DataExchange.Save)
-        Return True
+        Return _exchangeOk
     End Function
 
 #End Region
@@ -198,6 +199,7 @@ Friend Class SelEditChannelController
 
 
     Private Sub DoDataExchange(ByVal dtype As DataExchange)
+        _exchangeOk = True
         Try
             If dtype = DataExchange.Load Then
                 Dim row As Integer = 1
@@ -229,6 +231,7 @@ Friend Class SelEditChannelController
             End If
         Catch ex As Exception
             log.Error(ex)
+            _exchangeOk = False
 
         End Try
     End Sub
