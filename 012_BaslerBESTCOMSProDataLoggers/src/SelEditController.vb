@@ -306,7 +306,7 @@ Friend MustInherit Class SelEditController
 
         Try
             With frm.uiTable
-                .ColumnCount = ColumnCount + CInt(IIf(HeaderExists, 1, 0))
+                .ColumnCount = ColumnCount + CInt(IIf(SelectExists, 1, 0))
                 ' This count includes the header row. For example, 5 data rows with a header
                 ' gives 6 layout rows, with data starting at index 1.
                 .RowCount = If(HeaderExists, RowCount + 1, RowCount)
@@ -563,7 +563,9 @@ Friend MustInherit Class SelEditController
         ' bullet is shown.
         frm.uibtnOK.Enabled = False
         For Each c As Control In SelControls
+            Dim img As Image = CType(c, PictureBox).Image
             CType(c, PictureBox).Image = Nothing
+            If img IsNot Nothing Then img.Dispose()
         Next
     End Sub
 

@@ -149,8 +149,8 @@ Friend MustInherit Class SelEditController
         Try
             'Add controls to main form here
             With frm.uiTable
-                ' For example, 6 columns and 3 rows with headers give a 7 by 4 layout.
-                .ColumnCount = ColumnCount + CInt(IIf(HeaderExists, 1, 0))
+                ' For example, 6 columns and 3 rows with headers and selectors give a 7 by 4 layout.
+                .ColumnCount = ColumnCount + CInt(IIf(SelectExists, 1, 0))
                 .RowCount = If(HeaderExists, RowCount + 1, RowCount)
                 'add headers if there, xlate offset
                 If HeaderExists Then
@@ -168,8 +168,10 @@ Friend MustInherit Class SelEditController
                     .ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
                 Next
                 'Make Send selection single line
-                .ColumnStyles(0).SizeType = SizeType.Absolute
-                .ColumnStyles(0).Width = 36.0F
+                If SelectExists Then
+                    .ColumnStyles(0).SizeType = SizeType.Absolute
+                    .ColumnStyles(0).Width = 36.0F
+                End If
 
                 .RowStyles.Clear()
                 For r As Integer = 0 To .RowCount - 1
@@ -290,6 +292,7 @@ Friend MustInherit Class SelEditController
 
     Protected Sub SelectRow(ByVal r As Integer)
         'Select the character on first row
+        If Not SelectExists Then Exit Sub
         UnselRows()
         ' An out-of-range row leaves every row cleared and OK disabled.
         If r > SelControls.Length Or r < 1 Then Exit Sub
@@ -314,7 +317,9 @@ Friend MustInherit Class SelEditController
         'Unselect all rows
         frm.uibtnOK.Enabled = False
         For Each ctl As Control In SelControls
+            Dim img As Drawing.Image = DirectCast(ctl, PictureBox).Image
             DirectCast(ctl, PictureBox).Image = Nothing
+            If img IsNot Nothing Then img.Dispose()
         Next
     End Sub
 
