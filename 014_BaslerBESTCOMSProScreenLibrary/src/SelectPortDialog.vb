@@ -115,6 +115,7 @@ Public Class SelectPortDialog
                                                  .PortType = fanout.EndPoint.PortType})
                     End If
                 Next
+                _parentID = 0
             End If
             _lastUsedID += 1
         End If
