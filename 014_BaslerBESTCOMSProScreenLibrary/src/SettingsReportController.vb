@@ -165,7 +165,7 @@ Public Class SettingsReportController
 					If report.UseOutputUserDescriptions.Equals(UseOutputUserDescription) Then
 						' Compares the group ids of the current selection with those stored in
 						' the preset.
-						If Not SelectedBlockGroups.Select(Function(grp) grp.GroupId).Intersect(report.SelectedGroups.Select(Function(grp) grp.GroupId)).Count.Equals(SelectedBlockGroups.Select(Function(grp) grp).Count) Then
+						If Not SelectedBlockGroups.Select(Function(grp) grp.GroupId).Intersect(report.SelectedGroups.Select(Function(grp) grp.GroupId)).Count.Equals(SelectedBlockGroups.Select(Function(grp) grp).Count) OrElse Not SelectedBlockGroups.Count.Equals(report.SelectedGroups.Count) Then
 							result = True
 						End If
 					Else

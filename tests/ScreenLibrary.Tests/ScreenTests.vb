@@ -48,6 +48,42 @@ Public Class ScreenTests
         Assert.Contains("AVR.SETPOINT", ports)
     End Sub
 
+    ''' <summary>
+    ''' A saved report whose groups the user narrows and applies has changed: choosing another report asks
+    ''' to save it.
+    ''' </summary>
+    <Fact>
+    Public Sub NarrowingTheGroupsOfASavedReportAsksToSaveIt()
+        Dim settings = Basler.ConfigSettings.UserSettings.Get().SettingsReport
+        Dim reports As String = settings.Reports
+        settings.Reports = "<Reports version=""1""><Report version=""1"" id=""saved"" name=""Saved""><Inputs Value=""True"" /><Parameters Value=""True"" /><UserDescr Value=""False"" /></Report></Reports>"
+        Dim asked As Boolean = False
+        Dim answer As EventHandler = Sub()
+                                         Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
+                                         If box IsNot Nothing Then
+                                             asked = True
+                                             box.Close()
+                                         End If
+                                     End Sub
+        Dim controller As SettingsReportController = OpenScreen(Of SettingsReportController)(New DeviceAppDomain(), "SettingsReportView")
+        AddHandler Application.Idle, answer
+        Try
+            controller.View.Show()
+            Dim list As DevExpress.XtraEditors.LookUpEdit = CType(controller.View.Controls.Find("uiReportList", True).Single(), DevExpress.XtraEditors.LookUpEdit)
+            Dim custom As Object = list.EditValue
+            list.EditValue = "saved"
+            CType(controller.View.Controls.Find("uiBlockGroups", True).Single(), CheckedListBox).SetItemChecked(0, False)
+            CType(controller.View.Controls.Find("uiApply", True).Single(), Button).PerformClick()
+            list.EditValue = custom
+
+            Assert.True(asked)
+        Finally
+            controller.View.Dispose()
+            RemoveHandler Application.Idle, answer
+            settings.Reports = reports
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PurchaseRefusesAKeyTheDeviceDidNotIssue()
         Dim app As New DeviceAppDomain()
