@@ -242,7 +242,7 @@ Friend Class SettingsReportModel
     Private Sub AddCustomReport()
         Dim id As String = Guid.NewGuid.ToString()
 
-        _reports.Add(id, New ReportSettings() With {.ID = id, .IsCustom = True, .Name = "Custom"})
+        _reports.Add(id, New ReportSettings() With {.ID = id, .IsCustom = True, .Name = "Custom", .SelectedGroups = New List(Of BlockGroup)})
     End Sub
 
 #End Region
