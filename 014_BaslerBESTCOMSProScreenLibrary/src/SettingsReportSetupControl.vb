@@ -106,8 +106,9 @@ Friend Class SettingsReportSetupControl
     Private Sub ApplyFilter()
 
         ' Only groups that exist in _blockGroups and are checked end up selected, in _blockGroups
-        ' order. The query is deferred, so it reads CheckedItems whenever it is enumerated.
-        SelectedBlockGroups = From grp In _blockGroups.Groups Join chkdGroup In uiBlockGroups.CheckedItems.Cast(Of Object)() On grp.GroupId Equals (DirectCast(chkdGroup, LocalBlockGroup)).GroupId Select grp
+        ' order. ToList takes the result now, so later check changes wait for the next apply. The
+        ' marks are read from _localGroups: inside ItemCheck, CheckedItems does not yet hold the new state.
+        SelectedBlockGroups = (From grp In _blockGroups.Groups Join chkdGroup In _localGroups.Where(Function(group) group.Checked) On grp.GroupId Equals chkdGroup.GroupId Select grp).ToList
         RaiseEvent SetupChanged(Me, New EventArgs)
     End Sub
 

@@ -84,6 +84,28 @@ Public Class ScreenTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Group marks changed after Apply wait for the next Apply, even when another setting is changed
+    ''' meanwhile.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupMarksChangedAfterApplyWaitForTheNextApply()
+        Dim controller As SettingsReportController = OpenScreen(Of SettingsReportController)(New DeviceAppDomain(), "SettingsReportView")
+        Try
+            controller.View.Show()
+            CType(controller.View.Controls.Find("uiCheckAll", True).Single(), Button).PerformClick()
+            CType(controller.View.Controls.Find("uiApply", True).Single(), Button).PerformClick()
+            CType(controller.View.Controls.Find("uiBlockGroups", True).Single(), CheckedListBox).SetItemChecked(1, False)
+            Dim inputs As CheckBox = CType(controller.View.Controls.Find("uiShowInputs", True).Single(), CheckBox)
+            inputs.Checked = Not inputs.Checked
+            inputs.Checked = Not inputs.Checked
+
+            Assert.True(Basler.ConfigSettings.UserSettings.Get().SettingsReport.SelectedBlockGroups("2"))
+        Finally
+            controller.View.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PurchaseRefusesAKeyTheDeviceDidNotIssue()
         Dim app As New DeviceAppDomain()
