@@ -83,7 +83,7 @@ Public Class SettingsReportView
 
     Private Sub SettingsReportView_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        If _controller IsNot Nothing Then
+        If _controller IsNot Nothing AndAlso uiReportList.EditValue IsNot Nothing Then
             Dim cnel As New System.ComponentModel.CancelEventArgs() With {.Cancel = False}
             ' If the user cancels the save prompt for the current report, the screen stays open.
             _controller.CheckSaveReportSettings(uiReportList.EditValue.ToString(), cnel)
