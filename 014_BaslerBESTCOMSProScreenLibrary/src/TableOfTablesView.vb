@@ -84,8 +84,8 @@ Public Class TableOfTablesView
     Private Sub uiTableList_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles uiTableList.CellClick
 
         ' Reloads only when the clicked row differs from the last loaded one.
-        If _selectedTable <> uiTableList.CurrentCell.OwningRow.Cells(0).ToString Then
-            _selectedTable = uiTableList.CurrentCell.OwningRow.Cells(0).ToString
+        If _selectedTable <> Convert.ToString(uiTableList.CurrentCell.OwningRow.Cells(0).Value) Then
+            _selectedTable = Convert.ToString(uiTableList.CurrentCell.OwningRow.Cells(0).Value)
             LoadTableData()
         End If
 
