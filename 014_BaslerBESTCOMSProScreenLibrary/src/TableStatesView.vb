@@ -29,7 +29,7 @@ Friend Class TableStatesView
         End If
 
         ' This is filled once at initialization and is not refreshed afterwards.
-        Me.uiTableStates.Text = _plugin.GetTableStates()
+        If _plugin IsNot Nothing Then Me.uiTableStates.Text = _plugin.GetTableStates()
 
     End Sub
 
