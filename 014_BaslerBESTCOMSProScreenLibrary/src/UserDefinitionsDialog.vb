@@ -28,7 +28,9 @@ Public Class UserDefinitionsDialog
         ' A new dialog is built for each call; the shared field holds only the latest one.
         _frm = New UserDefinitionsDialog
         _frm.Initialize(app)
-        Return _frm.ShowDialog(app.MainView)
+        Dim result As DialogResult = _frm.ShowDialog(app.MainView)
+        _frm.Dispose()
+        Return result
 
     End Function
 
@@ -155,8 +157,12 @@ Public Class UserDefinitionsDialog
         Dim defCount As Integer
         defCount = _userDefinitionList.Count
 
-        ' With three entries the new name is "D3".
+        ' With three entries the new name is "D3", or the next number not already in use.
         Dim _name As String = String.Format("{0}{1}", DEFAULT_USER_DEF, defCount)
+        While uiListDefinitions.Items.Contains(_name)
+            defCount += 1
+            _name = String.Format("{0}{1}", DEFAULT_USER_DEF, defCount)
+        End While
         uiListDefinitions.Items.Add(_name)
         _userDefinitionList.AddEntry(_name, String.Empty)
 
@@ -166,6 +172,7 @@ Public Class UserDefinitionsDialog
     Private Sub uiRemove_Click(sender As Object, e As EventArgs) Handles uiRemove.Click
 
         Dim _selectedIndex As Integer = uiListDefinitions.SelectedIndex
+        If _selectedIndex < 0 Then Return
         Dim _name As String = uiListDefinitions.Items(_selectedIndex).ToString()
 
         ' Remove the entry from the definition list and the UI.

@@ -159,6 +159,28 @@ Public Class ScreenTests
         Assert.True(told)
         Assert.Equal(display, port.get_DisplayBase(ConfigType.File))
     End Sub
+
+    ''' <summary>A definition added after one is removed gets a name no other definition has.</summary>
+    <Fact>
+    Public Sub AUserDefinitionAddedAfterARemovalHasANameOfItsOwn()
+        Dim names As String() = Nothing
+        WhenShown("UserDefinitionsDialog",
+            Sub(dialog)
+                Dim add As Button = CType(dialog.Controls.Find("uiAdd", True).Single(), Button)
+                Dim list As ListBox = CType(dialog.Controls.Find("uiListDefinitions", True).Single(), ListBox)
+                add.PerformClick()
+                add.PerformClick()
+                list.SelectedIndex = 0
+                CType(dialog.Controls.Find("uiRemove", True).Single(), Button).PerformClick()
+                add.PerformClick()
+                names = list.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
+                CType(dialog.Controls.Find("uiCancel", True).Single(), Button).PerformClick()
+            End Sub)
+
+        UserDefinitionsDialog.ShowDialog(New DeviceAppDomain())
+
+        Assert.Equal(names.Length, names.Distinct().Count())
+    End Sub
     ''' <summary>
     ''' A monitor view kept in the application database (BestcomsPro.dat in the Data folder beside
     ''' the program, here the test host), holding one input port of the settings file's AVR block.
