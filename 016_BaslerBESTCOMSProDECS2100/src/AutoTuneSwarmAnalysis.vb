@@ -375,7 +375,7 @@ Friend Class AutoTuneSwarmAnalysis
                     Vnew = 0
                 End If
                 If Vnew > (1 / Kg) Then
-                    Vnew = 1
+                    Vnew = (1 / Kg)
                 End If
                 vref = Vnew
 
