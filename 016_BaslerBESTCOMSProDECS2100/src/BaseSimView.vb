@@ -32,8 +32,8 @@ Friend Class BaseSimView
         End Get
         Set(ByVal value As Boolean)
             _IsModal = value
-            ' Setting IsModal to either value makes Close visible, even after ShowHeader hid it.
-            uiClose.Visible = True
+            ' Close is visible only in a modal view while the header is shown.
+            uiClose.Visible = value AndAlso _showHeader
         End Set
     End Property
 
@@ -75,7 +75,7 @@ Friend Class BaseSimView
             ' The ShowFileRamFlash and ShowHelpButton flags are left unchanged, so their getters
             ' still return their own values after the header is hidden.
             uiConfigSelect.Visible = value
-            uiClose.Visible = value
+            uiClose.Visible = value AndAlso _IsModal
             uiHelp.Visible = value
         End Set
     End Property
