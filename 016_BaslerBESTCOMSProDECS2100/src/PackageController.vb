@@ -44,9 +44,9 @@ Friend NotInheritable Class PackageController
         ' "*EMPTY*" stands for no saved entry, so no folder is resolved from it.
         Dim initialFolder As String = DataLibrary.AppDatabase.ReadSettingShared(DataLibrary.AppSettingsEnum.RecentFirmwarePackage, "*EMPTY*")
         If Not String.IsNullOrEmpty(initialFolder) AndAlso Not initialFolder.Contains("*EMPTY*") Then
-            ' DirectoryInfo.FullName makes a relative saved path absolute against the current
-            ' directory.
-            Dim dirInfo = New System.IO.DirectoryInfo(initialFolder)
+            ' FileInfo makes a relative saved path absolute against the current directory; its
+            ' Directory is the folder that holds the saved package file.
+            Dim dirInfo = New System.IO.FileInfo(initialFolder).Directory
             _initialFolder = dirInfo.FullName
         End If
     End Sub

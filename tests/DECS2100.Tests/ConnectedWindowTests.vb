@@ -154,6 +154,25 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>Tools > Upload Firmware's file dialog starts in the folder of the package the user opened last.</summary>
+    <Fact>
+    Public Sub PackageUploaderStartsInTheFolderOfTheLastPackage()
+        Dim saved As String = Basler.BESTCOMSPro.DataLibrary.AppDatabase.ReadSettingShared(Basler.BESTCOMSPro.DataLibrary.AppSettingsEnum.RecentFirmwarePackage, "*EMPTY*")
+        Dim folder As String = Path.GetTempPath().TrimEnd(Path.DirectorySeparatorChar)
+        Basler.BESTCOMSPro.DataLibrary.AppDatabase.UpdateOrInsertAppSettingShared(Basler.BESTCOMSPro.DataLibrary.AppSettingsEnum.RecentFirmwarePackage, Path.Combine(folder, "unit.bef"))
+        Try
+            Using device As New ConnectedDevice()
+                Dim type As Type = GetType(Domain).Assembly.GetType(GetType(Domain).Namespace & ".PackageController")
+                Using controller As BasePackageController = CType(Activator.CreateInstance(type, device.Open(), BasePackageController.PackageModes.Default), BasePackageController)
+                    controller.Initialize("BESTCOMS™Pro")
+                    Assert.Equal(folder, CStr(GetType(BasePackageController).GetField("_initialDirectory", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(controller)))
+                End Using
+            End Using
+        Finally
+            Basler.BESTCOMSPro.DataLibrary.AppDatabase.UpdateOrInsertAppSettingShared(Basler.BESTCOMSPro.DataLibrary.AppSettingsEnum.RecentFirmwarePackage, saved)
+        End Try
+    End Sub
+
     ''' <summary>The window's Alarm Status opens the alarm list, as the shell's View > Alarms does.</summary>
     <Fact>
     Public Sub AlarmStatusOpensTheAlarmList()
