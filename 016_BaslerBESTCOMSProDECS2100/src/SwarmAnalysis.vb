@@ -174,7 +174,8 @@ Friend MustInherit Class SwarmAnalysis
 
 
     Protected Sub New()
-        'No Code here
+        'Size the per-particle arrays now that the swarm point count has its starting value
+        ReDim _xSelfBest(SWARMPTS - 1, 1), _JSelfBest(SWARMPTS - 1), _x(SWARMPTS - 1, 1), _v(SWARMPTS - 1, 1)
     End Sub
 
     Protected Enum ParticleType
@@ -230,7 +231,7 @@ Friend MustInherit Class SwarmAnalysis
     End Function
 
     Protected Function GetBestXParticle(ByVal num As Integer) As Single
-        Return _x(_pIdxBest, num)
+        Return _xGroupBest(num)
     End Function
 
     ''' <summary>
