@@ -99,9 +99,9 @@ Friend Module Utils
 
             Dim ctrlDes As Windows.Forms.Control
             For Each ctrlDes In dest.Controls
-                Dim tgs As Integer = ctrlDes.Tag
-                Dim tgd As Integer = ctrl.Tag
-                If CStr(ctrl.Tag) = CStr(ctrlDes.Tag) Then
+                Dim tgs As Object = ctrlDes.Tag
+                Dim tgd As Object = ctrl.Tag
+                If ctrl.Tag IsNot Nothing AndAlso CStr(ctrl.Tag) = CStr(ctrlDes.Tag) Then
                     ' Type 0 copies source to dest, and any other value copies dest to source.
                     If type = 0 Then
                         ctrlDes.Text = ctrl.Text
