@@ -41,6 +41,7 @@ Friend Class ZGphDataReader
                     End If
                 End If
             Next
+            Return True
         Catch ex As Exception
             ' Points parsed before the failing line stay in the list.
             MsgBox(ex)
