@@ -9,7 +9,7 @@ Public NotInheritable Class Domain
     Private WithEvents blockHelp As ScreenLibrary.BlockHelpDialog
 
     ''' <summary>
-    ''' Cleared in DestroyObjects, so DatabaseStrings returns Nothing afterwards.
+    ''' Cleared in DestroyObjects and recreated on the next read of DatabaseStrings.
     ''' </summary>
     Private _databaseStrings As New DatabaseStrings
 
@@ -47,6 +47,7 @@ Public NotInheritable Class Domain
 
     Public Overrides ReadOnly Property DatabaseStrings As DataLibrary.IDatabaseStrings
         Get
+            If _databaseStrings Is Nothing Then _databaseStrings = New DatabaseStrings
             Return _databaseStrings
         End Get
     End Property
@@ -66,8 +67,7 @@ Public NotInheritable Class Domain
 
     Public Overrides ReadOnly Property DeviceName As String
         Get
-            ' Device names come from the program data, so this throws once DestroyObjects has
-            ' cleared it.
+            ' Device names come from the program data.
             Return ProgramData.DeviceTypeName
         End Get
     End Property
@@ -99,6 +99,7 @@ Public NotInheritable Class Domain
 
     Public Overrides ReadOnly Property ProgramData As MainLibrary.IProgramData
         Get
+            If _programData Is Nothing Then _programData = New ProgramData
             Return _programData
         End Get
     End Property

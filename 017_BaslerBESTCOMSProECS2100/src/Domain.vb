@@ -59,6 +59,7 @@ Partial Public NotInheritable Class Domain
     Public Overrides ReadOnly Property DatabaseStrings _
         As DataLibrary.IDatabaseStrings
         Get
+            If Me._databaseStrings Is Nothing Then Me._databaseStrings = New DatabaseStrings()
             Return Me._databaseStrings
         End Get
     End Property
@@ -142,6 +143,7 @@ Partial Public NotInheritable Class Domain
     ''' <value>The program data.</value>
     Public Overrides ReadOnly Property ProgramData As IProgramData
         Get
+            If Me._programData Is Nothing Then Me._programData = New ProgramData()
             Return Me._programData
         End Get
     End Property
@@ -177,9 +179,8 @@ Partial Public NotInheritable Class Domain
     '''     Destroys the references to the device object and associated singletons.
     ''' </summary>
     Protected Overrides Sub DestroyObjects()
-        ' Members that read ProgramData or DatabaseStrings, such as DeviceName and
-        ' NamespaceSearchList, fail with a null reference once this has run. A later read of
-        ' Device builds a new device, but these two fields are not recreated.
+        ' ProgramData and DatabaseStrings are released here and recreated on their next read,
+        ' just as a later read of Device builds a new device.
         If Not _device Is Nothing Then
             _device.Dispose()
             _device = Nothing
