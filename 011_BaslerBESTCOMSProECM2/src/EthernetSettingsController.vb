@@ -90,6 +90,11 @@ Public Class EthernetSettingsController
           End If
 
           Refresh()
+        Else
+          message = MLString.ml_string(259, "There was a communication error loading or saving the Configuration Information.")
+          Utilities.CustomMessageBoxController.ShowMessage(_view, message, "", MLString.ml_string(256, "Change Configuration"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+          Utilities.EventUtils.AddEventToEventLog(message)
+          Refresh()
         End If
       Catch ex As Exception
         ' Failures are logged here and reported to the user.

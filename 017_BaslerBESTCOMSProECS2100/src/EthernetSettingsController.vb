@@ -141,6 +141,12 @@ Friend Class EthernetSettingsController : Inherits BaseDataController
                     End If
 
                     Refresh()
+                Else
+                    _app.Connection.ToggleCommunications(True)
+                    Dim msg As String = ml_string(1, "There was a communication error loading or saving the Configuration Information.")
+                    MessageBox.Show(msg, ml_string(4, "Change Configuration"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    _app.AddEventToEventQueue(msg)
+                    Refresh()
                 End If
 
             Catch ex As Exception
