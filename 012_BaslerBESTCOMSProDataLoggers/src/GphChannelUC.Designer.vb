@@ -71,7 +71,7 @@ Partial Class GphChannelUC
         Me.uiExpandLabels = New System.Windows.Forms.PictureBox()
         Me.uiVBarPanel = New System.Windows.Forms.Panel()
         Me.uiTBVScroll = New System.Windows.Forms.TrackBar()
-        Me.uiGphTimer = New System.Windows.Forms.Timer()
+        Me.uiGphTimer = New System.Windows.Forms.Timer(Me.components)
         Me.ADDHEREToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.uiTS.SuspendLayout()
         Me.uiCursorPanel.SuspendLayout()
