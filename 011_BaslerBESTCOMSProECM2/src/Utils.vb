@@ -124,8 +124,6 @@ Module Utils
 
             For Each ctrl As Control In dest.Controls
 
-                Dim v1 As Object = ctrl.Tag
-                Dim v2 As Object = cntrl.Tag
                 If cntrl.Tag IsNot Nothing AndAlso CStr(cntrl.Tag) = CStr(ctrl.Tag) Then
                     If type = 0 Then
                         ctrl.Text = cntrl.Text

@@ -158,8 +158,6 @@ Public NotInheritable Class Utils
         ' Only direct children are compared; nested controls are not visited.
         For Each ctrl As Control In source.Controls()
             For Each ctrl2 As Control In dest.Controls
-                Dim val1 As Object = ctrl2.Tag
-                Dim val2 As Object = ctrl.Tag
 
                 ' Controls pair up when their Tags match as strings. If tags repeat, every
                 ' matching pair is copied, and the last match wins.

@@ -99,8 +99,6 @@ Friend Module Utils
 
             Dim ctrlDes As Windows.Forms.Control
             For Each ctrlDes In dest.Controls
-                Dim tgs As Object = ctrlDes.Tag
-                Dim tgd As Object = ctrl.Tag
                 If ctrl.Tag IsNot Nothing AndAlso CStr(ctrl.Tag) = CStr(ctrlDes.Tag) Then
                     ' Type 0 copies source to dest, and any other value copies dest to source.
                     If type = 0 Then
