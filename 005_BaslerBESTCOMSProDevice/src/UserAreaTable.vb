@@ -130,7 +130,6 @@ Class UserAreaTable
             While (physicalAddress < Me.EndAddress)
                 Dim bufferOffset As Integer = 0
                 Dim exitFlag As Boolean = True
-                Dim chunkStartAddress As UInteger = physicalAddress
                 ' Each chunk is the smaller of the remaining bytes and 2400; for example, 3072
                 ' bytes are read as 2400 and then 672.
                 requestBytes = Me.EndAddress - physicalAddress
@@ -241,8 +240,8 @@ Class UserAreaTable
                     End If
                 End While
                 ' Make additional device reads; a chunk that parses nothing would only be read again
-                If physicalAddress = chunkStartAddress Then _lastAddress = physicalAddress
-                If Not exitFlag OrElse physicalAddress = chunkStartAddress Then
+                If bufferOffset = 0 Then _lastAddress = physicalAddress
+                If Not exitFlag OrElse bufferOffset = 0 Then
                     Exit While
                 End If
             End While
