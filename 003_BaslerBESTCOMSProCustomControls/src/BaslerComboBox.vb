@@ -187,16 +187,16 @@ Partial Public Class BaslerComboBox
             ' The minimum width is the starting value, so the result is never narrower than
             ' ComboBoxMinWidth. An empty list gives exactly the minimum.
             Dim maxWidth As Integer = _comboBoxMinWidth
+            Using g As Graphics = Me.CreateGraphics
             For Loop1 As Integer = 0 To Me.Items.Count - 1
 
-                Using g As Graphics = Me.CreateGraphics
-                    stringSize = g.MeasureString(Me.Items.Item(Loop1).ToString, Font)
-                End Using
+                stringSize = g.MeasureString(Me.Items.Item(Loop1).ToString, Font)
                 ' Example: a measured width of 130.4 converts to 130, plus 25 gives 155. CType
                 ' rounds the Single rather than truncating it.
                 width = CType(stringSize.Width, Integer) + 25
                 maxWidth = Math.Max(maxWidth, width)
             Next
+            End Using
             ' Width is also set when it shrinks the control. It goes to the widest item or the
             ' minimum, whichever is larger.
             Me.Width = maxWidth
