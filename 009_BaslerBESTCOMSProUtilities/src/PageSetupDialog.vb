@@ -491,9 +491,7 @@ Public Class PageSetupDialog
     ''' </summary>
     Private Sub uiCancel_Click(sender As Object, e As EventArgs) Handles uiCancel.Click
 
-        ' Restore printer settings.
-        _printSettings.PrinterName = UserSettings.Get().GlobalPrintSettings.PrinterName
-
+        ' Closing puts the stored printer back (FormClosing).
         Me.DialogResult = DialogResult.Cancel
 
     End Sub

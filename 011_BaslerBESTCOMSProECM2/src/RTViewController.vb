@@ -321,7 +321,6 @@ Partial Public Class RTViewController
                     UserSettings.Get().RealTimeMonitor.HideXAxisScale = Not _OptionsShowXAxisValues
                     UserSettings.Get().RealTimeMonitor.ShowGridLines = _OptionsShowGraphGridlines
                     UserSettings.Get().RealTimeMonitor.BackgroundColor = _OptionsBackgroundColor
-                    UserSettings.Get().RealTimeMonitor.CaptureDurationMinutes = _OptionsCaptureDuration
                     UserSettings.Get().RealTimeMonitor.ResetGraphOnStart = _OptionsRestartGraph
                 End If
             End With
