@@ -21,8 +21,6 @@ Friend Class SelEditChannelController
     ''' <remarks></remarks>
     Private _yScaleList As List(Of String)
 
-    Private _exchangeOk As Boolean = True
-
     Private ReadOnly log As TracerX.Logger = TracerX.Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.SelEditChannelController")
 
 #End Region
@@ -96,8 +94,7 @@ Friend Class SelEditChannelController
 
     Protected Overrides Function GetData() As Boolean
 
-        DoDataExchange(DataExchange.Load)
-        Return _exchangeOk
+        Return DoDataExchange(DataExchange.Load)
 
     End Function
 
@@ -191,8 +188,7 @@ Friend Class SelEditChannelController
 
     Protected Overrides Function SaveData() As Boolean
 
-        DoDataExchange(DataExchange.Save)
-        Return _exchangeOk
+        Return DoDataExchange(DataExchange.Save)
 
     End Function
 
@@ -220,9 +216,8 @@ Friend Class SelEditChannelController
         End If
 
     End Function
-    Private Sub DoDataExchange(direction As DataExchange)
+    Private Function DoDataExchange(direction As DataExchange) As Boolean
 
-        _exchangeOk = True
         Try
 
             'transfer data between controls and underlying data
@@ -271,10 +266,11 @@ Friend Class SelEditChannelController
             ' Errors are logged. A failure partway leaves earlier rows exchanged and later
             ' rows untouched, and GetData and SaveData return False.
             log.Error(ex)
-            _exchangeOk = False
+            Return False
         End Try
 
-    End Sub
+        Return True
+    End Function
     Private Sub RadioButtonClick(sender As Object, e As EventArgs)
 
         'handle cursor radiobutton click

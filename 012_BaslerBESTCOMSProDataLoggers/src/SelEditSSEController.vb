@@ -20,8 +20,6 @@ Friend Class SelEditSSEController
 
     Private ReadOnly _data As DataTable
 
-    Private _exchangeOk As Boolean = True
-
     Private ReadOnly log As Logger = Logger.GetLogger("Basler.BESTCOMSPro.DataLoggers.SelEditSSEController")
 
 #End Region
@@ -54,8 +52,7 @@ Friend Class SelEditSSEController
     End Sub
 
     Protected Overrides Function GetData() As Boolean
-        DoDataExchange(DataExchange.Load)
-        Return _exchangeOk
+        Return DoDataExchange(DataExchange.Load)
     End Function
 
     Public Function GetDataTable() As DataTable
@@ -103,8 +100,7 @@ Friend Class SelEditSSEController
     End Sub
 
     Protected Overrides Function SaveData() As Boolean
-        DoDataExchange(DataExchange.Save)
-        Return _exchangeOk
+        Return DoDataExchange(DataExchange.Save)
     End Function
 
     Private Sub ColorButtonClick(sender As Object, e As EventArgs)
@@ -123,9 +119,8 @@ Friend Class SelEditSSEController
 
     End Sub
 
-    Private Sub DoDataExchange(direction As DataExchange)
+    Private Function DoDataExchange(direction As DataExchange) As Boolean
 
-        _exchangeOk = True
         Try
             If direction = DataExchange.Load Then
                 ' Grid rows start at 1, so grid row i holds DataRow i-1. Save uses the same
@@ -153,10 +148,11 @@ Friend Class SelEditSSEController
             ' Errors are logged, and GetData and SaveData return False when the exchange
             ' stopped partway.
             log.Error(x)
-            _exchangeOk = False
+            Return False
         End Try
 
-    End Sub
+        Return True
+    End Function
 
 #End Region
 

@@ -42,7 +42,6 @@ Friend Class SelEditChannelController
 #Region "Instance Variables"
     Private _data As DataTable = Nothing
     Private _yScaleList As List(Of String)
-    Private _exchangeOk As Boolean = True
     Private ReadOnly log As Basler.TracerX.Logger = Basler.TracerX.Logger.GetLogger("Basler.BESTCOMSPro.ScreenLibrary.SelEditChannelController")
 
 
@@ -91,8 +90,7 @@ Friend Class SelEditChannelController
     ''' <returns>False if failed</returns>
     ''' <remarks></remarks>
     Protected Overrides Function GetData() As Boolean
-        DoDataExchange(DataExchange.Load)
-        Return _exchangeOk
+        Return DoDataExchange(DataExchange.Load)
     End Function
 
     Public Function GetDataTable() As DataTable
@@ -172,8 +170,7 @@ Friend Class SelEditChannelController
     ''' </summary>
     ''' <returns>False if data not saved</returns>
     Protected Overrides Function SaveData() As Boolean
-        DoDataExchange(DataExchange.Save)
-        Return _exchangeOk
+        Return DoDataExchange(DataExchange.Save)
     End Function
 
 #End Region
@@ -198,8 +195,7 @@ Friend Class SelEditChannelController
     End Function
 
 
-    Private Sub DoDataExchange(ByVal dtype As DataExchange)
-        _exchangeOk = True
+    Private Function DoDataExchange(ByVal dtype As DataExchange) As Boolean
         Try
             If dtype = DataExchange.Load Then
                 Dim row As Integer = 1
@@ -231,10 +227,11 @@ Friend Class SelEditChannelController
             End If
         Catch ex As Exception
             log.Error(ex)
-            _exchangeOk = False
+            Return False
 
         End Try
-    End Sub
+        Return True
+    End Function
 
 
     Private Sub RadioButtonClick(ByVal sender As Object, ByVal e As EventArgs)
