@@ -394,28 +394,23 @@ Public MustInherit Class BaseBaslerDevice
             OpenDocument()
         Else
             'Connection using Modem or Comm Port
-            If Connection.ConnectionParms.Valid Then
-                If Connection.Valid Then
-                    ' View-memory-only mode skips the table load (Connect runs within the
-                    ' domain's Initialize already) and opens the memory view.
-                    If Connection.ConnectionParms.ViewMemoryOnly Then
-                        App.ProcessShellCommand(ShellCommands.Command.OpenStandAloneMemoryView, Nothing)
-                    Else
-                        ' On failure the plugin is closed first, and then
-                        ' InitializationComplete is raised with Cancel = True.
-                        If LoadTableOfTables() Then
-                            ' The version and serial number here come from the application's
-                            ' ProductInfo, not from this device's ProductInfo property.
-                            log.InfoFormat("Connected to device {0}, Firmware Version {1}, SN {2}", _app.ProductInfo.ControllerType, _app.ProductInfo.FormattedComVersion(), _app.ProductInfo.SerialNumber)
-                            CompleteInitialization()
-                        Else
-                            App.ClosePlugin()
-                            RaiseEvent InitializationComplete(Me, New System.ComponentModel.CancelEventArgs With {.Cancel = True})
-                        End If
-                    End If
+            If Connection.ConnectionParms.Valid AndAlso Connection.Valid Then
+                ' View-memory-only mode skips the table load (Connect runs within the
+                ' domain's Initialize already) and opens the memory view.
+                If Connection.ConnectionParms.ViewMemoryOnly Then
+                    App.ProcessShellCommand(ShellCommands.Command.OpenStandAloneMemoryView, Nothing)
                 Else
-                    ShowConnectionErrorMessage()
-                    RaiseEvent InitializationComplete(Me, New System.ComponentModel.CancelEventArgs With {.Cancel = True})
+                    ' On failure the plugin is closed first, and then
+                    ' InitializationComplete is raised with Cancel = True.
+                    If LoadTableOfTables() Then
+                        ' The version and serial number here come from the application's
+                        ' ProductInfo, not from this device's ProductInfo property.
+                        log.InfoFormat("Connected to device {0}, Firmware Version {1}, SN {2}", _app.ProductInfo.ControllerType, _app.ProductInfo.FormattedComVersion(), _app.ProductInfo.SerialNumber)
+                        CompleteInitialization()
+                    Else
+                        App.ClosePlugin()
+                        RaiseEvent InitializationComplete(Me, New System.ComponentModel.CancelEventArgs With {.Cancel = True})
+                    End If
                 End If
             Else
                 ' The user sees the error box before listeners receive the cancelled
