@@ -10,6 +10,7 @@ Friend MustInherit Class SwarmAnalysis
     Private _PSOBetaS As Single = 1  'Adjusts "self" acceleration, values vary from 0 to 2,
     Private _PSOBetaG As Single = 1  'Adjusts "group" acceleration, values vary from 0 to 2,                        
 
+    Private _SWARMPTS As Integer = 50   'declared before the arrays below, whose sizes read it
     'Results from various iterations---
     Private _xSelfBest(Me.SWARMPTS - 1, 1) As Single 'each member data set contains the "self best" (tpdo and te) result, 
     'so this array contains the results for each member [0...swarmPts-1][] and
@@ -29,7 +30,6 @@ Friend MustInherit Class SwarmAnalysis
     Protected _J As Single = 0                  'current cost function 
     Protected _xGroupBest(1) As Single          'group result
     Private _JGroupBestScaled As Single
-    Private _SWARMPTS As Integer = 50
 #End Region 'Declarations 
 
 #Region "Properties"
@@ -174,8 +174,7 @@ Friend MustInherit Class SwarmAnalysis
 
 
     Protected Sub New()
-        'Size the per-particle arrays now that the swarm point count has its starting value
-        ReDim _xSelfBest(SWARMPTS - 1, 1), _JSelfBest(SWARMPTS - 1), _x(SWARMPTS - 1, 1), _v(SWARMPTS - 1, 1)
+        'No Code here
     End Sub
 
     Protected Enum ParticleType
