@@ -75,7 +75,7 @@ Public NotInheritable Class FileUtils
         Try
             ' Show file dialog if file name was not passed in
             If String.IsNullOrEmpty(fileNameAndPath) Then
-                Dim sfd As New SaveFileDialog()
+                Using sfd As New SaveFileDialog()
                 sfd.Filter = filter
                 sfd.FilterIndex = filterIndex
                 ' RestoreDirectory puts the process current directory back after the dialog
@@ -86,14 +86,11 @@ Public NotInheritable Class FileUtils
 
                 Dim result As DialogResult = sfd.ShowDialog()
                 ' On cancel nothing is written and fileNameAndPath keeps its empty value.
-                If result <> DialogResult.OK Then
-                    sfd.Dispose()
-                    Return False
-                End If
+                If result <> DialogResult.OK Then Return False
                 ' This is written back through the ByRef parameter so the caller learns the
                 ' chosen path.
                 fileNameAndPath = sfd.FileName
-                sfd.Dispose()
+                End Using
             End If
 
             ' Write the text to the file
@@ -133,7 +130,7 @@ Public NotInheritable Class FileUtils
         Try
             ' Get the selected file path and name from the user if not passed in
             If String.IsNullOrEmpty(fileNameAndPath) Then
-                Dim ofd As New OpenFileDialog
+                Using ofd As New OpenFileDialog
                 ofd.Filter = MLString.ml_string(66, "Text Files (*.txt)|*.txt|All Files (*.*)|*.*")
                 ' FilterIndex is 1-based, so 2 selects the second description|pattern pair.
                 ofd.FilterIndex = 2
@@ -144,12 +141,9 @@ Public NotInheritable Class FileUtils
                 Dim result As DialogResult = ofd.ShowDialog()
                 ' Cancelling returns an empty string, the same result as an empty file, and
                 ' leaves fileNameAndPath unchanged.
-                If result <> DialogResult.OK Then
-                    ofd.Dispose()
-                    Return String.Empty   ' User cancelled the operation
-                End If
+                If result <> DialogResult.OK Then Return String.Empty   ' User cancelled the operation
                 fileNameAndPath = ofd.FileName
-                ofd.Dispose()
+                End Using
             End If
 
             ' Open a stream to the file
