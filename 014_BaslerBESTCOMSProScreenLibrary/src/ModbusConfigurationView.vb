@@ -136,55 +136,31 @@ Public Class ModbusConfigurationView
 
         ' Every editor is compared with every other. Any repeat, such as 5, 7, 5, keeps Save
         ' disabled.
-        Dim addressesUnique As Boolean = True
-        If enable Then
-            For Each spinEdit As Control In uiModBusList.Controls
-                If TypeOf spinEdit Is DevExpress.XtraEditors.SpinEdit Then
-                    For Each otherspinEdit As Control In uiModBusList.Controls
-                        If TypeOf otherspinEdit Is DevExpress.XtraEditors.SpinEdit And otherspinEdit IsNot spinEdit Then
-                            If CInt(TryCast(spinEdit, DevExpress.XtraEditors.SpinEdit).EditValue) = CInt(TryCast(otherspinEdit, DevExpress.XtraEditors.SpinEdit).EditValue) Then
-                                addressesUnique = False
-                                Exit For
-                            End If
-                        End If
-                    Next
-                    If Not addressesUnique Then
-                        Exit For
-                    End If
-                End If
-            Next
-        End If
+        Dim addressesUnique As Boolean = Not enable OrElse uiModBusList.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit)().All(AddressOf IsAddressUnique)
 
         ' Save needs both editing switched on and all addresses distinct.
         uiSave.Enabled = enable And addressesUnique
 
     End Sub
 
+    ''' <summary>True when no other editor in the list holds the same address.</summary>
+    Private Function IsAddressUnique(editor As DevExpress.XtraEditors.SpinEdit) As Boolean
+        Return Not uiModBusList.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit)().Any(Function(other) other IsNot editor AndAlso CInt(other.EditValue) = CInt(editor.EditValue))
+    End Function
+
     Private Sub ValidateOtherControls(spinCtrl As DevExpress.XtraEditors.SpinEdit)
         Dim unique As Boolean = True
 
-        For Each editorCtl As Control In uiModBusList.Controls
-            If TypeOf editorCtl Is DevExpress.XtraEditors.SpinEdit Then
-                Dim editor As DevExpress.XtraEditors.SpinEdit = DirectCast(editorCtl, DevExpress.XtraEditors.SpinEdit)
-                Dim editorUnique As Boolean = True
-                For Each otherspinEdit As Control In uiModBusList.Controls
-                    If TypeOf otherspinEdit Is DevExpress.XtraEditors.SpinEdit AndAlso otherspinEdit IsNot editor Then
-                        If CInt(TryCast(otherspinEdit, DevExpress.XtraEditors.SpinEdit).EditValue) = CInt(editor.EditValue) Then
-                            editorUnique = False
-                        End If
-                    End If
-                Next
-
-                ' NewAddress is written only when the value is unique, and Save stays disabled while
-                ' any duplicate remains. The 1 to 247 range means CByte cannot overflow.
-                If editorUnique Then
-                    editor.ErrorText = String.Empty
-                    Dim entry As ModBusConfiguration = TryCast(editor.Tag, ModBusConfiguration)
-                    entry.NewAddress = CByte(editor.EditValue)
-                Else
-                    editor.ErrorText = ERROR_TEXT
-                    unique = False
-                End If
+        For Each editor As DevExpress.XtraEditors.SpinEdit In uiModBusList.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit)()
+            ' NewAddress is written only when the value is unique, and Save stays disabled while
+            ' any duplicate remains. The 1 to 247 range means CByte cannot overflow.
+            If IsAddressUnique(editor) Then
+                editor.ErrorText = String.Empty
+                Dim entry As ModBusConfiguration = TryCast(editor.Tag, ModBusConfiguration)
+                entry.NewAddress = CByte(editor.EditValue)
+            Else
+                editor.ErrorText = ERROR_TEXT
+                unique = False
             End If
         Next
 
