@@ -30,6 +30,22 @@ Public Class SettingsScreenTests
     Private _controller As SetpointController
 
     ''' <summary>
+    ''' Runs the action on the first idle moment a (modal) form of type T is showing; the handler it
+    ''' returns can be removed should the form never show.
+    ''' </summary>
+    Private Shared Function WhenShown(Of T As Form)(act As Action(Of Form)) As EventHandler
+        Dim handler As EventHandler = Nothing
+        handler = Sub()
+                      Dim form As Form = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                      If form Is Nothing Then Return
+                      RemoveHandler Application.Idle, handler
+                      act(form)
+                  End Sub
+        AddHandler Application.Idle, handler
+        Return handler
+    End Function
+
+    ''' <summary>
     ''' Makes the device database binding uiSetpoint to AVR's SETPOINT (plus the given rows) and the
     ''' screen through its controller.
     ''' </summary>
@@ -139,15 +155,11 @@ Public Class SettingsScreenTests
     <Fact>
     Public Sub TheFindDialogListsEachWindowOnce()
         Dim windows As String() = Nothing
-        Dim shown As EventHandler = Nothing
-        shown = Sub()
-                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is FindDialog AndAlso f.Visible)
-                    If dialog Is Nothing Then Return
-                    RemoveHandler Application.Idle, shown
-                    windows = CType(dialog.Controls.Find("cboWindow", True).Single(), ComboBox).Items.Cast(Of String)().ToArray()
-                    CType(dialog.Controls.Find("btnCancel", True).Single(), Button).PerformClick()
-                End Sub
-        AddHandler Application.Idle, shown
+        WhenShown(Of FindDialog)(
+            Sub(dialog)
+                windows = CType(dialog.Controls.Find("cboWindow", True).Single(), ComboBox).Items.Cast(Of String)().ToArray()
+                CType(dialog.Controls.Find("btnCancel", True).Single(), Button).PerformClick()
+            End Sub)
         CType(_app, IFindInWindowApp).FindDialog(IFindInWindowApp.AvailableWindows.Diagram_File)
         Assert.Equal(windows.Distinct(), windows)
     End Sub
@@ -155,17 +167,13 @@ Public Class SettingsScreenTests
     <Fact>
     Public Sub TheAssignDialogLinksAnInputToAnotherBlocksOutput()
         Dim enable As IBlockIO = _avr.FindInput("ENABLE")
-        Dim shown As EventHandler = Nothing
-        shown = Sub()
-                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is AssignInputDialog AndAlso f.Visible)
-                    If dialog Is Nothing Then Return
-                    RemoveHandler Application.Idle, shown
-                    ' The user opens the Ports tab, picks a block (its first output is selected) and confirms.
-                    CType(dialog.Controls.Find("uiTabPages", True).Single(), TabControl).SelectedIndex = 0
-                    CType(dialog.Controls.Find("uiBlockList", True).Single(), ComboBox).SelectedItem = "GENSIM"
-                    CType(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
-                End Sub
-        AddHandler Application.Idle, shown
+        WhenShown(Of AssignInputDialog)(
+            Sub(dialog)
+                ' The user opens the Ports tab, picks a block (its first output is selected) and confirms.
+                CType(dialog.Controls.Find("uiTabPages", True).Single(), TabControl).SelectedIndex = 0
+                CType(dialog.Controls.Find("uiBlockList", True).Single(), ComboBox).SelectedItem = "GENSIM"
+                CType(dialog.Controls.Find("OK_Button", True).Single(), Button).PerformClick()
+            End Sub)
         Using dialog As New AssignInputDialog()
             dialog.ShowDialog(Nothing, _app, enable, ConfigType.File)
         End Using
@@ -174,14 +182,10 @@ Public Class SettingsScreenTests
 
     <Fact>
     Public Sub TheAssignDialogOpensForAPortTheBlockLacks()
-        Dim shown As EventHandler = Nothing
-        shown = Sub()
-                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is AssignInputDialog AndAlso f.Visible)
-                    If dialog Is Nothing Then Return
-                    RemoveHandler Application.Idle, shown
-                    CType(dialog.Controls.Find("Cancel_Button", True).Single(), Button).PerformClick()
-                End Sub
-        AddHandler Application.Idle, shown
+        Dim shown As EventHandler = WhenShown(Of AssignInputDialog)(
+            Sub(dialog)
+                CType(dialog.Controls.Find("Cancel_Button", True).Single(), Button).PerformClick()
+            End Sub)
         Try
             Using dialog As New AssignInputDialog()
                 Assert.Equal(DialogResult.Cancel, dialog.ShowDialog(Nothing, _app, "AVR", 999, PortType.Input, ConfigType.File))
@@ -284,15 +288,11 @@ Public Class SettingsScreenTests
     ''' <summary>Find in a window the dialog does not offer (Mainline Execution, not a FCIM or BCM device) finds the focused block there.</summary>
     <Fact>
     Public Sub FindInAWindowTheDialogDoesNotOfferFindsTheFocusedBlock()
-        Dim shown As EventHandler = Nothing
-        shown = Sub()
-                    Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is FindDialog AndAlso f.Visible)
-                    If dialog Is Nothing Then Return
-                    RemoveHandler Application.Idle, shown
-                    Dim find As Button = CType(dialog.Controls.Find("btnFind", True).Single(), Button)
-                    CType(If(find.Enabled, find, dialog.Controls.Find("btnCancel", True).Single()), Button).PerformClick()
-                End Sub
-        AddHandler Application.Idle, shown
+        WhenShown(Of FindDialog)(
+            Sub(dialog)
+                Dim find As Button = CType(dialog.Controls.Find("btnFind", True).Single(), Button)
+                CType(If(find.Enabled, find, dialog.Controls.Find("btnCancel", True).Single()), Button).PerformClick()
+            End Sub)
         Dim info As IFindInWindowApp.FindInfo = CType(_app, IFindInWindowApp).FindDialog(IFindInWindowApp.AvailableWindows.Mainline_Execution_View)
         Assert.Equal("BCM00", info.BlockName)
         Assert.Equal("MainlineExecutionController", info.ControllerNameAndType)

@@ -18,9 +18,7 @@ Public Class DiagramScreenTests
         CType(app, IApplication).Device.AssociateFile(file)
         ' The stand-in's logic shows none of its blocks; AVR is shown as the block list's Display Block does.
         app.BlockList(ConfigType.File).GetBlock("AVR").set_Visible(ConfigType.File, True)
-        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
-        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
-                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Dim controller As DiagramViewController = ScreenTests.OpenScreen(Of DiagramViewController)(app, "DiagramView", "File")
         Dim area As Control = controller.View.Controls.Find("uiDrawArea", True).Single()
 
         ' AVR keeps the place the device's RAM gives it (the file was uploaded from RAM): its SETPOINT row is found as the view finds it.
@@ -62,9 +60,7 @@ Public Class DiagramScreenTests
     Public Sub ThePrintPreviewOpensOverTheApplicationShowingTheDiagramAndTurnsItsPages()
         Dim app As New DeviceAppDomain()
         app.BlockList(ConfigType.File).GetBlock("AVR").set_Visible(ConfigType.File, True)
-        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
-        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
-                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Dim controller As DiagramViewController = ScreenTests.OpenScreen(Of DiagramViewController)(app, "DiagramView", "File")
         Using shell As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Drawing.Rectangle(30, 40, 1000, 700)}
             shell.Show()
             controller.View.Show()
@@ -118,9 +114,7 @@ Public Class DiagramScreenTests
     <Fact>
     Public Sub EachDiagramPagePrintsWholeOnThePaper()
         Dim app As New DeviceAppDomain()
-        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
-        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
-                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Dim controller As DiagramViewController = ScreenTests.OpenScreen(Of DiagramViewController)(app, "DiagramView", "File")
         Dim link As New DevExpress.XtraPrinting.PrintableComponentLink() With {.PrintingSystem = New DevExpress.XtraPrinting.PrintingSystem()}
         CType(controller.View, IPrintable).ApplyCustomScaling(link)
         Dim wrapper As IDiagramViewWrapper = CType(GetType(DiagramViewController).GetProperty("DiagramView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(controller), IDiagramViewWrapper)
@@ -137,9 +131,7 @@ Public Class DiagramScreenTests
     <Fact>
     Public Sub ARightPressOnTheBlockListLetGoOffItsRowsOpensNoMenu()
         Dim app As New DeviceAppDomain()
-        Dim controller As DiagramViewController = CType(app.CreateController("DiagramViewController"), DiagramViewController)
-        controller.Initialize(app, New TreeViewItem With {.ControllerName = "DiagramViewController", .ViewName = "DiagramView",
-                                                          .TreeNodeName = "DiagramView", .ViewNameSuffix = "File"})
+        Dim controller As DiagramViewController = ScreenTests.OpenScreen(Of DiagramViewController)(app, "DiagramView", "File")
         controller.View.Show()
         Dim blocks As DataGridView = CType(controller.View.Controls.Find("uiBlockList", True).Single(), DataGridView)
         Dim first As Drawing.Rectangle = blocks.GetCellDisplayRectangle(0, 0, False)

@@ -14,7 +14,7 @@ Imports Basler.BESTCOMSPro.Utilities
 Public Class ScreenTests
 
     ''' <summary>Opens a screen the way the main view opens a tree node: controller, then view.</summary>
-    Private Shared Function OpenScreen(Of T As BaseDataController)(app As DeviceAppDomain, viewName As String, Optional suffix As String = "") As T
+    Friend Shared Function OpenScreen(Of T As BaseDataController)(app As DeviceAppDomain, viewName As String, Optional suffix As String = "") As T
         Dim controller As T = CType(app.CreateController(GetType(T).Name), T)
         controller.Initialize(app, New TreeViewItem With {.ControllerName = GetType(T).Name, .ViewName = viewName,
                                                           .TreeNodeName = viewName, .ViewNameSuffix = suffix})
@@ -25,7 +25,7 @@ Public Class ScreenTests
     ''' Runs the action on the first idle moment the (modal) form whose class has the given name is
     ''' showing.
     ''' </summary>
-    Private Shared Sub WhenShown(formClass As String, act As Action(Of Form))
+    Friend Shared Sub WhenShown(formClass As String, act As Action(Of Form))
         Dim handler As EventHandler = Nothing
         handler = Sub()
                       Dim form As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = formClass AndAlso f.Visible)
