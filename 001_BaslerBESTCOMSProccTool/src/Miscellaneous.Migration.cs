@@ -583,9 +583,9 @@ partial class Module1
         return *(double*)b;
     }
 
-    internal static unsafe float dfn(CNumberIO* b)
+    internal static unsafe float WordBitsAsFloat(CNumberIO* b)
     {
-        return dfn((uint)*(int*)((IntPtr)b + 4));
+        return WordBitsAsFloat((uint)*(int*)((IntPtr)b + 4));
     }
 
     internal static unsafe ushort dfo(CBlockInputConfiguration* b)

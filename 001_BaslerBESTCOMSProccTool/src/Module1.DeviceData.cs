@@ -176,7 +176,7 @@ internal partial class Module1
 		bool flag = false;
 		CByteArrayValue* rhs;
 		// The flag tracks whether construction finished. If ckh throws, the raw 52-byte block is
-		// released through cks during unwinding.
+		// released through OperatorDelete during unwinding.
 		try
 		{
 			if ((nint)ptr != 0)
@@ -194,7 +194,7 @@ internal partial class Module1
 		{
 			if (!flag)
 			{
-				___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), ptr);
+				___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), ptr);
 			}
 		}
 		// When allocation returned null, a null entry is still appended while the total grows by
@@ -225,7 +225,7 @@ internal partial class Module1
 		{
 			if (!flag)
 			{
-				___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), ptr);
+				___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), ptr);
 			}
 		}
 		hjb((CObList*)((byte*)b + 4), (CObject*)rhs);
@@ -295,7 +295,7 @@ internal partial class Module1
 		return (__POSITION*)*(int*)((nint)b + 4);
 	}
 
-	internal unsafe static void cks(void* p)
+	internal unsafe static void OperatorDelete(void* p)
 	{
 		delete(p);
 	}
@@ -754,7 +754,7 @@ internal partial class Module1
 			{
 				if (!flag)
 				{
-					___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), lpCommentInfo);
+					___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), lpCommentInfo);
 				}
 			}
 			cnl(b, rObject);

@@ -1029,7 +1029,7 @@ internal partial class Module1
 		{
 			if (!flag)
 			{
-				___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)ptr);
+				___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)ptr);
 			}
 		}
 		return (CObject*)result;
@@ -1112,7 +1112,7 @@ internal partial class Module1
 			{
 				if (!flag)
 				{
-					___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)ptr);
+					___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)ptr);
 				}
 			}
 			*(CDeviceData**)((nint)b + 340) = intPtr;

@@ -37,7 +37,7 @@ internal partial class Module1
         {
             if (!constructed)
             {
-                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)newState);
+                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)newState);
             }
         }
         return (CViewCommandState*)result;
@@ -68,7 +68,7 @@ internal partial class Module1
         {
             if (!constructed)
             {
-                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)newState);
+                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)newState);
             }
         }
         return (CViewCommandState*)result;
@@ -107,7 +107,7 @@ internal partial class Module1
         {
             if (!constructed)
             {
-                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)channel);
+                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)channel);
             }
         }
         return (CObject*)result;
@@ -341,7 +341,7 @@ internal partial class Module1
             {
                 if (!constructed)
                 {
-                    ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)newBlock);
+                    ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)newBlock);
                 }
             }
             // The new block is appended even when the allocation returned null, so a null entry
@@ -1183,7 +1183,7 @@ internal partial class Module1
         {
             if (!constructed)
             {
-                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&cks), (void*)document);
+                ___CxxCallUnwindDelDtor((delegate*<void*, void>)(&OperatorDelete), (void*)document);
             }
         }
         return (CObject*)result;

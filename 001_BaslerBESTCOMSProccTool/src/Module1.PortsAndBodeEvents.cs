@@ -211,7 +211,7 @@ internal partial class Module1
         finally
         {
             if (!constructed)
-                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.cks, (void*) memory);
+                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.OperatorDelete, (void*) memory);
         }
         return (CObject*) programBlockIO;
     }
@@ -325,7 +325,7 @@ internal partial class Module1
         finally
         {
             if (!constructed)
-                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.cks, (void*) memory);
+                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.OperatorDelete, (void*) memory);
         }
         return (CObject*) programBlockInput;
     }
@@ -447,7 +447,7 @@ internal partial class Module1
         finally
         {
             if (!constructed)
-                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.cks, (void*) memory);
+                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.OperatorDelete, (void*) memory);
         }
         return (CObject*) programBlockOutput;
     }
@@ -479,7 +479,7 @@ internal partial class Module1
         finally
         {
             if (!constructed)
-                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.cks, (void*) memory);
+                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.OperatorDelete, (void*) memory);
         }
         Module1.hjb(Module1.fdd(self, type), (CObject*) ioContext);
     }
@@ -737,7 +737,7 @@ internal partial class Module1
         finally
         {
             if (!constructed)
-                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.cks, (void*) memory);
+                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.OperatorDelete, (void*) memory);
         }
         return (CObject*) bodeEventCursor;
     }
@@ -849,7 +849,7 @@ internal partial class Module1
         finally
         {
             if (!constructed)
-                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.cks, (void*) memory);
+                Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>) &Module1.OperatorDelete, (void*) memory);
         }
         return (CObject*) bodeEventDoc;
     }

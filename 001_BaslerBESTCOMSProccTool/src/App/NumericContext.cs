@@ -135,7 +135,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 }
                 finally {
                     if (!constructed) {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), memory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), memory);
                     }
                 }
                 _engUnits = new EngineeringUnits(units);

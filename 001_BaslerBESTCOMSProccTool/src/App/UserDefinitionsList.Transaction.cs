@@ -28,7 +28,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     selection.Add((short)all.FindIndex(e => new string(((CUserDefsEntry*)e)->name) == new string(((CUserDefsEntry*)entry)->name)));
                 Block.CFCAdminDoc_SetModified(App.GetDocument(), 1);
             }
-            Module1.cks(pClone);
+            Module1.OperatorDelete(pClone);
             pClone = null;
             _inTransaction = false;
         }
@@ -56,16 +56,16 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>Drops the lists this wrapper made.</summary>
         private unsafe void CleanUp()
         {
-            if (pClone != null) Module1.cks(pClone);
-            if (pUserDefs != null) Module1.cks(pUserDefs);
-            if (pAppDefs != null) Module1.cks(pAppDefs);
+            if (pClone != null) Module1.OperatorDelete(pClone);
+            if (pUserDefs != null) Module1.OperatorDelete(pUserDefs);
+            if (pAppDefs != null) Module1.OperatorDelete(pAppDefs);
             pClone = pUserDefs = pAppDefs = null;
         }
 
         public virtual unsafe void AbortTransaction()
         {
             if (!_inTransaction) return;
-            Module1.cks(pClone);
+            Module1.OperatorDelete(pClone);
             pClone = null;
             _inTransaction = false;
         }

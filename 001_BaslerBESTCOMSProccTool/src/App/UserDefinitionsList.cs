@@ -133,7 +133,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!userDefsCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), userDefsMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), userDefsMemory);
                     }
                 }
                 pUserDefs = createdUserDefs;
@@ -154,7 +154,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!appDefsCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), appDefsMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), appDefsMemory);
                     }
                 }
                 pAppDefs = createdAppDefs;
@@ -204,7 +204,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!userDefsCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), userDefsMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), userDefsMemory);
                     }
                 }
                 pUserDefs = createdUserDefs;
@@ -225,7 +225,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!appDefsCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), appDefsMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), appDefsMemory);
                     }
                 }
                 pAppDefs = createdAppDefs;
@@ -271,7 +271,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!userDefsCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), userDefsMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), userDefsMemory);
                     }
                 }
                 pUserDefs = createdUserDefs;
@@ -292,7 +292,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!appDefsCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), appDefsMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), appDefsMemory);
                     }
                 }
                 pAppDefs = createdAppDefs;
@@ -426,7 +426,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (!cloneCreated)
                     {
-                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.cks), cloneMemory);
+                        Module1.___CxxCallUnwindDelDtor((delegate*<void*, void>)(&Module1.OperatorDelete), cloneMemory);
                     }
                 }
                 pClone = clone;

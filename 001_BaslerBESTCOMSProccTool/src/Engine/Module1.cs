@@ -25,7 +25,7 @@ internal partial class Module1
         destructor(memory);
     }
 
-    internal static unsafe void cyv(void* handle) { FreeHandle(handle); }
+    internal static unsafe void FreeGcRootHandleA(void* handle) { FreeHandle(handle); }
     internal static unsafe void gza(void* handle) { FreeHandle(handle); }
     internal static unsafe void hch(void* handle) { FreeHandle(handle); }
 
@@ -40,13 +40,13 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void cre(void* left, void* right)
+    internal static unsafe void AssignProductInfo(void* left, void* right)
     {
         Buffer.MemoryCopy(right, left, 256, 256);
     }
 
     /// <summary>The bits of a 32-bit word read as a float.</summary>
-    internal static float dfn(uint value)
+    internal static float WordBitsAsFloat(uint value)
     {
         return BitConverter.ToSingle(BitConverter.GetBytes(value), 0);
     }
@@ -294,7 +294,7 @@ internal partial class Module1
         target[i] = '\0';
     }
 
-    internal static unsafe void cks(void* userDefs) { NativeHeap.Free(userDefs); }
+    internal static unsafe void OperatorDelete(void* userDefs) { NativeHeap.Free(userDefs); }
 
     internal static unsafe int gla(CUserDefs* userDefs)
     {

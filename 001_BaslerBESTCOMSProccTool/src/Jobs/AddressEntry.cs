@@ -128,7 +128,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                                 CProgramBlockIO* port = (CProgramBlockIO*)((BlockInput)input).WrappedInput;
                                 // this function can apparently convert both float and int, so I'm choosing to convert the current int
                                 // value to float
-                                float data = Module1.dfn((uint)value);
+                                float data = Module1.WordBitsAsFloat((uint)value);
                                 // integer and float fields of the native port's ram value
                                 *(int*)((byte*)port + 76) = value;
                                 *(float*)((byte*)port + 80) = data;
@@ -141,7 +141,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                                 CProgramBlockIO* port = (CProgramBlockIO*)((BlockOutput)output).WrappedOutput;
                                 // this function can apparently convert both float and int, so I'm choosing to convert the current int
                                 // value to float
-                                float data = Module1.dfn((uint)value);
+                                float data = Module1.WordBitsAsFloat((uint)value);
                                 // integer and float fields of the native port's ram value
                                 *(int*)((byte*)port + 76) = value;
                                 *(float*)((byte*)port + 80) = data;

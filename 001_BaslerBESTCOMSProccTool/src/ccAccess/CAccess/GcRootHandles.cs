@@ -21,7 +21,7 @@ namespace ccAccess.CAccess
 
         public static unsafe void Destroy(GcRootHandleA* target)
         {
-            Module1.cyv(target);
+            Module1.FreeGcRootHandleA(target);
         }
     }
 

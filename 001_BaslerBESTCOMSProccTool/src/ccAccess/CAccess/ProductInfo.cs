@@ -10,7 +10,7 @@ namespace ccAccess.CAccess
     {
         public static unsafe void AssignRelational_ProductInfo_ProductInfo_Wrapper(ProductInfo* left, ProductInfo* right) 
         { 
-            Module1.cre(left, right);
+            Module1.AssignProductInfo(left, right);
         } 
     } 
 }
