@@ -24,7 +24,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>Set is an alarm, cleared after an alarm is cleared, never set is no alarm.</summary>
         public unsafe AlarmState Status
         {
-            get { return StateOf(Module1.csb(pAlarm, _bitNumber)); }
+            get { return StateOf(Module1.AlarmGetStatus(pAlarm, _bitNumber)); }
         }
 
         /// <summary>The bit's description; the device gives one text for every language.</summary>

@@ -276,12 +276,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     second = 0;
                     millisecond = 0;
 
-                    year = Module1.csr((ATL.COleDateTime*)time);
-                    month = Module1.csp((ATL.COleDateTime*)time);
-                    day = Module1.cso((ATL.COleDateTime*)time);
-                    hour = Module1.csn((ATL.COleDateTime*)time);
-                    minute = Module1.csm((ATL.COleDateTime*)time);
-                    second = Module1.csl((ATL.COleDateTime*)time);
+                    year = Module1.OleDateTimeGetYear((ATL.COleDateTime*)time);
+                    month = Module1.OleDateTimeGetMonth((ATL.COleDateTime*)time);
+                    day = Module1.OleDateTimeGetDay((ATL.COleDateTime*)time);
+                    hour = Module1.OleDateTimeGetHour((ATL.COleDateTime*)time);
+                    minute = Module1.OleDateTimeGetMinute((ATL.COleDateTime*)time);
+                    second = Module1.OleDateTimeGetSecond((ATL.COleDateTime*)time);
                     var milliseconds = (uint)time->FmsecFrac;
                     millisecond = (int)milliseconds;
 

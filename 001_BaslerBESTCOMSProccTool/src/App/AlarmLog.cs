@@ -842,13 +842,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
                                     status = AlarmStatus.ClearAfterAlarm;
                                 }
                                 mask = mask >> 1;
-                                AlarmStatus storedStatus = Module1.csb(alarm, bitNumber);
-                                // The comparison baseline is either the PLC-side state (csb) or
-                                // the device-side state (csd). The matching setter below keeps the
+                                AlarmStatus storedStatus = Module1.AlarmGetStatus(alarm, bitNumber);
+                                // The comparison baseline is either the PLC-side state (AlarmGetStatus) or
+                                // the device-side state (AlarmGetLogStatus). The matching setter below keeps the
                                 // two tracks separate.
                                 if (parseDeviceLog)
                                 {
-                                    storedStatus = Module1.csd(alarm, bitNumber);
+                                    storedStatus = Module1.AlarmGetLogStatus(alarm, bitNumber);
                                 }
                                 if (storedStatus != status)
                                 {
@@ -863,11 +863,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
                                         list.Add(new AlarmLogEntry(alarm, _alarmStructureID, bitNumber, _entryTime, (AlarmState)status));
                                         if (parseDeviceLog)
                                         {
-                                            Module1.cse(alarm, bitNumber, status);
+                                            Module1.AlarmSetLogStatus(alarm, bitNumber, status);
                                         }
                                         else
                                         {
-                                            Module1.csc(alarm, bitNumber, status);
+                                            Module1.AlarmSetStatus(alarm, bitNumber, status);
                                         }
                                     }
                                 }

@@ -16,7 +16,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (!_inTransaction) return;
             if (_block == null && _blockIO == null)
             {
-                Module1.dla((CUserDefs*)((byte*)App.GetDocument() + 1160), pUserDefs);
+                Module1.CopyUserDefs((CUserDefs*)((byte*)App.GetDocument() + 1160), pUserDefs);
                 Block.CFCAdminDoc_SetModified(App.GetDocument(), 1);
             }
             else
@@ -37,7 +37,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual unsafe void RollBackTransaction()
         {
             if (!_inTransaction) return;
-            Module1.dla(pUserDefs, pClone);
+            Module1.CopyUserDefs(pUserDefs, pClone);
             AbortTransaction();
         }
 

@@ -125,7 +125,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     if (userDefsMemory != null)
                     {
                         CFCAdminDoc* document = app.GetDocument();
-                        createdUserDefs = Module1.dla(userDefsMemory, (CUserDefs*)((byte*)document + 1160), userDefs);
+                        createdUserDefs = Module1.CopyUserDefs(userDefsMemory, (CUserDefs*)((byte*)document + 1160), userDefs);
                     }
                     userDefsCreated = true;
                 }
@@ -146,7 +146,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     if (appDefsMemory != null)
                     {
                         CFCAdminDoc* document = app.GetDocument();
-                        createdAppDefs = Module1.dla(appDefsMemory, (CUserDefs*)((byte*)document + 1160));
+                        createdAppDefs = Module1.CopyUserDefs(appDefsMemory, (CUserDefs*)((byte*)document + 1160));
                     }
                     appDefsCreated = true;
                 }
@@ -196,7 +196,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     if (userDefsMemory != null)
                     {
                         CFCAdminDoc* document = app.GetDocument();
-                        createdUserDefs = Module1.dla(userDefsMemory, (CUserDefs*)((byte*)document + 1160), userDefs);
+                        createdUserDefs = Module1.CopyUserDefs(userDefsMemory, (CUserDefs*)((byte*)document + 1160), userDefs);
                     }
                     userDefsCreated = true;
                 }
@@ -217,7 +217,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     if (appDefsMemory != null)
                     {
                         CFCAdminDoc* document = app.GetDocument();
-                        createdAppDefs = Module1.dla(appDefsMemory, (CUserDefs*)((byte*)document + 1160));
+                        createdAppDefs = Module1.CopyUserDefs(appDefsMemory, (CUserDefs*)((byte*)document + 1160));
                     }
                     appDefsCreated = true;
                 }
@@ -263,7 +263,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     if (userDefsMemory != null)
                     {
                         CFCAdminDoc* document = app.GetDocument();
-                        createdUserDefs = Module1.dla(userDefsMemory, (CUserDefs*)((byte*)document + 1160));
+                        createdUserDefs = Module1.CopyUserDefs(userDefsMemory, (CUserDefs*)((byte*)document + 1160));
                     }
                     userDefsCreated = true;
                 }
@@ -284,7 +284,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     if (appDefsMemory != null)
                     {
                         CFCAdminDoc* document = app.GetDocument();
-                        createdAppDefs = Module1.dla(appDefsMemory, (CUserDefs*)((byte*)document + 1160));
+                        createdAppDefs = Module1.CopyUserDefs(appDefsMemory, (CUserDefs*)((byte*)document + 1160));
                     }
                     appDefsCreated = true;
                 }
@@ -418,7 +418,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 {
                     if (cloneMemory != null)
                     {
-                        clone = Module1.dla(cloneMemory, pUserDefs);
+                        clone = Module1.CopyUserDefs(cloneMemory, pUserDefs);
                     }
                     cloneCreated = true;
                 }

@@ -251,7 +251,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 internal partial class Module1
 {
     /// <summary>A user definition list: its entries as a managed list of CUserDefsEntry blocks.</summary>
-    internal static unsafe CUserDefs* dla(CUserDefs* target, CUserDefs* source)
+    internal static unsafe CUserDefs* CopyUserDefs(CUserDefs* target, CUserDefs* source)
     {
         System.Collections.Generic.List<System.IntPtr> entries = new System.Collections.Generic.List<System.IntPtr>();
         System.Collections.Generic.List<System.IntPtr> from = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(source);
@@ -267,9 +267,9 @@ internal partial class Module1
     }
 
     /// <summary>A block's or port's list: the source's entries at the positions its selection (a list of positions) holds.</summary>
-    internal static unsafe CUserDefs* dla(CUserDefs* target, CUserDefs* source, CWordArray* selection)
+    internal static unsafe CUserDefs* CopyUserDefs(CUserDefs* target, CUserDefs* source, CWordArray* selection)
     {
-        CUserDefs* list = dla(target, source);
+        CUserDefs* list = CopyUserDefs(target, source);
         System.Collections.Generic.List<System.IntPtr> entries = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(list);
         System.Collections.Generic.List<System.IntPtr> all = new System.Collections.Generic.List<System.IntPtr>(entries);
         entries.Clear();
@@ -307,12 +307,12 @@ internal partial class Module1
         return (CUserDefsEntry*)NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(userDefs)[index];
     }
 
-    internal static unsafe int csr(ATL.COleDateTime* time) { return Date(time).Year; }
-    internal static unsafe int csp(ATL.COleDateTime* time) { return Date(time).Month; }
-    internal static unsafe int cso(ATL.COleDateTime* time) { return Date(time).Day; }
-    internal static unsafe int csn(ATL.COleDateTime* time) { return Date(time).Hour; }
-    internal static unsafe int csm(ATL.COleDateTime* time) { return Date(time).Minute; }
-    internal static unsafe int csl(ATL.COleDateTime* time) { return Date(time).Second; }
+    internal static unsafe int OleDateTimeGetYear(ATL.COleDateTime* time) { return Date(time).Year; }
+    internal static unsafe int OleDateTimeGetMonth(ATL.COleDateTime* time) { return Date(time).Month; }
+    internal static unsafe int OleDateTimeGetDay(ATL.COleDateTime* time) { return Date(time).Day; }
+    internal static unsafe int OleDateTimeGetHour(ATL.COleDateTime* time) { return Date(time).Hour; }
+    internal static unsafe int OleDateTimeGetMinute(ATL.COleDateTime* time) { return Date(time).Minute; }
+    internal static unsafe int OleDateTimeGetSecond(ATL.COleDateTime* time) { return Date(time).Second; }
 
     /// <summary>An OLE date: the double at offset 0.</summary>
     private static unsafe DateTime Date(ATL.COleDateTime* time) { return DateTime.FromOADate(*(double*)time); }
@@ -344,13 +344,13 @@ internal partial class Module1
 
     internal static unsafe int dzd(CAlarm* alarm) { return alarm->descriptionSize; }
 
-    internal static unsafe AlarmStatus csb(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->status[bit]; }
+    internal static unsafe AlarmStatus AlarmGetStatus(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->status[bit]; }
 
-    internal static unsafe void csc(CAlarm* alarm, int bit, AlarmStatus status) { alarm->status[bit] = (byte)status; }
+    internal static unsafe void AlarmSetStatus(CAlarm* alarm, int bit, AlarmStatus status) { alarm->status[bit] = (byte)status; }
 
-    internal static unsafe AlarmStatus csd(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->logStatus[bit]; }
+    internal static unsafe AlarmStatus AlarmGetLogStatus(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->logStatus[bit]; }
 
-    internal static unsafe void cse(CAlarm* alarm, int bit, AlarmStatus status) { alarm->logStatus[bit] = (byte)status; }
+    internal static unsafe void AlarmSetLogStatus(CAlarm* alarm, int bit, AlarmStatus status) { alarm->logStatus[bit] = (byte)status; }
 
     /// <summary>The text describing a bit of the alarm.</summary>
     internal static unsafe string AlarmDescription(CAlarm* alarm, int bit)
