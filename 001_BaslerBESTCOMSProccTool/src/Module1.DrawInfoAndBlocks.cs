@@ -361,7 +361,7 @@ internal partial class Module1
 			// Index 0 maps to state 7, and that state is never sent as a target from here.
 			if (num != (int)controllerState && controllerState != (ControllerState)7)
 			{
-				dti(*(int*)((nint)b + 2400), drv(*(int*)((nint)b + 2400), (ControllerState)num, controllerState));
+				dti(*(int*)((nint)b + 2400), AdminDocRequestControllerState(*(int*)((nint)b + 2400), (ControllerState)num, controllerState));
 			}
 		}
 	}

@@ -682,13 +682,13 @@ internal partial class Module1
         // vice versa.
         int wireCut = connected != 0 ? 0 : 1;
         fcj(input, (ConfigurationTypeLegacy)(*(int*)((nint)b + 272)), wireCut);
-        // Type 0 records the change through dqr. Types 1 and 2 pass the input and the block field
+        // Type 0 records the change through AdminDocSetModifiedFlag. Types 1 and 2 pass the input and the block field
         // at offset 148 to dqt. Any other type records nothing.
         switch (*(int*)((nint)b + 272))
         {
             case 0:
             {
-                dqr(*(CFCAdminDoc**)((nint)b + 176), 1);
+                AdminDocSetModifiedFlag(*(CFCAdminDoc**)((nint)b + 176), 1);
                 break;
             }
             case 1:

@@ -383,7 +383,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             //   This prevents the modified flag from being set when switching configurations (i.e. Actual
             //   to Temporary or vice-versa).
             if ((ConfigType)Context.Configuration == ConfigType.Temporary)
-                Module1.dqr(Domain.GetDocument(), 1);
+                Module1.AdminDocSetModifiedFlag(Domain.GetDocument(), 1);
 
         }
         /// <include file='XmlComments.xml' path='//item[@name="ILoggerBlockUpdateParameter"]/*' />

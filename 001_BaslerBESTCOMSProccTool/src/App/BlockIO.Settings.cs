@@ -42,7 +42,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual unsafe void set_UserDescription(ConfigType type, string value)
         {
             Model.State(type).UserDescription = value ?? string.Empty;
-            Module1.dqr(this._domain.GetDocument(), 1);
+            Module1.AdminDocSetModifiedFlag(this._domain.GetDocument(), 1);
         }
 
         public virtual string get_Initials(ConfigType config) { return Model.State(config).Initials; }
@@ -137,7 +137,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     state.SourceBlock = state.SourcePort = -1;
                     break;
             }
-            if (config == ConfigType.File) Module1.dqr(this._domain.GetDocument(), 1);
+            if (config == ConfigType.File) Module1.AdminDocSetModifiedFlag(this._domain.GetDocument(), 1);
             else if (!Model.Block.Doc.Send(config)) return false;
             if (sendNotification) ((Domain)this._domain).NotifyPortAssignmentChanged(Model.Block.Name, Name);
             return true;

@@ -410,7 +410,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             *(int*)((IntPtr)this.pInner + 52) = (int)@base;
             if (config == ConfigType.Online)
             {
-                Module1.dqr(this._domain.GetDocument(), 1);
+                Module1.AdminDocSetModifiedFlag(this._domain.GetDocument(), 1);
             }
         }
 
@@ -423,7 +423,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             set
             {
                 *(int*)((IntPtr)this.pInner + 56) = (int)value;
-                Module1.dqr(this._domain.GetDocument(), 1);
+                Module1.AdminDocSetModifiedFlag(this._domain.GetDocument(), 1);
             }
         }
 
@@ -436,7 +436,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             set
             {
                 *(int*)((IntPtr)this.pInner + 196) = (int)value;
-                Module1.dqr(this._domain.GetDocument(), 1);
+                Module1.AdminDocSetModifiedFlag(this._domain.GetDocument(), 1);
             }
         }
 
@@ -500,7 +500,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             set
             {
                 *(int*)((IntPtr)this.pInner + 200) = value ? 1 : 0;
-                Module1.dqr(this._domain.GetDocument(), 1);
+                Module1.AdminDocSetModifiedFlag(this._domain.GetDocument(), 1);
             }
         }
 

@@ -768,13 +768,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool SaveConfigFile()
         {
-            return Convert.ToBoolean(Module1.dop(_doc));
+            return Convert.ToBoolean(Module1.AdminDocSave(_doc));
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool SaveConfigFileAs()
         {
-            bool retVal = Convert.ToBoolean(Module1.doo(_doc));
+            bool retVal = Convert.ToBoolean(Module1.AdminDocSaveAs(_doc));
             if (retVal)
             {
                 //Set the Config File Name and Path in connection Parms
@@ -928,7 +928,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             CFCAdminDoc* doc = _doc;
             if (doc != null)
             {
-                retVal = Convert.ToBoolean(Module1.doh(doc));   // CheckClose
+                retVal = Convert.ToBoolean(Module1.AdminDocCheckClose(doc));   // CheckClose
                 // If the native side refuses to close, background tasks keep running.
                 if(retVal == false)
                     return retVal;
@@ -948,14 +948,14 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // The cancel flag is cleared only when a document exists. Otherwise it is left as
                 // the caller set it.
                 e.Cancel = false;
-                Module1.doi(_doc);      // Close
+                Module1.AdminDocClose(_doc);      // Close
             }
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool CopyRamToFile()
         {
-            bool retVal = Convert.ToBoolean(Module1.drk(_doc, 1));
+            bool retVal = Convert.ToBoolean(Module1.AdminDocCopyRamToFile(_doc, 1));
 
             if (retVal)
             {
@@ -973,7 +973,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool CopyFlashToFile()
         {
-            bool retVal = Convert.ToBoolean(Module1.drl(_doc));
+            bool retVal = Convert.ToBoolean(Module1.AdminDocCopyFlashToFile(_doc));
 
             if (retVal)
             {
@@ -992,7 +992,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool CopyRamToFlash()
         {
-            bool retVal = Convert.ToBoolean(Module1.drn(_doc, 1));
+            bool retVal = Convert.ToBoolean(Module1.AdminDocCopyRamToFlash(_doc, 1));
 
             if (retVal)
             {
@@ -1011,7 +1011,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool CopyFileToRam()
         {
-            bool retVal = Convert.ToBoolean(Module1.drq(_doc));
+            bool retVal = Convert.ToBoolean(Module1.AdminDocCopyFileToRam(_doc));
 
             if (retVal)
             {
@@ -1029,7 +1029,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe bool CopyFlashToRam()
         {
-            bool retVal = Convert.ToBoolean(Module1.drm(_doc));
+            bool retVal = Convert.ToBoolean(Module1.AdminDocCopyFlashToRam(_doc));
 
             if (retVal)
             {
@@ -1047,22 +1047,22 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public unsafe void ExportUserDefinitions()
         {
-            Module1.dsc(_doc);
+            Module1.AdminDocExportUserDefinitions(_doc);
         }
 
         public unsafe void ImportUserDefinitions()
         {
-            Module1.dsd(_doc);
+            Module1.AdminDocImportUserDefinitions(_doc);
         }
 
         public unsafe void ExportUserDescriptions()
         {
-            Module1.dsf(_doc);
+            Module1.AdminDocExportUserDescriptions(_doc);
         }
 
         public unsafe void ImportUserDescriptions()
         {
-            Module1.dse(_doc);
+            Module1.AdminDocImportUserDescriptions(_doc);
         }
 
         public unsafe void RemoveBlock(string blockName)
@@ -1072,7 +1072,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             Block block = (Block)this.get_BlockList(ConfigType.LoadFromFile).GetBlock(blockName);
             if (block != null)
             {
-                Module1.dsk(_doc, block.WrappedBlock);
+                Module1.AdminDocRemoveBlock(_doc, block.WrappedBlock);
             }
 
             if (this.OnBlockAssignmentChanged != null)
@@ -1098,7 +1098,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // CurrentControllerState, together with the requested state. The native call returns
             // the state that actually resulted, which may differ from the one requested. _doc is
             // dereferenced without a null check, so calling this after Cleanup faults.
-            int controllerState = Module1.drv(doc, *(int*)((byte*)doc + 648), (int)state);
+            int controllerState = Module1.AdminDocRequestControllerState(doc, *(int*)((byte*)doc + 648), (int)state);
             return (DeviceState)controllerState;
         }
 
@@ -1261,7 +1261,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public unsafe void CompactRamUserArea()
         {
-            Module1.dqm(GetDocument());
+            Module1.AdminDocCompactUserArea(GetDocument());
         }
 
         /// <summary>
@@ -1285,12 +1285,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         // File and RAM both mark the same native document. Other configuration
                         // types are ignored.
-                        Module1.dqr(_doc, state == true ? 1 : 0);
+                        Module1.AdminDocSetModifiedFlag(_doc, state == true ? 1 : 0);
                         break;
                     }
                 case ConfigType.RAM:
                     {
-                        Module1.dqr(_doc, state == true ? 1 : 0);
+                        Module1.AdminDocSetModifiedFlag(_doc, state == true ? 1 : 0);
                         break;
                     }
             }

@@ -695,7 +695,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 		private unsafe void SetModifiedFlag ()
 		{
 			if (this.Context.Configuration == ConfigType.Current)
-				Module1.dqr (_domain.GetDocument (), 1);
+				Module1.AdminDocSetModifiedFlag (_domain.GetDocument (), 1);
 		}
 
 		/// <summary>
@@ -715,7 +715,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 					inputParameter.UpdateAssignment(assignment, this.Context.Configuration);
 
 					if (this.Context.Configuration == ConfigType.Current)
-						Module1.dqr (_domain.GetDocument (), 1);
+						Module1.AdminDocSetModifiedFlag (_domain.GetDocument (), 1);
 				}
 			}
 		}

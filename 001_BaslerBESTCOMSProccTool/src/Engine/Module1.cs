@@ -63,21 +63,21 @@ internal partial class Module1
 
     private static unsafe NativeDoc Doc(CFCAdminDoc* doc) { return NativeDoc.Of(doc); }
 
-    internal static unsafe int doh(CFCAdminDoc* doc) { return Doc(doc).CheckClose() ? 1 : 0; }
-    internal static unsafe void doi(CFCAdminDoc* doc) { Doc(doc).Close(); }
-    internal static unsafe int dop(CFCAdminDoc* doc) { return Doc(doc).Save() ? 1 : 0; }
-    internal static unsafe int doo(CFCAdminDoc* doc) { return Doc(doc).SaveAs() ? 1 : 0; }
-    internal static unsafe void dqr(CFCAdminDoc* doc, int modified) { if (Doc(doc) != null) Doc(doc).Modified = modified != 0; }
-    internal static unsafe int drk(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.File) ? 1 : 0; }
-    internal static unsafe int drl(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.File) ? 1 : 0; }
-    internal static unsafe int drm(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.RAM) ? 1 : 0; }
-    internal static unsafe int drn(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.FLASH) ? 1 : 0; }
-    internal static unsafe int drq(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.File, ConfigType.RAM) ? 1 : 0; }
+    internal static unsafe int AdminDocCheckClose(CFCAdminDoc* doc) { return Doc(doc).CheckClose() ? 1 : 0; }
+    internal static unsafe void AdminDocClose(CFCAdminDoc* doc) { Doc(doc).Close(); }
+    internal static unsafe int AdminDocSave(CFCAdminDoc* doc) { return Doc(doc).Save() ? 1 : 0; }
+    internal static unsafe int AdminDocSaveAs(CFCAdminDoc* doc) { return Doc(doc).SaveAs() ? 1 : 0; }
+    internal static unsafe void AdminDocSetModifiedFlag(CFCAdminDoc* doc, int modified) { if (Doc(doc) != null) Doc(doc).Modified = modified != 0; }
+    internal static unsafe int AdminDocCopyRamToFile(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.File) ? 1 : 0; }
+    internal static unsafe int AdminDocCopyFlashToFile(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.File) ? 1 : 0; }
+    internal static unsafe int AdminDocCopyFlashToRam(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.RAM) ? 1 : 0; }
+    internal static unsafe int AdminDocCopyRamToFlash(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.FLASH) ? 1 : 0; }
+    internal static unsafe int AdminDocCopyFileToRam(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.File, ConfigType.RAM) ? 1 : 0; }
     internal static unsafe void duf(CFCAdminDoc* doc) { Doc(doc).Reset(); }
-    internal static unsafe void dsk(CFCAdminDoc* doc, CProgramBlock* block) { Doc(doc).RemoveBlock(NativeHeap.Get<NativeBlock>(block)); }
+    internal static unsafe void AdminDocRemoveBlock(CFCAdminDoc* doc, CProgramBlock* block) { Doc(doc).RemoveBlock(NativeHeap.Get<NativeBlock>(block)); }
 
     /// <summary>Asks the device for a controller state; the state it then reports is returned.</summary>
-    internal static unsafe int drv(CFCAdminDoc* doc, int current, int requested)
+    internal static unsafe int AdminDocRequestControllerState(CFCAdminDoc* doc, int current, int requested)
     {
         Doc(doc).State = Doc(doc).RequestState((DeviceState)requested);
         return (int)Doc(doc).State;
@@ -104,7 +104,7 @@ internal partial class Module1
     {
         int current = (int)Doc(doc).State;
         int chosen = StateDialog.Choose(current);
-        if (chosen > 0 && chosen != current && chosen != 7) dti(doc, drv(doc, current, chosen));
+        if (chosen > 0 && chosen != current && chosen != 7) dti(doc, AdminDocRequestControllerState(doc, current, chosen));
     }
 
     /// <summary>The document's new controller state is told to the views.</summary>
@@ -114,14 +114,14 @@ internal partial class Module1
     }
 
     /// <summary>Save Current State: what the screens wrote to the controller's RAM is saved to its Flash, as Save RAM to Flash does.</summary>
-    internal static unsafe void dtg(CFCAdminDoc* doc) { drn(doc, 0); }
+    internal static unsafe void dtg(CFCAdminDoc* doc) { AdminDocCopyRamToFlash(doc, 0); }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
 
     /// <summary>
     /// The controller state task's pass: the device's state is read and, when it differs from the document's (NotConnected
     /// when the device does not answer), taken and told; then the device's attentions are read and how many have records told.
     /// </summary>
-    internal static unsafe void dpl(CFCAdminDoc* doc)
+    internal static unsafe void AdminDocPollStateAndAttentions(CFCAdminDoc* doc)
     {
         NativeDoc d = Doc(doc);
         DeviceState state = d.ReadState();
@@ -131,7 +131,7 @@ internal partial class Module1
     }
     // The native engine's legacy firmware upload is not in the repo: this call changes nothing.
     internal static unsafe void dum(CFCAdminDoc* doc) { }
-    internal static unsafe void dqm(CFCAdminDoc* doc) { Doc(doc).CompactUserArea(); }
+    internal static unsafe void AdminDocCompactUserArea(CFCAdminDoc* doc) { Doc(doc).CompactUserArea(); }
 
     /// <summary>A block's data changed (the SSE task stopped or lost its block): the views show the document again.</summary>
     internal static unsafe void dtu(CFCAdminDoc* doc, ushort blockNumber, int refresh)
@@ -139,10 +139,10 @@ internal partial class Module1
         if (refresh != 0 && Doc(doc).RefreshDisplay != null) Doc(doc).RefreshDisplay();
     }
 
-    internal static unsafe void dsc(CFCAdminDoc* doc) { Doc(doc).ExportUserDefinitions(); }
-    internal static unsafe void dsd(CFCAdminDoc* doc) { Doc(doc).ImportUserDefinitions(); }
-    internal static unsafe void dse(CFCAdminDoc* doc) { Doc(doc).ImportUserDescriptions(); }
-    internal static unsafe void dsf(CFCAdminDoc* doc) { Doc(doc).ExportUserDescriptions(); }
+    internal static unsafe void AdminDocExportUserDefinitions(CFCAdminDoc* doc) { Doc(doc).ExportUserDefinitions(); }
+    internal static unsafe void AdminDocImportUserDefinitions(CFCAdminDoc* doc) { Doc(doc).ImportUserDefinitions(); }
+    internal static unsafe void AdminDocImportUserDescriptions(CFCAdminDoc* doc) { Doc(doc).ImportUserDescriptions(); }
+    internal static unsafe void AdminDocExportUserDescriptions(CFCAdminDoc* doc) { Doc(doc).ExportUserDescriptions(); }
     internal static unsafe void duc(CFCAdminDoc* doc) { Doc(doc).SaveInputAssignments(); }
     internal static unsafe void dty(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(true); }
     internal static unsafe void dtz(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(false); }

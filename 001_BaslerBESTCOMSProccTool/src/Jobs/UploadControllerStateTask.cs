@@ -315,7 +315,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             var doc = domain.GetDocument ();
             if (doc != null)
             {
-                Module1.dpl (doc);
+                Module1.AdminDocPollStateAndAttentions (doc);
             }
                
             return true;
