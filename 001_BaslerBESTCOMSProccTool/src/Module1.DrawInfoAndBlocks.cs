@@ -350,7 +350,7 @@ internal partial class Module1
 			{
 				dqz(*(int*)((nint)b + 2400), 0, 0, 0);
 			}
-			dti(*(int*)((nint)b + 2400), dpn(*(int*)((nint)b + 2400), 1, 0, 0, 0));
+			AdminDocNotifyStateChanged(*(int*)((nint)b + 2400), dpn(*(int*)((nint)b + 2400), 1, 0, 0, 0));
 			*(int*)((nint)b + 2388) = 0;
 			hph((CWnd*)b, 0);
 			ghl(b);
@@ -361,7 +361,7 @@ internal partial class Module1
 			// Index 0 maps to state 7, and that state is never sent as a target from here.
 			if (num != (int)controllerState && controllerState != (ControllerState)7)
 			{
-				dti(*(int*)((nint)b + 2400), AdminDocRequestControllerState(*(int*)((nint)b + 2400), (ControllerState)num, controllerState));
+				AdminDocNotifyStateChanged(*(int*)((nint)b + 2400), AdminDocRequestControllerState(*(int*)((nint)b + 2400), (ControllerState)num, controllerState));
 			}
 		}
 	}

@@ -1104,12 +1104,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public unsafe void SetControllerState()
         {
-            Module1.dte(_doc);
+            Module1.AdminDocSetControllerState(_doc);
         }
 
         public unsafe void SaveControllerState()
         {
-            Module1.dtg(_doc);
+            Module1.AdminDocSaveControllerState(_doc);
         }
 
         // Order the blocks with the specified block number
@@ -1204,17 +1204,17 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public unsafe void SaveInputAssignments()
         {
-            Module1.duc(_doc);
+            Module1.AdminDocSaveInputAssignments(_doc);
         }
 
         public unsafe void ImportInputAssignments()
         {
-            Module1.dtz(_doc);
+            Module1.AdminDocImportInputAssignments(_doc);
         }
 
         public unsafe void ImportNewInputAssignments()
         {
-            Module1.dty(_doc);
+            Module1.AdminDocImportNewInputAssignments(_doc);
         }
 
         /// <summary>
@@ -1244,7 +1244,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // Reset the configuration only while disconnected
             if (_connection.ConnectionState == ConnectionState.Disconnected)
             {
-                Module1.duf(_doc);
+                Module1.AdminDocResetConfiguration(_doc);
             }
 
             if(_scheduler == null)
@@ -1256,7 +1256,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         public unsafe void DoLegacyFirmwareUpload()
         {
-            Module1.dum(GetDocument());
+            Module1.AdminDocLegacyFirmwareUpload(GetDocument());
         }
 
         public unsafe void CompactRamUserArea()

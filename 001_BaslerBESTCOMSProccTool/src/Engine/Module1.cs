@@ -73,7 +73,7 @@ internal partial class Module1
     internal static unsafe int AdminDocCopyFlashToRam(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.FLASH, ConfigType.RAM) ? 1 : 0; }
     internal static unsafe int AdminDocCopyRamToFlash(CFCAdminDoc* doc, int prompt) { return Doc(doc).Copy(ConfigType.RAM, ConfigType.FLASH) ? 1 : 0; }
     internal static unsafe int AdminDocCopyFileToRam(CFCAdminDoc* doc) { return Doc(doc).Copy(ConfigType.File, ConfigType.RAM) ? 1 : 0; }
-    internal static unsafe void duf(CFCAdminDoc* doc) { Doc(doc).Reset(); }
+    internal static unsafe void AdminDocResetConfiguration(CFCAdminDoc* doc) { Doc(doc).Reset(); }
     internal static unsafe void AdminDocRemoveBlock(CFCAdminDoc* doc, CProgramBlock* block) { Doc(doc).RemoveBlock(NativeHeap.Get<NativeBlock>(block)); }
 
     /// <summary>Asks the device for a controller state; the state it then reports is returned.</summary>
@@ -100,21 +100,21 @@ internal partial class Module1
     /// Controller > Set State: the user chooses a state; one other than the current state and than
     /// download mode (which the native dialog's OK never sends) is asked for and the result told.
     /// </summary>
-    internal static unsafe void dte(CFCAdminDoc* doc)
+    internal static unsafe void AdminDocSetControllerState(CFCAdminDoc* doc)
     {
         int current = (int)Doc(doc).State;
         int chosen = StateDialog.Choose(current);
-        if (chosen > 0 && chosen != current && chosen != 7) dti(doc, AdminDocRequestControllerState(doc, current, chosen));
+        if (chosen > 0 && chosen != current && chosen != 7) AdminDocNotifyStateChanged(doc, AdminDocRequestControllerState(doc, current, chosen));
     }
 
     /// <summary>The document's new controller state is told to the views.</summary>
-    internal static unsafe void dti(CFCAdminDoc* doc, int state)
+    internal static unsafe void AdminDocNotifyStateChanged(CFCAdminDoc* doc, int state)
     {
         if (Doc(doc).StateChanged != null) Doc(doc).StateChanged((DeviceState)state);
     }
 
     /// <summary>Save Current State: what the screens wrote to the controller's RAM is saved to its Flash, as Save RAM to Flash does.</summary>
-    internal static unsafe void dtg(CFCAdminDoc* doc) { AdminDocCopyRamToFlash(doc, 0); }
+    internal static unsafe void AdminDocSaveControllerState(CFCAdminDoc* doc) { AdminDocCopyRamToFlash(doc, 0); }
     internal static unsafe void dtm(CFCAdminDoc* doc) { Doc(doc).Modified = true; }
 
     /// <summary>
@@ -125,16 +125,16 @@ internal partial class Module1
     {
         NativeDoc d = Doc(doc);
         DeviceState state = d.ReadState();
-        if (state != d.State) { d.State = state; dti(doc, (int)state); }
+        if (state != d.State) { d.State = state; AdminDocNotifyStateChanged(doc, (int)state); }
         int count = d.UpdateAttentions();
         if (d.NewEvents != null) d.NewEvents(count);
     }
     // The native engine's legacy firmware upload is not in the repo: this call changes nothing.
-    internal static unsafe void dum(CFCAdminDoc* doc) { }
+    internal static unsafe void AdminDocLegacyFirmwareUpload(CFCAdminDoc* doc) { }
     internal static unsafe void AdminDocCompactUserArea(CFCAdminDoc* doc) { Doc(doc).CompactUserArea(); }
 
     /// <summary>A block's data changed (the SSE task stopped or lost its block): the views show the document again.</summary>
-    internal static unsafe void dtu(CFCAdminDoc* doc, ushort blockNumber, int refresh)
+    internal static unsafe void AdminDocBlockDataChanged(CFCAdminDoc* doc, ushort blockNumber, int refresh)
     {
         if (refresh != 0 && Doc(doc).RefreshDisplay != null) Doc(doc).RefreshDisplay();
     }
@@ -143,9 +143,9 @@ internal partial class Module1
     internal static unsafe void AdminDocImportUserDefinitions(CFCAdminDoc* doc) { Doc(doc).ImportUserDefinitions(); }
     internal static unsafe void AdminDocImportUserDescriptions(CFCAdminDoc* doc) { Doc(doc).ImportUserDescriptions(); }
     internal static unsafe void AdminDocExportUserDescriptions(CFCAdminDoc* doc) { Doc(doc).ExportUserDescriptions(); }
-    internal static unsafe void duc(CFCAdminDoc* doc) { Doc(doc).SaveInputAssignments(); }
-    internal static unsafe void dty(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(true); }
-    internal static unsafe void dtz(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(false); }
+    internal static unsafe void AdminDocSaveInputAssignments(CFCAdminDoc* doc) { Doc(doc).SaveInputAssignments(); }
+    internal static unsafe void AdminDocImportNewInputAssignments(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(true); }
+    internal static unsafe void AdminDocImportInputAssignments(CFCAdminDoc* doc) { Doc(doc).ImportInputAssignments(false); }
 
     #endregion
 

@@ -158,7 +158,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
                             _manager.StopWorkerAndWait();
                             Utils.AddEventForTesting("Stop SSE Task.");
                         }
-                        Module1.dtu(_domain.GetDocument(), (ushort)_block.BlockNumber, 1);
+                        Module1.AdminDocBlockDataChanged(_domain.GetDocument(), (ushort)_block.BlockNumber, 1);
                         break;
                 }
 
@@ -188,7 +188,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
                     _manager.StopWorkerAndWait();
                     Utils.AddEventForTesting("Stop SSE Task.");
                 }
-                Module1.dtu(_domain.GetDocument(), (ushort)_block.BlockNumber, 1);
+                Module1.AdminDocBlockDataChanged(_domain.GetDocument(), (ushort)_block.BlockNumber, 1);
             }
             else if (!_isAssigned && assigned)
             {
