@@ -676,8 +676,8 @@ internal partial class Module1
     internal static unsafe void DrawView_ToggleInputConnection(CDrawView* b, CProgramBlock* block, uint* inputNum)
     {
         int configType;
-        CProgramBlockInput* input = eum(block, *(int*)inputNum);
-        int connected = fci(input, (ConfigurationTypeLegacy)(*(int*)((nint)b + 272)));
+        CProgramBlockInput* input = ProgramBlockGetInput(block, *(int*)inputNum);
+        int connected = ProgramBlockInputIsConnected(input, (ConfigurationTypeLegacy)(*(int*)((nint)b + 272)));
         // The new state is the inverse of the current one: a connected input gets a wire cut, and
         // vice versa.
         int wireCut = connected != 0 ? 0 : 1;

@@ -343,7 +343,7 @@ internal partial class Module1
     internal static unsafe void ProgramBlockInputClear(CProgramBlockInput* self, ConfigurationTypeLegacy type, int clearAll)
     {
         Module1.ezi((CProgramBlockIO*) self, type, clearAll);
-        if (clearAll != 0 || Module1.fci(self, type) == 0)
+        if (clearAll != 0 || Module1.ProgramBlockInputIsConnected(self, type) == 0)
         {
             Module1.fck(self, type);
             if (clearAll != 0)

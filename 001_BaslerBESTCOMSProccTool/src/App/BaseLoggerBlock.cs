@@ -297,7 +297,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                                 break;
                         }
 
-                        Module1.esf(WrappedBlock, (ConfigurationTypeLegacy)Context.Configuration, op);
+                        Module1.ProgramBlockSetExecutionStrategy(WrappedBlock, (ConfigurationTypeLegacy)Context.Configuration, op);
                     }
 
                     // Tell the sorting list to recalculate its order

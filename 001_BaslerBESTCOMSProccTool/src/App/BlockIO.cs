@@ -159,10 +159,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 case PortType.Settable:
                     // Input and Settable share the same native lookup by port number. Any other
                     // type leaves pInner null before Initialize dereferences it.
-                    this.pInner = (CProgramBlockIO*)Module1.eum(((Block)this._block).WrappedBlock, portNumber);
+                    this.pInner = (CProgramBlockIO*)Module1.ProgramBlockGetInput(((Block)this._block).WrappedBlock, portNumber);
                     break;
                 case PortType.Output:
-                    this.pInner = (CProgramBlockIO*)Module1.eun(((Block)this._block).WrappedBlock, portNumber);
+                    this.pInner = (CProgramBlockIO*)Module1.ProgramBlockGetOutput(((Block)this._block).WrappedBlock, portNumber);
                     break;
             }
 
@@ -583,7 +583,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 case PortType.Input:
                 case PortType.Settable:
-                    return Convert.ToBoolean(Module1.fao((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config, 0, 0));
+                    return Convert.ToBoolean(Module1.ProgramBlockInputIsAssigned((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config, 0, 0));
                 case PortType.Output:
                     return true;
                 default:
@@ -604,7 +604,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 case PortType.Input:
                 case PortType.Settable:
-                    return Convert.ToBoolean(Module1.fci((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config));
+                    return Convert.ToBoolean(Module1.ProgramBlockInputIsConnected((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config));
                 case PortType.Output:
                     return true;
                 default:

@@ -117,7 +117,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // This queries the native assignment directly, without the per-type switch, because an
             // input always has an assignment slot.
-            return Convert.ToBoolean(Module1.fao((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config, 0, 0));
+            return Convert.ToBoolean(Module1.ProgramBlockInputIsAssigned((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config, 0, 0));
         }
 
         /// <summary>

@@ -593,7 +593,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 								break;
 						}
 						
-						Module1.esf(WrappedBlock, (ConfigurationTypeLegacy)this.Context.Configuration, execStrategy);
+						Module1.ProgramBlockSetExecutionStrategy(WrappedBlock, (ConfigurationTypeLegacy)this.Context.Configuration, execStrategy);
 					}
 					#endregion Set strategy to P1+P2
 

@@ -104,7 +104,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// </summary>
         public unsafe int CurrentExecutionsPerCycle {
             get {
-                ushort strat = Module1.esg(_block, _context.NativeConfiguration, 0);
+                ushort strat = Module1.ProgramBlockGetExecutionStrategy(_block, _context.NativeConfiguration, 0);
                 ushort count = 0;
                 for (int i = 0; i < 16; i++) {
                     if ((strat & (1 << i)) != 0) {

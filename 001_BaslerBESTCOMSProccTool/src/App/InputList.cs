@@ -199,7 +199,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
             unsafe
             {
-                CProgramBlockInput* cProgramBlockInputPtr = Module1.eum(((Block)this._block).WrappedBlock, index);
+                CProgramBlockInput* cProgramBlockInputPtr = Module1.ProgramBlockGetInput(((Block)this._block).WrappedBlock, index);
                 if (cProgramBlockInputPtr != null)
                 {
                     if (this._includeParameters)

@@ -109,13 +109,13 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 CProgramBlockOutput* cProgramBlockOutputPtr;
                 if (this._includeHiddenOutputs)
                 {
-                    cProgramBlockOutputPtr = Module1.eun(((Block)this._block).WrappedBlock, index);
+                    cProgramBlockOutputPtr = Module1.ProgramBlockGetOutput(((Block)this._block).WrappedBlock, index);
                 }
                 else
                 {
                     // Maps a visible-only index to the native port number; a result of zero or
                     // less means there is no such port, and null is returned.
-                    int portNumber = Module1.erz(((Block)this._block).WrappedBlock, index, 0);
+                    int portNumber = Module1.ProgramBlockGetOutputNumber(((Block)this._block).WrappedBlock, index, 0);
                     if (portNumber <= 0)
                     {
                         return null;
@@ -124,7 +124,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         // The mapped number, not the caller's index, selects the port; with hidden
                         // ports in between, visible index 2 can map to a higher native number.
-                        cProgramBlockOutputPtr = Module1.eun(((Block)this._block).WrappedBlock, portNumber);
+                        cProgramBlockOutputPtr = Module1.ProgramBlockGetOutput(((Block)this._block).WrappedBlock, portNumber);
                     }
                 }
                 if (cProgramBlockOutputPtr != null)

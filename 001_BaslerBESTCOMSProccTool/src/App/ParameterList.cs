@@ -141,7 +141,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             }
             unsafe
             {
-                CProgramBlockInput* cProgramBlockInputPtr = Module1.eum(((Block)this._block).WrappedBlock, index);
+                CProgramBlockInput* cProgramBlockInputPtr = Module1.ProgramBlockGetInput(((Block)this._block).WrappedBlock, index);
                 if (cProgramBlockInputPtr != null)
                 {
                     // Only hidden ports count as parameters here; this is the reverse of the

@@ -154,31 +154,31 @@ internal partial class Module1
     private static unsafe NativeBlock Block(CProgramBlock* block) { return NativeHeap.Get<NativeBlock>(block); }
     private static unsafe NativePort Port(void* port) { return NativeHeap.Get<NativePort>(port); }
 
-    internal static unsafe CProgramBlockInput* eum(CProgramBlock* block, int number)
+    internal static unsafe CProgramBlockInput* ProgramBlockGetInput(CProgramBlock* block, int number)
     {
         NativePort port = Block(block).Port(number, PortType.Input);
         return port == null ? null : (CProgramBlockInput*)port.Ptr;
     }
 
-    internal static unsafe CProgramBlockOutput* eun(CProgramBlock* block, int number)
+    internal static unsafe CProgramBlockOutput* ProgramBlockGetOutput(CProgramBlock* block, int number)
     {
         NativePort port = Block(block).Port(number, PortType.Output);
         return port == null ? null : (CProgramBlockOutput*)port.Ptr;
     }
 
     /// <summary>The number of the index-th output (counting from 1), or 0 when there is none.</summary>
-    internal static unsafe int erz(CProgramBlock* block, int index, int hidden)
+    internal static unsafe int ProgramBlockGetOutputNumber(CProgramBlock* block, int index, int hidden)
     {
         NativeBlock model = Block(block);
         return index >= 1 && index <= model.Outputs.Count ? model.Outputs[index - 1].Number : 0;
     }
 
-    internal static unsafe ushort esg(CProgramBlock* block, ConfigurationTypeLegacy config, int unused)
+    internal static unsafe ushort ProgramBlockGetExecutionStrategy(CProgramBlock* block, ConfigurationTypeLegacy config, int unused)
     {
         return Block(block).State((ConfigType)(int)config).ExecutionStrategy;
     }
 
-    internal static unsafe void esf(CProgramBlock* block, ConfigurationTypeLegacy config, ushort strategy)
+    internal static unsafe void ProgramBlockSetExecutionStrategy(CProgramBlock* block, ConfigurationTypeLegacy config, ushort strategy)
     {
         Block(block).State((ConfigType)(int)config).ExecutionStrategy = strategy;
     }
@@ -191,13 +191,13 @@ internal partial class Module1
         state.SourceBlock = state.SourcePort = -1;
     }
 
-    internal static unsafe int fao(CProgramBlockInput* input, ConfigurationTypeLegacy config, int a, int b)
+    internal static unsafe int ProgramBlockInputIsAssigned(CProgramBlockInput* input, ConfigurationTypeLegacy config, int a, int b)
     {
         return Port(input).State((ConfigType)(int)config).Assigned ? 1 : 0;
     }
 
     /// <summary>The input is assigned to another block's output (not to a constant).</summary>
-    internal static unsafe int fci(CProgramBlockInput* input, ConfigurationTypeLegacy config)
+    internal static unsafe int ProgramBlockInputIsConnected(CProgramBlockInput* input, ConfigurationTypeLegacy config)
     {
         PortState state = Port(input).State((ConfigType)(int)config);
         return state.Assigned && state.SourceBlock >= 0 ? 1 : 0;
