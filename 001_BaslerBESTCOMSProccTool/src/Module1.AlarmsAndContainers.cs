@@ -274,7 +274,7 @@ internal partial class Module1
     /// past the stored count gives null. A negative index also gives null, because the walk reaches
     /// the end before num can equal it.
     /// </summary>
-    internal unsafe static CAlarm* dzi(CAlarmList* b, int index)
+    internal unsafe static CAlarm* AlarmListGetAt(CAlarmList* b, int index)
     {
         CAlarm* result = default;
         // The count at offset 12 is checked first, so an index past the end returns null without
@@ -399,7 +399,7 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static void dzs(CAlarmList* b)
+    internal unsafe static void AlarmListResetLogStatus(CAlarmList* b)
     {
         for (__POSITION* position = *(__POSITION**)((nint)b + 4); position != null; position = *(__POSITION**)position)
         {
@@ -410,11 +410,11 @@ internal partial class Module1
 
     /// <summary>
     /// Sets one entry of the CPtrArray at offset 128 in the alarm at index. An out-of-range index
-    /// does nothing, because dzi returns null for it.
+    /// does nothing, because AlarmListGetAt returns null for it.
     /// </summary>
     internal unsafe static void dzt(CAlarmList* b, int index, int bitNumber, CTimeMSec* time)
     {
-        CAlarm* ptr = dzi(b, index);
+        CAlarm* ptr = AlarmListGetAt(b, index);
         if (ptr != null)
         {
             hnu((CPtrArray*)((nint)ptr + 128), bitNumber, time);
@@ -427,7 +427,7 @@ internal partial class Module1
     /// </summary>
     internal unsafe static void dzu(CAlarmList* b, int index, int bitNumber, CTimeMSec* time)
     {
-        CAlarm* ptr = dzi(b, index);
+        CAlarm* ptr = AlarmListGetAt(b, index);
         if (ptr != null)
         {
             hnu((CPtrArray*)((nint)ptr + 108), bitNumber, time);

@@ -645,7 +645,7 @@ internal partial class Module1
 		return num;
 	}
 
-	internal unsafe static int gla(CUserDefs* b)
+	internal unsafe static int UserDefsCount(CUserDefs* b)
 	{
 		return *(int*)((nint)b + 12);
 	}

@@ -32,7 +32,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         internal unsafe void ClearAlarmStatusHistory()
         {
-            Basler.BESTCOMSPro.ccTool.App.Module1.dyo(this.pInner);
+            Basler.BESTCOMSPro.ccTool.App.Module1.AlarmClearHistory(this.pInner);
         }
         /// <summary>
         /// The number of Bit entries in the alarm
@@ -57,7 +57,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                return Module1.dzd(this.pInner);
+                return Module1.AlarmDescriptionSize(this.pInner);
             }
         }
         /// <summary>
@@ -67,7 +67,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                return (int)Module1.dzc(this.pInner);
+                return (int)Module1.AlarmDescriptionStart(this.pInner);
             }
         }
         /// <summary>
@@ -204,7 +204,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 // A null time pointer makes GetTime return DateTime.MinValue instead of throwing.
-                return this.GetTime((CTimeMSec*)Module1.dyq(this.pAlarm, this._bitNumber));
+                return this.GetTime((CTimeMSec*)Module1.AlarmGetSetTime(this.pAlarm, this._bitNumber));
             }
         }
         /// <summary>
@@ -212,7 +212,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         public unsafe DateTime ClearTime
         {
-            get { return this.GetTime((CTimeMSec*)Module1.dys(this.pAlarm, this._bitNumber)); }
+            get { return this.GetTime((CTimeMSec*)Module1.AlarmGetClearTime(this.pAlarm, this._bitNumber)); }
         }
         /// <summary>
         /// The index of this alarm entry in the group of alarm entries.  BitNumber indexes

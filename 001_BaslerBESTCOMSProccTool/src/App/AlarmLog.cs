@@ -360,7 +360,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             // The int at byte offset 732 of the document is passed to the native call. This offset
             // must track the native document layout.
-            Module1.dzs(*(int*)((byte*)this._domain.GetDocument() + 732));
+            Module1.AlarmListResetLogStatus(*(int*)((byte*)this._domain.GetDocument() + 732));
             AlarmControlBuffer controlBuffer;
             // The device writes entries in a ring. After a wrap, the oldest data runs from
             // BufferPointer to BufferEnd and the newer data from BufferStart to BufferPointer.
@@ -789,7 +789,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
             // The 16-bit structure ID at offset 0 selects the native alarm group. An unknown ID
             // yields a null pointer and an empty result.
-            CAlarm* alarm = Module1.dzi(*(int*)((byte*)this._domain.GetDocument() + 732), _alarmStructureID);
+            CAlarm* alarm = Module1.AlarmListGetAt(*(int*)((byte*)this._domain.GetDocument() + 732), _alarmStructureID);
             AlarmStatus status;
             if (alarm != null)
             {
@@ -1428,7 +1428,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                return Basler.BESTCOMSPro.ccTool.App.Module1.fjq(this.pChannel);
+                return Basler.BESTCOMSPro.ccTool.App.Module1.ChannelZeroY(this.pChannel);
             }
         }
 

@@ -59,7 +59,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 		public override unsafe ConfigEntry GetEntry ( ref wholeNumber index )
 		{
 			// Returns null when the native lookup finds no entry at this index.
-			CConfigListEntry* entryPtr = Module1.fkx( (CConfigList*)&((CFCAdminDoc*)this.App.GetDocument ())->pConfiguration, index );
+			CConfigListEntry* entryPtr = Module1.ConfigListGetEntry( (CConfigList*)&((CFCAdminDoc*)this.App.GetDocument ())->pConfiguration, index );
 			if (entryPtr != null)
 				return new ConfigEntry ( this.App, entryPtr );
 			else

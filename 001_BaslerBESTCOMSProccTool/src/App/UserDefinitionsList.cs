@@ -318,7 +318,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// <returns>True if there are more elements in the list, false otherwise.</returns>
         [return: MarshalAs(UnmanagedType.U1)]
         public unsafe override bool MoreEntries(int index) {
-            return index < Module1.gla(pUserDefs);
+            return index < Module1.UserDefsCount(pUserDefs);
         }
 
         /// <summary>
@@ -326,7 +326,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// </summary>
         /// <param name="index">The index of the entry to retrieve.</param>
         public override unsafe UserDefinition GetEntry(ref int index) {
-            CUserDefsEntry* ptr = Module1.gkw(pUserDefs, index);
+            CUserDefsEntry* ptr = Module1.UserDefsGetAt(pUserDefs, index);
             if (ptr != null)
             {
                 return new UserDefinition(ptr, this.App);
@@ -342,7 +342,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// Gets the number of UserDefinition objects in this collection.
         /// </summary>
         public unsafe int Count {
-            get { return Module1.gla(pUserDefs); }
+            get { return Module1.UserDefsCount(pUserDefs); }
         }
 
         /// <summary>

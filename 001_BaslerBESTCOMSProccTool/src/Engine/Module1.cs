@@ -296,13 +296,13 @@ internal partial class Module1
 
     internal static unsafe void OperatorDelete(void* userDefs) { NativeHeap.Free(userDefs); }
 
-    internal static unsafe int gla(CUserDefs* userDefs)
+    internal static unsafe int UserDefsCount(CUserDefs* userDefs)
     {
         System.Collections.Generic.List<System.IntPtr> entries = NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(userDefs);
         return entries == null ? 0 : entries.Count;
     }
 
-    internal static unsafe CUserDefsEntry* gkw(CUserDefs* userDefs, int index)
+    internal static unsafe CUserDefsEntry* UserDefsGetAt(CUserDefs* userDefs, int index)
     {
         return (CUserDefsEntry*)NativeHeap.Get<System.Collections.Generic.List<System.IntPtr>>(userDefs)[index];
     }
@@ -323,7 +323,7 @@ internal partial class Module1
 {
     private const int SET_TIMES = 256, CLEAR_TIMES = 2304, DESCRIPTIONS = 4608, DESCRIPTION_SIZE = 112;
 
-    internal static unsafe void dyo(CAlarm* alarm)
+    internal static unsafe void AlarmClearHistory(CAlarm* alarm)
     {
         for (int bit = 0; bit < CAlarm.MAX_BITS; bit++)
         {
@@ -333,16 +333,16 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void* dyq(CAlarm* alarm, int bit) { return Time((byte*)alarm + SET_TIMES + 64 * bit); }
+    internal static unsafe void* AlarmGetSetTime(CAlarm* alarm, int bit) { return Time((byte*)alarm + SET_TIMES + 64 * bit); }
 
-    internal static unsafe void* dys(CAlarm* alarm, int bit) { return Time((byte*)alarm + CLEAR_TIMES + 64 * bit); }
+    internal static unsafe void* AlarmGetClearTime(CAlarm* alarm, int bit) { return Time((byte*)alarm + CLEAR_TIMES + 64 * bit); }
 
     /// <summary>An alarm's time, or null while it is unset (0): an active alarm has no clear time.</summary>
     private static unsafe void* Time(byte* time) { return ((CTimeMSec*)time)->m_dt == 0 ? null : time; }
 
-    internal static unsafe uint dzc(CAlarm* alarm) { return alarm->descriptionStart; }
+    internal static unsafe uint AlarmDescriptionStart(CAlarm* alarm) { return alarm->descriptionStart; }
 
-    internal static unsafe int dzd(CAlarm* alarm) { return alarm->descriptionSize; }
+    internal static unsafe int AlarmDescriptionSize(CAlarm* alarm) { return alarm->descriptionSize; }
 
     internal static unsafe AlarmStatus AlarmGetStatus(CAlarm* alarm, int bit) { return (AlarmStatus)alarm->status[bit]; }
 
@@ -359,14 +359,14 @@ internal partial class Module1
     }
 
     /// <summary>The index-th alarm structure of the document whose alarm storage number is given.</summary>
-    internal static unsafe CAlarm* dzi(int storage, int index)
+    internal static unsafe CAlarm* AlarmListGetAt(int storage, int index)
     {
         NativeDoc doc = NativeDoc.FromStorage(storage);
         return doc == null || index < 0 || index >= doc.Alarms->items ? null : &doc.Alarms->pAlarms[index];
     }
 
     /// <summary>Starts a parse of the device log: the logged states start from clear.</summary>
-    internal static unsafe void dzs(int storage)
+    internal static unsafe void AlarmListResetLogStatus(int storage)
     {
         NativeDoc doc = NativeDoc.FromStorage(storage);
         if (doc == null) return;
@@ -375,7 +375,7 @@ internal partial class Module1
     }
 
     /// <summary>The y position of a channel's zero: its origin, moved by its centre value.</summary>
-    internal static unsafe int fjq(CChannelData* channel)
+    internal static unsafe int ChannelZeroY(CChannelData* channel)
     {
         int originY = *(int*)((byte*)channel + 0x24);
         float center = *(float*)((byte*)channel + 0x28);
@@ -383,7 +383,7 @@ internal partial class Module1
     }
 
     /// <summary>The index-th entry of the document's configuration list.</summary>
-    internal static unsafe CConfigListEntry* fkx(CConfigList* list, int index)
+    internal static unsafe CConfigListEntry* ConfigListGetEntry(CConfigList* list, int index)
     {
         NativeDoc doc = NativeHeap.Get<NativeDoc>(list);
         return doc == null || index < 0 || index >= doc.ConfigEntries.Count ? null : (CConfigListEntry*)doc.ConfigEntries[index];
