@@ -403,7 +403,7 @@ internal partial class Module1 {
     }
 
     /// <summary>
-    /// The handle allocated here must be released with gza, or the observer stays reachable and is
+    /// The handle allocated here must be released with FreeObserverRoot, or the observer stays reachable and is
     /// never collected.
     /// </summary>
     internal static unsafe dy* gyz(dy* b, Basler.BESTCOMSPro.ccTool.App.IObserver t) {
@@ -426,7 +426,7 @@ internal partial class Module1 {
     /// <summary>
     /// Zeroing after Free keeps a second release from acting on a stale handle value.
     /// </summary>
-    internal static unsafe void gza(dy* b) {
+    internal static unsafe void FreeObserverRoot(dy* b) {
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         handle.Free();
         *(int*)b = 0;
@@ -678,7 +678,7 @@ internal partial class Module1 {
         return b;
     }
 
-    internal static unsafe void hch(dm* b) {
+    internal static unsafe void FreeApplicationInfoRoot(dm* b) {
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         handle.Free();
         *(int*)b = 0;

@@ -1120,7 +1120,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             var _engUnitMngd = (CEngineerUnits*)Basler.BESTCOMSPro.ccTool.App.Module1.@new(0x14u);
             if (_engUnitMngd != null)
             {
-                _engUnitMngd = Basler.BESTCOMSPro.ccTool.App.Module1.fse(_engUnitMngd);
+                _engUnitMngd = Basler.BESTCOMSPro.ccTool.App.Module1.ConstructEngineerUnits(_engUnitMngd);
             }
             _engUnits = new EngineeringUnits(_engUnitMngd);
         }

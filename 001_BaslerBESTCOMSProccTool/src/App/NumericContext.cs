@@ -129,7 +129,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 bool constructed = false;
                 try {
                     if (memory != null) {
-                        units = Module1.fse(memory);
+                        units = Module1.ConstructEngineerUnits(memory);
                     }
                     constructed = true;
                 }

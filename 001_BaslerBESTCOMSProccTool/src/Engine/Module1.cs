@@ -26,8 +26,8 @@ internal partial class Module1
     }
 
     internal static unsafe void FreeGcRootHandleA(void* handle) { FreeHandle(handle); }
-    internal static unsafe void gza(void* handle) { FreeHandle(handle); }
-    internal static unsafe void hch(void* handle) { FreeHandle(handle); }
+    internal static unsafe void FreeObserverRoot(void* handle) { FreeHandle(handle); }
+    internal static unsafe void FreeApplicationInfoRoot(void* handle) { FreeHandle(handle); }
 
     /// <summary>A GC root handle keeps its GCHandle as a 4-byte int at offset 0.</summary>
     private static unsafe void FreeHandle(void* handle)
@@ -51,7 +51,7 @@ internal partial class Module1
         return BitConverter.ToSingle(BitConverter.GetBytes(value), 0);
     }
 
-    internal static unsafe CEngineerUnits* fse(CEngineerUnits* units)
+    internal static unsafe CEngineerUnits* ConstructEngineerUnits(CEngineerUnits* units)
     {
         units->Scale = 1f;
         return units;
@@ -233,7 +233,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void hfe(ccToolApp* app, uint lcid)
+    internal static unsafe void AppSetLocale(ccToolApp* app, uint lcid)
     {
         NativeHeap.Get<NativeApp>(app).Locale = (int)lcid;
     }

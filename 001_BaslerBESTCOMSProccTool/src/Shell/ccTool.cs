@@ -110,7 +110,7 @@ namespace Basler.BESTCOMSPro.ccTool.Shell
         /// <summary>
         /// The locale id is passed to native code as unsigned.
         /// </summary>
-        public virtual unsafe void SetLocale(int lcid) { Module1.hfe(this.WrappedApp, (uint)lcid); }
+        public virtual unsafe void SetLocale(int lcid) { Module1.AppSetLocale(this.WrappedApp, (uint)lcid); }
 
         protected virtual void Dispose ( bool disposing )
 		{

@@ -41,7 +41,7 @@ namespace ccAccess.CAccess
 
         public static unsafe void Destroy(GcRootHandleB* target)
         {
-            Module1.hch(target);
+            Module1.FreeApplicationInfoRoot(target);
         }
     }
 
@@ -61,7 +61,7 @@ namespace ccAccess.CAccess
 
         public static unsafe void Destroy(GcRootHandleC* target)
         {
-            Module1.gza(target);
+            Module1.FreeObserverRoot(target);
         }
     }
 }
