@@ -274,7 +274,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 case PortType.Input:
                 case PortType.Settable:
-                    Module1.fan((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config);
+                    Module1.ProgramBlockInputClearAssignment((CProgramBlockInput*)this.pInner, (ConfigurationTypeLegacy)config);
                     return;
                 default:
                     return;

@@ -184,7 +184,7 @@ internal partial class Module1
     }
 
     /// <summary>Clears the input's assignment in the configuration.</summary>
-    internal static unsafe void fan(CProgramBlockInput* input, ConfigurationTypeLegacy config)
+    internal static unsafe void ProgramBlockInputClearAssignment(CProgramBlockInput* input, ConfigurationTypeLegacy config)
     {
         PortState state = Port(input).State((ConfigType)(int)config);
         state.Assigned = false;
