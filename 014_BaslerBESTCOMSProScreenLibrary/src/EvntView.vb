@@ -319,10 +319,6 @@ Partial Class EvntView
     End Sub
 
     ''' <summary>
-    ''' Skipped while the graph itself is driving the combo, and when the chosen height equals the
-    ''' last one the graph reported.
-    ''' </summary>
-    ''' <summary>
     ''' The window-size and grid-height combos of the options menu send their choice to the graph.
     ''' </summary>
     Private Sub uiWindowSizeRepository_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
@@ -333,6 +329,10 @@ Partial Class EvntView
         UpdateGridHeight(CStr(CType(sender, DevExpress.XtraEditors.ComboBoxEdit).SelectedItem))
     End Sub
 
+    ''' <summary>
+    ''' Skipped while the graph itself is driving the combo, and when the chosen height equals the
+    ''' last one the graph reported.
+    ''' </summary>
     Private Sub UpdateGridHeight(ByVal gridHeight As String)
         If _ignoreEvents OrElse _curGridHeight = gridHeight Then Exit Sub
         _gcuc.SetOption(GphChannelUCOptionEnum.GridHeight, gridHeight, True)
