@@ -39,9 +39,9 @@ Friend Class SSEDataProperties
 
     Private Sub Export()
         Dim header As String = uiHeader.Text
-        Dim response As String = uiComments.Text
+        Dim editedComments As String = uiComments.Text
         ' The header text and the edited comments are written to the file.
-        FileUtils.CreateTextFile(header & response, "", "*EMPTY*", 1, "*EMPTY*", _saveDir)
+        FileUtils.CreateTextFile(header & editedComments, "", "*EMPTY*", 1, "*EMPTY*", _saveDir)
         ' Exporting resets IsDirty to False.
         _dirty = False
     End Sub
