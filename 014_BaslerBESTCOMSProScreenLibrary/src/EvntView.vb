@@ -229,28 +229,28 @@ Partial Class EvntView
     ''' </summary>
     Private Sub HideShowMenu(ByVal menuid As GphChannelMenuEnum, ByVal show As Boolean)
 
-        Dim b As DevExpress.XtraBars.BarItemVisibility = DevExpress.XtraBars.BarItemVisibility.Never
+        Dim itemVisibility As DevExpress.XtraBars.BarItemVisibility = DevExpress.XtraBars.BarItemVisibility.Never
         If (show) Then
-            b = DevExpress.XtraBars.BarItemVisibility.Always
+            itemVisibility = DevExpress.XtraBars.BarItemVisibility.Always
         End If
 
         Select Case menuid
             Case GphChannelMenuEnum.FileSave
-                uiFileSave.Visibility = b
+                uiFileSave.Visibility = itemVisibility
             Case GphChannelMenuEnum.FileSaveAs
-                uiFileSaveAs.Visibility = b
+                uiFileSaveAs.Visibility = itemVisibility
             Case GphChannelMenuEnum.StopMonitoring
-                uiStopMonitoring.Visibility = b
+                uiStopMonitoring.Visibility = itemVisibility
             Case GphChannelMenuEnum.StartMonitoring
-                uiStartMonitoring.Visibility = b
+                uiStartMonitoring.Visibility = itemVisibility
             Case GphChannelMenuEnum.View
-                uiViewMenu.Visibility = b
+                uiViewMenu.Visibility = itemVisibility
             Case GphChannelMenuEnum.ViewChannelDataProperties
-                uiViewChannelProps.Visibility = b
+                uiViewChannelProps.Visibility = itemVisibility
             Case GphChannelMenuEnum.ViewTimeInformation
-                uiViewTimeInfo.Visibility = b
+                uiViewTimeInfo.Visibility = itemVisibility
             Case GphChannelMenuEnum.XAxisShowDates
-                uiShowDates.Visibility = b
+                uiShowDates.Visibility = itemVisibility
             Case Else
 
         End Select

@@ -197,7 +197,7 @@ Public Class ExecutionView
     ''' <param name="info"> Find Information having the Item name to be searched.</param>
     ''' <remarks></remarks>
     Friend Sub Find(info As IFindInWindowApp.FindInfo)
-        Dim flag As Boolean = False
+        Dim found As Boolean = False
         ' Only the first row whose block name matches is used. If the find type is not Block, the
         ' loop still stops there and the message below is shown.
         For i As Integer = 0 To uiDataGridView.RowCount - 1
@@ -209,13 +209,13 @@ Public Class ExecutionView
                     ' background.
                     uiDataGridView.FocusedColumn = uiDataGridView.Columns(2)
                     'In order to show green color in the background use .focusedcolumn instead Of .selectcell
-                    flag = True
+                    found = True
                 End If
                 Exit For
             End If
         Next
 
-        If flag = False Then
+        If found = False Then
             CustomMessageBoxController.ShowMessage(Me, ml_string(1296, "The selected block, input or output is either not assigned or not visible in this window."), "", "BESTCOMS™Pro Message", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, False, True)
         End If
 

@@ -488,8 +488,8 @@ Friend Class MemoryViewControl
       uiData.Columns.Clear()
       ' Headers are byte offsets within the row: 0 to F for bytes, 0, 2 … E for words, and 0, 4,
       ' 8, C for double words.
-      For num As Integer = 0 To 15 Step interval
-         Dim columnIdx As Integer = uiData.Columns.Add(String.Format("col{0}", num), num.ToString("X"))
+      For byteOffset As Integer = 0 To 15 Step interval
+         Dim columnIdx As Integer = uiData.Columns.Add(String.Format("col{0}", byteOffset), byteOffset.ToString("X"))
          uiData.Columns(columnIdx).SortMode = DataGridViewColumnSortMode.NotSortable
       Next
    End Sub

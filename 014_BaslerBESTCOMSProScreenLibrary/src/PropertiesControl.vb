@@ -178,9 +178,9 @@ Friend Class PropertiesControl
     Private Sub HighlightChar(ByVal startIndex As Integer)
         If startIndex >= 0 Then
             uiProperties.SelectionBackColor = SystemColors.Highlight
-            Dim x As Integer = txtFind.Text.Trim().Length
-            uiProperties.[Select](startIndex, x)
-            _start = startIndex + x
+            Dim matchLength As Integer = txtFind.Text.Trim().Length
+            uiProperties.[Select](startIndex, matchLength)
+            _start = startIndex + matchLength
         Else
             _findButtonClicked = True
             _start = 0

@@ -43,8 +43,8 @@ Public Class StandaloneMemoryView
         ' The title below reads from _app, so this must be stored first.
         _app = app
 
-        Dim t As String = MLString.ml_string(212, "Memory View")
-        Me.Text = String.Format("{0} - {1} - {2}", _app.ControllerTitle, _app.ConnectionParms.ToString, t)
+        Dim viewTitle As String = MLString.ml_string(212, "Memory View")
+        Me.Text = String.Format("{0} - {1} - {2}", _app.ControllerTitle, _app.ConnectionParms.ToString, viewTitle)
         ' Passing True puts the control in its standalone mode, which shows its own close button
         ' handled below.
         uiMemoryControl.Initialize(app, True)
