@@ -428,7 +428,7 @@ Partial Public Class AppConfigView
             'Quick check if we just want to set one column visible or not
             If (String.IsNullOrEmpty(fieldName) = False) Then
 
-                gridView.Columns.Item(fieldName).Visible = CBool(visible)
+                gridView.Columns.Item(fieldName).Visible = visible
 
             Else 'Otherwise we set all the columns in a specified grid visible or not
 

@@ -119,7 +119,7 @@ Partial Public Class AppConfigView
                 If (createCheckbox) Then
                     ' Line feeds in the grid header are replaced so the check box text stays on
                     ' one line.
-                    Dim headerText As String = Replace(AppConfigController.GetMainColumnHeaderText(CType(mainColumn, AppConfigController.MainColumns)), vbLf, " ")
+                    Dim headerText As String = Replace(AppConfigController.GetMainColumnHeaderText(mainColumn), vbLf, " ")
                     ' main checkboxes
                     mainCheckBox = New CustomControls.BaslerCheckBox() With {.Checked = True, .Name = String.Format("chk{0}", mainColumn.ToString())}
                     mainCheckBox.Text = headerText
