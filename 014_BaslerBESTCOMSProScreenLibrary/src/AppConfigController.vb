@@ -1898,8 +1898,7 @@ Public Class AppConfigController
 
     Private Function ShowDefinition(ByVal userDefinitions As UserDefinitionsList) As Boolean
 
-        Dim retVal As Boolean = False
-        Return retVal
+        Return False
 
     End Function
 
