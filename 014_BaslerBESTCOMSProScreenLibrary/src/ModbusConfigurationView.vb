@@ -148,7 +148,7 @@ Public Class ModbusConfigurationView
         Return Not uiModBusList.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit)().Any(Function(other) other IsNot editor AndAlso CInt(other.EditValue) = CInt(editor.EditValue))
     End Function
 
-    Private Sub ValidateOtherControls(spinCtrl As DevExpress.XtraEditors.SpinEdit)
+    Private Sub ValidateAddresses()
         Dim unique As Boolean = True
 
         For Each editor As DevExpress.XtraEditors.SpinEdit In uiModBusList.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit)()
@@ -173,8 +173,7 @@ Public Class ModbusConfigurationView
 #Region "Event Handlers"
 
     Private Sub SpinEdit_EditValueChanged(sender As Object, e As EventArgs)
-        Dim spinCtrl As DevExpress.XtraEditors.SpinEdit = TryCast(sender, DevExpress.XtraEditors.SpinEdit)
-        ValidateOtherControls(spinCtrl)
+        ValidateAddresses()
     End Sub
 
     Private Sub SpinEdit_EditValueChanging(sender As Object, e As DevExpress.XtraEditors.Controls.ChangingEventArgs)
@@ -188,8 +187,7 @@ Public Class ModbusConfigurationView
     End Sub
 
     Private Sub SpinEdit_Validated(sender As Object, e As EventArgs)
-        Dim spinCtrl As DevExpress.XtraEditors.SpinEdit = TryCast(sender, DevExpress.XtraEditors.SpinEdit)
-        ValidateOtherControls(spinCtrl)
+        ValidateAddresses()
     End Sub
 
     Private Sub uiEdit_Click(sender As Object, e As EventArgs) Handles uiSave.Click
