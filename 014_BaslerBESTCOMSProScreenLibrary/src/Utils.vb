@@ -156,17 +156,17 @@ Public NotInheritable Class Utils
     ''' <remarks></remarks>
     Public Shared Sub ExchangeControlData(ByVal source As Control, ByVal dest As Control, ByVal type As Integer)
         ' Only direct children are compared; nested controls are not visited.
-        For Each ctrl As Control In source.Controls()
-            For Each ctrl2 As Control In dest.Controls
+        For Each sourceCtrl As Control In source.Controls()
+            For Each destCtrl As Control In dest.Controls
 
                 ' Controls pair up when their Tags match as strings. If tags repeat, every
                 ' matching pair is copied, and the last match wins.
-                If ctrl.Tag IsNot Nothing AndAlso CStr(ctrl.Tag) = CStr(ctrl2.Tag) Then
+                If sourceCtrl.Tag IsNot Nothing AndAlso CStr(sourceCtrl.Tag) = CStr(destCtrl.Tag) Then
                     'exchange the value
                     If type = 0 Then
-                        ctrl2.Text = ctrl.Text   'source to destination
+                        destCtrl.Text = sourceCtrl.Text   'source to destination
                     Else
-                        ctrl.Text = ctrl2.Text   'destination to source
+                        sourceCtrl.Text = destCtrl.Text   'destination to source
                     End If
 
                 End If
