@@ -121,7 +121,7 @@ Public Class AlarmView
         _sql.Append(String.Format(" where ControllerID = {0}", _app.ProductInfo.ControllerID))
         _sql.Append(" order by Time")
         Dim _dt As New DataTable
-        Dim _dt2 As New DataTable
+        Dim _alarmTable As New DataTable
         Using _db As New AppDatabase
             Using _reader As IDataReader = _db.ReadData(_sql.ToString)
                 _dt.Load(_reader)
@@ -133,11 +133,11 @@ Public Class AlarmView
             _sql.Append(" order by Time")
 
             Using _reader As IDataReader = _db.ReadData(_sql.ToString)
-                _dt2.Load(_reader)
+                _alarmTable.Load(_reader)
             End Using
             ' Merge appends the alarm rows after the SOE rows, so each part is ordered by Time
             ' only within itself.
-            _dt.Merge(_dt2, True)
+            _dt.Merge(_alarmTable, True)
         End Using
 
         Me.GridControl1.DataSource = _dt

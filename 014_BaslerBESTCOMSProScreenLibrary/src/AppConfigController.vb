@@ -1276,9 +1276,9 @@ Public Class AppConfigController
 
         Using waitview As New WaitView
 
-            Dim strMessage1 As String = MLString.ml_string(1261, "Searching for differences, Please Wait...")
+            Dim waitMessage As String = MLString.ml_string(1261, "Searching for differences, Please Wait...")
 
-            waitview.Initialize(strMessage1, _
+            waitview.Initialize(waitMessage, _
                                 "*EMPTY*", _
                                 "*EMPTY*", _
                                 False, _
@@ -1308,9 +1308,9 @@ Public Class AppConfigController
 
         Using waitview As New WaitView
 
-            Dim strMessage1 As String = MLString.ml_string(1263, "Searching for next difference, Please Wait...")
+            Dim waitMessage As String = MLString.ml_string(1263, "Searching for next difference, Please Wait...")
 
-            waitview.Initialize(strMessage1, _
+            waitview.Initialize(waitMessage, _
                                 "*EMPTY*", _
                                 "*EMPTY*", _
                                 False, _

@@ -225,7 +225,7 @@ Partial Public Class BlockSettingsController
     ' Only PortNumber and PortType are named after the enum. The other captions are localized,
     ' so those columns are reached by index. GridCellValueChanged reads the port number by this
     ' exact name.
-    Dim col1 As System.Data.DataColumn = dtbl.Columns.Add(System.Enum.GetName(GetType(BSColumn), BSColumn.PortNumber), GetType(Integer))
+    Dim portNumberColumn As System.Data.DataColumn = dtbl.Columns.Add(System.Enum.GetName(GetType(BSColumn), BSColumn.PortNumber), GetType(Integer))
     dtbl.Columns.Add(MLString.ml_string(260, "Port Name"), GetType(String))
     dtbl.Columns.Add(MLString.ml_string(230, "Type"), GetType(String))
     dtbl.Columns.Add(MLString.ml_string(261, "Assignment"), GetType(String))
@@ -234,7 +234,7 @@ Partial Public Class BlockSettingsController
     dtbl.Columns.Add(System.Enum.GetName(GetType(BSColumn), BSColumn.PortType), GetType(Integer))
     ' With the port number as key, Merge in SetGridData updates existing rows in place, so the
     ' grid keeps the table it is bound to.
-    dtbl.PrimaryKey = New DataColumn() {col1}
+    dtbl.PrimaryKey = New DataColumn() {portNumberColumn}
     Return dtbl
   End Function
 

@@ -227,14 +227,14 @@ Public Class SettingsReportController
 										Select Case assignment.Type
 											Case AssignmentType.Input
 												' input assignment
-												Dim block1 = _app.BlockList.GetBlock(assignment.BlockName)
+												Dim sourceBlock = _app.BlockList.GetBlock(assignment.BlockName)
 												' Assignment and output description are filled only
 												' when the source is an output of an assigned block;
 												' otherwise the row keeps no assignment.
-												If block1 IsNot Nothing AndAlso
+												If sourceBlock IsNot Nothing AndAlso
 													assignment.PortType = PortType.Output AndAlso
-													block1.get_IsAssigned(Configuration) Then
-													Dim blockIO = block1.GetOutput(assignment.PortNumber)
+													sourceBlock.get_IsAssigned(Configuration) Then
+													Dim blockIO = sourceBlock.GetOutput(assignment.PortNumber)
 
 													' output of a block
 													row.Assignment = blockIO.Name
