@@ -949,7 +949,7 @@ Friend Class GphChannelUC
         Dim lnfo As LineInfoListClass.LineInfo
         Dim startDate As DateTime
         Dim x1, x2, y2 As Single
-        Dim i1, n1, i2, ipt As Integer
+        Dim p1, p2, status, ipt As Integer
 
         Try
             ' When the session start is missing or not a date, the current time is used.
@@ -969,14 +969,14 @@ Friend Class GphChannelUC
 
         lnfo = LnInfoLst.Item(lineid)
         ipt = -1
-        FindXInfo(lnfo.Points, x, x1, x2, i1, n1, i2, 0.000000001!)
+        FindXInfo(lnfo.Points, x, x1, x2, p1, p2, status, 0.000000001!)
 
-        If i2 = 0 Then
-            ipt = i1
+        If status = 0 Then
+            ipt = p1
             yOut = lnfo.Points(ipt).Y.ToString
             Return New ZGphPoint(x, lnfo.Points(ipt).Y)
         Else
-            InterpolateY(lnfo.Points, x, i1, n1, y2)
+            InterpolateY(lnfo.Points, x, p1, p2, y2)
             yOut = y2.ToString
             Return New ZGphPoint(x2, y2)
         End If
