@@ -360,7 +360,7 @@ partial class Module1
         return (CAttnInfo*)(*(int*)((IntPtr)b + 360));
     }
 
-    internal static unsafe ATL.CTime* ddr(ATL.CTime* b)
+    internal static unsafe ATL.CTime* ConstructCTime(ATL.CTime* b)
     {
         *(long*)b = 0L;
         return b;

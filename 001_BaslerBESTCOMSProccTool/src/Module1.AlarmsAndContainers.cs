@@ -15,7 +15,7 @@ internal partial class Module1
     /// A null name throws an invalid-argument exception, and the string at offset 12 is left
     /// unchanged.
     /// </summary>
-    internal unsafe static void dvv(CFile* b, char* lpszNewName)
+    internal unsafe static void CFileSetFilePath(CFile* b, char* lpszNewName)
     {
         if (lpszNewName != null)
         {
@@ -56,13 +56,13 @@ internal partial class Module1
         return (void*)(nint)(*(int*)((nint)b + 8));
     }
 
-    internal unsafe static int dwr(ATL.IDocument* b)
+    internal unsafe static int IDocumentAddRef(ATL.IDocument* b)
     {
         // Increments the count at offset 4 atomically and returns the new value.
         return InterlockedIncrement((int*)((nint)b + 4));
     }
 
-    internal unsafe static int dwu(CByteArray* b)
+    internal unsafe static int CByteArrayGetSize(CByteArray* b)
     {
         return *(int*)((nint)b + 8);
     }
@@ -73,7 +73,7 @@ internal partial class Module1
         hmh(*(int*)((nint)AfxGetModuleState() + 4));
     }
 
-    internal unsafe static int dwz(CObArray* b)
+    internal unsafe static int CObArrayGetSize(CObArray* b)
     {
         return *(int*)((nint)b + 8);
     }
@@ -82,40 +82,40 @@ internal partial class Module1
     {
     }
 
-    internal unsafe static ATL.CTimeSpan* dxc(ATL.CTimeSpan* b, long time)
+    internal unsafe static ATL.CTimeSpan* ConstructCTimeSpan(ATL.CTimeSpan* b, long time)
     {
         *(long*)b = time;
         return b;
     }
 
-    internal unsafe static long dxd(ATL.CTimeSpan* b)
+    internal unsafe static long CTimeSpanGetTimeSpan(ATL.CTimeSpan* b)
     {
         return *(long*)b;
     }
 
-    internal unsafe static int dxg(CWordArray* b)
+    internal unsafe static int CWordArrayGetSize(CWordArray* b)
     {
         return *(int*)((nint)b + 8);
     }
 
-    internal unsafe static int dxh(CStringList* b)
+    internal unsafe static int CStringListIsEmpty(CStringList* b)
     {
         // Gives 1 when the count at offset 12 is zero and 0 otherwise, matching the BOOL form of
         // IsEmpty.
         return (*(int*)((nint)b + 12) == 0) ? 1 : 0;
     }
 
-    internal unsafe static int dxi(CStringList* b)
+    internal unsafe static int CStringListGetCount(CStringList* b)
     {
         return *(int*)((nint)b + 12);
     }
 
-    internal unsafe static void dxk(CDocument* b, int bModified)
+    internal unsafe static void CDocumentSetModifiedFlag(CDocument* b, int bModified)
     {
         *(int*)((nint)b + 72) = bModified;
     }
 
-    internal unsafe static int dxl(CDocument* b)
+    internal unsafe static int CDocumentIsModified(CDocument* b)
     {
         return *(int*)((nint)b + 72);
     }
@@ -125,13 +125,13 @@ internal partial class Module1
         return (ATL.bu*)((nint)b + 32);
     }
 
-    internal unsafe static ATL.CTime* ddr(ATL.CTime* b, long time)
+    internal unsafe static ATL.CTime* ConstructCTime(ATL.CTime* b, long time)
     {
         *(long*)b = time;
         return b;
     }
 
-    internal unsafe static ATL.CTime* dxn(ATL.CTime* b)
+    internal unsafe static ATL.CTime* CTimeGetCurrentTime(ATL.CTime* b)
     {
         *(long*)b = _time64(0);
         return b;
@@ -141,7 +141,7 @@ internal partial class Module1
     /// Appends at the current end and returns the new element's index; for example, a count of 5
     /// places the element at index 5.
     /// </summary>
-    internal unsafe static int dxo(CStringArray* b, ATL.bu* newElement)
+    internal unsafe static int CStringArrayAdd(CStringArray* b, ATL.bu* newElement)
     {
         int num = *(int*)((nint)b + 8);
         hnj(b, num, newElement);
@@ -176,16 +176,16 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// Appends newElement at the end and returns its index, the same way dxo does for strings.
+    /// Appends newElement at the end and returns its index, the same way CStringArrayAdd does for strings.
     /// </summary>
-    internal unsafe static int dxr(CObArray* b, CObject* newElement)
+    internal unsafe static int CObArrayAdd(CObArray* b, CObject* newElement)
     {
         int num = *(int*)((nint)b + 8);
         hnm(b, num, newElement);
         return num;
     }
 
-    internal unsafe static void dxs(CDWordArray* b)
+    internal unsafe static void CDWordArrayRemoveAll(CDWordArray* b)
     {
         // Removes every element from index 0 on, which leaves the array empty.
         hnn(b, 0, -1);
