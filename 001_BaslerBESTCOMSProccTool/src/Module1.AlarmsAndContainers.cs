@@ -196,22 +196,22 @@ internal partial class Module1
         return *(int*)((nint)b + 16);
     }
 
-    internal unsafe static uint* dxv(CAlarmDscTable* b)
+    internal unsafe static uint* AlarmDscTableGetStart(CAlarmDscTable* b)
     {
         return (uint*)((nint)b + 28);
     }
 
-    internal unsafe static void dxx(CAlarm* b, int index, ATL.bu* @override)
+    internal unsafe static void AlarmSetOverride(CAlarm* b, int index, ATL.bu* @override)
     {
         hnj((CStringArray*)((nint)b + 208), index, @override);
     }
 
-    internal unsafe static void dxz(CAlarmList* b, CAlarm* alarm)
+    internal unsafe static void AlarmListAddAlarm(CAlarmList* b, CAlarm* alarm)
     {
         hjb((CObList*)b, (CObject*)alarm);
     }
 
-    internal unsafe static __POSITION* dya(CAlarmList* b)
+    internal unsafe static __POSITION* AlarmListGetTableHeadPosition(CAlarmList* b)
     {
         return *(__POSITION**)((nint)b + 32);
     }
@@ -220,7 +220,7 @@ internal partial class Module1
     /// Returns the table at *pos and moves *pos on to the next node, the same way an MFC GetNext
     /// call does. A null position throws.
     /// </summary>
-    internal unsafe static CAlarmDscTable* dyb(CAlarmList* b, __POSITION** pos)
+    internal unsafe static CAlarmDscTable* AlarmListGetNextTable(CAlarmList* b, __POSITION** pos)
     {
         CObList.CNode* ptr = *(CObList.CNode**)pos;
         if (ptr == null)
@@ -317,7 +317,7 @@ internal partial class Module1
     /// at offset 28, equals *tableStart. Null is returned when nothing matches, and also when the
     /// list is empty.
     /// </summary>
-    internal unsafe static CAlarmDscTable* dzj(CAlarmList* b, uint* tableStart)
+    internal unsafe static CAlarmDscTable* AlarmListFindTable(CAlarmList* b, uint* tableStart)
     {
         CAlarmDscTable* result = default;
         for (__POSITION* position = *(__POSITION**)((nint)b + 32); position != null; position = *(__POSITION**)position)
@@ -337,7 +337,7 @@ internal partial class Module1
     /// Returns the zero-based position of alarm in the list, or -1 when it is absent. The match
     /// compares pointers, so only that exact object is found.
     /// </summary>
-    internal unsafe static int dzk(CAlarmList* b, CAlarm* alarm)
+    internal unsafe static int AlarmListIndexOf(CAlarmList* b, CAlarm* alarm)
     {
         int num = -1;
         int num2 = 0;
