@@ -434,17 +434,17 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static void ean(std.hs* b)
+    internal unsafe static void DestroyStringTreeEntry(std.hs* b)
     {
         hje((ATL.bu*)b);
     }
 
-    internal unsafe static void eao(std.ht* b)
+    internal unsafe static void DestroyStringTreeEntry(std.ht* b)
     {
         hje((ATL.bu*)b);
     }
 
-    internal unsafe static void eap(std.hu* b)
+    internal unsafe static void DestroyStringTreeEntry(std.hu* b)
     {
         hje((ATL.bu*)b);
     }
@@ -464,7 +464,7 @@ internal partial class Module1
         hje((ATL.bu*)b);
     }
 
-    internal unsafe static std.ic* eav(std.hm* b, std.ic* c)
+    internal unsafe static std.ic* StringTreeEnd(std.hm* b, std.ic* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
@@ -482,12 +482,12 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static void eaz(std.ig* b)
+    internal unsafe static void ReleaseStringTreeValue(std.ig* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* eba(std.ih._Node* @_Pnode)
+    internal unsafe static ATL.bu* StringTreeNodeKey(std.ih._Node* @_Pnode)
     {
         return (ATL.bu*)((nint)@_Pnode + 12);
     }
@@ -502,12 +502,12 @@ internal partial class Module1
     /// ordering. Equal strings give false.
     /// </summary>
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool ebc(std.hh* b, ATL.bu* @_Left, ATL.bu* @_Right)
+    internal unsafe static bool CStringLessCall(std.hh* b, ATL.bu* @_Left, ATL.bu* @_Right)
     {
         return hjq(@_Left, hiw((ATL.ci*)@_Right)) < 0;
     }
 
-    internal unsafe static std.il* ebe(std.hn* b, std.il* c)
+    internal unsafe static std.il* StringTreeEnd(std.hn* b, std.il* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
@@ -525,12 +525,12 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static void ebi(std.ip* b)
+    internal unsafe static void ReleaseStringTreeValue(std.ip* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* ebj(std.iq._Node* @_Pnode)
+    internal unsafe static ATL.bu* StringTreeNodeKey(std.iq._Node* @_Pnode)
     {
         return (ATL.bu*)((nint)@_Pnode + 12);
     }
@@ -540,7 +540,7 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static std.iv* ebm(std.ho* b, std.iv* c)
+    internal unsafe static std.iv* StringTreeEnd(std.ho* b, std.iv* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
@@ -558,12 +558,12 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static void ebq(std.ix* b)
+    internal unsafe static void ReleaseStringTreeValue(std.ix* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* ebr(std.iy._Node* @_Pnode)
+    internal unsafe static ATL.bu* StringTreeNodeKey(std.iy._Node* @_Pnode)
     {
         return (ATL.bu*)((nint)@_Pnode + 12);
     }
@@ -573,7 +573,7 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static std.jc* ebu(std.hp* b, std.jc* c)
+    internal unsafe static std.jc* StringTreeEnd(std.hp* b, std.jc* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
@@ -591,12 +591,12 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static void eby(std.je* b)
+    internal unsafe static void ReleaseStringTreeValue(std.je* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* ebz(std.jf._Node* @_Pnode)
+    internal unsafe static ATL.bu* StringTreeNodeKey(std.jf._Node* @_Pnode)
     {
         return (ATL.bu*)((nint)@_Pnode + 12);
     }
@@ -609,77 +609,77 @@ internal partial class Module1
     /// <summary>
     /// The iterator holds a node pointer, and its value begins 12 bytes into that node.
     /// </summary>
-    internal unsafe static std.hq* ecb(std.ic* b)
+    internal unsafe static std.hq* StringTreeIteratorValue(std.ic* b)
     {
         return (std.hq*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool ecc(std.hd* b, std.hd* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.hd* b, std.hd* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.ih._Node* ecd(std.jg* b)
+    internal unsafe static std.ih._Node* StringTreeUncheckedIteratorNode(std.jg* b)
     {
         return *(std.ih._Node**)b;
     }
 
-    internal unsafe static std.hs* ecf(std.il* b)
+    internal unsafe static std.hs* StringTreeIteratorValue(std.il* b)
     {
         return (std.hs*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool ecg(std.he* b, std.he* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.he* b, std.he* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.iq._Node* ech(std.jh* b)
+    internal unsafe static std.iq._Node* StringTreeUncheckedIteratorNode(std.jh* b)
     {
         return *(std.iq._Node**)b;
     }
 
-    internal unsafe static std.ht* ecj(std.iv* b)
+    internal unsafe static std.ht* StringTreeIteratorValue(std.iv* b)
     {
         return (std.ht*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool eck(std.hf* b, std.hf* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.hf* b, std.hf* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.iy._Node* ecl(std.ji* b)
+    internal unsafe static std.iy._Node* StringTreeUncheckedIteratorNode(std.ji* b)
     {
         return *(std.iy._Node**)b;
     }
 
-    internal unsafe static std.hu* ecn(std.jc* b)
+    internal unsafe static std.hu* StringTreeIteratorValue(std.jc* b)
     {
         return (std.hu*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool eco(std.hg* b, std.hg* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.hg* b, std.hg* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.jf._Node* ecp(std.jj* b)
+    internal unsafe static std.jf._Node* StringTreeUncheckedIteratorNode(std.jj* b)
     {
         return *(std.jf._Node**)b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool ecr(ATL.bu* str1, ATL.bu* str2)
+    internal unsafe static bool CStringLessThan(ATL.bu* str1, ATL.bu* str2)
     {
         return hjq(str1, hiw((ATL.ci*)str2)) < 0;
     }
 
-    internal unsafe static std.hq* ecx(std.ih._Node* @_Pnode)
+    internal unsafe static std.hq* StringTreeNodeValue(std.ih._Node* @_Pnode)
     {
         return (std.hq*)((nint)@_Pnode + 12);
     }
@@ -693,12 +693,12 @@ internal partial class Module1
     /// <summary>
     /// Frees a single node; the count argument is ignored.
     /// </summary>
-    internal unsafe static void ecy(std.jk* b, std.ih._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.jk* b, std.ih._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.hs* ede(std.iq._Node* @_Pnode)
+    internal unsafe static std.hs* StringTreeNodeValue(std.iq._Node* @_Pnode)
     {
         return (std.hs*)((nint)@_Pnode + 12);
     }
@@ -709,12 +709,12 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static void edf(std.jl* b, std.iq._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.jl* b, std.iq._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.ht* edl(std.iy._Node* @_Pnode)
+    internal unsafe static std.ht* StringTreeNodeValue(std.iy._Node* @_Pnode)
     {
         return (std.ht*)((nint)@_Pnode + 12);
     }
@@ -725,12 +725,12 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static void edm(std.jm* b, std.iy._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.jm* b, std.iy._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.hu* eds(std.jf._Node* @_Pnode)
+    internal unsafe static std.hu* StringTreeNodeValue(std.jf._Node* @_Pnode)
     {
         return (std.hu*)((nint)@_Pnode + 12);
     }
@@ -741,51 +741,51 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static void edt(std.jn* b, std.jf._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.jn* b, std.jf._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.ic* edu(std.ic* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    internal unsafe static std.ic* ConstructStringTreeIterator(std.ic* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hq* edv(std.hd* b)
+    internal unsafe static std.hq* StringTreeConstIteratorValue(std.hd* b)
     {
         return (std.hq*)(*(int*)b + 12);
     }
 
-    internal unsafe static std.il* edx(std.il* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    internal unsafe static std.il* ConstructStringTreeIterator(std.il* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hs* edy(std.he* b)
+    internal unsafe static std.hs* StringTreeConstIteratorValue(std.he* b)
     {
         return (std.hs*)(*(int*)b + 12);
     }
 
-    internal unsafe static std.iv* eea(std.iv* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    internal unsafe static std.iv* ConstructStringTreeIterator(std.iv* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.ht* eeb(std.hf* b)
+    internal unsafe static std.ht* StringTreeConstIteratorValue(std.hf* b)
     {
         return (std.ht*)(*(int*)b + 12);
     }
 
-    internal unsafe static std.jc* eed(std.jc* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    internal unsafe static std.jc* ConstructStringTreeIterator(std.jc* b, std.jf._Node* @_Pnode, std.je* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hu* eee(std.hg* b)
+    internal unsafe static std.hu* StringTreeConstIteratorValue(std.hg* b)
     {
         return (std.hu*)(*(int*)b + 12);
     }
@@ -794,12 +794,12 @@ internal partial class Module1
     /// The head node sits at offset 4; its first link is the root, and +1 and +2 give the next two
     /// links.
     /// </summary>
-    internal unsafe static std.ih._Node** eeh(std.hm* b)
+    internal unsafe static std.ih._Node** StringTreeLeftmost(std.hm* b)
     {
         return *(std.ih._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.ih._Node** eei(std.hm* b)
+    internal unsafe static std.ih._Node** StringTreeRoot(std.hm* b)
     {
         return *(std.ih._Node***)((nint)b + 4) + 1;
     }
@@ -808,32 +808,32 @@ internal partial class Module1
     /// Byte 20 of a tree node is its color flag and byte 21 is its end-marker flag. Links are at
     /// offsets 0, 4 and 8, and the value starts at offset 12.
     /// </summary>
-    internal unsafe static sbyte* eej(std.ih._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.ih._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* eek(std.ih._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.ih._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.ih._Node** eel(std.ih._Node* @_Pnode)
+    internal unsafe static std.ih._Node** StringTreeNodeLeft(std.ih._Node* @_Pnode)
     {
         return (std.ih._Node**)@_Pnode;
     }
 
-    internal unsafe static std.ih._Node** eem(std.ih._Node* @_Pnode)
+    internal unsafe static std.ih._Node** StringTreeNodeParent(std.ih._Node* @_Pnode)
     {
         return (std.ih._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.ih._Node** een(std.ih._Node* @_Pnode)
+    internal unsafe static std.ih._Node** StringTreeNodeRight(std.ih._Node* @_Pnode)
     {
         return (std.ih._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.ih* eeo(std.ih* b, std.hh* @_Parg, std.hz* @_Al)
+    internal unsafe static std.ih* ConstructStringTreeNodes(std.ih* b, std.hh* @_Parg, std.hz* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
@@ -842,203 +842,203 @@ internal partial class Module1
     /// <summary>
     /// Allocates storage for _Count nodes without building any of them.
     /// </summary>
-    internal unsafe static std.ih._Node* eep(std.jk* b, uint _Count)
+    internal unsafe static std.ih._Node* AllocateStringTreeNodes(std.jk* b, uint _Count)
     {
         return eim(_Count, 0u);
     }
 
-    internal unsafe static std.iq._Node** eer(std.hn* b)
+    internal unsafe static std.iq._Node** StringTreeLeftmost(std.hn* b)
     {
         return *(std.iq._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.iq._Node** ees(std.hn* b)
+    internal unsafe static std.iq._Node** StringTreeRoot(std.hn* b)
     {
         return *(std.iq._Node***)((nint)b + 4) + 1;
     }
 
-    internal unsafe static sbyte* eet(std.iq._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.iq._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* eeu(std.iq._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.iq._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.iq._Node** eev(std.iq._Node* @_Pnode)
+    internal unsafe static std.iq._Node** StringTreeNodeLeft(std.iq._Node* @_Pnode)
     {
         return (std.iq._Node**)@_Pnode;
     }
 
-    internal unsafe static std.iq._Node** eew(std.iq._Node* @_Pnode)
+    internal unsafe static std.iq._Node** StringTreeNodeParent(std.iq._Node* @_Pnode)
     {
         return (std.iq._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.iq._Node** eex(std.iq._Node* @_Pnode)
+    internal unsafe static std.iq._Node** StringTreeNodeRight(std.iq._Node* @_Pnode)
     {
         return (std.iq._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.iq* eey(std.iq* b, std.hh* @_Parg, std.ii* @_Al)
+    internal unsafe static std.iq* ConstructStringTreeNodes(std.iq* b, std.hh* @_Parg, std.ii* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
     }
 
-    internal unsafe static std.iq._Node* eez(std.jl* b, uint _Count)
+    internal unsafe static std.iq._Node* AllocateStringTreeNodes(std.jl* b, uint _Count)
     {
         return eiq(_Count, 0u);
     }
 
-    internal unsafe static std.iy._Node** efb(std.ho* b)
+    internal unsafe static std.iy._Node** StringTreeLeftmost(std.ho* b)
     {
         return *(std.iy._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.iy._Node** efc(std.ho* b)
+    internal unsafe static std.iy._Node** StringTreeRoot(std.ho* b)
     {
         return *(std.iy._Node***)((nint)b + 4) + 1;
     }
 
-    internal unsafe static sbyte* efd(std.iy._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.iy._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* efe(std.iy._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.iy._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.iy._Node** eff(std.iy._Node* @_Pnode)
+    internal unsafe static std.iy._Node** StringTreeNodeLeft(std.iy._Node* @_Pnode)
     {
         return (std.iy._Node**)@_Pnode;
     }
 
-    internal unsafe static std.iy._Node** efg(std.iy._Node* @_Pnode)
+    internal unsafe static std.iy._Node** StringTreeNodeParent(std.iy._Node* @_Pnode)
     {
         return (std.iy._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.iy._Node** efh(std.iy._Node* @_Pnode)
+    internal unsafe static std.iy._Node** StringTreeNodeRight(std.iy._Node* @_Pnode)
     {
         return (std.iy._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.iy* efi(std.iy* b, std.hh* @_Parg, std.ir* @_Al)
+    internal unsafe static std.iy* ConstructStringTreeNodes(std.iy* b, std.hh* @_Parg, std.ir* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
     }
 
-    internal unsafe static std.iy._Node* efj(std.jm* b, uint _Count)
+    internal unsafe static std.iy._Node* AllocateStringTreeNodes(std.jm* b, uint _Count)
     {
         return eiu(_Count, 0u);
     }
 
-    internal unsafe static std.jf._Node** efl(std.hp* b)
+    internal unsafe static std.jf._Node** StringTreeLeftmost(std.hp* b)
     {
         return *(std.jf._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.jf._Node** efm(std.hp* b)
+    internal unsafe static std.jf._Node** StringTreeRoot(std.hp* b)
     {
         return *(std.jf._Node***)((nint)b + 4) + 1;
     }
 
-    internal unsafe static sbyte* efn(std.jf._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.jf._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* efo(std.jf._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.jf._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.jf._Node** efp(std.jf._Node* @_Pnode)
+    internal unsafe static std.jf._Node** StringTreeNodeLeft(std.jf._Node* @_Pnode)
     {
         return (std.jf._Node**)@_Pnode;
     }
 
-    internal unsafe static std.jf._Node** efq(std.jf._Node* @_Pnode)
+    internal unsafe static std.jf._Node** StringTreeNodeParent(std.jf._Node* @_Pnode)
     {
         return (std.jf._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.jf._Node** efr(std.jf._Node* @_Pnode)
+    internal unsafe static std.jf._Node** StringTreeNodeRight(std.jf._Node* @_Pnode)
     {
         return (std.jf._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.jf* efs(std.jf* b, std.hh* @_Parg, std.iz* @_Al)
+    internal unsafe static std.jf* ConstructStringTreeNodes(std.jf* b, std.hh* @_Parg, std.iz* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
     }
 
-    internal unsafe static std.jf._Node* eft(std.jn* b, uint _Count)
+    internal unsafe static std.jf._Node* AllocateStringTreeNodes(std.jn* b, uint _Count)
     {
         return eiy(_Count, 0u);
     }
 
-    internal unsafe static std.hd* efu(std.hd* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    internal unsafe static std.hd* ConstructStringTreeConstIterator(std.hd* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool efw(std.hd* b, std.hd* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.hd* b, std.hd* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.he* efx(std.he* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    internal unsafe static std.he* ConstructStringTreeConstIterator(std.he* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool efz(std.he* b, std.he* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.he* b, std.he* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.hf* ega(std.hf* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    internal unsafe static std.hf* ConstructStringTreeConstIterator(std.hf* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool egc(std.hf* b, std.hf* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.hf* b, std.hf* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.hg* egd(std.hg* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    internal unsafe static std.hg* ConstructStringTreeConstIterator(std.hg* b, std.jf._Node* @_Pnode, std.je* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool egf(std.hg* b, std.hg* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.hg* b, std.hg* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.ih._Node** egi(std.hm* b)
+    internal unsafe static std.ih._Node** StringTreeRightmost(std.hm* b)
     {
         return *(std.ih._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jo* egm(std.jo* b, std.hh @_Parg)
+    internal unsafe static std.jo* ConstructStringTreeComparer(std.jo* b, std.hh @_Parg)
     {
         return b;
     }
@@ -1048,14 +1048,14 @@ internal partial class Module1
     /// recursion depth follows only the right links. A node whose byte at offset 21 is nonzero
     /// marks the end and is never freed.
     /// </summary>
-    internal unsafe static void egn(std.hn* b, std.iq._Node* @_Rootnode)
+    internal unsafe static void StringTreeEraseSubtree(std.hn* b, std.iq._Node* @_Rootnode)
     {
         std.iq._Node* ptr = @_Rootnode;
         if (*(byte*)((nint)@_Rootnode + 21) == 0)
         {
             do
             {
-                egn(b, *(std.iq._Node**)((nint)ptr + 8));
+                StringTreeEraseSubtree(b, *(std.iq._Node**)((nint)ptr + 8));
                 // The left link is saved before the node is freed, because the node cannot be read
                 // once it is deleted.
                 ptr = *(std.iq._Node**)ptr;
@@ -1068,27 +1068,27 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static std.iq._Node** egp(std.hn* b)
+    internal unsafe static std.iq._Node** StringTreeRightmost(std.hn* b)
     {
         return *(std.iq._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jp* egt(std.jp* b, std.hh @_Parg)
+    internal unsafe static std.jp* ConstructStringTreeComparer(std.jp* b, std.hh @_Parg)
     {
         return b;
     }
 
     /// <summary>
-    /// Works like egn for the iy tree.
+    /// Works like StringTreeEraseSubtree for the iy tree.
     /// </summary>
-    internal unsafe static void egu(std.ho* b, std.iy._Node* @_Rootnode)
+    internal unsafe static void StringTreeEraseSubtree(std.ho* b, std.iy._Node* @_Rootnode)
     {
         std.iy._Node* ptr = @_Rootnode;
         if (*(byte*)((nint)@_Rootnode + 21) == 0)
         {
             do
             {
-                egu(b, *(std.iy._Node**)((nint)ptr + 8));
+                StringTreeEraseSubtree(b, *(std.iy._Node**)((nint)ptr + 8));
                 ptr = *(std.iy._Node**)ptr;
                 hje((ATL.bu*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
@@ -1098,27 +1098,27 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static std.iy._Node** egw(std.ho* b)
+    internal unsafe static std.iy._Node** StringTreeRightmost(std.ho* b)
     {
         return *(std.iy._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jq* eha(std.jq* b, std.hh @_Parg)
+    internal unsafe static std.jq* ConstructStringTreeComparer(std.jq* b, std.hh @_Parg)
     {
         return b;
     }
 
     /// <summary>
-    /// Works like egn for the jf tree.
+    /// Works like StringTreeEraseSubtree for the jf tree.
     /// </summary>
-    internal unsafe static void ehb(std.hp* b, std.jf._Node* @_Rootnode)
+    internal unsafe static void StringTreeEraseSubtree(std.hp* b, std.jf._Node* @_Rootnode)
     {
         std.jf._Node* ptr = @_Rootnode;
         if (*(byte*)((nint)@_Rootnode + 21) == 0)
         {
             do
             {
-                ehb(b, *(std.jf._Node**)((nint)ptr + 8));
+                StringTreeEraseSubtree(b, *(std.jf._Node**)((nint)ptr + 8));
                 ptr = *(std.jf._Node**)ptr;
                 hje((ATL.bu*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
@@ -1128,12 +1128,12 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static std.jf._Node** ehd(std.hp* b)
+    internal unsafe static std.jf._Node** StringTreeRightmost(std.hp* b)
     {
         return *(std.jf._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jr* ehh(std.jr* b, std.hh @_Parg)
+    internal unsafe static std.jr* ConstructStringTreeComparer(std.jr* b, std.hh @_Parg)
     {
         return b;
     }
@@ -1144,7 +1144,7 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static std.jg* ehi(std.jg* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    internal unsafe static std.jg* ConstructStringTreeUncheckedIterator(std.jg* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
@@ -1156,7 +1156,7 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static std.jh* ehj(std.jh* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    internal unsafe static std.jh* ConstructStringTreeUncheckedIterator(std.jh* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
@@ -1168,7 +1168,7 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static std.ji* ehk(std.ji* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    internal unsafe static std.ji* ConstructStringTreeUncheckedIterator(std.ji* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
@@ -1180,52 +1180,52 @@ internal partial class Module1
         return b;
     }
 
-    internal unsafe static std.jj* ehl(std.jj* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    internal unsafe static std.jj* ConstructStringTreeUncheckedIterator(std.jj* b, std.jf._Node* @_Pnode, std.je* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.ic* ehq(std.hm* b, std.ic* c, std.hd @_Where, std.hq* @_Val)
+    internal unsafe static std.ic* StringTreeInsert(std.hm* b, std.ic* c, std.hd @_Where, std.hq* @_Val)
     {
         eiz(b, c, @_Where, eks((std.ig*)b, @_Val));
         return c;
     }
 
-    internal unsafe static std.il* ehs(std.hn* b, std.il* c, std.he @_Where, std.hs* @_Val)
+    internal unsafe static std.il* StringTreeInsert(std.hn* b, std.il* c, std.he @_Where, std.hs* @_Val)
     {
         ejb(b, c, @_Where, ekw((std.ip*)b, @_Val));
         return c;
     }
 
-    internal unsafe static std.iv* ehu(std.ho* b, std.iv* c, std.hf @_Where, std.ht* @_Val)
+    internal unsafe static std.iv* StringTreeInsert(std.ho* b, std.iv* c, std.hf @_Where, std.ht* @_Val)
     {
         ejd(b, c, @_Where, ela((std.ix*)b, @_Val));
         return c;
     }
 
-    internal unsafe static std.jc* ehw(std.hp* b, std.jc* c, std.hg @_Where, std.hu* @_Val)
+    internal unsafe static std.jc* StringTreeInsert(std.hp* b, std.jc* c, std.hg @_Where, std.hu* @_Val)
     {
         ejf(b, c, @_Where, ele((std.je*)b, @_Val));
         return c;
     }
 
-    internal unsafe static ATL.bu* ehy(std.hq* @_Val)
+    internal unsafe static ATL.bu* StringTreeValueKey(std.hq* @_Val)
     {
         return (ATL.bu*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* ehz(std.hs* @_Val)
+    internal unsafe static ATL.bu* StringTreeValueKey(std.hs* @_Val)
     {
         return (ATL.bu*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* eia(std.ht* @_Val)
+    internal unsafe static ATL.bu* StringTreeValueKey(std.ht* @_Val)
     {
         return (ATL.bu*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* eib(std.hu* @_Val)
+    internal unsafe static ATL.bu* StringTreeValueKey(std.hu* @_Val)
     {
         return (ATL.bu*)(void*)@_Val;
     }
