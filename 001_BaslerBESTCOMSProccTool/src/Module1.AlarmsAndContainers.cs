@@ -232,22 +232,22 @@ internal partial class Module1
         return *(CAlarmDscTable**)((nint)ptr + 8);
     }
 
-    internal unsafe static void dyg(std.hi* b)
+    internal unsafe static void DestroyStringMap(std.hi* b)
     {
         dzy((std.hm*)b);
     }
 
-    internal unsafe static void dyh(std.hj* b)
+    internal unsafe static void DestroyStringMap(std.hj* b)
     {
         eac((std.hn*)b);
     }
 
-    internal unsafe static void dyi(std.hk* b)
+    internal unsafe static void DestroyStringMap(std.hk* b)
     {
         eag((std.ho*)b);
     }
 
-    internal unsafe static void dyj(std.hl* b)
+    internal unsafe static void DestroyStringMap(std.hl* b)
     {
         eak((std.hp*)b);
     }
@@ -476,7 +476,7 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.ie* eax(std.hm* b, std.ie* c, ATL.bu* @_Keyval)
+    internal unsafe static std.ie* StringTreeEqualRange(std.hm* b, std.ie* c, ATL.bu* @_Keyval)
     {
         ecu(b, c, @_Keyval);
         return c;
@@ -519,7 +519,7 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.im* ebg(std.hn* b, std.im* c, ATL.bu* @_Keyval)
+    internal unsafe static std.im* StringTreeEqualRange(std.hn* b, std.im* c, ATL.bu* @_Keyval)
     {
         edb(b, c, @_Keyval);
         return c;
@@ -552,7 +552,7 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.iw* ebo(std.ho* b, std.iw* c, ATL.bu* @_Keyval)
+    internal unsafe static std.iw* StringTreeEqualRange(std.ho* b, std.iw* c, ATL.bu* @_Keyval)
     {
         edi(b, c, @_Keyval);
         return c;
@@ -585,7 +585,7 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.jd* ebw(std.hp* b, std.jd* c, ATL.bu* @_Keyval)
+    internal unsafe static std.jd* StringTreeEqualRange(std.hp* b, std.jd* c, ATL.bu* @_Keyval)
     {
         edp(b, c, @_Keyval);
         return c;
