@@ -46,9 +46,9 @@ Public Class GeneralWorkspaceXML
 
         ' The writer overwrites with the default encoding of StreamWriter.
         Using Writer As New StreamWriter(filename)
-        Dim Reader As XmlSerializer = New XmlSerializer(Me.GetType)
+        Dim Serializer As XmlSerializer = New XmlSerializer(Me.GetType)
         ' Write the properties of this object as XML to the stream.
-        Reader.Serialize(Writer, Me)
+        Serializer.Serialize(Writer, Me)
         Writer.Close()
         End Using
     End Sub
@@ -59,11 +59,11 @@ Public Class GeneralWorkspaceXML
     Public Sub Load(ByVal filename As String)
         ' check if file exists, it may be the 1st time user runs BESTCOMS
         If System.IO.File.Exists(filename) Then
-            Dim Reader As XmlSerializer = New XmlSerializer(Me.GetType)
-            Using Writer As New StreamReader(filename)
+            Dim Serializer As XmlSerializer = New XmlSerializer(Me.GetType)
+            Using Reader As New StreamReader(filename)
             Dim RetrievedObject As New GeneralWorkspaceXML()
-            RetrievedObject = CType(Reader.Deserialize(Writer), GeneralWorkspaceXML)
-            Writer.Close()
+            RetrievedObject = CType(Serializer.Deserialize(Reader), GeneralWorkspaceXML)
+            Reader.Close()
             ' The values are copied into this instance rather than replacing it, so references
             ' held by callers see the loaded layout.
             Me.Clone(RetrievedObject)
