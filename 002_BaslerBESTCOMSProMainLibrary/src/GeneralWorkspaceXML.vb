@@ -61,7 +61,7 @@ Public Class GeneralWorkspaceXML
         If System.IO.File.Exists(filename) Then
             Dim Serializer As XmlSerializer = New XmlSerializer(Me.GetType)
             Using Reader As New StreamReader(filename)
-            Dim RetrievedObject As New GeneralWorkspaceXML()
+            Dim RetrievedObject As GeneralWorkspaceXML
             RetrievedObject = CType(Serializer.Deserialize(Reader), GeneralWorkspaceXML)
             Reader.Close()
             ' The values are copied into this instance rather than replacing it, so references
