@@ -178,9 +178,9 @@ Public Class BaseEZSettingsMeterController
     ' Settings controls come first, then meter controls. A control implementing both interfaces
     ' appears twice and is set twice. Every listed control must implement IEZControl, or the
     ' cast in the callers' loops throws.
-    Dim l = GetAllViewControls(GetType(IEZSettingsControl)).ToList
-    l.AddRange(GetAllViewControls(GetType(IEZMeterControl)))
-    Return l
+    Dim controls = GetAllViewControls(GetType(IEZSettingsControl)).ToList
+    controls.AddRange(GetAllViewControls(GetType(IEZMeterControl)))
+    Return controls
   End Function
 
   Public Overrides Sub SetControlsReadOnlyProperty(ro As Boolean)

@@ -522,27 +522,27 @@ Public MustInherit Class BaseMainMDIViewController
     Public Function ValidateAllViews() As Boolean Implements IMainMDIViewController.ValidateAllViews
         Log.Info("ValidateAllViews")
 
-        Dim r As Boolean = True
+        Dim allValid As Boolean = True
 
         ' Stops at the first view that fails. Settings views are not validated if a metering view
         ' failed.
         For Each controller As BaseController In MeteringControllers.Controllers
             If Not controller.Validate() Then
-                r = False
+                allValid = False
                 Exit For
             End If
         Next
 
-        If (r) Then
+        If (allValid) Then
             For Each controller As BaseController In SettingControllers.Controllers
                 If Not controller.Validate() Then
-                    r = False
+                    allValid = False
                     Exit For
                 End If
             Next
         End If
 
-        Return r
+        Return allValid
     End Function
 
     Friend Sub SetFormCaption()

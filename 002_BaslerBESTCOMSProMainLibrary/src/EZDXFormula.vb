@@ -145,7 +145,7 @@ Friend Class EZDXFormula
     End Function
 
     Private Function ResolveFormula(ByRef name As String) As String
-        Dim c As Integer = 0 : Dim result As String = name
+        Dim passCount As Integer = 0 : Dim result As String = name
 
         'Bug 4484: Retreival of ConfigType entered infinite recursion which grew the  
         'stack until raising an exception because the available stack space had been consumed.
@@ -157,9 +157,9 @@ Friend Class EZDXFormula
                     Exit For
                 End If
             Next
-            c += 1
+            passCount += 1
             ' After 101 passes the error is logged and the partly expanded text is still returned.
-            If c > 100 Then
+            If passCount > 100 Then
                 Utilities.EventUtils.AddError(String.Format("EzDXFormula Recursive formula found... aborting"))
                 Exit While
             End If

@@ -556,7 +556,7 @@ Public Class EZSettingsControl
     ''' <returns></returns>
     ''' <remarks></remarks>
     Protected Overridable Function ProcessKeyPress(ByVal e As KeyPressEventArgs) As Boolean
-        Dim r As Boolean
+        Dim formatInitialized As Boolean
         ' Returns True whenever a data-type format is initialized, even for types other than
         ' integer and decimal, where the key passes unfiltered. When no numeric range is set,
         ' negatives are allowed.
@@ -572,16 +572,16 @@ Public Class EZSettingsControl
                 Case DXDataTypeEnum.DB_Decimal
                     NumericTextBoxHandler.OnKeyPress_Decimal(e, allowNegative)
             End Select
-            r = True
+            formatInitialized = True
         End If
-        Return r
+        Return formatInitialized
     End Function
 
 #End Region
 
 #Region "Common Text Changed Handling"
     Protected Overridable Function ProcessTextChanged(ByRef txt As String) As Boolean
-        Dim r As Boolean
+        Dim formatInitialized As Boolean
         ' txt is passed ByRef so the numeric handler can rewrite the text. Negatives follow
         ' the same default as ProcessKeyPress.
         If Not Me.Prop_DataTypeFmt Is Nothing AndAlso Me.Prop_DataTypeFmt.Initialized Then
@@ -596,9 +596,9 @@ Public Class EZSettingsControl
                 Case DXDataTypeEnum.DB_Decimal
                     NumericTextBoxHandler.OnTextChanged_Decimal(txt, allowNegative)
             End Select
-            r = True
+            formatInitialized = True
         End If
-        Return r
+        Return formatInitialized
     End Function
 #End Region
 

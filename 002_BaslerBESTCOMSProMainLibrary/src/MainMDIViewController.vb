@@ -63,35 +63,35 @@ Public Class MainMDIViewController
     ''' </summary>
     Private Sub BuildBlockList(treeView As TreeViewCollection, TreeViewType As TreeViewCollection.TreeViewLoadType)
         Dim listGroups As New List(Of TreeViewCollection.TreeViewItem)
-        For Each i As TreeViewCollection.TreeViewItem In treeView.Values
-            If Not String.IsNullOrEmpty(i.Parameters) AndAlso
-             i.Parameters.Contains("-BlockSettings") AndAlso
-             i.Parameters.Contains("-Group") Then
+        For Each item As TreeViewCollection.TreeViewItem In treeView.Values
+            If Not String.IsNullOrEmpty(item.Parameters) AndAlso
+             item.Parameters.Contains("-BlockSettings") AndAlso
+             item.Parameters.Contains("-Group") Then
                 ' The "Processed" mark stops a group from being expanded twice when the same
                 ' collection is built again. Any tag that contains the text counts as
                 ' processed.
-                If ((i.Tag Is Nothing OrElse Not i.Tag.Contains("Processed"))) Then
-                    listGroups.Add(i)
+                If ((item.Tag Is Nothing OrElse Not item.Tag.Contains("Processed"))) Then
+                    listGroups.Add(item)
                 End If
             End If
         Next
         ' Groups are collected first and expanded here so that treeView.Add is never called
         ' while treeView.Values is being enumerated.
-        For Each i As TreeViewCollection.TreeViewItem In listGroups
+        For Each groupMarker As TreeViewCollection.TreeViewItem In listGroups
             Dim parentNodeName As String = String.Empty
             Dim groupNode As TreeViewCollection.TreeViewItem = Nothing
-            Dim params As String() = i.Parameters.Split(";"c)
-            For Each p As String In params
+            Dim params As String() = groupMarker.Parameters.Split(";"c)
+            For Each param As String In params
                 'check for group name
-                If p.Contains("-Group:") Then
+                If param.Contains("-Group:") Then
                     ' Everything after the first colon is the group number. For example,
                     ' "-Group:3" gives 3. Text that is not a number throws here and is not
                     ' caught.
-                    Dim groupNum As Integer = Convert.ToInt32(p.Substring(p.IndexOf(":") + 1, p.Length - p.IndexOf(":") - 1))
-                    parentNodeName = i.TreeAddress
+                    Dim groupNum As Integer = Convert.ToInt32(param.Substring(param.IndexOf(":") + 1, param.Length - param.IndexOf(":") - 1))
+                    parentNodeName = groupMarker.TreeAddress
                     ' New nodes are cloned from the marker, so they take on its other
                     ' settings.
-                    groupNode = i.Clone
+                    groupNode = groupMarker.Clone
                     Dim groupNames As New List(Of String)
                     ' Build a list of blocknames of blocks that match this group number
                     For Each b As Block In _app.BlockList
@@ -109,16 +109,16 @@ Public Class MainMDIViewController
                     Dim nodeNum As Integer = 0
                     Dim subNodeNum As Integer = 0
                     Dim subNodeName As String = String.Empty
-                    For Each tmp As String In groupNames
+                    For Each blockName As String In groupNames
                         ' A name that no longer resolves is skipped without using up a node
                         ' number.
-                        Dim b As IBlock = _app.BlockList.GetBlock(tmp)
+                        Dim b As IBlock = _app.BlockList.GetBlock(blockName)
                         If b IsNot Nothing Then
                             Dim newTreeAddress As String
-                            If tmp.Contains("#") Then
+                            If blockName.Contains("#") Then
                                 'If block name contains a number sign, we want to create subcategories for the two settings groups of EDR block setting groups
                                 'BugzID: 400
-                                Dim addressSplit As String() = tmp.Split("#"c)
+                                Dim addressSplit As String() = blockName.Split("#"c)
                                 'We only need the part of the blockname before the number sign.
                                 Dim subNodeAddress As String = addressSplit(0)
                                 'If the part of the blockname is different from the last one, open a new category for it and increment nodeNum for the category node
@@ -185,7 +185,7 @@ Public Class MainMDIViewController
             Next
             ' If Tag is Nothing, the & operator treats it as empty and the result is
             ' "Processed".
-            i.Tag = i.Tag & "Processed"
+            groupMarker.Tag = groupMarker.Tag & "Processed"
         Next
     End Sub
 
@@ -226,15 +226,15 @@ Public Class MainMDIViewController
         Dim sql As New System.Text.StringBuilder
         If monitorViewItems IsNot Nothing AndAlso monitorViewItems.Count > 0 Then
             sql.Append("ViewID not in (")
-            Dim f As Boolean = True
+            Dim isFirst As Boolean = True
             For Each mv As TreeViewCollection.TreeViewItem In monitorViewItems
-                If Not f Then
+                If Not isFirst Then
                     sql.Append(", ")
                 End If
                 ' Single quotes are doubled to escape the SQL literal. A missing suffix
                 ' becomes ''.
                 sql.Append(String.Format("'{0}'", If(mv.ViewNameSuffix, String.Empty).Replace("'", "''")))
-                f = False
+                isFirst = False
             Next
             sql.Append(") order by Name")
         Else
