@@ -98,10 +98,7 @@ Partial Public Class EZSelectBlockNodeBase
   Public Function SelectedItem() As IBlockIO
 
     ' Reads the saved assignment from the database, not the control's current state.
-    Dim blk As IBlockIO
-    blk = _dbBlockio.GetBlockio(dxBlock.ConfigurationType)
-
-    Return blk
+    Return _dbBlockio.GetBlockio(dxBlock.ConfigurationType)
 
   End Function
 

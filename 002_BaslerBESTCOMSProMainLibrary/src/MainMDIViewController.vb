@@ -314,8 +314,7 @@ Public Class MainMDIViewController
     ''' By default every rule passes. Derived classes decide otherwise.
     ''' </summary>
     Protected Overridable Function ProcessVersionCheckRule(ruleName As String) As Boolean
-        Dim visible As Boolean = True
-        Return visible
+        Return True
     End Function
 
     ''' <summary>

@@ -56,9 +56,7 @@ Public Class RealTimeWorker_Controls
             ' back-to-back calls get different seeds. The result is 0 to 99.
             Dim rnd As New Random(Now.Millisecond)
             System.Threading.Thread.Sleep(50)
-            Dim v As Integer
-            v = rnd.Next(0, 100)
-            Return v.ToString
+            Return rnd.Next(0, 100).ToString
         End If
         ' Without simulation the base produces no reading.
         Return String.Empty
