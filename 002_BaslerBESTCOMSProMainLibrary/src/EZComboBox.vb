@@ -33,18 +33,18 @@ Public Class EZComboBox
         ' Case 4 does nothing beyond the base call.
         MyBase.DXApplyProperty(propid, val)
         Select Case propid
-            Case 3
+            Case EZSettingProperties.EZPROP_DEFAULTVALUE
                 Text = CType(val, String)
-            Case 9 ' editable combobox
+            Case DXBindingPropertyTypeEnum.Editable ' editable combobox
                 Me.uiList.DropDownStyle = ComboBoxStyle.DropDown
 
             ' Items must be DB_NameDataPair, since other methods cast every item to it.
-            Case 2
+            Case EZSettingProperties.EZPROP_ENUMVALUES
                 uiList.DisplayMember = "Name"
                 uiList.ValueMember = "Data"
                 uiList.DataSource = CType(val, List(Of DB_NameDataPair))
 
-            Case 5  'TextDecoration
+            Case EZSettingProperties.EZPROP_TEXTDECORATION  'TextDecoration
                 Caption = Prop_TextDecoration.Caption
 
             Case 4  'comment

@@ -512,9 +512,9 @@ Public Class EZDataExchangeSettings
             ' range, 5 text decorations, 6 data type format, 7 ignore binding, 13 bits. Any
             ' other id is passed on as a raw string.
             Select Case propid
-                Case 1
+                Case DXBindingPropertyTypeEnum.AssignmentList
                     ezctrl.DXApplyProperty(propid, DBData.DB.GetAssignments(val))
-                Case 2
+                Case DXBindingPropertyTypeEnum.NameDataList
                     Dim ndl As DB_NameDataList = DBData.DB.GetNameDataList(val)
                     ' A name-data list that cannot be found is logged, and the property is not
                     ' applied.
@@ -525,19 +525,19 @@ Public Class EZDataExchangeSettings
                         ezctrl.DXApplyProperty(propid, ndl.GetNameDataPair)
                     End If
 
-                Case 6
+                Case DXBindingPropertyTypeEnum.DataTypeAndFormat
                     ezctrl.DXApplyProperty(propid, New DXPropertyDataTypeFmt(val))
-                Case 4
+                Case DXBindingPropertyTypeEnum.NumericRange
                     ezctrl.DXApplyProperty(propid, New DXPropertyNumericRange(val))
 
-                Case 7
+                Case DXBindingPropertyTypeEnum.IgnoreBinding
                     ezctrl.DXApplyProperty(propid, New DXPropertyIgnoreBinding(val))
 
-                Case 5
+                Case DXBindingPropertyTypeEnum.Caption
                     Dim textDecorProperty As DXPropertyTextDecorations = New DXPropertyTextDecorations(val)
                     ezctrl.DXApplyProperty(propid, textDecorProperty)
 
-                Case 13
+                Case DXBindingPropertyTypeEnum.Bits
                     ezctrl.DXApplyProperty(propid, New DXPropertyBits(val))
 
                 Case Else

@@ -247,11 +247,11 @@ Partial Public Class EZSelectBlockNodeBase
     ' Properties 3 and 1 go on to the list; 5 refreshes the caption.
     Select Case propid
 
-      Case 3
+      Case StandardProperty.DefaultValue
         uiBaseEzBlockList.DXApplyProperty(propid, val)
-      Case 1
+      Case EZPropertyID.ValueAsgnList
         uiBaseEzBlockList.DXApplyProperty(propid, val)
-      Case 5
+      Case EZPropertyID.Prop_TextDecoration_Caption
         Caption = Prop_TextDecoration.Caption
     End Select
 
