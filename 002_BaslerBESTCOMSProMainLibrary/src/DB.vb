@@ -132,7 +132,7 @@ Public NotInheritable Class DB : Implements IDisposable
         ' View and control name must match exactly. Takes the first binding whose property of type
         ' 11 holds the given context, or Nothing when none does.
         Return (From bind In UIBindings Join p In UIBindingProperties On bind.BindingID Equals p.BindingID
-                Where bind.UIView = view And bind.UIElement = ctrlname And p.PropertyType = 11 And p.Value = context _
+                Where bind.UIView = view And bind.UIElement = ctrlname And p.PropertyType = DXBindingPropertyTypeEnum.BindingContext And p.Value = context _
                 Select bind).FirstOrDefault
     End Function
 

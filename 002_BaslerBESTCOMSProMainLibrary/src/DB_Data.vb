@@ -563,7 +563,7 @@ Public NotInheritable Class DB_Data
                 tmpAssignment.Properties.AddRange(DB.GetAssignmentProperties(asgnItem.AssignmentID))
 
                 For Each prop In tmpAssignment.Properties
-                    If prop.PropertyType = 102 Then
+                    If prop.PropertyType = DBAssignmentPropertyTypeEnum.AlternateAssgn Then
                         Dim alternates() As String = prop.Value.Split("|"c)
                         Dim alternateBlock As IBlock = _app.BlockList.GetBlock(Convert.ToInt32(alternates(0)))
                         If alternateBlock.Version = Convert.ToInt32(alternates(1)) Then

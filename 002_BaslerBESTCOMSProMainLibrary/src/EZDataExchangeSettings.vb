@@ -89,7 +89,7 @@ Public Class EZDataExchangeSettings
                 ' element is in _viewCtrls are actually applied.
                 Dim props_comb = From b In _viewBindings Join prop In props On b.BindingID Equals prop.BindingID Select prop
                 For Each prop As DB_UIBindingProperty In props_comb
-                    If prop.PropertyType = 3 Then 'we are a view property
+                    If prop.PropertyType = DXBindingPropertyTypeEnum.DefaultValue Then 'we are a view property
                         Continue For
                     End If
                     ' Each property is applied in its own Try, so one bad value is logged
@@ -110,7 +110,7 @@ Public Class EZDataExchangeSettings
                 ' has been applied to every control. The query behind props_comb is deferred,
                 ' so this loop runs the join again.
                 For Each prop As DB_UIBindingProperty In props_comb
-                    If Not prop.PropertyType = 3 Then
+                    If Not prop.PropertyType = DXBindingPropertyTypeEnum.DefaultValue Then
                         Continue For
                     End If
                     Try
@@ -303,7 +303,7 @@ Public Class EZDataExchangeSettings
                 Dim propval As String = String.Empty
                 ' Property 11, when present, supplies the block name shown with the value.
                 ' Otherwise an empty name is passed.
-                If binding.GetPropertyValue(11, propval) Then
+                If binding.GetPropertyValue(DXBindingPropertyTypeEnum.BindingContext, propval) Then
                     blkname = propval
                 End If
 
@@ -450,7 +450,7 @@ Public Class EZDataExchangeSettings
             ' then decides whether the write also carries a data type taken from its data type
             ' format.
             val = Me.TryExecuteFormula(val, binding, DXExchangeDirection.FromScreen)
-            Dim prop As DB_UIBindingProperty = binding.GetProperty(6)
+            Dim prop As DB_UIBindingProperty = binding.GetProperty(DXBindingPropertyTypeEnum.DataTypeAndFormat)
             If prop Is Nothing Then
                 _dxBlock.Update(binding.Key, CInt(binding.SubKey), val, sender)
             Else
