@@ -406,11 +406,9 @@ Public Class IpAddressControl
         If _isValidObject Then
             If _allowUpDownArrows Then
                 If e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
-                    Dim q As New CancelEventArgs
-
                     ' Validates first so that typed but unvalidated text reaches DeviceData before
                     ' the step is applied.
-                    uiIP_Validating(sender, q)
+                    uiIP_Validating(sender, New CancelEventArgs)
 
                     Dim myCastSender As IpNumericTextBox = sender
                     ' Gets the current culture's decimal separator, such as ',' where 1.1 formats
@@ -458,9 +456,8 @@ Public Class IpAddressControl
                     e.Handled = True
 
                     'call an event that the device value has been changed
-                    Dim z As New EventArgs
                     ' Raised after the new text has been shown and refreshed.
-                    RaiseEvent SpinButtonChange(sender, z)
+                    RaiseEvent SpinButtonChange(sender, New EventArgs)
 
                 End If
             End If
