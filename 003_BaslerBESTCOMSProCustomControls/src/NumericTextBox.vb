@@ -148,12 +148,12 @@ Public Class NumericTextBox
     Private Sub NumericTextBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         If IsValidObject AndAlso AllowUpDownArrows AndAlso Not [ReadOnly] Then
             If e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
-                Dim e1 As New CancelEventArgs
+                Dim validatingArgs As New CancelEventArgs
                 ' The current entry is validated before stepping, so an increment never starts
                 ' from an invalid value. On failure the value is left unchanged and KeyDownError
                 ' gets the key arguments.
-                NumericTextBox_Validating(sender, e1)
-                If e1.Cancel Then
+                NumericTextBox_Validating(sender, validatingArgs)
+                If validatingArgs.Cancel Then
                     RaiseEvent KeyDownError(sender, e)
                 Else
                     Dim increment As Boolean = CBool(IIf(e.KeyCode = Keys.Up, True, False))
