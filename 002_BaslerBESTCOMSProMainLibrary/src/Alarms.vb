@@ -494,13 +494,13 @@ Public Class Alarms
                 returnControllerType = controllerType.ControllerTypeID
             Else
                 newController = True
-                Dim query2 = (From controller As AlarmsDataSet.ControllerTypesRow In ds.ControllerTypes
+                Dim descendingIDs = (From controller As AlarmsDataSet.ControllerTypesRow In ds.ControllerTypes
                              Order By controller.ControllerTypeID Descending
                              Select controller.ControllerTypeID)
 
                 ' FirstOrDefault yields 0 on an empty table, so the first ID is 1. Otherwise
                 ' the result is the highest ID plus one, for example IDs 3 and 7 give 8.
-                returnControllerType = query2.FirstOrDefault()
+                returnControllerType = descendingIDs.FirstOrDefault()
                 returnControllerType += 1
 
                 controllerType = ds.ControllerTypes.NewControllerTypesRow

@@ -305,8 +305,8 @@ Public Class DBBlockUtils
                 ' No need to call source.SetAssignmentToUserDefined(cfgType) here--if the source is already the
                 ' target of something else, it will automatically change its source to a UDS. Calling this also
                 ' results in fluctuating icon arrows.
-                Dim newAsgmnt1 As New Assignment(source.ParentBlock.BlockNumber, source.Port.PortNumber, source.Port.PortType)
-                dxblock.UpdateAssignment(newAsgnmt, newAsgmnt1, Nothing)
+                Dim sourceAsgnmt As New Assignment(source.ParentBlock.BlockNumber, source.Port.PortNumber, source.Port.PortType)
+                dxblock.UpdateAssignment(newAsgnmt, sourceAsgnmt, Nothing)
                 Return True
             Else
                 Return False

@@ -227,10 +227,10 @@ Partial Friend Class FirmwareUploadDialog
         ' During flash writing the device cannot stop, so confirming here kills the worker and
         ' closes the dialog instead of waiting for a cancel handshake.
         If _currentPhase = OperationPhase.WritingFlash Then
-            Dim msgTxt1 As String = MLString.ml_string(210, "The device is writing the firmware file to the flash memory which cannot be cancelled.")
-            Dim msgTxt2 As String = MLString.ml_string(211, "Cancelling at this time will only close this screen.  Do you wish to cancel and close this screen?")
+            Dim messageText As String = MLString.ml_string(210, "The device is writing the firmware file to the flash memory which cannot be cancelled.")
+            Dim questionText As String = MLString.ml_string(211, "Cancelling at this time will only close this screen.  Do you wish to cancel and close this screen?")
 
-            If CustomMessageBoxController.ShowMessage(Me, msgTxt1, msgTxt2, MLString.ml_string(212, "Cancel Operation?"), MessageBoxButtons.YesNo, MessageBoxIcon.Question, True, True) <> DialogResult.Yes Then
+            If CustomMessageBoxController.ShowMessage(Me, messageText, questionText, MLString.ml_string(212, "Cancel Operation?"), MessageBoxButtons.YesNo, MessageBoxIcon.Question, True, True) <> DialogResult.Yes Then
                 Exit Sub
             Else
                 doCancel = True

@@ -248,10 +248,10 @@ Public Class MultiSelect
     Sub MoveUp(ByVal SelIndex As Integer)
         If SelIndex <> 0 Then
             'Move one position up in the selected list
-            Dim itm1 As MultiSelectItem = uiListSelected.Items.Item(SelIndex)
-            Dim itm2 As MultiSelectItem = uiListSelected.Items.Item(SelIndex - 1)
-            uiListSelected.Items.Item(SelIndex - 1) = itm1
-            uiListSelected.Items.Item(SelIndex) = itm2
+            Dim selectedItem As MultiSelectItem = uiListSelected.Items.Item(SelIndex)
+            Dim previousItem As MultiSelectItem = uiListSelected.Items.Item(SelIndex - 1)
+            uiListSelected.Items.Item(SelIndex - 1) = selectedItem
+            uiListSelected.Items.Item(SelIndex) = previousItem
             uiListSelected.SelectedIndex = SelIndex - 1
         End If
     End Sub
@@ -262,10 +262,10 @@ Public Class MultiSelect
     Sub MoveDown(ByVal SelIndex As Integer)
         If SelIndex <> uiListSelected.Items.Count - 1 Then
             'Move one position down in the selected list
-            Dim itm1 As MultiSelectItem = uiListSelected.Items.Item(SelIndex)
-            Dim itm2 As MultiSelectItem = uiListSelected.Items.Item(SelIndex + 1)
-            uiListSelected.Items.Item(SelIndex + 1) = itm1
-            uiListSelected.Items.Item(SelIndex) = itm2
+            Dim selectedItem As MultiSelectItem = uiListSelected.Items.Item(SelIndex)
+            Dim nextItem As MultiSelectItem = uiListSelected.Items.Item(SelIndex + 1)
+            uiListSelected.Items.Item(SelIndex + 1) = selectedItem
+            uiListSelected.Items.Item(SelIndex) = nextItem
             uiListSelected.SelectedIndex = SelIndex + 1
         End If
     End Sub

@@ -71,11 +71,11 @@ Public NotInheritable Class UserDescriptionsReport
     Public Shared Sub ImportUserDescriptions(app As IApplication)
         Using log.VerboseCall
             ' Confirm with the user
-            Dim t1 As String = ml_string(496, "The user descriptions for the current configuration will be replaced by corresponding entries in the import file and cannot be recovered.")
-            Dim t2 As String = ml_string(497, "Are you sure you want to continue?")
+            Dim warningText As String = ml_string(496, "The user descriptions for the current configuration will be replaced by corresponding entries in the import file and cannot be recovered.")
+            Dim questionText As String = ml_string(497, "Are you sure you want to continue?")
             ' Any answer other than Yes returns before the file dialog opens, so nothing is
             ' changed.
-            If CustomMessageBoxController.ShowMessage(app.MainView, String.Concat(t1, Environment.NewLine, t2), "", ml_string(498, "Import User Descriptions"), MessageBoxButtons.YesNo, MessageBoxIcon.Question, False, True) <> DialogResult.Yes Then
+            If CustomMessageBoxController.ShowMessage(app.MainView, String.Concat(warningText, Environment.NewLine, questionText), "", ml_string(498, "Import User Descriptions"), MessageBoxButtons.YesNo, MessageBoxIcon.Question, False, True) <> DialogResult.Yes Then
                 Return
             End If
 

@@ -188,9 +188,9 @@ Partial Public Class BaslerComboBox
             ' ComboBoxMinWidth. An empty list gives exactly the minimum.
             Dim maxWidth As Integer = _comboBoxMinWidth
             Using g As Graphics = Me.CreateGraphics
-            For Loop1 As Integer = 0 To Me.Items.Count - 1
+            For itemIndex As Integer = 0 To Me.Items.Count - 1
 
-                stringSize = g.MeasureString(Me.Items.Item(Loop1).ToString, Font)
+                stringSize = g.MeasureString(Me.Items.Item(itemIndex).ToString, Font)
                 ' Example: a measured width of 130.4 converts to 130, plus 25 gives 155. CType
                 ' rounds the Single rather than truncating it.
                 width = CType(stringSize.Width, Integer) + 25
