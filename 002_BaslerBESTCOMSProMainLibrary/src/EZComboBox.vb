@@ -68,7 +68,7 @@ Public Class EZComboBox
                         If Mask >= 0 Then
                             ret = (CInt(ret) And Mask).ToString
                         End If
-                        Return CStr(ret)
+                        Return ret
                     Catch ex As Exception
                         ' Non-numeric Data with a Mask set comes back as "0".
                         Return 0.ToString
