@@ -241,11 +241,11 @@ Public Class EZDataExchangeSettings
         Try
             ' The match ignores case, so the result is the same as the case-insensitive
             ' _viewCtrls lookup. Returns Nothing if the query throws.
-            Dim x = From bind As DB_UIBinding In _viewBindings
+            Dim matches = From bind As DB_UIBinding In _viewBindings
                     Where bind.UIElement.ToLower = ctrlname.ToLower
                     Select bind
 
-            Return x.ToList()
+            Return matches.ToList()
         Catch
         End Try
         Return Nothing
@@ -256,17 +256,17 @@ Public Class EZDataExchangeSettings
     ''' </summary>
     Protected Function GetPropertyBinding(ByVal propname As String) As DB_UIBinding
         Try
-            Dim x = From bind As DB_UIBinding In _viewBindings
+            Dim matches = From bind As DB_UIBinding In _viewBindings
                     Where bind.UIElement.ToLower = propname.ToLower
                     Select bind
 
-            Dim abc As New List(Of DB_UIBinding)
-            For Each item As DB_UIBinding In x
-                abc.Add(item)
+            Dim matchList As New List(Of DB_UIBinding)
+            For Each item As DB_UIBinding In matches
+                matchList.Add(item)
             Next
 
-            If abc.Count > 0 Then
-                Return abc(0)
+            If matchList.Count > 0 Then
+                Return matchList(0)
             Else
                 Return Nothing
             End If

@@ -238,11 +238,11 @@ Partial Public Class SettingsReport
         End If
         _ps = New DevExpress.XtraPrinting.PrintingSystem()
 
-        Dim x = _ps.PageSettings
+        Dim pageSettings = _ps.PageSettings
         ' The new printing system takes the printer and page settings from the shared page setup
         ' values.
-        x.PrinterName = Utilities.PageSetupDialog.PrinterName
-        x.Assign(Utilities.PageSetupDialog.Margins, Utilities.PageSetupDialog.MinMargins, Utilities.PageSetupDialog.PaperKind, Utilities.PageSetupDialog.PageSize, Utilities.PageSetupDialog.Landscape, Utilities.PageSetupDialog.PaperName)
+        pageSettings.PrinterName = Utilities.PageSetupDialog.PrinterName
+        pageSettings.Assign(Utilities.PageSetupDialog.Margins, Utilities.PageSetupDialog.MinMargins, Utilities.PageSetupDialog.PaperKind, Utilities.PageSetupDialog.PageSize, Utilities.PageSetupDialog.Landscape, Utilities.PageSetupDialog.PaperName)
 
         For Each section In _report
           ' Each section is laid out again for the new page settings before its pages are
