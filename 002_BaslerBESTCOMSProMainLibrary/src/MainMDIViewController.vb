@@ -275,23 +275,23 @@ Public Class MainMDIViewController
 
                 'see if any existing node must be removed
                 If monitorViewItems IsNot Nothing AndAlso monitorViewItems.Count > 0 Then
-                    Dim lst As New List(Of String)
+                    Dim viewIDs As New List(Of String)
                     Using dr As IDataReader = db.ReadData(db.ReadAllDataFromTableCommand("MonitorViews"))
                         Do While dr.Read
-                            lst.Add(dr("ViewID").ToString)
+                            viewIDs.Add(dr("ViewID").ToString)
                         Loop
                     End Using
 
-                    For Each i As TreeViewCollection.TreeViewItem In monitorViewItems
-                        Dim src As Boolean = False
-                        For Each s As String In lst
-                            If i.ViewNameSuffix = s Then
-                                src = True
+                    For Each monitorItem As TreeViewCollection.TreeViewItem In monitorViewItems
+                        Dim hasRow As Boolean = False
+                        For Each viewID As String In viewIDs
+                            If monitorItem.ViewNameSuffix = viewID Then
+                                hasRow = True
                                 Exit For
                             End If
                         Next
-                        If src = False Then
-                            treeView.Remove(i.TreeAddress)
+                        If hasRow = False Then
+                            treeView.Remove(monitorItem.TreeAddress)
                         End If
                     Next
                 End If

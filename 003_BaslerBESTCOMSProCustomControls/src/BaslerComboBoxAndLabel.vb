@@ -319,17 +319,17 @@ Public Class BaslerComboBoxAndLabel
     End Sub
 
     Private Sub uiComboBox_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles uiComboBox.KeyUp
-        Dim tempBool As IControlTesting.KeyUpTestOptions
+        Dim testOption As IControlTesting.KeyUpTestOptions
 
         ' Enter counts only if KeyPress saw Return in this combo box first, so a KeyUp left over
         ' from a Return pressed elsewhere is ignored.
         If (e.KeyCode = Keys.Return AndAlso _enterKeyPressed) Then
             RaiseEvent EnterKeyPressed(sender, e)
         End If
-        tempBool = ControlHelpers.CheckTestKeyPresses(e)
-        If tempBool <> IControlTesting.KeyUpTestOptions.None Then
+        testOption = ControlHelpers.CheckTestKeyPresses(e)
+        If testOption <> IControlTesting.KeyUpTestOptions.None Then
             'Some control said that we now need to send all the test control values to the relay
-            RaiseEvent KeysPressedForTesting(tempBool)
+            RaiseEvent KeysPressedForTesting(testOption)
         End If
         ' The flag is cleared on every key release, so a Return must be pressed and released here
         ' to count.
