@@ -105,23 +105,23 @@ Public Class RTDataExchange
     ''' idx must be 0 to RTMDataCount - 1.
     ''' </summary>
     Public Overridable Function UpdateControlByIndex(ByVal idx As Integer) As Boolean
-        Dim m = _rtmdata.Item(idx)
-        If (m.DataEx Is Nothing) Then
-            Me.DataExchange(m)
+        Dim mapping = _rtmdata.Item(idx)
+        If (mapping.DataEx Is Nothing) Then
+            Me.DataExchange(mapping)
         Else
-            m.DataEx.Invoke(m)
+            mapping.DataEx.Invoke(mapping)
         End If
     End Function
 
     ''' <summary>
-    ''' The key must be mapped; otherwise m is Nothing and reading DataEx throws.
+    ''' The key must be mapped; otherwise mapping is Nothing and reading DataEx throws.
     ''' </summary>
     Public Overridable Function UpdateControl(ByVal key As Integer) As Boolean
-        Dim m = Me.FindByKey(key)
-        If (m.DataEx Is Nothing) Then
-            Me.DataExchange(m)
+        Dim mapping = Me.FindByKey(key)
+        If (mapping.DataEx Is Nothing) Then
+            Me.DataExchange(mapping)
         Else
-            m.DataEx.Invoke(m)
+            mapping.DataEx.Invoke(mapping)
         End If
     End Function
 
@@ -130,12 +130,12 @@ Public Class RTDataExchange
     ''' thread.
     ''' </summary>
     Public Overridable Function UpdateControls() As Boolean
-        For Each m As RTData In _rtmdata
-            If (m.DataEx Is Nothing) Then
-                Me.DataExchange(m)
+        For Each mapping As RTData In _rtmdata
+            If (mapping.DataEx Is Nothing) Then
+                Me.DataExchange(mapping)
 
             Else
-                m.DataEx.Invoke(m)
+                mapping.DataEx.Invoke(mapping)
             End If
         Next
     End Function
@@ -222,10 +222,10 @@ Public Class RTDataExchange
             End If
 
 
-            Dim v As List(Of ZGphPoint) = CType(Data.Values, List(Of ZGphPoint))
+            Dim batch As List(Of ZGphPoint) = CType(Data.Values, List(Of ZGphPoint))
             ' An empty batch returns after the removal above, so in replace mode the curve
             ' stays removed.
-            If (v.Count = 0) Then Return
+            If (batch.Count = 0) Then Return
 
             ' Checked before adding. With size 100, a curve of 101 points and a batch of 10,
             ' the curve grows to 111 and the front 10 are trimmed, leaving 101.
@@ -239,7 +239,7 @@ Public Class RTDataExchange
             End If
 
 
-            ZGphUtils.Line.AddPoints(ctl, v, Me.GphCurveName, Me.GphCurveColor, Me.GphSymbolType, 0)
+            ZGphUtils.Line.AddPoints(ctl, batch, Me.GphCurveName, Me.GphCurveColor, Me.GphSymbolType, 0)
 
             ' UPDATE LINE TO BE CURRENT COLOR
             ZGphUtils.Line.SetColor(ctl, Me.GphCurveName, Me.GphCurveColor)
@@ -247,14 +247,14 @@ Public Class RTDataExchange
 
             If GphAutoScroll Then
                 ' Scrolls to the X of the batch's last point.
-                ZGphUtils.AutoScrollX(ctl, v.Item(v.Count - 1).X)
+                ZGphUtils.AutoScrollX(ctl, batch.Item(batch.Count - 1).X)
             End If
 
             ZGphUtils.Refresh(ctl)
 
             If (bResetWindow = True) Then
                 ' Trims as many leading points as this batch added.
-                ZGphUtils.Line.TrimPointsBeginning(ctl, Me.GphCurveName, CInt(v.Count))
+                ZGphUtils.Line.TrimPointsBeginning(ctl, Me.GphCurveName, CInt(batch.Count))
                 ZGphUtils.Refresh(ctl)
             End If
 
@@ -277,12 +277,12 @@ Public Class RTDataExchange
             ' or above Maximum set Maximum, or Minimum when auto-reset is on.
             If (Data.Value IsNot Nothing) Then
                 Dim c As ProgressBar = Data.Ctrl
-                Dim v As Integer = c.Value + CInt(Data.Value)
-                If (v < c.Minimum) Then
+                Dim newValue As Integer = c.Value + CInt(Data.Value)
+                If (newValue < c.Minimum) Then
                     c.Value = c.Minimum
                     Return
                 End If
-                If v >= c.Maximum Then
+                If newValue >= c.Maximum Then
                     If Me.ProgressBarOptionAutoReset Then
                         c.Value = c.Minimum
                         Return
@@ -290,7 +290,7 @@ Public Class RTDataExchange
                     c.Value = c.Maximum
                     Return
                 End If
-                c.Value = v
+                c.Value = newValue
             End If
         End If
 
