@@ -254,7 +254,7 @@ Public Class RTDataExchange
 
             If (bResetWindow = True) Then
                 ' Trims as many leading points as this batch added.
-                ZGphUtils.Line.TrimPointsBeginning(ctl, Me.GphCurveName, CInt(batch.Count))
+                ZGphUtils.Line.TrimPointsBeginning(ctl, Me.GphCurveName, batch.Count)
                 ZGphUtils.Refresh(ctl)
             End If
 
