@@ -141,8 +141,7 @@ Public Class MultiSelect
         For Each id As Integer In ids
             For Each i As MultiSelectItem In uiListAvailable.Items
                 If i.Id = id Then
-                    Dim m As New MultiSelectItem(i.Id, i.Name)
-                    uiListSelected.Items.Add(m)
+                    uiListSelected.Items.Add(New MultiSelectItem(i.Id, i.Name))
                     ' Exit For is required because this removal invalidates the enumeration of
                     ' uiListAvailable.Items.
                     uiListAvailable.Items.Remove(i)
