@@ -1008,8 +1008,8 @@ Public MustInherit Class BasePackageController
                             Case "type" : Dim fileType As String = docReader.ReadString.Trim : file.FileType = GetPackageFileType(fileType)
                             Case "id" : Dim ID As String = docReader.ReadString.Trim : file.ID = ID
                             Case "version"
-                                Dim v As String = docReader.ReadString.Trim
-                                Dim version As New VersionUtils.BaslerVersion(v)
+                                Dim versionText As String = docReader.ReadString.Trim
+                                Dim version As New VersionUtils.BaslerVersion(versionText)
                                 file.Version = version
                             Case "build_date" : Dim date_time As String = docReader.ReadString.Trim : file.BuildDate = date_time
                             Case "part_number" : Dim partNumber As String = docReader.ReadString.Trim : file.PartNumber = partNumber
@@ -1026,8 +1026,8 @@ Public MustInherit Class BasePackageController
                                     bRet = False
                                 End If
                             Case "boot_version"
-                                Dim v As String = docReader.ReadString.Trim
-                                Dim version As New VersionUtils.BaslerVersion(v)
+                                Dim versionText As String = docReader.ReadString.Trim
+                                Dim version As New VersionUtils.BaslerVersion(versionText)
                                 file.BootVersion = version
                             Case "language"
                                 Dim language As String = docReader.ReadString.Trim
@@ -1139,12 +1139,12 @@ Public MustInherit Class BasePackageController
                             ' appears later in the XML wins.
                             Case "version"
                                 'Used for packages prior to 3.3.1.24
-                                Dim v As String = docReader.ReadString.Trim
-                                Dim version As New VersionUtils.BaslerVersion(v)
+                                Dim versionText As String = docReader.ReadString.Trim
+                                Dim version As New VersionUtils.BaslerVersion(versionText)
                                 metadata.Version = version
                             Case "package_version"
-                                Dim v As String = docReader.ReadString.Trim
-                                Dim version As New VersionUtils.BaslerVersion(v)
+                                Dim versionText As String = docReader.ReadString.Trim
+                                Dim version As New VersionUtils.BaslerVersion(versionText)
                                 metadata.Version = version
                             Case "package_type"
                                 metadata.PackageType = docReader.ReadString.Trim
