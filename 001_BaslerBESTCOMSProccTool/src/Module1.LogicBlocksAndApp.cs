@@ -6,7 +6,7 @@ internal partial class Module1 {
     /// Copies the event fields of a block into an event-info record; source and destination offsets
     /// differ, so each pair must be changed together with both layouts.
     /// </summary>
-    internal static unsafe void gsj(CERBlock* b, int* eventInfo) {
+    internal static unsafe void ERBlockCopyToEventInfo(CERBlock* b, int* eventInfo) {
         hiv((ATL.bu*)((nint)eventInfo + 64), (ATL.bu*)((nint)b + 32));
         *(int*)((nint)eventInfo + 68) = *(int*)((nint)b + 36);
         *(ushort*)((nint)eventInfo + 72) = *(ushort*)((nint)b + 40);
@@ -26,7 +26,7 @@ internal partial class Module1 {
         hql((CByteArray*)((nint)eventInfo + 320), (CByteArray*)((nint)b + 288));
         *(int*)((nint)eventInfo + 340) = *(int*)((nint)b + 308);
         // Only one time stamp is copied here; the field at 364 and 380 of the record is left as it
-        // was, unlike gyb which also fills them.
+        // was, unlike SEBlockCopyToEventInfo which also fills them.
         gio((CTimeMSec*)((nint)eventInfo + 344), (CTimeMSec*)((nint)b + 208));
         *(int*)((nint)eventInfo + 360) = *(int*)((nint)b + 220);
     }
@@ -59,17 +59,17 @@ internal partial class Module1 {
     /// Scales a point by the zoom factor, rounding by adding 0.5 before truncation; x = 10 at zoom
     /// 1.25 gives 13. Negative results truncate toward zero, so -10 at 1.25 gives -12, not -13.
     /// </summary>
-    internal static unsafe CPoint* gth(CLogicBlock* b, CPoint* c, int x, int y, float zoomFactor) {
+    internal static unsafe CPoint* LogicBlockScalePoint(CLogicBlock* b, CPoint* c, int x, int y, float zoomFactor) {
         *(int*)c = (int)((double)(float)x * zoomFactor + 0.5);
         *(int*)((nint)c + 4) = (int)((double)(float)y * zoomFactor + 0.5);
         return c;
     }
 
     /// <summary>
-    /// Like gth but negative coordinates are clamped to 0 before scaling, so the result is never
+    /// Like LogicBlockScalePoint but negative coordinates are clamped to 0 before scaling, so the result is never
     /// negative for a non-negative zoom.
     /// </summary>
-    internal static unsafe CPoint* ici(CLogicBlock* b, CPoint* c, int x, int y, float zoomFactor) {
+    internal static unsafe CPoint* LogicBlockScalePointClamped(CLogicBlock* b, CPoint* c, int x, int y, float zoomFactor) {
         int clampedX = 0;
         int clampedY = 0;
         if (x > 0) {
@@ -85,7 +85,7 @@ internal partial class Module1 {
         return c;
     }
 
-    internal static unsafe void gtw(CLogicBlock* b, int* blockWidth) {
+    internal static unsafe void LogicBlockGetBlockWidth(CLogicBlock* b, int* blockWidth) {
         *(int*)blockWidth = 153;
     }
 
@@ -101,7 +101,7 @@ internal partial class Module1 {
     /// A negative height follows the Windows font convention of requesting character height rather
     /// than cell height.
     /// </summary>
-    internal static unsafe void gtz(CLogicBlock* b, int* fontHeight) {
+    internal static unsafe void LogicBlockGetFontHeight(CLogicBlock* b, int* fontHeight) {
         *(int*)fontHeight = -16;
     }
 
@@ -126,7 +126,7 @@ internal partial class Module1 {
     /// Returns the interface part located 4 bytes into the block; the check compares b - 4, not b,
     /// with zero, so a null b yields address 4 rather than null.
     /// </summary>
-    internal static unsafe IEvent* gul(CLogicBlock* b) {
+    internal static unsafe IEvent* LogicBlockGetIEvent(CLogicBlock* b) {
         nint result;
         if ((nint)b - 4L != 0) {
             result = (nint)b + 4;
@@ -153,11 +153,11 @@ internal partial class Module1 {
     internal static unsafe void guq(CLogicBlock* b, int* infoPtr) {
     }
 
-    internal static unsafe ATL.bu* gur(CLogicBlock* b) {
+    internal static unsafe ATL.bu* LogicBlockGetName(CLogicBlock* b) {
         return (ATL.bu*)((nint)b + 104);
     }
 
-    internal static unsafe CTimeMSec* gus(CLogicBlock* b) {
+    internal static unsafe CTimeMSec* LogicBlockGetStartTime(CLogicBlock* b) {
         return (CTimeMSec*)((nint)b + 208);
     }
 
@@ -197,7 +197,7 @@ internal partial class Module1 {
         return 0;
     }
 
-    internal static unsafe int gvc(CLogicBlock* b) {
+    internal static unsafe int LogicBlockGetTriggerPoint(CLogicBlock* b) {
         return *(int*)((nint)b + 264);
     }
 
@@ -205,7 +205,7 @@ internal partial class Module1 {
         return 0;
     }
 
-    internal static unsafe uint gve(CLogicBlock* b) {
+    internal static unsafe uint LogicBlockGetNumber(CLogicBlock* b) {
         return (uint)(*(int*)((nint)b + 36));
     }
 
@@ -247,7 +247,7 @@ internal partial class Module1 {
         return 0;
     }
 
-    internal static unsafe void gwq(COrBlock* b, int* blockWidth) {
+    internal static unsafe void OrBlockGetBlockWidth(COrBlock* b, int* blockWidth) {
         *(int*)blockWidth = 171;
     }
 
@@ -259,7 +259,7 @@ internal partial class Module1 {
         *(int*)length = 54;
     }
 
-    internal static unsafe void gwt(COrBlock* b, int* fontHeight) {
+    internal static unsafe void OrBlockGetFontHeight(COrBlock* b, int* fontHeight) {
         *(int*)fontHeight = -16;
     }
 
@@ -299,15 +299,15 @@ internal partial class Module1 {
         return (CByteArray*)((nint)b + 320);
     }
 
-    internal static unsafe int gxj(CEventInfo* b) {
+    internal static unsafe int EventInfoGetStatus(CEventInfo* b) {
         return *(int*)((nint)b + 340);
     }
 
-    internal static unsafe uint gxk(CEventInfo* b) {
+    internal static unsafe uint EventInfoGetMilliseconds(CEventInfo* b) {
         return (uint)(*(int*)((nint)b + 360));
     }
 
-    internal static unsafe void gxl(CEventInfo* b, CTimeMSec* time) {
+    internal static unsafe void EventInfoSetEndTime(CEventInfo* b, CTimeMSec* time) {
         gio((CTimeMSec*)((nint)b + 364), time);
     }
 
@@ -323,7 +323,7 @@ internal partial class Module1 {
         return hot();
     }
 
-    internal static unsafe IEvent* gxw(CSEBlock* b) {
+    internal static unsafe IEvent* SEBlockGetIEvent(CSEBlock* b) {
         nint result;
         if ((nint)b - 4L != 0) {
             result = (nint)b + 4;
@@ -334,18 +334,18 @@ internal partial class Module1 {
     }
 
     /// <summary>
-    /// The counter at 272 is reset before gxy and gya run, and the arrays are emptied last.
+    /// The counter at 272 is reset before gxy and SEBlockClearArrays run, and the arrays are emptied last.
     /// </summary>
     internal static unsafe void gxz(CSEBlock* b) {
         *(int*)((nint)b + 272) = 0;
         gxy(b);
-        gya(b);
+        SEBlockClearArrays(b);
     }
 
     /// <summary>
     /// Each call removes from index 0 with count -1, emptying the whole array.
     /// </summary>
-    internal static unsafe void gya(CSEBlock* b) {
+    internal static unsafe void SEBlockClearArrays(CSEBlock* b) {
         how((CStringArray*)((nint)b + 116), 0, -1);
         how((CStringArray*)((nint)b + 136), 0, -1);
         how((CStringArray*)((nint)b + 156), 0, -1);
@@ -355,10 +355,10 @@ internal partial class Module1 {
     }
 
     /// <summary>
-    /// Same copy as gsj but with the time stamp read from 312 instead of 208, a value from 324
+    /// Same copy as ERBlockCopyToEventInfo but with the time stamp read from 312 instead of 208, a value from 324
     /// instead of 220, and a second time stamp and value written to 364 and 380.
     /// </summary>
-    internal static unsafe void gyb(CSEBlock* b, int* eventInfo) {
+    internal static unsafe void SEBlockCopyToEventInfo(CSEBlock* b, int* eventInfo) {
         hiv((ATL.bu*)((nint)eventInfo + 64), (ATL.bu*)((nint)b + 32));
         *(int*)((nint)eventInfo + 68) = *(int*)((nint)b + 36);
         *(ushort*)((nint)eventInfo + 72) = *(ushort*)((nint)b + 40);
