@@ -384,7 +384,7 @@ internal partial class Module1 {
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool dux(ATL.bu* str1, char* psz2) {
+    internal static unsafe bool CStringNotEqual(ATL.bu* str1, char* psz2) {
         int result;
         if (hjq(str1, psz2) == 0) {
             result = 0;
@@ -398,15 +398,15 @@ internal partial class Module1 {
     /// The observer's managed target is fetched through the handle 4 bytes into the wrapper; the
     /// bool result is turned into 1 or 0 for native callers.
     /// </summary>
-    internal static unsafe int gyx(CObserverWrapper* b, CSubject* c) {
-        return gzb((dy*)((nint)b + 4)).Update(c) ? 1 : 0;
+    internal static unsafe int ObserverWrapperUpdate(CObserverWrapper* b, CSubject* c) {
+        return ObserverRootGetTarget((dy*)((nint)b + 4)).Update(c) ? 1 : 0;
     }
 
     /// <summary>
     /// The handle allocated here must be released with FreeObserverRoot, or the observer stays reachable and is
     /// never collected.
     /// </summary>
-    internal static unsafe dy* gyz(dy* b, Basler.BESTCOMSPro.ccTool.App.IObserver t) {
+    internal static unsafe dy* ConstructObserverRoot(dy* b, Basler.BESTCOMSPro.ccTool.App.IObserver t) {
         IntPtr p = (IntPtr)GCHandle.Alloc(t);
         *(int*)b = (int)((IntPtr)p).ToPointer();
         return b;
@@ -416,7 +416,7 @@ internal partial class Module1 {
     /// Copy construction allocates a new handle to the same target, so each copy owns its own
     /// handle and each must be freed separately.
     /// </summary>
-    internal static unsafe dy* gyz(dy* b, dy* r) {
+    internal static unsafe dy* ConstructObserverRoot(dy* b, dy* r) {
         GCHandle target = (GCHandle)new IntPtr(*(int*)r);
         IntPtr p = (IntPtr)GCHandle.Alloc(target.Target);
         *(int*)b = (int)((IntPtr)p).ToPointer();
@@ -432,12 +432,12 @@ internal partial class Module1 {
         *(int*)b = 0;
     }
 
-    internal static unsafe Basler.BESTCOMSPro.ccTool.App.IObserver gzb(dy* b) {
+    internal static unsafe Basler.BESTCOMSPro.ccTool.App.IObserver ObserverRootGetTarget(dy* b) {
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         return (Basler.BESTCOMSPro.ccTool.App.IObserver)handle.Target;
     }
 
-    internal static unsafe void gzf(CSubject* b, CObserver* c) {
+    internal static unsafe void SubjectAttach(CSubject* b, CObserver* c) {
         hrd((CPtrList*)((nint)b + 4), c);
     }
 
@@ -445,7 +445,7 @@ internal partial class Module1 {
     /// Removes only the first matching observer; if the observer is not registered, nothing
     /// happens.
     /// </summary>
-    internal static unsafe void gzg(CSubject* b, CObserver* c) {
+    internal static unsafe void SubjectDetach(CSubject* b, CObserver* c) {
         CSubject* ptr = (CSubject*)((nint)b + 4);
         __POSITION* position = hrc((CPtrList*)ptr, c, null);
         if (position != null) {
@@ -457,7 +457,7 @@ internal partial class Module1 {
     /// Returns the data slot of the node at the position and advances the position to the next
     /// node; a null position throws instead of returning.
     /// </summary>
-    internal static unsafe void** gzi(CPtrList* b, __POSITION** rPosition) {
+    internal static unsafe void** CPtrListGetNext(CPtrList* b, __POSITION** rPosition) {
         CPtrList.CNode* pNode = (CPtrList.CNode*)(*(int*)rPosition);
         if (pNode == null) {
             AfxThrowInvalidArgException();
@@ -466,11 +466,11 @@ internal partial class Module1 {
         return (void**)((nint)pNode + 8);
     }
 
-    internal static unsafe __POSITION* gzj(CPtrList* b) {
+    internal static unsafe __POSITION* CPtrListGetHeadPosition(CPtrList* b) {
         return (__POSITION*)(*(int*)((nint)b + 4));
     }
 
-    internal static unsafe int gzk(ATL.CComCriticalSection* b) {
+    internal static unsafe int CComCriticalSectionTerm(ATL.CComCriticalSection* b) {
         DeleteCriticalSection((_RTL_CRITICAL_SECTION*)b);
         return 0;
     }
@@ -479,7 +479,7 @@ internal partial class Module1 {
     /// A null source gives a null copy; any other source is duplicated at its byte length, and a
     /// failed allocation raises E_OUTOFMEMORY through clr.
     /// </summary>
-    internal static unsafe ATL.CComBSTR* gzo(ATL.CComBSTR* b, ATL.CComBSTR* src) {
+    internal static unsafe ATL.CComBSTR* CComBSTRCopyConstruct(ATL.CComBSTR* b, ATL.CComBSTR* src) {
         char* result;
         uint num = (uint)(*(int*)src);
         if (num == 0) {
@@ -499,7 +499,7 @@ internal partial class Module1 {
     /// <summary>
     /// The caller owns the returned string and must free it; null in gives null out.
     /// </summary>
-    internal static unsafe char* gzp(ATL.CComBSTR* b) {
+    internal static unsafe char* CComBSTRCopy(ATL.CComBSTR* b) {
         uint num = (uint)(*(int*)b);
         char* result;
         if (num == 0) {
@@ -513,7 +513,7 @@ internal partial class Module1 {
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool gzq(ATL.CComBSTR* b) {
+    internal static unsafe bool CComBSTRIsNull(ATL.CComBSTR* b) {
         return *(int*)b == 0;
     }
 
@@ -521,7 +521,7 @@ internal partial class Module1 {
     /// The target is marked empty before copying; on failure it is set to VT_ERROR holding the
     /// HRESULT, then the error is raised.
     /// </summary>
-    internal static unsafe ATL.CComVariant* hax(ATL.CComVariant* b, ATL.CComVariant* varSrc) {
+    internal static unsafe ATL.CComVariant* CComVariantCopyConstruct(ATL.CComVariant* b, ATL.CComVariant* varSrc) {
         *(short*)b = 0;
         int num = VariantCopy((tagVARIANT*)b, (tagVARIANT*)varSrc);
         if (num < 0) {
@@ -533,13 +533,13 @@ internal partial class Module1 {
     }
 
     /// <summary>
-    /// Unlike hax and haz, a failed copy is only returned as an HRESULT and never raised.
+    /// Unlike CComVariantCopyConstruct and CComVariantInternalCopy, a failed copy is only returned as an HRESULT and never raised.
     /// </summary>
-    internal static unsafe int hay(ATL.CComVariant* b, tagVARIANT* pSrc) {
+    internal static unsafe int CComVariantCopy(ATL.CComVariant* b, tagVARIANT* pSrc) {
         return VariantCopy((tagVARIANT*)b, pSrc);
     }
 
-    internal static unsafe void haz(ATL.CComVariant* b, tagVARIANT* pSrc) {
+    internal static unsafe void CComVariantInternalCopy(ATL.CComVariant* b, tagVARIANT* pSrc) {
         int num = VariantCopy((tagVARIANT*)b, pSrc);
         if (num < 0) {
             *(short*)b = 10;
@@ -557,39 +557,39 @@ internal partial class Module1 {
         return 0;
     }
 
-    internal static unsafe CArchive* hbb(CArchive* b, CArchive* arSrc) {
+    internal static unsafe CArchive* CArchiveCopyConstruct(CArchive* b, CArchive* arSrc) {
         hjd((ATL.bu*)((nint)b + 20));
         return b;
     }
 
-    internal static unsafe CDumpContext* hbc(CDumpContext* b, CDumpContext* dcSrc) {
+    internal static unsafe CDumpContext* CDumpContextCopyConstruct(CDumpContext* b, CDumpContext* dcSrc) {
         return b;
     }
 
     /// <summary>
     /// Ownership of the handle moves from h to b; h is left holding zero so only b will close it.
     /// </summary>
-    internal static unsafe ATL.CHandle* hbd(ATL.CHandle* b, ATL.CHandle* h) {
+    internal static unsafe ATL.CHandle* CHandleCopyConstruct(ATL.CHandle* b, ATL.CHandle* h) {
         void* result = (void*)(*(int*)h);
         *(int*)h = 0;
         *(int*)b = (int)result;
         return b;
     }
 
-    internal static unsafe void hbe(ATL.CHandle* b, void* h) {
+    internal static unsafe void CHandleAttach(ATL.CHandle* b, void* h) {
         *(int*)b = (int)h;
     }
 
     /// <summary>
     /// Gives up ownership without closing; the caller becomes responsible for the returned handle.
     /// </summary>
-    internal static unsafe void* hbf(ATL.CHandle* b) {
+    internal static unsafe void* CHandleDetach(ATL.CHandle* b) {
         void* result = (void*)(*(int*)b);
         *(int*)b = 0;
         return result;
     }
 
-    internal static unsafe ATL.CAtlReleaseManagedClassFactories* hbh(ATL.CAtlReleaseManagedClassFactories* b) {
+    internal static unsafe ATL.CAtlReleaseManagedClassFactories* CAtlReleaseManagedClassFactoriesConstruct(ATL.CAtlReleaseManagedClassFactories* b) {
         return b;
     }
 
@@ -601,7 +601,7 @@ internal partial class Module1 {
     /// Moves the key from key to b and clears both secondary fields on each side, so only b will
     /// close the key.
     /// </summary>
-    internal static unsafe ATL.CRegKey* hbl(ATL.CRegKey* b, ATL.CRegKey* key) {
+    internal static unsafe ATL.CRegKey* CRegKeyCopyConstruct(ATL.CRegKey* b, ATL.CRegKey* key) {
         HKEY__* result = (HKEY__*)(*(int*)key);
         *(int*)key = 0;
         *(int*)((nint)key + 4) = 0;
@@ -615,7 +615,7 @@ internal partial class Module1 {
     /// <summary>
     /// Detaches the key without closing it; the caller must close the returned handle.
     /// </summary>
-    internal static unsafe HKEY__* hbm(ATL.CRegKey* b) {
+    internal static unsafe HKEY__* CRegKeyDetach(ATL.CRegKey* b) {
         HKEY__* result = (HKEY__*)(*(int*)b);
         *(int*)b = 0;
         *(int*)((nint)b + 4) = 0;
@@ -623,13 +623,13 @@ internal partial class Module1 {
         return result;
     }
 
-    internal static unsafe void hbn(ATL.CRegKey* b, HKEY__* hKey) {
+    internal static unsafe void CRegKeyAttach(ATL.CRegKey* b, HKEY__* hKey) {
         *(int*)b = (int)hKey;
         *(int*)((nint)b + 4) = 0;
         *(int*)((nint)b + 8) = 0;
     }
 
-    internal static unsafe std._Exception_ptr* hbq(std._Exception_ptr* b, std._Exception_ptr* _Rhs) {
+    internal static unsafe std._Exception_ptr* ExceptionPtrCopyConstruct(std._Exception_ptr* b, std._Exception_ptr* _Rhs) {
         __ExceptionPtrCopy((void*)b, (void*)_Rhs);
         return b;
     }
@@ -638,7 +638,7 @@ internal partial class Module1 {
     /// The parent is only copied when it is not null; otherwise the iterator keeps its current
     /// value.
     /// </summary>
-    internal static unsafe void hbt(std._Iterator_base12* b, std._Container_base12* _Parent) {
+    internal static unsafe void IteratorBase12Adopt(std._Iterator_base12* b, std._Container_base12* _Parent) {
         if (_Parent != null) {
             *(int*)b = *(int*)_Parent;
         }
@@ -665,13 +665,13 @@ internal partial class Module1 {
         AfxClassInit(hrk());
     }
 
-    internal static unsafe dm* hcg(dm* b, Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo t) {
+    internal static unsafe dm* ConstructApplicationInfoRoot(dm* b, Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo t) {
         IntPtr p = (IntPtr)GCHandle.Alloc(t);
         *(int*)b = (int)((IntPtr)p).ToPointer();
         return b;
     }
 
-    internal static unsafe dm* hcg(dm* b, dm* r) {
+    internal static unsafe dm* ConstructApplicationInfoRoot(dm* b, dm* r) {
         GCHandle target = (GCHandle)new IntPtr(*(int*)r);
         IntPtr p = (IntPtr)GCHandle.Alloc(target.Target);
         *(int*)b = (int)((IntPtr)p).ToPointer();
@@ -745,67 +745,67 @@ internal partial class Module1 {
     /// offset 380.
     /// </summary>
     internal static unsafe int hdb(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetTablesVerification();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetTablesVerification();
     }
 
     internal static unsafe float hdd(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventTintTime();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventTintTime();
     }
 
     internal static unsafe int hde(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventNumPtsForTimeGap();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventNumPtsForTimeGap();
     }
 
     internal static unsafe void hdf(ccToolApp* b, int* numPts) {
-        hfg((dm*)((nint)b + 380)).SetEventNumPtsForTimeGap(*(int*)numPts);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventNumPtsForTimeGap(*(int*)numPts);
     }
 
     internal static unsafe void hdh(ccToolApp* b, ATL.bu* file) {
-        hfg((dm*)((nint)b + 380)).SetDefaultEventPath(file);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultEventPath(file);
     }
 
     internal static unsafe int hdi(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventDisplayDataPts();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayDataPts();
     }
 
     internal static unsafe void hdj(ccToolApp* b, int display) {
-        hfg((dm*)((nint)b + 380)).SetEventDisplayDataPts(display);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayDataPts(display);
     }
 
     internal static unsafe int hdk(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventDisplayLines();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayLines();
     }
 
     internal static unsafe void hdl(ccToolApp* b, int display) {
-        hfg((dm*)((nint)b + 380)).SetEventDisplayLines(display);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayLines(display);
     }
 
     internal static unsafe int hdm(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventHighlightSelected();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventHighlightSelected();
     }
 
     internal static unsafe void hdn(ccToolApp* b, int highlight) {
-        hfg((dm*)((nint)b + 380)).SetEventHighlightSelected(highlight);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventHighlightSelected(highlight);
     }
 
     internal static unsafe int hdo(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventSnapToPoint();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventSnapToPoint();
     }
 
     internal static unsafe void hdp(ccToolApp* b, int snap) {
-        hfg((dm*)((nint)b + 380)).SetEventSnapToPoint(snap);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventSnapToPoint(snap);
     }
 
     internal static unsafe int hdq(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventDisplayChnlNames();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayChnlNames();
     }
 
     internal static unsafe void hdr(ccToolApp* b, int display) {
-        hfg((dm*)((nint)b + 380)).SetEventDisplayChnlNames(display);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayChnlNames(display);
     }
 
     internal static unsafe uint hds(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventDefaultVHeight();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDefaultVHeight();
     }
 
     /// <summary>
@@ -813,55 +813,55 @@ internal partial class Module1 {
     /// int.MaxValue come back negative through the set path.
     /// </summary>
     internal static unsafe void hdt(ccToolApp* b, uint height) {
-        hfg((dm*)((nint)b + 380)).SetEventDefaultVHeight((int)height);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDefaultVHeight((int)height);
     }
 
     internal static unsafe int hdu(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventDefaultVScaleType();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDefaultVScaleType();
     }
 
     internal static unsafe void hdv(ccToolApp* b, int scaleType) {
-        hfg((dm*)((nint)b + 380)).SetEventDefaultVScaleType(scaleType);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDefaultVScaleType(scaleType);
     }
 
     internal static unsafe int hdw(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventSaveSettings();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventSaveSettings();
     }
 
     internal static unsafe void hdx(ccToolApp* b, int save) {
-        hfg((dm*)((nint)b + 380)).SetEventSaveSettings(save);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventSaveSettings(save);
     }
 
     internal static unsafe int hdy(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventChannelListColors();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventChannelListColors();
     }
 
     internal static unsafe void hdz(ccToolApp* b, int chnlColors) {
-        hfg((dm*)((nint)b + 380)).SetEventChannelListColors(chnlColors);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventChannelListColors(chnlColors);
     }
 
     internal static unsafe int hea(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventHideGrid();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventHideGrid();
     }
 
     internal static unsafe void heb(ccToolApp* b, int hide) {
-        hfg((dm*)((nint)b + 380)).SetEventHideGrid(hide);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventHideGrid(hide);
     }
 
     internal static unsafe int hec(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventShowDates();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventShowDates();
     }
 
     internal static unsafe void hed(ccToolApp* b, int dates) {
-        hfg((dm*)((nint)b + 380)).SetEventShowDates(dates);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventShowDates(dates);
     }
 
     internal static unsafe uint hee(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetEventBackgroundColor();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventBackgroundColor();
     }
 
     internal static unsafe void hef(ccToolApp* b, uint color) {
-        hfg((dm*)((nint)b + 380)).SetEventBackgroundColor((int)color);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventBackgroundColor((int)color);
     }
 
     internal static unsafe void heg(ccToolApp* b) {
@@ -869,27 +869,27 @@ internal partial class Module1 {
     }
 
     internal static unsafe int hej(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetPCRegID();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetPCRegID();
     }
 
     internal static unsafe void hek(ccToolApp* b, int value) {
-        hfg((dm*)((nint)b + 380)).SetPCRegID(value);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetPCRegID(value);
     }
 
     internal static unsafe int hel(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).AlarmLogEnabled();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).AlarmLogEnabled();
     }
 
     internal static unsafe void hep(ccToolApp* b, ATL.bu* folder) {
-        hfg((dm*)((nint)b + 380)).SetDefaultRHXFolder(folder);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultRHXFolder(folder);
     }
 
     internal static unsafe int heq(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetIncludeUserDscInDiffSearch();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetIncludeUserDscInDiffSearch();
     }
 
     internal static unsafe void her(ccToolApp* b, int include) {
-        hfg((dm*)((nint)b + 380)).SetIncludeUserDscInDiffSearch(include);
+        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetIncludeUserDscInDiffSearch(include);
     }
 
     internal static unsafe uint hes(ccToolApp* b) {
@@ -901,15 +901,15 @@ internal partial class Module1 {
     }
 
     internal static unsafe ViewUserDscMode heu(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetDrawviewUserDescriptionMode();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetDrawviewUserDescriptionMode();
     }
 
     internal static unsafe int hev(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetDisplayUserDsc();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetDisplayUserDsc();
     }
 
     internal static unsafe int hew(ccToolApp* b) {
-        return hfg((dm*)((nint)b + 380)).GetPropagateUserDsc();
+        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetPropagateUserDsc();
     }
 
     internal static unsafe void hfb(ccToolApp* b, SaveFormat format) {
@@ -921,10 +921,10 @@ internal partial class Module1 {
     }
 
     /// <summary>
-    /// Allocates a handle with no target, which hff later fills in place; hfg on it before that
+    /// Allocates a handle with no target, which AssignApplicationInfoRoot later fills in place; ApplicationInfoRootGetTarget on it before that
     /// returns null.
     /// </summary>
-    internal static unsafe dm* hcg(dm* b) {
+    internal static unsafe dm* ConstructApplicationInfoRoot(dm* b) {
         IntPtr p = (IntPtr)GCHandle.Alloc(null);
         *(int*)b = (int)((IntPtr)p).ToPointer();
         return b;
@@ -934,7 +934,7 @@ internal partial class Module1 {
     /// Assignment retargets the existing handle of b instead of allocating a new one, so b keeps
     /// its handle and no free is needed.
     /// </summary>
-    internal static unsafe dm* hff(dm* b, dm* r) {
+    internal static unsafe dm* AssignApplicationInfoRoot(dm* b, dm* r) {
         Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo value = hfh(r);
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         handle.Target = value;
@@ -944,7 +944,7 @@ internal partial class Module1 {
     /// <summary>
     /// The cast throws if the handle's target is not an ApplicationInfo.
     /// </summary>
-    internal static unsafe Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo hfg(dm* b) {
+    internal static unsafe Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo ApplicationInfoRootGetTarget(dm* b) {
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         return (Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo)handle.Target;
     }
