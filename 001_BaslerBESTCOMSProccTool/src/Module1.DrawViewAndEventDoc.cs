@@ -747,7 +747,7 @@ internal partial class Module1
     {
         // The cursor is loaded from the module instance in the MFC module state, so the view
         // argument plays no part.
-        return hcv(*(HINSTANCE__**)((nint)AfxGetModuleState() + 4), type);
+        return AppGetCursor(*(HINSTANCE__**)((nint)AfxGetModuleState() + 4), type);
     }
 
     internal static unsafe void DrawView_UpdateUserArea(CDrawView* b)

@@ -688,7 +688,7 @@ internal partial class Module1 {
     /// Unlisted cursor types return null; note the slot order is not sequential, IDC_CROSS sits at
     /// 396 between arrow and hourglass.
     /// </summary>
-    internal static unsafe HICON__* hcv(ccToolApp* b, CursorType type) {
+    internal static unsafe HICON__* AppGetCursor(ccToolApp* b, CursorType type) {
         HICON__* result = null;
         switch (type) {
             case CursorType.HTCLIENT:
@@ -744,67 +744,67 @@ internal partial class Module1 {
     /// All of these settings accessors go through the managed ApplicationInfo held by the handle at
     /// offset 380.
     /// </summary>
-    internal static unsafe int hdb(ccToolApp* b) {
+    internal static unsafe int AppGetTablesVerification(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetTablesVerification();
     }
 
-    internal static unsafe float hdd(ccToolApp* b) {
+    internal static unsafe float AppGetEventTintTime(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventTintTime();
     }
 
-    internal static unsafe int hde(ccToolApp* b) {
+    internal static unsafe int AppGetEventNumPtsForTimeGap(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventNumPtsForTimeGap();
     }
 
-    internal static unsafe void hdf(ccToolApp* b, int* numPts) {
+    internal static unsafe void AppSetEventNumPtsForTimeGap(ccToolApp* b, int* numPts) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventNumPtsForTimeGap(*(int*)numPts);
     }
 
-    internal static unsafe void hdh(ccToolApp* b, ATL.bu* file) {
+    internal static unsafe void AppSetDefaultEventPath(ccToolApp* b, ATL.bu* file) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultEventPath(file);
     }
 
-    internal static unsafe int hdi(ccToolApp* b) {
+    internal static unsafe int AppGetEventDisplayDataPts(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayDataPts();
     }
 
-    internal static unsafe void hdj(ccToolApp* b, int display) {
+    internal static unsafe void AppSetEventDisplayDataPts(ccToolApp* b, int display) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayDataPts(display);
     }
 
-    internal static unsafe int hdk(ccToolApp* b) {
+    internal static unsafe int AppGetEventDisplayLines(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayLines();
     }
 
-    internal static unsafe void hdl(ccToolApp* b, int display) {
+    internal static unsafe void AppSetEventDisplayLines(ccToolApp* b, int display) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayLines(display);
     }
 
-    internal static unsafe int hdm(ccToolApp* b) {
+    internal static unsafe int AppGetEventHighlightSelected(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventHighlightSelected();
     }
 
-    internal static unsafe void hdn(ccToolApp* b, int highlight) {
+    internal static unsafe void AppSetEventHighlightSelected(ccToolApp* b, int highlight) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventHighlightSelected(highlight);
     }
 
-    internal static unsafe int hdo(ccToolApp* b) {
+    internal static unsafe int AppGetEventSnapToPoint(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventSnapToPoint();
     }
 
-    internal static unsafe void hdp(ccToolApp* b, int snap) {
+    internal static unsafe void AppSetEventSnapToPoint(ccToolApp* b, int snap) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventSnapToPoint(snap);
     }
 
-    internal static unsafe int hdq(ccToolApp* b) {
+    internal static unsafe int AppGetEventDisplayChnlNames(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayChnlNames();
     }
 
-    internal static unsafe void hdr(ccToolApp* b, int display) {
+    internal static unsafe void AppSetEventDisplayChnlNames(ccToolApp* b, int display) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayChnlNames(display);
     }
 
-    internal static unsafe uint hds(ccToolApp* b) {
+    internal static unsafe uint AppGetEventDefaultVHeight(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDefaultVHeight();
     }
 
@@ -812,55 +812,55 @@ internal partial class Module1 {
     /// Height and color are passed as unsigned values but stored as int, so values above
     /// int.MaxValue come back negative through the set path.
     /// </summary>
-    internal static unsafe void hdt(ccToolApp* b, uint height) {
+    internal static unsafe void AppSetEventDefaultVHeight(ccToolApp* b, uint height) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDefaultVHeight((int)height);
     }
 
-    internal static unsafe int hdu(ccToolApp* b) {
+    internal static unsafe int AppGetEventDefaultVScaleType(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDefaultVScaleType();
     }
 
-    internal static unsafe void hdv(ccToolApp* b, int scaleType) {
+    internal static unsafe void AppSetEventDefaultVScaleType(ccToolApp* b, int scaleType) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDefaultVScaleType(scaleType);
     }
 
-    internal static unsafe int hdw(ccToolApp* b) {
+    internal static unsafe int AppGetEventSaveSettings(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventSaveSettings();
     }
 
-    internal static unsafe void hdx(ccToolApp* b, int save) {
+    internal static unsafe void AppSetEventSaveSettings(ccToolApp* b, int save) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventSaveSettings(save);
     }
 
-    internal static unsafe int hdy(ccToolApp* b) {
+    internal static unsafe int AppGetEventChannelListColors(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventChannelListColors();
     }
 
-    internal static unsafe void hdz(ccToolApp* b, int chnlColors) {
+    internal static unsafe void AppSetEventChannelListColors(ccToolApp* b, int chnlColors) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventChannelListColors(chnlColors);
     }
 
-    internal static unsafe int hea(ccToolApp* b) {
+    internal static unsafe int AppGetEventHideGrid(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventHideGrid();
     }
 
-    internal static unsafe void heb(ccToolApp* b, int hide) {
+    internal static unsafe void AppSetEventHideGrid(ccToolApp* b, int hide) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventHideGrid(hide);
     }
 
-    internal static unsafe int hec(ccToolApp* b) {
+    internal static unsafe int AppGetEventShowDates(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventShowDates();
     }
 
-    internal static unsafe void hed(ccToolApp* b, int dates) {
+    internal static unsafe void AppSetEventShowDates(ccToolApp* b, int dates) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventShowDates(dates);
     }
 
-    internal static unsafe uint hee(ccToolApp* b) {
+    internal static unsafe uint AppGetEventBackgroundColor(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventBackgroundColor();
     }
 
-    internal static unsafe void hef(ccToolApp* b, uint color) {
+    internal static unsafe void AppSetEventBackgroundColor(ccToolApp* b, uint color) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventBackgroundColor((int)color);
     }
 
@@ -876,19 +876,19 @@ internal partial class Module1 {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetPCRegID(value);
     }
 
-    internal static unsafe int hel(ccToolApp* b) {
+    internal static unsafe int AppAlarmLogEnabled(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).AlarmLogEnabled();
     }
 
-    internal static unsafe void hep(ccToolApp* b, ATL.bu* folder) {
+    internal static unsafe void AppSetDefaultRHXFolder(ccToolApp* b, ATL.bu* folder) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultRHXFolder(folder);
     }
 
-    internal static unsafe int heq(ccToolApp* b) {
+    internal static unsafe int AppGetIncludeUserDscInDiffSearch(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetIncludeUserDscInDiffSearch();
     }
 
-    internal static unsafe void her(ccToolApp* b, int include) {
+    internal static unsafe void AppSetIncludeUserDscInDiffSearch(ccToolApp* b, int include) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetIncludeUserDscInDiffSearch(include);
     }
 
@@ -900,23 +900,23 @@ internal partial class Module1 {
         return 9;
     }
 
-    internal static unsafe ViewUserDscMode heu(ccToolApp* b) {
+    internal static unsafe ViewUserDscMode AppGetDrawviewUserDescriptionMode(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetDrawviewUserDescriptionMode();
     }
 
-    internal static unsafe int hev(ccToolApp* b) {
+    internal static unsafe int AppGetDisplayUserDsc(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetDisplayUserDsc();
     }
 
-    internal static unsafe int hew(ccToolApp* b) {
+    internal static unsafe int AppGetPropagateUserDsc(ccToolApp* b) {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetPropagateUserDsc();
     }
 
-    internal static unsafe void hfb(ccToolApp* b, SaveFormat format) {
+    internal static unsafe void AppSetSaveFormat(ccToolApp* b, SaveFormat format) {
         *(int*)((nint)b + 468) = (int)format;
     }
 
-    internal static unsafe SaveFormat hfc(ccToolApp* b) {
+    internal static unsafe SaveFormat AppGetSaveFormat(ccToolApp* b) {
         return (SaveFormat)(*(int*)((nint)b + 468));
     }
 
