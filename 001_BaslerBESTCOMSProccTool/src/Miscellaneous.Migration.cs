@@ -673,7 +673,7 @@ partial class Module1
         // differs returns 0 at once.
         do
         {
-            if (cly(dataPtr, num) != byte.MaxValue)
+            if (DeviceDataReadByte(dataPtr, num) != byte.MaxValue)
                 return 0;
 
             ++num;
@@ -850,7 +850,7 @@ partial class Module1
     {
         int num;
 
-        if (cly(dataPtr, 0) == 0)
+        if (DeviceDataReadByte(dataPtr, 0) == 0)
             num = 0;
         else
             num = 1;
@@ -974,7 +974,7 @@ partial class Module1
         int num;
 
         // Returns 0 only when both byte 0 and byte 1 are zero.
-        if (cly(dataPtr, 0) == 0 && cly(dataPtr, 1) == 0)
+        if (DeviceDataReadByte(dataPtr, 0) == 0 && DeviceDataReadByte(dataPtr, 1) == 0)
             num = 0;
         else
             num = 1;
@@ -1177,7 +1177,7 @@ partial class Module1
     {
         int num;
 
-        if (cly(dataPtr, 0) == 0 && cly(dataPtr, 1) == 0)
+        if (DeviceDataReadByte(dataPtr, 0) == 0 && DeviceDataReadByte(dataPtr, 1) == 0)
             num = 0;
         else
             num = 1;

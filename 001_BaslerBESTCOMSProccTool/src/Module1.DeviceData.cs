@@ -96,7 +96,7 @@ internal partial class Module1
 		hiy(ptr);
 	}
 
-	internal unsafe static DeviceDataTypeLegacy ciu(CDeviceValue* b)
+	internal unsafe static DeviceDataTypeLegacy DeviceValueGetDataType(CDeviceValue* b)
 	{
 		return (DeviceDataTypeLegacy)(*(int*)((nint)b + 24));
 	}
@@ -106,7 +106,7 @@ internal partial class Module1
 		hjg((CByteArray*)((byte*)b + 4));
 	}
 
-	internal unsafe static __POSITION* cix(CDeviceWriteData* b)
+	internal unsafe static __POSITION* DeviceWriteDataGetHeadPosition(CDeviceWriteData* b)
 	{
 		return (__POSITION*)*(int*)((nint)b + 8);
 	}
@@ -115,7 +115,7 @@ internal partial class Module1
 	/// Returns the value at *pos and advances *pos to the next node. A null position throws rather
 	/// than dereferencing.
 	/// </summary>
-	internal unsafe static CDeviceValue* ciy(CDeviceWriteData* b, __POSITION** pos)
+	internal unsafe static CDeviceValue* DeviceWriteDataGetNext(CDeviceWriteData* b, __POSITION** pos)
 	{
 		CObList.CNode* ptr = (CObList.CNode*)*(int*)pos;
 		if ((nint)ptr == 0)
@@ -126,22 +126,22 @@ internal partial class Module1
 		return (CDeviceValue*)*(int*)((nint)ptr + 8);
 	}
 
-	internal unsafe static ushort cjc(CWORDValue* b)
+	internal unsafe static ushort WORDValueGetValue(CWORDValue* b)
 	{
 		return *(ushort*)((nint)b + 28);
 	}
 
-	internal unsafe static uint cjg(CDWORDValue* b)
+	internal unsafe static uint DWORDValueGetValue(CDWORDValue* b)
 	{
 		return (uint)(*(int*)((nint)b + 28));
 	}
 
-	internal unsafe static float cjk(CFloatValue* b)
+	internal unsafe static float FloatValueGetValue(CFloatValue* b)
 	{
 		return *(float*)((nint)b + 28);
 	}
 
-	internal unsafe static byte cjo(CByteValue* b)
+	internal unsafe static byte ByteValueGetValue(CByteValue* b)
 	{
 		return *(byte*)((nint)b + 28);
 	}
@@ -156,7 +156,7 @@ internal partial class Module1
 		return *(int*)((nint)b + 36);
 	}
 
-	internal unsafe static CByteArray* cjw(CByteArrayValue* b)
+	internal unsafe static CByteArray* ByteArrayValueGetArray(CByteArrayValue* b)
 	{
 		return (CByteArray*)((byte*)b + 28);
 	}
@@ -170,7 +170,7 @@ internal partial class Module1
 	/// Appends a new byte-array value to the write list and adds size to the running byte total at
 	/// offset 32.
 	/// </summary>
-	internal unsafe static void cka(CDeviceWriteData* b, byte* buffer, int size)
+	internal unsafe static void DeviceWriteDataAddByteArray(CDeviceWriteData* b, byte* buffer, int size)
 	{
 		CByteArrayValue* ptr = (CByteArrayValue*)@new(52u);
 		bool flag = false;
@@ -203,7 +203,7 @@ internal partial class Module1
 		*(int*)((nint)b + 32) += size;
 	}
 
-	internal unsafe static void cka(CDeviceWriteData* b, CByteArray* buffer, int size)
+	internal unsafe static void DeviceWriteDataAddByteArray(CDeviceWriteData* b, CByteArray* buffer, int size)
 	{
 		CByteArrayValue* ptr = (CByteArrayValue*)@new(52u);
 		bool flag = false;
@@ -232,7 +232,7 @@ internal partial class Module1
 		*(int*)((nint)b + 32) += size;
 	}
 
-	internal unsafe static void ckg(CDeviceWriteData* b, CDeviceValue* value)
+	internal unsafe static void DeviceWriteDataAddValue(CDeviceWriteData* b, CDeviceValue* value)
 	{
 		hjb((CObList*)((byte*)b + 4), (CObject*)value);
 	}
@@ -265,7 +265,7 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Same advance-then-return pattern as ciy, but this returns the address of the node's data
+	/// Same advance-then-return pattern as DeviceWriteDataGetNext, but this returns the address of the node's data
 	/// slot, so the caller can replace the stored pointer.
 	/// </summary>
 	internal unsafe static CObject** ckq(CObList* b, __POSITION** rPosition)
@@ -482,83 +482,83 @@ internal partial class Module1
 	/// <summary>
 	/// Start address of the wrapped managed data, or 0 when no object is attached.
 	/// </summary>
-	internal unsafe static uint clw(CDeviceData* b)
+	internal unsafe static uint DeviceDataGetStartAddress(CDeviceData* b)
 	{
 		CDeviceData* ptr = (CDeviceData*)((byte*)b + 4);
-		if (cmk((cw*)ptr) != null)
+		if (DeviceReadDataRootGetTarget((cw*)ptr) != null)
 		{
-			return cml((cw*)ptr).StartAddress;
+			return DeviceReadDataRootOperatorArrow((cw*)ptr).StartAddress;
 		}
 		return 0u;
 	}
 
-	internal unsafe static int clx(CDeviceData* b)
+	internal unsafe static int DeviceDataGetCount(CDeviceData* b)
 	{
 		CDeviceData* ptr = (CDeviceData*)((byte*)b + 4);
-		if (cmk((cw*)ptr) != null)
+		if (DeviceReadDataRootGetTarget((cw*)ptr) != null)
 		{
-			return cml((cw*)ptr).Count;
+			return DeviceReadDataRootOperatorArrow((cw*)ptr).Count;
 		}
 		return 0;
 	}
 
-	internal unsafe static byte cly(CDeviceData* b, int offset)
+	internal unsafe static byte DeviceDataReadByte(CDeviceData* b, int offset)
 	{
-		return cml((cw*)((byte*)b + 4)).ReadByte(offset);
+		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadByte(offset);
 	}
 
-	internal unsafe static uint clz(CDeviceData* b, int offset)
+	internal unsafe static uint DeviceDataReadUInt32(CDeviceData* b, int offset)
 	{
-		return cml((cw*)((byte*)b + 4)).ReadUInt32(offset);
+		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt32(offset);
 	}
 
-	internal unsafe static uint clz(CDeviceData* b, int offset, int isLittleEndian)
+	internal unsafe static uint DeviceDataReadUInt32(CDeviceData* b, int offset, int isLittleEndian)
 	{
 		bool flag = isLittleEndian != 0;
-		return cml((cw*)((byte*)b + 4)).ReadUInt32(offset, flag);
+		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt32(offset, flag);
 	}
 
-	internal unsafe static ushort cma(CDeviceData* b, int offset)
+	internal unsafe static ushort DeviceDataReadUInt16(CDeviceData* b, int offset)
 	{
-		return cml((cw*)((byte*)b + 4)).ReadUInt16(offset);
+		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt16(offset);
 	}
 
-	internal unsafe static ushort cma(CDeviceData* b, int offset, int isLittleEndian)
+	internal unsafe static ushort DeviceDataReadUInt16(CDeviceData* b, int offset, int isLittleEndian)
 	{
 		bool flag = isLittleEndian != 0;
-		return cml((cw*)((byte*)b + 4)).ReadUInt16(offset, flag);
+		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt16(offset, flag);
 	}
 
-	internal unsafe static float cme(CDeviceData* b, int offset)
+	internal unsafe static float DeviceDataReadSingle(CDeviceData* b, int offset)
 	{
-		return cml((cw*)((byte*)b + 4)).ReadSingle(offset);
+		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadSingle(offset);
 	}
 
 	/// <summary>
 	/// Appends the managed data held by data to this object's managed data. If data has no object
 	/// attached, Append receives null.
 	/// </summary>
-	internal unsafe static void cmf(CDeviceData* b, CDeviceData* data)
+	internal unsafe static void DeviceDataAppend(CDeviceData* b, CDeviceData* data)
 	{
-		DeviceReadData deviceReadData = cml((cw*)((byte*)b + 4));
-		deviceReadData.Append(cmk((cw*)((byte*)data + 4)));
+		DeviceReadData deviceReadData = DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4));
+		deviceReadData.Append(DeviceReadDataRootGetTarget((cw*)((byte*)data + 4)));
 	}
 
 	/// <summary>
 	/// Copies every byte into buffer, which must hold Count bytes. It also caches the byte order at
 	/// offset 12, which the buffer readers below depend on, so call this before them.
 	/// </summary>
-	internal unsafe static void cmg(CDeviceData* b, byte* buffer)
+	internal unsafe static void DeviceDataCopyBytes(CDeviceData* b, byte* buffer)
 	{
 		CDeviceData* ptr = (CDeviceData*)((byte*)b + 4);
-		*(int*)((nint)b + 12) = (cml((cw*)ptr).IsLittleEndian ? 1 : 0);
-		int count = cml((cw*)ptr).Count;
+		*(int*)((nint)b + 12) = (DeviceReadDataRootOperatorArrow((cw*)ptr).IsLittleEndian ? 1 : 0);
+		int count = DeviceReadDataRootOperatorArrow((cw*)ptr).Count;
 		int i = 0;
 		if (0 < count)
 		{
 			do
 			{
-				*(byte*)(i + (nint)buffer) = cml((cw*)ptr).ReadByte(i);
+				*(byte*)(i + (nint)buffer) = DeviceReadDataRootOperatorArrow((cw*)ptr).ReadByte(i);
 				i++;
 			}
 			while (i < count);
@@ -566,10 +566,10 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Uses the byte order cached by cmg. For example, bytes 12 34 read as 0x3412 little-endian or
+	/// Uses the byte order cached by DeviceDataCopyBytes. For example, bytes 12 34 read as 0x3412 little-endian or
 	/// 0x1234 big-endian.
 	/// </summary>
-	internal unsafe static ushort cma(CDeviceData* b, byte* buffer, int offset)
+	internal unsafe static ushort DeviceDataReadUInt16(CDeviceData* b, byte* buffer, int offset)
 	{
 		if (*(int*)((nint)b + 12) != 0)
 		{
@@ -582,7 +582,7 @@ internal partial class Module1
 	/// Four-byte version of the same rule. For example, bytes 01 02 03 04 read as 0x04030201
 	/// little-endian or 0x01020304 big-endian.
 	/// </summary>
-	internal unsafe static uint clz(CDeviceData* b, byte* buffer, int offset)
+	internal unsafe static uint DeviceDataReadUInt32(CDeviceData* b, byte* buffer, int offset)
 	{
 		if (*(int*)((nint)b + 12) != 0)
 		{
@@ -593,9 +593,9 @@ internal partial class Module1
 
 	/// <summary>
 	/// Stores a new GCHandle so native memory can keep the managed object alive. Each handle
-	/// created here must be released once with cmi.
+	/// created here must be released once with FreeDeviceReadDataRoot.
 	/// </summary>
-	internal unsafe static cw* cmh(cw* b, DeviceReadData t)
+	internal unsafe static cw* ConstructDeviceReadDataRoot(cw* b, DeviceReadData t)
 	{
 		IntPtr intPtr = (nint)GCHandle.Alloc(t);
 		*(int*)b = (int)intPtr.ToPointer();
@@ -603,7 +603,7 @@ internal partial class Module1
 	}
 
 	[SpecialName]
-	internal unsafe static cw* cmh(cw* b, cw* r)
+	internal unsafe static cw* ConstructDeviceReadDataRoot(cw* b, cw* r)
 	{
 		nint handleValue = new IntPtr(*(int*)r);
 		IntPtr intPtr = (nint)GCHandle.Alloc(((GCHandle)handleValue).Target);
@@ -613,7 +613,7 @@ internal partial class Module1
 
 	[DebuggerStepThrough]
 	[SecurityCritical]
-	internal unsafe static void cmi(cw* b)
+	internal unsafe static void FreeDeviceReadDataRoot(cw* b)
 	{
 		// Frees the handle and zeroes the slot, so a later read sees no handle instead of a freed
 		// one.
@@ -624,7 +624,7 @@ internal partial class Module1
 
 	[DebuggerStepThrough]
 	[SecurityCritical]
-	internal unsafe static cw* cmj(cw* b, DeviceReadData t)
+	internal unsafe static cw* AssignDeviceReadDataRoot(cw* b, DeviceReadData t)
 	{
 		// Retargets the existing handle and allocates nothing new.
 		nint handleValue = new IntPtr(*(int*)b);
@@ -634,20 +634,20 @@ internal partial class Module1
 	}
 
 	[SecuritySafeCritical]
-	internal unsafe static DeviceReadData cmk(cw* b)
+	internal unsafe static DeviceReadData DeviceReadDataRootGetTarget(cw* b)
 	{
 		nint handleValue = new IntPtr(*(int*)b);
 		return (DeviceReadData)((GCHandle)handleValue).Target;
 	}
 
 	[SecuritySafeCritical]
-	internal unsafe static DeviceReadData cml(cw* b)
+	internal unsafe static DeviceReadData DeviceReadDataRootOperatorArrow(cw* b)
 	{
 		nint handleValue = new IntPtr(*(int*)b);
 		return (DeviceReadData)((GCHandle)handleValue).Target;
 	}
 
-	internal unsafe static int cmq(CDeviceWriteData* b)
+	internal unsafe static int DeviceWriteDataGetByteCount(CDeviceWriteData* b)
 	{
 		return *(int*)((nint)b + 32);
 	}
@@ -825,8 +825,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int cnw(CDeviceData* dataPtr)
 	{
-		int num = cma(dataPtr, 8);
-		if (cly(dataPtr, 0) == 0 && cly(dataPtr, 1) == 1 && num > 0)
+		int num = DeviceDataReadUInt16(dataPtr, 8);
+		if (DeviceDataReadByte(dataPtr, 0) == 0 && DeviceDataReadByte(dataPtr, 1) == 1 && num > 0)
 		{
 			if (num <= 526)
 			{

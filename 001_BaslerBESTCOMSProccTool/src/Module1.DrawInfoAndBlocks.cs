@@ -551,8 +551,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int gji(CDeviceData* dataPtr)
 	{
-		int num = cma(dataPtr, 3) + 5;
-		if (cly(dataPtr, 0) == 8 && num > 0 && num <= 208)
+		int num = DeviceDataReadUInt16(dataPtr, 3) + 5;
+		if (DeviceDataReadByte(dataPtr, 0) == 8 && num > 0 && num <= 208)
 		{
 			return num;
 		}
@@ -569,8 +569,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int gjn(CDeviceData* dataPtr)
 	{
-		int num = cma(dataPtr, 4) + 6;
-		if (cly(dataPtr, 0) == 16 && num > 0 && num <= 210)
+		int num = DeviceDataReadUInt16(dataPtr, 4) + 6;
+		if (DeviceDataReadByte(dataPtr, 0) == 16 && num > 0 && num <= 210)
 		{
 			return num;
 		}
@@ -587,8 +587,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int gjs(CDeviceData* dataPtr)
 	{
-		int num = cma(dataPtr, 4) + 6;
-		if (cly(dataPtr, 0) == 32 && num > 0 && num <= 210)
+		int num = DeviceDataReadUInt16(dataPtr, 4) + 6;
+		if (DeviceDataReadByte(dataPtr, 0) == 32 && num > 0 && num <= 210)
 		{
 			return num;
 		}
@@ -606,15 +606,15 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static int gjz(CDeviceData* dataPtr)
 	{
-		if ((cly(dataPtr, 0) & 2) != 0)
+		if ((DeviceDataReadByte(dataPtr, 0) & 2) != 0)
 		{
-			if ((cly(dataPtr, 0) & 1) != 0 || cly(dataPtr, 1) != 0)
+			if ((DeviceDataReadByte(dataPtr, 0) & 1) != 0 || DeviceDataReadByte(dataPtr, 1) != 0)
 			{
 				return 0;
 			}
 			return 1;
 		}
-		if ((cly(dataPtr, 0) & 4) != 0 && (cly(dataPtr, 0) & 0x4B) == 0)
+		if ((DeviceDataReadByte(dataPtr, 0) & 4) != 0 && (DeviceDataReadByte(dataPtr, 0) & 0x4B) == 0)
 		{
 			return 1;
 		}
@@ -1119,7 +1119,7 @@ internal partial class Module1
 		}
 		else
 		{
-			cmf(num, pDeviceData);
+			DeviceDataAppend(num, pDeviceData);
 		}
 	}
 

@@ -224,7 +224,7 @@ internal partial class Module1
     /// Reads the byte just after the name (offset ioNameSize + 1). Only its low 4 bits count, and
     /// values 0 to 6 are valid.
     /// </summary>
-    internal static unsafe int IsIOTypeValid(CDeviceData* dataPtr, byte ioNameSize) => (int) (byte) ((int) Module1.cly(dataPtr, (ushort) ((uint) ioNameSize + 1U)) & 15) >= 7 ? 0 : 1;
+    internal static unsafe int IsIOTypeValid(CDeviceData* dataPtr, byte ioNameSize) => (int) (byte) ((int) Module1.DeviceDataReadByte(dataPtr, (ushort) ((uint) ioNameSize + 1U)) & 15) >= 7 ? 0 : 1;
 
     /// <summary>
     /// An unknown configuration type falls back to the analog label. getPropagateValue is not read.
@@ -625,7 +625,7 @@ internal partial class Module1
     /// set and no bits other than 0 and 4, the value read at offset 1 is zero, and neither word at
     /// offset 4 nor word at offset 6 is 65535.
     /// </summary>
-    internal static unsafe int IsBlockDataValid(CDeviceData* dataPtr) => (int) (byte) ((uint) Module1.cly(dataPtr, (ushort) 0) & 1U) == 0 || Module1.cly(dataPtr, (ushort) 1) != (ushort) 0 || ((int) Module1.cly(dataPtr, (ushort) 0) & 238) != 0 || ((int) Module1.cma(dataPtr, (ushort) 4) == 65535 ? 1 : (int) Module1.cma(dataPtr, (ushort) 6) != 65535 ? 0 : 1) != 0 ? 0 : 1;
+    internal static unsafe int IsBlockDataValid(CDeviceData* dataPtr) => (int) (byte) ((uint) Module1.DeviceDataReadByte(dataPtr, (ushort) 0) & 1U) == 0 || Module1.DeviceDataReadByte(dataPtr, (ushort) 1) != (ushort) 0 || ((int) Module1.DeviceDataReadByte(dataPtr, (ushort) 0) & 238) != 0 || ((int) Module1.DeviceDataReadUInt16(dataPtr, (ushort) 4) == 65535 ? 1 : (int) Module1.DeviceDataReadUInt16(dataPtr, (ushort) 6) != 65535 ? 0 : 1) != 0 ? 0 : 1;
 
     /// <summary>
     /// Writes an 8-byte header: flags, a zero byte, the block number, then the origin x and y
