@@ -12,7 +12,7 @@ internal partial class Module1
 	/// Reads one line of UTF-8 text into lpsz, which must hold at least nMax wide chars. Returns
 	/// null at end of file and throws a file exception on any other read failure.
 	/// </summary>
-	internal unsafe static char* cio(CStdioFile_UTF8* b, char* lpsz, uint nMax)
+	internal unsafe static char* CStdioFileUtf8ReadString(CStdioFile_UTF8* b, char* lpsz, uint nMax)
 	{
 		if ((nint)lpsz == 0)
 		{
@@ -74,7 +74,7 @@ internal partial class Module1
 	/// <summary>
 	/// Writes lpsz to the file as UTF-8 and throws a file exception if fputs reports failure.
 	/// </summary>
-	internal unsafe static void cip(CStdioFile_UTF8* b, char* lpsz)
+	internal unsafe static void CStdioFileUtf8WriteString(CStdioFile_UTF8* b, char* lpsz)
 	{
 		if ((nint)lpsz == 0)
 		{
@@ -237,7 +237,7 @@ internal partial class Module1
 		hjb((CObList*)((byte*)b + 4), (CObject*)value);
 	}
 
-	internal unsafe static void ckk(CObject* b, CDumpContext* dc)
+	internal unsafe static void ObjectDump(CObject* b, CDumpContext* dc)
 	{
 	}
 
@@ -245,21 +245,21 @@ internal partial class Module1
 	{
 	}
 
-	internal unsafe static void ckm(CObject* b, CArchive* ar)
+	internal unsafe static void ObjectSerialize(CObject* b, CArchive* ar)
 	{
 	}
 
 	/// <summary>
 	/// Appends newElement at the current count and returns the index it was stored at.
 	/// </summary>
-	internal unsafe static int cko(CByteArray* b, byte newElement)
+	internal unsafe static int ByteArrayAdd(CByteArray* b, byte newElement)
 	{
 		int result = *(int*)((nint)b + 8);
 		hja(b, result, newElement);
 		return result;
 	}
 
-	internal unsafe static void* ckp(uint nSize)
+	internal unsafe static void* OperatorNew(uint nSize)
 	{
 		return @new(nSize);
 	}
@@ -268,7 +268,7 @@ internal partial class Module1
 	/// Same advance-then-return pattern as DeviceWriteDataGetNext, but this returns the address of the node's data
 	/// slot, so the caller can replace the stored pointer.
 	/// </summary>
-	internal unsafe static CObject** ckq(CObList* b, __POSITION** rPosition)
+	internal unsafe static CObject** ObListGetNextSlot(CObList* b, __POSITION** rPosition)
 	{
 		CObList.CNode* ptr = (CObList.CNode*)*(int*)rPosition;
 		if ((nint)ptr == 0)
@@ -279,7 +279,7 @@ internal partial class Module1
 		return (CObject**)((byte*)ptr + 8);
 	}
 
-	internal unsafe static CObject* ibr(CObList* b, __POSITION** rPosition)
+	internal unsafe static CObject* ObListGetNext(CObList* b, __POSITION** rPosition)
 	{
 		CObList.CNode* ptr = (CObList.CNode*)*(int*)rPosition;
 		if ((nint)ptr == 0)
@@ -290,7 +290,7 @@ internal partial class Module1
 		return (CObject*)*(int*)((nint)ptr + 8);
 	}
 
-	internal unsafe static __POSITION* ckr(CObList* b)
+	internal unsafe static __POSITION* ObListGetHeadPosition(CObList* b)
 	{
 		return (__POSITION*)*(int*)((nint)b + 4);
 	}
@@ -419,21 +419,21 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static CSize* clm(CSize* b, int initCX, int initCY)
+	internal unsafe static CSize* ConstructSize(CSize* b, int initCX, int initCY)
 	{
 		*(int*)b = initCX;
 		*(int*)((nint)b + 4) = initCY;
 		return b;
 	}
 
-	internal unsafe static CPoint* cln(CPoint* b, int initX, int initY)
+	internal unsafe static CPoint* ConstructPoint(CPoint* b, int initX, int initY)
 	{
 		*(int*)b = initX;
 		*(int*)((nint)b + 4) = initY;
 		return b;
 	}
 
-	internal unsafe static CRect* clo(CRect* b)
+	internal unsafe static CRect* ConstructEmptyRect(CRect* b)
 	{
 		*(int*)b = 0;
 		*((int*)b + 1) = 0;
@@ -442,21 +442,21 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static CSize* clm(CSize* b)
+	internal unsafe static CSize* ConstructSize(CSize* b)
 	{
 		*(int*)b = 0;
 		*(int*)((nint)b + 4) = 0;
 		return b;
 	}
 
-	internal unsafe static CPoint* cln(CPoint* b)
+	internal unsafe static CPoint* ConstructPoint(CPoint* b)
 	{
 		*(int*)b = 0;
 		*(int*)((nint)b + 4) = 0;
 		return b;
 	}
 
-	internal unsafe static long clp(CTime* b)
+	internal unsafe static long TimeGetTime(CTime* b)
 	{
 		return *(long*)b;
 	}
@@ -465,7 +465,7 @@ internal partial class Module1
 	/// 0x8007000E (E_OUTOFMEMORY) maps to a memory exception. Every other HRESULT becomes an OLE
 	/// exception. Both calls throw, so this never returns.
 	/// </summary>
-	internal static void clr(int hr)
+	internal static void AtlThrow(int hr)
 	{
 		if (hr == -2147024882)
 		{
@@ -860,12 +860,12 @@ internal partial class Module1
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal unsafe static bool coq(bu* str1, bu* str2)
+	internal unsafe static bool CStringEqual(bu* str1, bu* str2)
 	{
 		return (byte)((hjq(str1, hiw((ci*)str2)) == 0) ? 1 : 0) != 0;
 	}
 
-	internal unsafe static CArchive* cor(CArchive* b, cl* str)
+	internal unsafe static CArchive* ArchiveWriteStringA(CArchive* b, cl* str)
 	{
 		// The length prefix is written first and the characters after it. Readers depend on this
 		// order.
@@ -876,9 +876,9 @@ internal partial class Module1
 
 	/// <summary>
 	/// Buffers of up to 128 bytes use the inline storage right after the pointer slot. Larger ones
-	/// are allocated from the heap, and cou frees only in that case.
+	/// are allocated from the heap, and DestroyTempBuffer frees only in that case.
 	/// </summary>
-	internal unsafe static db* cot(db* b, uint nElements)
+	internal unsafe static db* ConstructTempBuffer(db* b, uint nElements)
 	{
 		*(int*)b = 0;
 		uint num = 0u;
@@ -889,12 +889,12 @@ internal partial class Module1
 		}
 		else
 		{
-			// 0x80070216 reports arithmetic overflow through clr, which throws.
-			clr(-2147024362);
+			// 0x80070216 reports arithmetic overflow through AtlThrow, which throws.
+			AtlThrow(-2147024362);
 		}
 		if (num > 128u)
 		{
-			cpf(b, num);
+			TempBufferAllocateHeap(b, num);
 		}
 		else
 		{
@@ -903,22 +903,22 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static void cou(db* b)
+	internal unsafe static void DestroyTempBuffer(db* b)
 	{
 		nint num = (nint)b + 4;
 		nint num2 = *(int*)b;
 		if (!(num == num2))
 		{
-			cpa(b);
+			TempBufferFreeHeap(b);
 		}
 	}
 
-	internal unsafe static sbyte* cov(db* b)
+	internal unsafe static sbyte* TempBufferGetBuffer(db* b)
 	{
 		return (sbyte*)*(int*)b;
 	}
 
-	internal unsafe static dd* cow(dd* b, uint nElements)
+	internal unsafe static dd* ConstructTempBuffer(dd* b, uint nElements)
 	{
 		*(int*)b = 0;
 		uint num = 0u;
@@ -931,11 +931,11 @@ internal partial class Module1
 		}
 		else
 		{
-			clr(-2147024362);
+			AtlThrow(-2147024362);
 		}
 		if (num > 128u)
 		{
-			cpg(b, num);
+			TempBufferAllocateHeap(b, num);
 		}
 		else
 		{
@@ -944,22 +944,22 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static void cox(dd* b)
+	internal unsafe static void DestroyTempBuffer(dd* b)
 	{
 		nint num = (nint)b + 4;
 		nint num2 = *(int*)b;
 		if (!(num == num2))
 		{
-			cpc(b);
+			TempBufferFreeHeap(b);
 		}
 	}
 
-	internal unsafe static char* coy(dd* b)
+	internal unsafe static char* TempBufferGetBuffer(dd* b)
 	{
 		return (char*)*(int*)b;
 	}
 
-	internal unsafe static sbyte* coz(db* b, uint nElements)
+	internal unsafe static sbyte* TempBufferAllocate(db* b, uint nElements)
 	{
 		uint num = 0u;
 		ulong num2 = (ulong)nElements;
@@ -969,11 +969,11 @@ internal partial class Module1
 		}
 		else
 		{
-			clr(-2147024362);
+			AtlThrow(-2147024362);
 		}
 		if (num > 128u)
 		{
-			cpf(b, num);
+			TempBufferAllocateHeap(b, num);
 		}
 		else
 		{
@@ -982,12 +982,12 @@ internal partial class Module1
 		return (sbyte*)*(int*)b;
 	}
 
-	internal unsafe static void cpa(db* b)
+	internal unsafe static void TempBufferFreeHeap(db* b)
 	{
 		free((void*)*(int*)b);
 	}
 
-	internal unsafe static char* cpb(dd* b, uint nElements)
+	internal unsafe static char* TempBufferAllocate(dd* b, uint nElements)
 	{
 		uint num = 0u;
 		ulong num2 = (ulong)nElements * 2uL;
@@ -997,11 +997,11 @@ internal partial class Module1
 		}
 		else
 		{
-			clr(-2147024362);
+			AtlThrow(-2147024362);
 		}
 		if (num > 128u)
 		{
-			cpg(b, num);
+			TempBufferAllocateHeap(b, num);
 		}
 		else
 		{
@@ -1010,16 +1010,16 @@ internal partial class Module1
 		return (char*)*(int*)b;
 	}
 
-	internal unsafe static void cpc(dd* b)
+	internal unsafe static void TempBufferFreeHeap(dd* b)
 	{
 		free((void*)*(int*)b);
 	}
 
-	internal unsafe static sbyte* cpd(db* b, uint nBytes)
+	internal unsafe static sbyte* TempBufferAllocateBytes(db* b, uint nBytes)
 	{
 		if (nBytes > 128u)
 		{
-			cpf(b, nBytes);
+			TempBufferAllocateHeap(b, nBytes);
 		}
 		else
 		{
@@ -1028,11 +1028,11 @@ internal partial class Module1
 		return (sbyte*)*(int*)b;
 	}
 
-	internal unsafe static char* cpe(dd* b, uint nBytes)
+	internal unsafe static char* TempBufferAllocateBytes(dd* b, uint nBytes)
 	{
 		if (nBytes > 128u)
 		{
-			cpg(b, nBytes);
+			TempBufferAllocateHeap(b, nBytes);
 		}
 		else
 		{
@@ -1042,34 +1042,34 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// A malloc failure throws a memory exception through clr, so the stored pointer is never null.
+	/// A malloc failure throws a memory exception through AtlThrow, so the stored pointer is never null.
 	/// </summary>
-	internal unsafe static void cpf(db* b, uint nBytes)
+	internal unsafe static void TempBufferAllocateHeap(db* b, uint nBytes)
 	{
 		sbyte* ptr = (sbyte*)malloc(nBytes);
 		if ((nint)ptr == 0)
 		{
-			clr(-2147024882);
+			AtlThrow(-2147024882);
 		}
 		*(int*)b = (int)ptr;
 	}
 
-	internal unsafe static void cpg(dd* b, uint nBytes)
+	internal unsafe static void TempBufferAllocateHeap(dd* b, uint nBytes)
 	{
 		char* ptr = (char*)malloc(nBytes);
 		if ((nint)ptr == 0)
 		{
-			clr(-2147024882);
+			AtlThrow(-2147024882);
 		}
 		*(int*)b = (int)ptr;
 	}
 
-	internal unsafe static void* cph(uint nBytes)
+	internal unsafe static void* CrtAllocatorAllocate(uint nBytes)
 	{
 		return malloc(nBytes);
 	}
 
-	internal unsafe static void cpi(void* p)
+	internal unsafe static void CrtAllocatorFree(void* p)
 	{
 		free(p);
 	}
@@ -1095,7 +1095,7 @@ internal partial class Module1
 	/// <summary>
 	/// Returns the overflow HRESULT without writing *piResult when the product exceeds 32 bits.
 	/// </summary>
-	internal unsafe static int cpj(uint* piResult, uint iLeft, uint iRight)
+	internal unsafe static int AtlMultiply(uint* piResult, uint iLeft, uint iRight)
 	{
 		ulong num = (ulong)iLeft * (ulong)iRight;
 		if (num > 4294967295uL)
@@ -1109,7 +1109,7 @@ internal partial class Module1
 	/// <summary>
 	/// Throws on overflow instead of returning a code. For example, 0x10000 * 0x10000 throws.
 	/// </summary>
-	internal static uint cpk(uint tLeft, uint tRight)
+	internal static uint AtlMultiplyThrow(uint tLeft, uint tRight)
 	{
 		ulong num = (ulong)tLeft * (ulong)tRight;
 		uint result = 0u;
@@ -1120,22 +1120,22 @@ internal partial class Module1
 		}
 		else
 		{
-			clr(-2147024362);
+			AtlThrow(-2147024362);
 		}
 		return result;
 	}
 
-	internal unsafe static CPoint* cpm(CRect* b)
+	internal unsafe static CPoint* RectTopLeft(CRect* b)
 	{
 		return (CPoint*)b;
 	}
 
-	internal unsafe static int cpn(CPen* b, int nPenStyle, int nWidth, uint crColor)
+	internal unsafe static int PenCreate(CPen* b, int nPenStyle, int nWidth, uint crColor)
 	{
 		return hjy((CGdiObject*)b, (void*)CreatePen(nPenStyle, nWidth, crColor));
 	}
 
-	internal unsafe static CPoint* cpt(CRect* b)
+	internal unsafe static CPoint* RectBottomRight(CRect* b)
 	{
 		return (CPoint*)((byte*)b + 8);
 	}
@@ -1145,12 +1145,12 @@ internal partial class Module1
 		return (CPoint*)b;
 	}
 
-	internal unsafe static void cpu(CRect* b, int x, int y)
+	internal unsafe static void RectInflateRect(CRect* b, int x, int y)
 	{
 		InflateRect((tagRECT*)b, x, y);
 	}
 
-	internal unsafe static void cpv(CRect* b, int x, int y)
+	internal unsafe static void RectOffsetRect(CRect* b, int x, int y)
 	{
 		OffsetRect((tagRECT*)b, x, y);
 	}
@@ -1158,7 +1158,7 @@ internal partial class Module1
 	/// <summary>
 	/// Grows each side by its own amount, with left and top moved outward.
 	/// </summary>
-	internal unsafe static void cpu(CRect* c, int l, int t, int r, int b)
+	internal unsafe static void RectInflateRect(CRect* c, int l, int t, int r, int b)
 	{
 		*(int*)c = *(int*)c - l;
 		*((int*)c + 1) = *((int*)c + 1) - t;
@@ -1171,7 +1171,7 @@ internal partial class Module1
 		return DrawTextW(hdc, lpchText, cchText, lprc, format);
 	}
 
-	internal unsafe static void cqc(CArchive* b, void* lpBuf, uint nCount)
+	internal unsafe static void ArchiveEnsureRead(CArchive* b, void* lpBuf, uint nCount)
 	{
 		if (hka(b, lpBuf, nCount) != nCount)
 		{
@@ -1183,7 +1183,7 @@ internal partial class Module1
 	/// Reads an 8-byte point. A short read throws an archive exception (code 3), which signals end
 	/// of file.
 	/// </summary>
-	internal unsafe static CArchive* cqd(CArchive* ar, tagPOINT* point)
+	internal unsafe static CArchive* ArchiveReadPoint(CArchive* ar, tagPOINT* point)
 	{
 		if (hka(ar, point, 8u) != 8u)
 		{
@@ -1192,47 +1192,47 @@ internal partial class Module1
 		return ar;
 	}
 
-	internal unsafe static int cqg(CFont* b, tagLOGFONTW* lpLogFont)
+	internal unsafe static int FontCreateIndirect(CFont* b, tagLOGFONTW* lpLogFont)
 	{
 		return hjy((CGdiObject*)b, (void*)CreateFontIndirectW(lpLogFont));
 	}
 
-	internal unsafe static int cqh(CDC* b)
+	internal unsafe static int DcIsPrinting(CDC* b)
 	{
 		return *(int*)((nint)b + 12);
 	}
 
-	internal unsafe static int cqi(CRect* b, tagPOINT point)
+	internal unsafe static int RectPtInRect(CRect* b, tagPOINT point)
 	{
 		return PtInRect((tagRECT*)b, point);
 	}
 
-	internal unsafe static CSize* cqk(CRect* b, CSize* c)
+	internal unsafe static CSize* RectSize(CRect* b, CSize* c)
 	{
 		*(int*)c = *((int*)b + 2) - *(int*)b;
 		*((int*)c + 1) = *((int*)b + 3) - *((int*)b + 1);
 		return c;
 	}
 
-	internal unsafe static int cql(CByteArray* b)
+	internal unsafe static int ByteArrayGetCount(CByteArray* b)
 	{
 		return *(int*)((nint)b + 8);
 	}
 
 	/// <summary>
-	/// Bit 0 of the mode flags marks a loading archive. cqo returns its inverse, the storing case.
+	/// Bit 0 of the mode flags marks a loading archive. ArchiveIsStoring returns its inverse, the storing case.
 	/// </summary>
-	internal unsafe static int cqm(CArchive* b)
+	internal unsafe static int ArchiveIsLoading(CArchive* b)
 	{
 		return *(int*)((nint)b + 24) & 1;
 	}
 
-	internal unsafe static CArchive* ibt(CArchive* b, int* i)
+	internal unsafe static CArchive* ArchiveReadInt(CArchive* b, int* i)
 	{
 		return cqe(b, i);
 	}
 
-	internal unsafe static int cqo(CArchive* b)
+	internal unsafe static int ArchiveIsStoring(CArchive* b)
 	{
 		return ~*(int*)((nint)b + 24) & 1;
 	}
@@ -1241,7 +1241,7 @@ internal partial class Module1
 	/// The position must be non-null. The returned slot allows the stored pointer to be replaced in
 	/// place.
 	/// </summary>
-	internal unsafe static CObject** cqp(CObList* b, __POSITION* position)
+	internal unsafe static CObject** ObListGetAtSlot(CObList* b, __POSITION* position)
 	{
 		if ((nint)position == 0)
 		{
@@ -1250,12 +1250,12 @@ internal partial class Module1
 		return (CObject**)((byte*)position + 8);
 	}
 
-	internal unsafe static int cqq(CObList* b)
+	internal unsafe static int ObListGetCount(CObList* b)
 	{
 		return *(int*)((nint)b + 12);
 	}
 
-	internal unsafe static int cqr(CObList* b)
+	internal unsafe static int ObListGetSize(CObList* b)
 	{
 		return *(int*)((nint)b + 12);
 	}

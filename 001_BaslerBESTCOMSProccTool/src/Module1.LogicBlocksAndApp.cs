@@ -477,7 +477,7 @@ internal partial class Module1 {
 
     /// <summary>
     /// A null source gives a null copy; any other source is duplicated at its byte length, and a
-    /// failed allocation raises E_OUTOFMEMORY through clr.
+    /// failed allocation raises E_OUTOFMEMORY through AtlThrow.
     /// </summary>
     internal static unsafe ATL.CComBSTR* CComBSTRCopyConstruct(ATL.CComBSTR* b, ATL.CComBSTR* src) {
         char* result;
@@ -491,7 +491,7 @@ internal partial class Module1 {
         }
         *(int*)b = (int)result;
         if (*(int*)src != 0 && result == null) {
-            clr(-2147024882);
+            AtlThrow(-2147024882);
         }
         return b;
     }
@@ -527,7 +527,7 @@ internal partial class Module1 {
         if (num < 0) {
             *(short*)b = 10;
             *(int*)((nint)b + 8) = num;
-            clr(num);
+            AtlThrow(num);
         }
         return b;
     }
@@ -544,7 +544,7 @@ internal partial class Module1 {
         if (num < 0) {
             *(short*)b = 10;
             *(int*)((nint)b + 8) = num;
-            clr(num);
+            AtlThrow(num);
         }
     }
 
