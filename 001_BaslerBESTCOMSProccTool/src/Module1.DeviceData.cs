@@ -317,7 +317,7 @@ internal partial class Module1
 	/// Each configuration type keeps its own flag at a separate offset. Any other type reads as 0,
 	/// and the setters below ignore it.
 	/// </summary>
-	internal unsafe static int cld(CDraggableBlock* b, ConfigurationTypeLegacy type)
+	internal unsafe static int DraggableBlockGetDirty(CDraggableBlock* b, ConfigurationTypeLegacy type)
 	{
 		int result = 0;
 		switch (type)
@@ -335,7 +335,7 @@ internal partial class Module1
 		return result;
 	}
 
-	internal unsafe static void cle(CDraggableBlock* b, ConfigurationTypeLegacy type, int dirty)
+	internal unsafe static void DraggableBlockSetDirty(CDraggableBlock* b, ConfigurationTypeLegacy type, int dirty)
 	{
 		switch (type)
 		{
@@ -351,7 +351,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static int clf(CDraggableBlock* b, ConfigurationTypeLegacy type)
+	internal unsafe static int DraggableBlockGetSelected(CDraggableBlock* b, ConfigurationTypeLegacy type)
 	{
 		int result = 0;
 		switch (type)
@@ -369,7 +369,7 @@ internal partial class Module1
 		return result;
 	}
 
-	internal unsafe static void clg(CDraggableBlock* b, ConfigurationTypeLegacy type, int selected)
+	internal unsafe static void DraggableBlockSetSelected(CDraggableBlock* b, ConfigurationTypeLegacy type, int selected)
 	{
 		switch (type)
 		{
@@ -385,7 +385,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static int clh(CDraggableBlock* b, ConfigurationTypeLegacy type)
+	internal unsafe static int DraggableBlockGetVisible(CDraggableBlock* b, ConfigurationTypeLegacy type)
 	{
 		int result = 0;
 		switch (type)
@@ -403,7 +403,7 @@ internal partial class Module1
 		return result;
 	}
 
-	internal unsafe static void cli(CDraggableBlock* b, ConfigurationTypeLegacy type, int visible)
+	internal unsafe static void DraggableBlockSetVisible(CDraggableBlock* b, ConfigurationTypeLegacy type, int visible)
 	{
 		switch (type)
 		{
@@ -670,32 +670,32 @@ internal partial class Module1
 	/// <summary>
 	/// The type argument is unused; comment info keeps a single flag for all configuration types.
 	/// </summary>
-	internal unsafe static int cmy(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type)
+	internal unsafe static int UserAreaCommentInfoGetDirty(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type)
 	{
 		return *(int*)((nint)b + 172);
 	}
 
-	internal unsafe static void cmz(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, int dirty)
+	internal unsafe static void UserAreaCommentInfoSetDirty(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, int dirty)
 	{
 		*(int*)((nint)b + 172) = dirty;
 	}
 
-	internal unsafe static int cna(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type)
+	internal unsafe static int UserAreaCommentInfoGetSelected(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type)
 	{
 		return *(int*)((nint)b + 152);
 	}
 
-	internal unsafe static void cnb(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, int selected)
+	internal unsafe static void UserAreaCommentInfoSetSelected(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, int selected)
 	{
 		*(int*)((nint)b + 152) = selected;
 	}
 
-	internal unsafe static int cnc(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type)
+	internal unsafe static int UserAreaCommentInfoGetVisible(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type)
 	{
 		return *(int*)((nint)b + 156);
 	}
 
-	internal unsafe static void cnd(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, int visible)
+	internal unsafe static void UserAreaCommentInfoSetVisible(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, int visible)
 	{
 		*(int*)((nint)b + 156) = visible;
 	}
@@ -705,12 +705,12 @@ internal partial class Module1
 		hje((bu*)((byte*)b + 148));
 	}
 
-	internal unsafe static __POSITION* cng(CUserAreaCommentInfoTable* b)
+	internal unsafe static __POSITION* UserAreaCommentInfoTableGetHeadPosition(CUserAreaCommentInfoTable* b)
 	{
 		return (__POSITION*)*(int*)((nint)b + 8);
 	}
 
-	internal unsafe static CUserAreaCommentInfo* cnh(CUserAreaCommentInfoTable* b, __POSITION** pos)
+	internal unsafe static CUserAreaCommentInfo* UserAreaCommentInfoTableGetNext(CUserAreaCommentInfoTable* b, __POSITION** pos)
 	{
 		CObList.CNode* ptr = (CObList.CNode*)*(int*)pos;
 		if ((nint)ptr == 0)
@@ -725,7 +725,7 @@ internal partial class Module1
 	/// Appends a deep copy of every entry in table. The source list is not modified, and existing
 	/// entries are kept.
 	/// </summary>
-	internal unsafe static void cnm(CUserAreaCommentInfoTable* b, CUserAreaCommentInfoTable* table)
+	internal unsafe static void UserAreaCommentInfoTableAppendCopies(CUserAreaCommentInfoTable* b, CUserAreaCommentInfoTable* table)
 	{
 		for (__POSITION* ptr = (__POSITION*)*(int*)((nint)table + 8); (nint)ptr != 0; ptr = (__POSITION*)*(int*)ptr)
 		{
@@ -772,7 +772,7 @@ internal partial class Module1
 	/// after earlier entries were already written. Returns 1 when all succeed, including for an
 	/// empty table.
 	/// </summary>
-	internal unsafe static int cns(CUserAreaCommentInfoTable* b, CDeviceWriteData* buffer, uint* address, uint* maxAddress)
+	internal unsafe static int UserAreaCommentInfoTableWriteData(CUserAreaCommentInfoTable* b, CDeviceWriteData* buffer, uint* address, uint* maxAddress)
 	{
 		for (__POSITION* ptr = (__POSITION*)*(int*)((nint)b + 8); (nint)ptr != 0; ptr = (__POSITION*)*(int*)ptr)
 		{
@@ -789,7 +789,7 @@ internal partial class Module1
 		return 1;
 	}
 
-	internal unsafe static void cnt(CUserAreaCommentInfoTable* b, CDC* pDC, DrawParams* @params)
+	internal unsafe static void UserAreaCommentInfoTableDraw(CUserAreaCommentInfoTable* b, CDC* pDC, DrawParams* @params)
 	{
 		__POSITION* ptr = (__POSITION*)*(int*)((nint)b + 8);
 		if ((nint)ptr != 0)
@@ -801,15 +801,15 @@ internal partial class Module1
 				{
 					AfxThrowInvalidArgException();
 				}
-				// The position is advanced before drawing, so coc never sees the iterator.
+				// The position is advanced before drawing, so UserAreaCommentInfoDraw never sees the iterator.
 				ptr = (__POSITION*)*(int*)ptr;
-				coc((CUserAreaCommentInfo*)*((int*)ptr2 + 2), pDC, @params);
+				UserAreaCommentInfoDraw((CUserAreaCommentInfo*)*((int*)ptr2 + 2), pDC, @params);
 			}
 			while ((nint)ptr != 0);
 		}
 	}
 
-	internal unsafe static CUserAreaCommentInfo* cnv(CUserAreaCommentInfoTable* b, int index)
+	internal unsafe static CUserAreaCommentInfo* UserAreaCommentInfoTableGetAt(CUserAreaCommentInfoTable* b, int index)
 	{
 		__POSITION* ptr = hkd((CObList*)((byte*)b + 4), index);
 		if ((nint)ptr != 0)
@@ -854,9 +854,9 @@ internal partial class Module1
 	/// <summary>
 	/// The type and highlights arguments are ignored; it draws the same way for every type.
 	/// </summary>
-	internal unsafe static void coc(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, CDC* pDC, DrawParams* @params, CObList* highlights)
+	internal unsafe static void UserAreaCommentInfoDraw(CUserAreaCommentInfo* b, ConfigurationTypeLegacy type, CDC* pDC, DrawParams* @params, CObList* highlights)
 	{
-		coc(b, pDC, @params);
+		UserAreaCommentInfoDraw(b, pDC, @params);
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
@@ -1260,39 +1260,39 @@ internal partial class Module1
 		return *(int*)((nint)b + 12);
 	}
 
-	internal unsafe static uint cqt(CAddressListEntry* b)
+	internal unsafe static uint AddressListEntryGetStartAddress(CAddressListEntry* b)
 	{
 		return (uint)(*(int*)((nint)b + 8));
 	}
 
-	internal unsafe static uint cqu(CAddressListEntry* b)
+	internal unsafe static uint AddressListEntryGetEndAddress(CAddressListEntry* b)
 	{
 		return (uint)(*(int*)((nint)b + 12));
 	}
 
-	internal unsafe static int cqv(CAddressList* b)
+	internal unsafe static int AddressListGetCount(CAddressList* b)
 	{
 		return *(int*)((nint)b + 12);
 	}
 
-	internal unsafe static uint cqw(CNumberIO* b)
+	internal unsafe static uint NumberIOGetInteger(CNumberIO* b)
 	{
 		return (uint)(*(int*)((nint)b + 4));
 	}
 
-	internal unsafe static float cqx(CNumberIO* b)
+	internal unsafe static float NumberIOGetNumber(CNumberIO* b)
 	{
 		return *(float*)((nint)b + 8);
 	}
 
-	internal unsafe static CNumberIO* cqy(CNumberIO* b, CNumberIO* other)
+	internal unsafe static CNumberIO* AssignNumberIO(CNumberIO* b, CNumberIO* other)
 	{
 		*(int*)((nint)b + 4) = *(int*)((nint)other + 4);
 		*(float*)((nint)b + 8) = *(float*)((nint)other + 8);
 		return b;
 	}
 
-	internal unsafe static BlockIODataType cqz(CProgramBlockIO* b)
+	internal unsafe static BlockIODataType ProgramBlockIOGetDataType(CProgramBlockIO* b)
 	{
 		return (BlockIODataType)(*(int*)((nint)b + 36));
 	}

@@ -520,7 +520,7 @@ internal partial class Module1
     {
         // The diagram drawn is the one selected by the view's current configuration type, stored
         // at offset 272.
-        cnt(dus(*(CFCAdminDoc**)((nint)b + 176), (ConfigurationTypeLegacy)(*(int*)((nint)b + 272))), pDC, @params);
+        UserAreaCommentInfoTableDraw(dus(*(CFCAdminDoc**)((nint)b + 176), (ConfigurationTypeLegacy)(*(int*)((nint)b + 272))), pDC, @params);
     }
 
     /// <summary>
