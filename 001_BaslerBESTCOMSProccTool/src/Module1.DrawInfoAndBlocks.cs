@@ -6,10 +6,10 @@ internal partial class Module1
 {
 	/// <summary>
 	/// Maps a stored state index to a ControllerState: 0 gives 7, 1 through 5 give 2 through 6, and
-	/// anything else, including negative values, gives 1. It is the inverse of ghp for states 2 to
+	/// anything else, including negative values, gives 1. It is the inverse of StateDlgControllerStateToIndex for states 2 to
 	/// 7.
 	/// </summary>
-	internal unsafe static ControllerState gho(CStateDlg* b, int stateValue)
+	internal unsafe static ControllerState StateDlgIndexToControllerState(CStateDlg* b, int stateValue)
 	{
 		switch (stateValue)
 		{
@@ -31,10 +31,10 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Inverse of gho: states 2 to 6 map to indices 1 to 5 and state 7 maps to 0. State 1 and any
+	/// Inverse of StateDlgIndexToControllerState: states 2 to 6 map to indices 1 to 5 and state 7 maps to 0. State 1 and any
 	/// other value yield -1, so callers must treat -1 as "no index".
 	/// </summary>
-	internal unsafe static int ghp(CStateDlg* b, ControllerState state)
+	internal unsafe static int StateDlgControllerStateToIndex(CStateDlg* b, ControllerState state)
 	{
 		// Subtracting 2 makes state 2 the zero case, so the six states 2 to 7 become cases 0 to 5.
 		// For example, state 7 becomes 5 and returns index 0.
@@ -55,7 +55,7 @@ internal partial class Module1
 	/// five controls gets style value 5 for states 1 to 5, and the others get 0. State 6 is handled
 	/// separately.
 	/// </summary>
-	internal unsafe static void ghq(CStateDlg* b)
+	internal unsafe static void StateDlgRefreshFirstGroup(CStateDlg* b)
 	{
 		int num;
 		int num2;
@@ -135,7 +135,7 @@ internal partial class Module1
 			switch (*(int*)((nint)b + 2392))
 			{
 				// A stored selection of 5 is replaced by the index of the current state, using the
-				// same mapping as ghp. A state outside 2 to 7 leaves -1 here.
+				// same mapping as StateDlgControllerStateToIndex. A state outside 2 to 7 leaves -1 here.
 				case 5:
 					*(int*)((nint)b + 2392) = (*(int*)((nint)b + 2404) - 2) switch
 					{
@@ -152,7 +152,7 @@ internal partial class Module1
 			hqt((CWnd*)((nint)b + 2008), 0);
 		}
 		// The control at 2272 is enabled only when the state is 3 and the selection is index 2. In
-		// every other case it is disabled and the pending flag at 2388 is reset, so ghu cannot act
+		// every other case it is disabled and the pending flag at 2388 is reset, so StateDlgSendStateRequest cannot act
 		// on a stale request.
 		if (*(int*)((nint)b + 2404) == 3 && *(int*)((nint)b + 2392) == 2)
 		{
@@ -234,13 +234,13 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// The state is stored before ghq runs because ghq reads it from offset 2404. The two address
+	/// The state is stored before StateDlgRefreshFirstGroup runs because StateDlgRefreshFirstGroup reads it from offset 2404. The two address
 	/// bytes are kept in order at 2396 and then 2397.
 	/// </summary>
-	internal unsafe static void ghr(CStateDlg* b, ControllerState newState, byte address1, byte address2)
+	internal unsafe static void StateDlgSetFirstGroupState(CStateDlg* b, ControllerState newState, byte address1, byte address2)
 	{
 		*(int*)((nint)b + 2404) = (int)newState;
-		ghq(b);
+		StateDlgRefreshFirstGroup(b);
 		*(byte*)((nint)b + 2396) = address1;
 		*(byte*)((nint)b + 2397) = address2;
 		hph((CWnd*)b, 0);
@@ -251,7 +251,7 @@ internal partial class Module1
 	/// select one control, and states 5 and 6 share the control at 1120. Any other value clears
 	/// them all.
 	/// </summary>
-	internal unsafe static void ghs(CStateDlg* b)
+	internal unsafe static void StateDlgRefreshSecondGroup(CStateDlg* b)
 	{
 		int num;
 		if (*(int*)((nint)b + 2408) != 1)
@@ -313,13 +313,13 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Mirrors ghr for the second group, but the address bytes are stored swapped: address1 goes to
+	/// Mirrors StateDlgSetFirstGroupState for the second group, but the address bytes are stored swapped: address1 goes to
 	/// 2399 and address2 to 2398.
 	/// </summary>
-	internal unsafe static void ght(CStateDlg* b, ControllerState newState, byte address1, byte address2)
+	internal unsafe static void StateDlgSetSecondGroupState(CStateDlg* b, ControllerState newState, byte address1, byte address2)
 	{
 		*(int*)((nint)b + 2408) = (int)newState;
-		ghs(b);
+		StateDlgRefreshSecondGroup(b);
 		*(byte*)((nint)b + 2399) = address1;
 		*(byte*)((nint)b + 2398) = address2;
 		hph((CWnd*)b, 0);
@@ -330,7 +330,7 @@ internal partial class Module1
 	/// request is issued and the flag is cleared. Otherwise a transition is sent only when the
 	/// selection differs from the current state.
 	/// </summary>
-	internal unsafe static void ghu(CStateDlg* b)
+	internal unsafe static void StateDlgSendStateRequest(CStateDlg* b)
 	{
 		hph((CWnd*)b, 1);
 		int num = *(int*)((nint)b + 2392);
@@ -374,7 +374,7 @@ internal partial class Module1
 	/// <summary>
 	/// Message 240 is BM_GETCHECK, so this returns the button's check state.
 	/// </summary>
-	internal unsafe static int ghw(CButton* b)
+	internal unsafe static int ButtonGetCheck(CButton* b)
 	{
 		return SendMessageW(*(int*)((nint)b + 32), 240u, 0u, 0);
 	}
