@@ -421,7 +421,7 @@ internal partial class Module1
 	/// <summary>
 	/// Passing negated amounts shrinks the rectangle. For example, x=2 narrows each side by 2.
 	/// </summary>
-	internal unsafe static void gih(CRect* b, int x, int y)
+	internal unsafe static void RectDeflateRect(CRect* b, int x, int y)
 	{
 		InflateRect((tagRECT*)b, -x, -y);
 	}
@@ -430,29 +430,29 @@ internal partial class Module1
 	/// Center point using integer division, so results are truncated toward zero. For example, left
 	/// 1 and right 4 give 2.
 	/// </summary>
-	internal unsafe static CPoint* gii(CRect* b, CPoint* c)
+	internal unsafe static CPoint* RectCenterPoint(CRect* b, CPoint* c)
 	{
 		*(int*)c = (*(int*)((nint)b + 8) + *(int*)b) / 2;
 		*(int*)((nint)c + 4) = (*(int*)((nint)b + 12) + *(int*)((nint)b + 4)) / 2;
 		return c;
 	}
 
-	internal unsafe static int gij(CDC* b, tagRECT* lpRect)
+	internal unsafe static int DcEllipse(CDC* b, tagRECT* lpRect)
 	{
 		return Ellipse(*(int*)((nint)b + 4), *(int*)lpRect, *(int*)((nint)lpRect + 4), *(int*)((nint)lpRect + 8), *(int*)((nint)lpRect + 12));
 	}
 
-	internal unsafe static CWnd* gik(CDC* b)
+	internal unsafe static CWnd* DcGetWindow(CDC* b)
 	{
 		return hqv(WindowFromDC(*(int*)((nint)b + 4)));
 	}
 
-	internal unsafe static int gil(CStringArray* b)
+	internal unsafe static int StringArrayGetCount(CStringArray* b)
 	{
 		return *(int*)((nint)b + 8);
 	}
 
-	internal unsafe static CTimeMSec* gim(CTimeMSec* b)
+	internal unsafe static CTimeMSec* ConstructCTimeMSec(CTimeMSec* b)
 	{
 		*(double*)b = 0.0;
 		*(int*)((nint)b + 8) = 0;
@@ -462,7 +462,7 @@ internal partial class Module1
 	/// <summary>
 	/// A millisecond value above 999 is stored as 0 rather than being carried into the date.
 	/// </summary>
-	internal unsafe static CTimeMSec* gim(CTimeMSec* b, double dtSrc, uint milliseconds)
+	internal unsafe static CTimeMSec* ConstructCTimeMSec(CTimeMSec* b, double dtSrc, uint milliseconds)
 	{
 		*(double*)b = dtSrc;
 		*(int*)((nint)b + 8) = 0;
@@ -495,7 +495,7 @@ internal partial class Module1
 		};
 	}
 
-	internal unsafe static double giu(CTimeMSec* b)
+	internal unsafe static double TimeMSecGetDate(CTimeMSec* b)
 	{
 		return *(double*)b;
 	}
@@ -503,7 +503,7 @@ internal partial class Module1
 	/// <summary>
 	/// Values of 1000 or more are stored as 0, which keeps the field within 0 to 999.
 	/// </summary>
-	internal unsafe static void giw(CTimeMSec* b, uint* milliseconds)
+	internal unsafe static void TimeMSecSetMilliseconds(CTimeMSec* b, uint* milliseconds)
 	{
 		uint num = *milliseconds;
 		if (num < 1000u)
@@ -516,14 +516,14 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static COleDateTime* gix(COleDateTime* b, double dtSrc)
+	internal unsafe static COleDateTime* ConstructOleDateTime(COleDateTime* b, double dtSrc)
 	{
 		*(double*)b = dtSrc;
 		*(int*)((nint)b + 8) = 0;
 		return b;
 	}
 
-	internal unsafe static COleDateTime* gix(COleDateTime* b)
+	internal unsafe static COleDateTime* ConstructOleDateTime(COleDateTime* b)
 	{
 		*(double*)b = 0.0;
 		*(int*)((nint)b + 8) = 0;
@@ -819,19 +819,19 @@ internal partial class Module1
 	/// <summary>
 	/// Null wrappers are passed on as null handles.
 	/// </summary>
-	internal unsafe static int goc(CDC* b, CRgn* pRgn, CBrush* pBrush)
+	internal unsafe static int DcFillRgn(CDC* b, CRgn* pRgn, CBrush* pBrush)
 	{
 		void* ptr = (pRgn != null) ? *(void**)((nint)pRgn + 4) : null;
 		void* ptr2 = (pBrush != null) ? *(void**)((nint)pBrush + 4) : null;
 		return FillRgn(*(int*)((nint)b + 4), (HRGN__*)ptr, (HBRUSH__*)ptr2);
 	}
 
-	internal unsafe static int god(CRgn* b, int x1, int y1, int x2, int y2)
+	internal unsafe static int RgnCreateElliptic(CRgn* b, int x1, int y1, int x2, int y2)
 	{
 		return hjy((CGdiObject*)b, (void*)CreateEllipticRgn(x1, y1, x2, y2));
 	}
 
-	internal unsafe static void gof(CDC* b, tagRECT* lpRect, CBrush* pBrush)
+	internal unsafe static void DcFillRect(CDC* b, tagRECT* lpRect, CBrush* pBrush)
 	{
 		void* intPtr = (pBrush != null) ? *(void**)((nint)pBrush + 4) : null;
 		FillRect(*(int*)((nint)b + 4), lpRect, (HBRUSH__*)intPtr);
@@ -841,7 +841,7 @@ internal partial class Module1
 	/// It returns 1 only when the stock handle is non-null, and the handle is stored even when it
 	/// is null.
 	/// </summary>
-	internal unsafe static int gog(CGdiObject* b, int nIndex)
+	internal unsafe static int GdiObjectCreateStockObject(CGdiObject* b, int nIndex)
 	{
 		void* ptr = GetStockObject(nIndex);
 		*(void**)((nint)b + 4) = ptr;
@@ -851,7 +851,7 @@ internal partial class Module1
 	/// <summary>
 	/// Last valid index. An empty array gives -1.
 	/// </summary>
-	internal unsafe static int goh(CStringArray* b)
+	internal unsafe static int StringArrayGetUpperBound(CStringArray* b)
 	{
 		return *(int*)((nint)b + 8) - 1;
 	}
@@ -1128,7 +1128,7 @@ internal partial class Module1
 	/// are reflected around their floor. For example, -1.25 gives floor -2, and -2 - (-1.25) + -2 =
 	/// -2.75.
 	/// </summary>
-	internal static double grd(double f)
+	internal static double OleDateTimeDateFromDouble(double f)
 	{
 		if (f > -5.787037037037037E-06)
 		{
@@ -1139,10 +1139,10 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// The reverse of grd, using ceil. For example, -2.75 gives ceil -2, and -2 - (-2.75 - -2) =
+	/// The reverse of OleDateTimeDateFromDouble, using ceil. For example, -2.75 gives ceil -2, and -2 - (-2.75 - -2) =
 	/// -1.25.
 	/// </summary>
-	internal static double gre(double date)
+	internal static double OleDateTimeDoubleFromDate(double date)
 	{
 		if (date > -5.787037037037037E-06)
 		{
@@ -1152,7 +1152,7 @@ internal partial class Module1
 		return num - (date - num);
 	}
 
-	internal unsafe static double grf(COleDateTimeSpan* b)
+	internal unsafe static double OleDateTimeSpanGetTotalDays(COleDateTimeSpan* b)
 	{
 		return *(double*)b;
 	}
@@ -1161,7 +1161,7 @@ internal partial class Module1
 	/// A span beyond ±3615897 days has its status set to 1, and a span within range keeps its
 	/// current status.
 	/// </summary>
-	internal unsafe static void grh(COleDateTimeSpan* b)
+	internal unsafe static void OleDateTimeSpanCheckRange(COleDateTimeSpan* b)
 	{
 		if (*(double*)b < -3615897.0 || *(double*)b > 3615897.0)
 		{
@@ -1173,7 +1173,7 @@ internal partial class Module1
 	/// Converts to fractional days. For example, 1 day and 12 hours gives 1.5. The status is reset
 	/// to 0 and set to 1 when the result exceeds ±3615897 days.
 	/// </summary>
-	internal unsafe static void gri(COleDateTimeSpan* b, int lDays, int nHours, int nMins, int nSecs)
+	internal unsafe static void OleDateTimeSpanSetDateTimeSpan(COleDateTimeSpan* b, int lDays, int nHours, int nMins, int nSecs)
 	{
 		double num = (double)nHours / 24.0 + (double)lDays + (double)nMins / 1440.0 + (double)nSecs / 86400.0;
 		*(double*)b = num;
@@ -1184,7 +1184,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static COleDateTimeSpan* grj(COleDateTimeSpan* b, int lDays, int nHours, int nMins, int nSecs)
+	internal unsafe static COleDateTimeSpan* ConstructOleDateTimeSpan(COleDateTimeSpan* b, int lDays, int nHours, int nMins, int nSecs)
 	{
 		double num = (double)nHours / 24.0 + (double)lDays + (double)nMins / 1440.0 + (double)nSecs / 86400.0;
 		*(double*)b = num;
@@ -1196,7 +1196,7 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static CFile* grk(CArchive* b)
+	internal unsafe static CFile* ArchiveGetFile(CArchive* b)
 	{
 		return *(CFile**)((nint)b + 36);
 	}
