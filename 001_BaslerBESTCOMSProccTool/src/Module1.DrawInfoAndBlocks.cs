@@ -388,7 +388,7 @@ internal partial class Module1
 	/// Assignment: all three arrays are emptied first and then copied from other, so the three stay
 	/// parallel afterwards.
 	/// </summary>
-	internal unsafe static CSymbols* gid(CSymbols* b, CSymbols* other)
+	internal unsafe static CSymbols* AssignSymbols(CSymbols* b, CSymbols* other)
 	{
 		how((CStringArray*)((nint)b + 4), 0, -1);
 		how((CStringArray*)((nint)b + 24), 0, -1);
@@ -408,7 +408,7 @@ internal partial class Module1
 	/// Appends one entry to each of the three parallel arrays, with the name, description and type
 	/// at the same index. It returns that index, which is the old count of the type array.
 	/// </summary>
-	internal unsafe static int gie(CSymbols* b, bu* name, bu* description, SymbolType type)
+	internal unsafe static int SymbolsAdd(CSymbols* b, bu* name, bu* description, SymbolType type)
 	{
 		hnj((CStringArray*)((nint)b + 4), *(int*)((nint)b + 4 + 8), name);
 		hnj((CStringArray*)((nint)b + 24), *(int*)((nint)b + 24 + 8), description);
@@ -530,17 +530,17 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static void gjb(CUserAreaBlockInfo* b)
+	internal unsafe static void UserAreaBlockInfoDestroy(CUserAreaBlockInfo* b)
 	{
 		hje((bu*)((nint)b + 8));
 	}
 
-	internal unsafe static void gjd(CUserAreaInputInfo* b)
+	internal unsafe static void UserAreaInputInfoDestroy(CUserAreaInputInfo* b)
 	{
 		hje((bu*)((nint)b + 12));
 	}
 
-	internal unsafe static void gjf(CUserAreaOutputInfo* b)
+	internal unsafe static void UserAreaOutputInfoDestroy(CUserAreaOutputInfo* b)
 	{
 		hje((bu*)((nint)b + 8));
 	}
@@ -635,7 +635,7 @@ internal partial class Module1
 	/// A zero is appended to the word array before the object is added, so the two arrays stay
 	/// index-aligned. It returns the new object's index.
 	/// </summary>
-	internal unsafe static int gkz(CUserDefs* b, CUserDefsEntry* def)
+	internal unsafe static int UserDefsAdd(CUserDefs* b, CUserDefsEntry* def)
 	{
 		CWordArray* param = (CWordArray*)((nint)b + 24);
 		hkp(param, *(int*)((nint)b + 24 + 8), 0);
@@ -686,7 +686,7 @@ internal partial class Module1
 		return *(int*)((nint)b + 12);
 	}
 
-	internal unsafe static CDC* glv(CDrawInfo* b)
+	internal unsafe static CDC* DrawInfoGetDC(CDrawInfo* b)
 	{
 		return *(CDC**)((nint)b + 4);
 	}
@@ -781,7 +781,7 @@ internal partial class Module1
 		return *(int*)((nint)b + 52);
 	}
 
-	internal unsafe static void gnp(CAndBlock* b, int* blockWidth)
+	internal unsafe static void AndBlockGetBlockWidth(CAndBlock* b, int* blockWidth)
 	{
 		*blockWidth = 171;
 	}
@@ -796,7 +796,7 @@ internal partial class Module1
 		*length = 54;
 	}
 
-	internal unsafe static void gns(CAndBlock* b, int* fontHeight)
+	internal unsafe static void AndBlockGetFontHeight(CAndBlock* b, int* fontHeight)
 	{
 		*fontHeight = -16;
 	}
@@ -866,22 +866,22 @@ internal partial class Module1
 		return (CTimeMSec*)((nint)b + 80);
 	}
 
-	internal unsafe static ushort gol(CEventInfo* b)
+	internal unsafe static ushort EventInfoGetTime(CEventInfo* b)
 	{
 		return *(ushort*)((nint)b + 96);
 	}
 
-	internal unsafe static uint gom(CEventInfo* b)
+	internal unsafe static uint EventInfoGetNumSamples(CEventInfo* b)
 	{
 		return *(uint*)((nint)b + 224);
 	}
 
-	internal unsafe static int gon(CEventInfo* b)
+	internal unsafe static int EventInfoGetTriggerPoint(CEventInfo* b)
 	{
 		return *(int*)((nint)b + 228);
 	}
 
-	internal unsafe static uint goo(CEventInfo* b)
+	internal unsafe static uint EventInfoGetSampleRate(CEventInfo* b)
 	{
 		return *(uint*)((nint)b + 232);
 	}
@@ -891,12 +891,12 @@ internal partial class Module1
 		*(uint*)((nint)b + 236) = *size;
 	}
 
-	internal unsafe static int goq(CEventInfo* b)
+	internal unsafe static int EventInfoGetValid(CEventInfo* b)
 	{
 		return *(int*)((nint)b + 268);
 	}
 
-	internal unsafe static uint gor(CEventInfo* b)
+	internal unsafe static uint EventInfoGetSize(CEventInfo* b)
 	{
 		return *(uint*)((nint)b + 292);
 	}
@@ -936,17 +936,17 @@ internal partial class Module1
 		hql((CByteArray*)((nint)b + 320), array);
 	}
 
-	internal unsafe static void goz(CEventInfo* b, int* status)
+	internal unsafe static void EventInfoSetStatus(CEventInfo* b, int* status)
 	{
 		*(int*)((nint)b + 340) = *status;
 	}
 
-	internal unsafe static void gpa(CEventInfo* b, CTimeMSec* time)
+	internal unsafe static void EventInfoSetStartTime(CEventInfo* b, CTimeMSec* time)
 	{
 		gio((CTimeMSec*)((nint)b + 344), time);
 	}
 
-	internal unsafe static void gpb(CEventInfo* b, uint* msec)
+	internal unsafe static void EventInfoSetMilliseconds(CEventInfo* b, uint* msec)
 	{
 		*(uint*)((nint)b + 360) = *msec;
 	}
@@ -961,7 +961,7 @@ internal partial class Module1
 		return (bu*)((nint)b + 4);
 	}
 
-	internal unsafe static void gpe(CAssignmentInfo* b, bu* msg)
+	internal unsafe static void AssignmentInfoSetMessage(CAssignmentInfo* b, bu* msg)
 	{
 		hiv((bu*)((nint)b + 12), msg);
 	}
@@ -1201,7 +1201,7 @@ internal partial class Module1
 		return *(CFile**)((nint)b + 36);
 	}
 
-	internal unsafe static uint grl(CEventInfo* b)
+	internal unsafe static uint EventInfoGetNumChannels(CEventInfo* b)
 	{
 		return *(uint*)((nint)b + 220);
 	}
