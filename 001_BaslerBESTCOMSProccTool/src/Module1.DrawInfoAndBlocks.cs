@@ -1001,12 +1001,12 @@ internal partial class Module1
 		return (CDWordArray*)((nint)b + 344);
 	}
 
-	internal unsafe static int gpm(CDLBlock* b)
+	internal unsafe static int DLBlockGetFixed(CDLBlock* b)
 	{
 		return *(int*)((nint)b + 368);
 	}
 
-	internal unsafe static void gpn(CDLBlock* b, int* setFixed)
+	internal unsafe static void DLBlockSetFixed(CDLBlock* b, int* setFixed)
 	{
 		*(int*)((nint)b + 368) = *setFixed;
 	}
@@ -1015,7 +1015,7 @@ internal partial class Module1
 	/// If the constructor throws, the finally block frees the allocated memory, so a failed
 	/// construction does not leak the 380 bytes.
 	/// </summary>
-	internal unsafe static CObject* gpo()
+	internal unsafe static CObject* DLBlockCreateObject()
 	{
 		CDLBlock* ptr = (CDLBlock*)@new(380u);
 		bool flag = false;
@@ -1040,7 +1040,7 @@ internal partial class Module1
 		return hot();
 	}
 
-	internal unsafe static IEvent* gpz(CDLBlock* b)
+	internal unsafe static IEvent* DLBlockGetIEvent(CDLBlock* b)
 	{
 		nint result;
 		if ((nint)b - 4 != 0)
@@ -1067,7 +1067,7 @@ internal partial class Module1
 	/// Copies the block's event fields into the event info at the offsets that the CEventInfo
 	/// accessors read, such as the type at 72, the time at 344 and the milliseconds at 360.
 	/// </summary>
-	internal unsafe static void gqs(CDLBlock* b, int* eventInfo)
+	internal unsafe static void DLBlockCopyToEventInfo(CDLBlock* b, int* eventInfo)
 	{
 		hiv((bu*)((nint)eventInfo + 64), (bu*)((nint)b + 32));
 		*(int*)((nint)eventInfo + 68) = *(int*)((nint)b + 36);
@@ -1095,7 +1095,7 @@ internal partial class Module1
 	/// The first call allocates and copies the device data into offset 340. Later calls update the
 	/// existing copy in place.
 	/// </summary>
-	internal unsafe static void gqu(CDLBlock* b, CDeviceData* pDeviceData)
+	internal unsafe static void DLBlockAppendDeviceData(CDLBlock* b, CDeviceData* pDeviceData)
 	{
 		uint num = *(uint*)((nint)b + 340);
 		if (num == 0)
@@ -1226,7 +1226,7 @@ internal partial class Module1
 		return hot();
 	}
 
-	internal unsafe static IEvent* gsa(CERBlock* b)
+	internal unsafe static IEvent* ERBlockGetIEvent(CERBlock* b)
 	{
 		nint result;
 		if ((nint)b - 4 != 0)
