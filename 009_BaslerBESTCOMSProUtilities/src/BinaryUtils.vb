@@ -623,7 +623,7 @@ Public NotInheritable Class BinaryUtils
             End If
 
             '   Now that the specified bit number is figured out the state can be set
-            byteArray(elementNumber) = CByte(byteArray(elementNumber) Or CByte(Math.Pow(2, elementBitNumber)))
+            byteArray(elementNumber) = byteArray(elementNumber) Or CByte(Math.Pow(2, elementBitNumber))
 
         Else    'state = False
 
@@ -638,7 +638,7 @@ Public NotInheritable Class BinaryUtils
             End If
 
             '   Now that the specified bit number is figured out the state can be set
-            byteArray(elementNumber) = CByte(byteArray(elementNumber) And Not CByte(Math.Pow(2, elementBitNumber)))
+            byteArray(elementNumber) = byteArray(elementNumber) And Not CByte(Math.Pow(2, elementBitNumber))
 
         End If
         '======================================================================
@@ -825,10 +825,10 @@ Public NotInheritable Class BinaryUtils
             ' shift is 7 - 1 = 6 (mask &H40); with Bit0LocationOnRight it is 1 (mask &H02).
             If bitOrder = BitOrderingEnum.Bit0LocationOnLeft Then
                 ' The bit order is left to right (0-7)
-                state = CInt((CInt(byteArray(elementNumber)) >> (7 - elementBitNumber)) And 1)
+                state = (CInt(byteArray(elementNumber)) >> (7 - elementBitNumber)) And 1
             Else
                 ' The bit order is right to left (7-0)
-                state = CInt((CInt(byteArray(elementNumber)) >> (elementBitNumber And &H7)) And 1)
+                state = (CInt(byteArray(elementNumber)) >> (elementBitNumber And &H7)) And 1
             End If
 
             'Examine the least significant bit of the shifted value to determine if the bit is

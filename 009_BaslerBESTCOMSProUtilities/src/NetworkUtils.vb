@@ -42,7 +42,7 @@ Public NotInheritable Class NetworkUtils
     Dim host As UInt32 = source
     If BitConverter.IsLittleEndian Then
       ' Reverse the bytes
-      host = (CType(source >> 24 And &HFFL, UInteger)) Or (CType(source >> 8 And &HFF00L, UInteger)) Or (CType(source << 8 And &HFF0000L, UInteger)) Or (CType(source << 24, UInteger))
+      host = (CType(source >> 24 And &HFFL, UInteger)) Or (CType(source >> 8 And &HFF00L, UInteger)) Or (CType(source << 8 And &HFF0000L, UInteger)) Or (source << 24)
     End If
     Return host
   End Function

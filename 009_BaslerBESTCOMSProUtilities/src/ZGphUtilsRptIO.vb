@@ -198,7 +198,7 @@ Public NotInheritable Class ZGphUtilsRptIO
     ''' <returns>Найдены ли элементы типа "ZedGraphControl"</returns>
     Private Shared Function FindZedGraphControls(ByVal ctrl As System.Windows.Forms.Control, ByVal ctrlList As List(Of System.Windows.Forms.Control)) As Boolean
         If TypeOf (ctrl) Is ZedGraphControl Then
-            ctrlList.Add(CType(ctrl, System.Windows.Forms.Control))
+            ctrlList.Add(ctrl)
 
             Return True
 

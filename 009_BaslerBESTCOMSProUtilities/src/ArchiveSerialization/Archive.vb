@@ -217,7 +217,7 @@ Namespace ArchiveSerialization
                      writer.Write(CByte(&HFF))
                      writer.Write(CUShort(&HFFFF))
                      ' Length is in next four bytes.
-                     writer.Write(CInt(buffer.Length))
+                     writer.Write(buffer.Length)
                   Case Else
                      writer.Write(CByte(&HFF))
                      writer.Write(CUShort(&HFFFF))
