@@ -650,7 +650,7 @@ Friend MustInherit Class BaseEvent : Implements IEvent
 
         ' The shortfall question is skipped when the user has already chosen to read past
         ' TotalSamples. Answering No turns the load into a failure.
-        If askedToContinue AndAlso numSamples < CInt(TotalSamples) Then
+        If askedToContinue AndAlso numSamples < TotalSamples Then
             Dim message As String = String.Format(LOADFILE_LESSTHAN_TOTALSAMPLES, TotalSamples, numSamples)
 
             Dim response = Utilities.CustomMessageBoxController.ShowMessage(String.Format("{0}{2}{2}{1}", message, CONTINUE_PARTIAL_DATA, Environment.NewLine), "", MESSAGEBOX_CAPTION, MessageBoxButtons.YesNo, MessageBoxIcon.Question, False, True)

@@ -98,7 +98,7 @@ Friend Class DLBlockEvent
                         ' the stored value. Channels must already hold one entry per stored
                         ' channel, because this loop does not create them.
                         While Not EndOfStream(ar)
-                            Me.TimeStamps.Add(CUInt(ar.Read(Of UInt32)))
+                            Me.TimeStamps.Add(ar.Read(Of UInt32))
 
                             For Each evChannel As EventChannel In Me.Channels
                                 evChannel.Add(ar.Read(Of Single))

@@ -275,7 +275,7 @@ Public NotInheritable Class EventFileExport
             Dim line As String = GetChannelValues(eventDoc, separator, sampleTime)
 
             ' SSE rows have no time column, so the trailing separator is removed instead.
-            writer.WriteLine($"{line.TrimEnd(CType(separator.ToCharArray, Char()))}")
+            writer.WriteLine($"{line.TrimEnd(separator.ToCharArray)}")
         Next
     End Sub
 
@@ -339,7 +339,7 @@ Public NotInheritable Class EventFileExport
 
         ' TrimEnd removes every trailing character that occurs in the separator, not just one
         ' separator.
-        Return str.ToString().TrimEnd(CType(separator.ToCharArray, Char()))
+        Return str.ToString().TrimEnd(separator.ToCharArray)
 
     End Function
 

@@ -2210,7 +2210,7 @@ Partial Friend Class GphChannelUC
 
                     ' A gain of -1 lets MoveAndScaleVertical pick the gain and return it through
                     ' the argument.
-                    ZGphUtils.Line.MoveAndScaleVertical(uiGph, CType(crv.Id.ToString, String), crv.CurYOffset, _ySettings.LineSize, autolineGain)
+                    ZGphUtils.Line.MoveAndScaleVertical(uiGph, crv.Id.ToString, crv.CurYOffset, _ySettings.LineSize, autolineGain)
 
                     crv.LineGain = autolineGain
                     crv.MinMax = GetAbsoluteMinMaxFromOffset(crv.Points)
@@ -2218,7 +2218,7 @@ Partial Friend Class GphChannelUC
                 Else
                     ' The factor before rescaling, used below to convert MinMax to the new gain.
                     Dim oldLineGain As Double = ZGphUtils.Line.GetScaleFactor(crv.Points, _ySettings.LineSize)
-                    ZGphUtils.Line.MoveAndScaleVertical(uiGph, CType(crv.Id.ToString, String), crv.CurYOffset, _ySettings.LineSize, lineGain)
+                    ZGphUtils.Line.MoveAndScaleVertical(uiGph, crv.Id.ToString, crv.CurYOffset, _ySettings.LineSize, lineGain)
 
                     ' MinMax is converted by old/new gain. This is skipped when the old factor is
                     ' about 0.

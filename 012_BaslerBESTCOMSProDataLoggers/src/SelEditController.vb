@@ -473,7 +473,7 @@ Friend MustInherit Class SelEditController
 
             'create the header controls and name them so we can perform a left-to-right alignment search later
             If HeaderExists Then
-                For c As Integer = 0 To CInt(ColumnCount - 1)
+                For c As Integer = 0 To ColumnCount - 1
                     Dim lbl As New Label With {.Text = LoadHeader(c + 1),
                                                .Name = FormatControlName("uiHeader", 0, c + 1),
                                                .Visible = True,
@@ -487,7 +487,7 @@ Friend MustInherit Class SelEditController
             'Create the data controls and name them
             For r As Integer = 0 To RowCount - 1
 
-                For c As Integer = 0 To CInt(ColumnCount - 1)
+                For c As Integer = 0 To ColumnCount - 1
 
                     Dim ctl As Control = LoadControl(r + 1, c + 1)
                     ' This overwrites any name LoadControl gave the control, so per-cell
@@ -512,7 +512,7 @@ Friend MustInherit Class SelEditController
                     Dim ctrl As New PictureBox With {.Name = FormatControlName("uiSel", r + RowStart, 0), .Dock = DockStyle.Fill}
                     ' Each picture box gets the same handler; RowSel finds its row through the
                     ' sender.
-                    AddHandler CType(ctrl, PictureBox).Click, AddressOf RowSel  'add event handler
+                    AddHandler ctrl.Click, AddressOf RowSel  'add event handler
                     SelControls(r) = ctrl
 
                 Next

@@ -68,7 +68,7 @@ Friend Class WhiteNoiseAnalysis
     Private Shared Function IsPowerOfTwo(number As Integer) As Boolean
         ' n And (n - 1) clears the lowest set bit, leaving zero only for powers of two: 8 And
         ' 7 = 0, but 12 And 11 = 8. The n > 0 test rejects zero and negatives.
-        Return CBool(number > 0 AndAlso (number And (number - 1)) = 0)
+        Return number > 0 AndAlso (number And (number - 1)) = 0
     End Function
 
     Private Function LoadWindow(window As WhiteNoiseResponseProperties.WindowType, length As Integer) As IEnumerable(Of Double)
