@@ -281,7 +281,7 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
     ''' <param name="type">event type | dataLogger or eventRecorder</param>
     ''' 
     Public Sub OpenDocument(ByVal fileNameAndPath As String,
-                            Optional ByVal type As LoggerType = -1) Implements IEventDocument.OpenDocument
+                            Optional ByVal type As LoggerType = LoggerType.NA) Implements IEventDocument.OpenDocument
         Using log.VerboseCall()
             ' An empty path or a missing file returns silently and leaves the document
             ' unchanged.
@@ -355,7 +355,7 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
     End Sub
 
     Private Sub OpenTextFile(ByVal fileNameAndPath As String,
-                             Optional ByVal type As LoggerType = -1)
+                             Optional ByVal type As LoggerType = LoggerType.NA)
         Using log.VerboseCall()
             ' Kept so SaveTextFile later writes the same kind of event that was read.
             _logType = type
@@ -448,7 +448,7 @@ Public Class EventDocument : Implements IEventDocument, IArchiveSerialization
                         Case Else
                             ' An unknown stored type reaches the NotImplementedException
                             ' below.
-                            _logType = -1
+                            _logType = LoggerType.NA
                     End Select
                 Else
                     ' Legacy support: There were no DataLoggers in BESTCOMS prior to version 4

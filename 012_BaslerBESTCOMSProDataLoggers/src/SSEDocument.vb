@@ -158,7 +158,7 @@ Friend Class SSEDocument
         Return If(Me.Channels IsNot Nothing, Me.Channels.Count, 0)
     End Function
 
-    Public Sub OpenDocument(fileNameAndPath As String, Optional type As LoggerType = CType(-1, LoggerType)) Implements ISSEDocument.OpenDocument
+    Public Sub OpenDocument(fileNameAndPath As String, Optional type As LoggerType = LoggerType.NA) Implements ISSEDocument.OpenDocument
 
         Using log.VerboseCall()
 
