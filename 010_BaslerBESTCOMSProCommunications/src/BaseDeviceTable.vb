@@ -155,13 +155,13 @@ Public MustInherit Class BaseDeviceTable : Implements IDeviceTable, IDisposable
     ''' Write Table Raw data to communication buffer
     ''' </summary>
     Public Overridable Function Write(ByVal deviceData As DeviceWriteData) As Boolean Implements IDeviceTable.Write
-        Dim flag As Boolean = False
+        Dim written As Boolean = False
         ' With no connection this returns False instead of throwing.
         If (Me._comm IsNot Nothing) Then
             ' LoginPasswordTable makes the same call with the last argument set to True.
-            flag = Me._comm.WriteMemory(Me.StartAddress, deviceData, False, False)
+            written = Me._comm.WriteMemory(Me.StartAddress, deviceData, False, False)
         End If
-        Return flag
+        Return written
     End Function
 
 #Region "IDisposable Support"

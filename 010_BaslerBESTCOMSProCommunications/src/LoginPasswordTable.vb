@@ -29,13 +29,13 @@ Public Class LoginPasswordTable : Inherits BaseDeviceTable
     ''' <param name="deviceData">Write Data object</param>
     ''' <returns>True if write succeeded</returns>
     Public Overrides Function Write(deviceData As DeviceWriteData) As Boolean
-        Dim flag As Boolean = False
+        Dim written As Boolean = False
         If (Me.Comm IsNot Nothing) Then
             ' This differs from the base Write only in the last WriteMemory argument, which is
             ' True here.
-            flag = Me.Comm.WriteMemory(Me.StartAddress, deviceData, False, True)
+            written = Me.Comm.WriteMemory(Me.StartAddress, deviceData, False, True)
         End If
-        Return flag
+        Return written
     End Function
 
 

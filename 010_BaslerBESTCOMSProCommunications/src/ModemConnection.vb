@@ -284,10 +284,10 @@ Friend Class ModemConnection
         Dim success As Boolean = False
         Dim continueReading As Boolean = False
 
-        Dim temp As String = data.Replace(vbLf, String.Empty).Replace(vbCr, String.Empty).Trim()
+        Dim response As String = data.Replace(vbLf, String.Empty).Replace(vbCr, String.Empty).Trim()
 
-        If IsNumeric(temp) Then
-            Select Case CType(temp, ResponseCodes)
+        If IsNumeric(response) Then
+            Select Case CType(response, ResponseCodes)
                 Case ResponseCodes.OK
 
                 Case ResponseCodes.BUSY, _
@@ -321,10 +321,10 @@ Friend Class ModemConnection
             End Select
         End If
 
-        If String.IsNullOrEmpty(temp) Then
+        If String.IsNullOrEmpty(response) Then
             EventUtils.AddEventForTesting("Modem Response:  <EMPTY>")
         Else
-            EventUtils.AddEventForTesting("Modem Response:  " & temp & vbCrLf)
+            EventUtils.AddEventForTesting("Modem Response:  " & response & vbCrLf)
         End If
 
         ' Any result other than success clears _connectionSuccessful. Failure codes and unknown
@@ -373,7 +373,7 @@ Friend Class ModemConnection
 
 
     Private Sub SetCommandMode()
-        Dim temp As String = String.Empty
+        Dim escapeCommand As String = String.Empty
         ' Hayes escape: one second of silence, three "+" characters with no CR, then another
         ' second of silence. No reply is read here.
         System.Threading.Thread.Sleep(1000)
@@ -384,14 +384,14 @@ Friend Class ModemConnection
 
         System.Threading.Thread.Sleep(1000)
 
-        temp = "+"
+        escapeCommand = "+"
 
-        SendModemCommand(temp, 0, False, False)
+        SendModemCommand(escapeCommand, 0, False, False)
 
         System.Threading.Thread.Sleep(50)
-        SendModemCommand(temp, 0, False, False)
+        SendModemCommand(escapeCommand, 0, False, False)
         System.Threading.Thread.Sleep(50)
-        SendModemCommand(temp, 0, False, False)
+        SendModemCommand(escapeCommand, 0, False, False)
         System.Threading.Thread.Sleep(1000)
     End Sub
 
@@ -405,18 +405,18 @@ Friend Class ModemConnection
     End Sub
 
     Private Sub SetCustomInitString()
-        Dim temp As String = String.Empty
+        Dim initString As String = String.Empty
 
         ' InputBox returns empty text on Cancel or empty input, which skips this step. The text is
         ' sent as typed with CR LF added, so it must carry its own AT prefix.
         If _promptForInitString Then
-            temp = InputBox(MLString.ml_string(80, "You may enter any modem specific initialization string here:"), MLString.ml_string(81, "Modem Init String"), "")
+            initString = InputBox(MLString.ml_string(80, "You may enter any modem specific initialization string here:"), MLString.ml_string(81, "Modem Init String"), "")
         End If
 
-        If Not String.IsNullOrEmpty(temp) Then
+        If Not String.IsNullOrEmpty(initString) Then
             DiscardInBuffer()
             DiscardOutBuffer()
-            SendModemCommand(temp, 1000)
+            SendModemCommand(initString, 1000)
             System.Threading.Thread.Sleep(2000)
         Else
             EventUtils.AddEventForTesting("No modem init string required.")
@@ -441,26 +441,26 @@ Friend Class ModemConnection
     End Sub
 
     Private Sub SetOtherOptions()
-        Dim temp As String = String.Empty
+        Dim optionsCommand As String = String.Empty
 
         ' Builds "ATV0M1L3Q0X4". V0 switches replies to the numeric codes ParseData needs, Q0
         ' keeps result codes on, and X4 adds codes such as BUSY and NO DIAL TONE.
-        temp = Commands.SEND_AT & Commands.SEND_TERSE   'terse
-        temp &= Commands.SEND_SPKR_ON                   'speaker 
-        temp &= Commands.SEND_SPKR_VOL                  'volume
-        temp &= Commands.SEND_DISPLAY_RESULT_CODE      'display result codes.
-        temp &= Commands.SEND_RESULT_CODE_AFTER_OP
+        optionsCommand = Commands.SEND_AT & Commands.SEND_TERSE   'terse
+        optionsCommand &= Commands.SEND_SPKR_ON                   'speaker 
+        optionsCommand &= Commands.SEND_SPKR_VOL                  'volume
+        optionsCommand &= Commands.SEND_DISPLAY_RESULT_CODE      'display result codes.
+        optionsCommand &= Commands.SEND_RESULT_CODE_AFTER_OP
 
         DiscardInBuffer()
         DiscardOutBuffer()
-        SendModemCommand(temp, 500)
+        SendModemCommand(optionsCommand, 500)
         System.Threading.Thread.Sleep(500)
     End Sub
 
     Private Sub HandleSuccessfulConnection()
-        Dim temp As String = MODEM_CONN_SUCCESSFUL
+        Dim message As String = MODEM_CONN_SUCCESSFUL
         _connectionSuccessful = True
-        EventUtils.AddEventForTesting(temp)
+        EventUtils.AddEventForTesting(message)
         ' DoModemConnection returns only after this 3 s pause.
         System.Threading.Thread.Sleep(3000)
     End Sub
