@@ -96,12 +96,12 @@ Friend Class EventViewController
       ' not called.
       If (EventDoc.GetChannelCount() = 0) Then Return
 
-      Dim num As Integer = 0
+      Dim lineId As Integer = 0
       For Each ch As IEventChannel In EventDoc.Channels
         ' The line id is the channel's position, and AddPts must use the same id.
-        gph.AddLine(num, ch.AssignedOutputName, ch.Color, True)
-        gph.AddPts(num, ConvertPoints(ch.ChannelData, tickTimeInMSec))
-        num += 1
+        gph.AddLine(lineId, ch.AssignedOutputName, ch.Color, True)
+        gph.AddPts(lineId, ConvertPoints(ch.ChannelData, tickTimeInMSec))
+        lineId += 1
       Next
 
       gph.ShowData()

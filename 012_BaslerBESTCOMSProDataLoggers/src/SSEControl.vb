@@ -912,14 +912,14 @@ Friend Class SSEControl
 
         uiToolTip.SetToolTip(uiC2Label, curveGroup.GetGroupName())
 
-        Dim c1_1 As CurveItem = FindCurve(uiGph, "C2_1")
-        Dim c1_2 As CurveItem = FindCurve(uiGph, "C2_2")
+        Dim c2_1 As CurveItem = FindCurve(uiGph, "C2_1")
+        Dim c2_2 As CurveItem = FindCurve(uiGph, "C2_2")
 
-        If c1_1 Is Nothing Then
+        If c2_1 Is Nothing Then
             InitCursor2()
         Else
-            c1_1.Color = curveGroup.GainCurve.LineColor
-            c1_2.Color = curveGroup.PhaseCurve.LineColor
+            c2_1.Color = curveGroup.GainCurve.LineColor
+            c2_2.Color = curveGroup.PhaseCurve.LineColor
         End If
 
         ZGphUtils.Line.Bold(uiGph, curveGroup.GainCurve.Id.ToString())

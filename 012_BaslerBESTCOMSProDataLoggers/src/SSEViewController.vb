@@ -99,19 +99,19 @@ Friend Class SSEViewController
             ' Pairs are (1,2), (3,4) and so on. Each group is keyed by its first channel
             ' index.
             For i As Integer = 1 To EventDoc.GetChannelCount - 1 Step 2
-                Dim List1 As New List(Of ZGphPoint)
-                Dim List2 As New List(Of ZGphPoint)
+                Dim gainPoints As New List(Of ZGphPoint)
+                Dim phasePoints As New List(Of ZGphPoint)
                 ' Channel 0's point count drives the loop, so channels i and i+1 need at least
                 ' that many points.
                 For j = 0 To EventDoc.Channels(0).ChannelData.Count - 1
-                    List1.Add(New ZGphPoint(EventDoc.Channels(0).ChannelData(j), EventDoc.Channels(i).ChannelData(j)))
-                    List2.Add(New ZGphPoint(EventDoc.Channels(0).ChannelData(j), EventDoc.Channels(i + 1).ChannelData(j)))
+                    gainPoints.Add(New ZGphPoint(EventDoc.Channels(0).ChannelData(j), EventDoc.Channels(i).ChannelData(j)))
+                    phasePoints.Add(New ZGphPoint(EventDoc.Channels(0).ChannelData(j), EventDoc.Channels(i + 1).ChannelData(j)))
                 Next
-                Dim SSECurve1 As New Curve With {.Id = i, .Name = EventDoc.Channels(i).ChannelName, .LineColor = EventDoc.Channels(i).Color, .IsVisible = True}
-                SSECurve1.Points.AddRange(List1)
-                Dim SSECurve2 As New Curve With {.Id = i + 1, .Name = EventDoc.Channels(i + 1).ChannelName, .LineColor = EventDoc.Channels(i + 1).Color, .IsVisible = True}
-                SSECurve2.Points.AddRange(List2)
-                SSEGroups.AddGroup(i, New SSECurveGroup(SSECurve1, SSECurve2))
+                Dim gainCurve As New Curve With {.Id = i, .Name = EventDoc.Channels(i).ChannelName, .LineColor = EventDoc.Channels(i).Color, .IsVisible = True}
+                gainCurve.Points.AddRange(gainPoints)
+                Dim phaseCurve As New Curve With {.Id = i + 1, .Name = EventDoc.Channels(i + 1).ChannelName, .LineColor = EventDoc.Channels(i + 1).Color, .IsVisible = True}
+                phaseCurve.Points.AddRange(phasePoints)
+                SSEGroups.AddGroup(i, New SSECurveGroup(gainCurve, phaseCurve))
             Next i
             If PhaseCompController.ShowPhaseCompensationCurves Then
                 Dim gainList As New List(Of ZGphPoint)
