@@ -80,9 +80,7 @@ Public Function ToSByte(ByVal source As IEnumerable(Of Byte), ByVal offset As In
 
     input = source.ElementAtOrDefault(offset)
 
-    Dim result As SByte = CSByte(If((input < 128), input, input - 256))
-
-    Return result
+    Return CSByte(If((input < 128), input, input - 256))
 End Function
 
 ''' <summary>

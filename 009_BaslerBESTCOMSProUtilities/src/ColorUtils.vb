@@ -24,7 +24,6 @@ Public NotInheritable Class ColorUtils
         ' percent is opacity: 100 gives alpha 255, 0 gives full transparency, and 50 gives
         ' CInt(127.5) = 128. Values outside 0 to 100 make FromArgb throw ArgumentException.
         Dim trans As Integer = CInt(255 * (percent / 100))
-        Dim rclr As Color = Color.FromArgb(trans, clr.R, clr.G, clr.B)
-        Return rclr
+        Return Color.FromArgb(trans, clr.R, clr.G, clr.B)
     End Function
 End Class

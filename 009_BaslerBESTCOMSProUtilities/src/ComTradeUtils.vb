@@ -114,8 +114,7 @@ Public NotInheritable Class ComTradeUtils
 
         Public Shared Function CalcMultipler(ByVal min As Double, ByVal max As Double) As Double
             Dim maxAbs As Double = Math.Max(Math.Abs(min), Math.Abs(max))
-            Dim mult As Double = Math.Pow(10, -Math.Floor(Math.Log10(Int16.MaxValue / maxAbs)))
-            Return mult
+            Return Math.Pow(10, -Math.Floor(Math.Log10(Int16.MaxValue / maxAbs)))
         End Function
 
         Public ncPhaseIdentifier As String = String.Empty

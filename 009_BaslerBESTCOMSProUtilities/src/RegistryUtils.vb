@@ -45,8 +45,7 @@ Public NotInheritable Class RegistryUtils
 
         keyLocation = BASLEREGISTRYKEY
         If sectionName.Length > 0 Then keyLocation &= "\" & sectionName
-        Dim soft As RegistryKey = Registry.CurrentUser.OpenSubKey(keyLocation, makeWriteable)
-        Return soft
+        Return Registry.CurrentUser.OpenSubKey(keyLocation, makeWriteable)
     End Function
 
 End Class

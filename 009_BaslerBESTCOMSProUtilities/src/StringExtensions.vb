@@ -91,9 +91,7 @@ Public Module StringExtensions
             Dim endIndex As Integer = txt.IndexOf(endChar)
             ' If endChar first appears before startChar, the length is negative and Substring
             ' throws.
-            Dim substr As String = txt.Substring(startIndex + 1, endIndex - startIndex - 1)
-
-            Return substr
+            Return txt.Substring(startIndex + 1, endIndex - startIndex - 1)
         Else
             Return String.Empty
         End If

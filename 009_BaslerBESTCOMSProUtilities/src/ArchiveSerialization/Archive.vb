@@ -411,8 +411,7 @@ Namespace ArchiveSerialization
             Throw New EndOfStreamException()
          End If
 
-         Dim bytes As Byte() = reader.ReadBytes(byteCount)
-         Return bytes
+         Return reader.ReadBytes(byteCount)
       End Function
 
 #End Region
@@ -614,8 +613,7 @@ Namespace ArchiveSerialization
             Throw New EndOfStreamException()
          End If
 
-         Dim bytes As Byte() = reader.ReadBytes(byteCount)
-         Return bytes
+         Return reader.ReadBytes(byteCount)
       End Function
    End Class
 End Namespace
