@@ -295,8 +295,7 @@ Public NotInheritable Class DeviceReadData
         If Me._buffer Is Nothing Then
             Throw New ArgumentException(bufferRangeError)
         End If
-        Dim value As Short = Me._buffer.ToInt16(offset, isLittleEndian)
-        Return value
+        Return Me._buffer.ToInt16(offset, isLittleEndian)
     End Function
 
     ''' <summary>
@@ -321,8 +320,7 @@ Public NotInheritable Class DeviceReadData
         If Me._buffer Is Nothing Then
             Throw New ArgumentException(bufferRangeError)
         End If
-        Dim value As Int32 = Me._buffer.ToInt32(offset, isLittleEndian)
-        Return value
+        Return Me._buffer.ToInt32(offset, isLittleEndian)
     End Function
 
     ''' <summary>
@@ -347,8 +345,7 @@ Public NotInheritable Class DeviceReadData
         If Me._buffer Is Nothing Then
             Throw New ArgumentException(bufferRangeError)
         End If
-        Dim value As UInt16 = Me._buffer.ToUInt16(offset, isLittleEndian)
-        Return value
+        Return Me._buffer.ToUInt16(offset, isLittleEndian)
     End Function
 
     ''' <summary>
@@ -374,8 +371,7 @@ Public NotInheritable Class DeviceReadData
             Throw New ArgumentException(bufferRangeError)
         End If
 
-        Dim value As UInt32 = Me._buffer.ToUInt32(offset, isLittleEndian)
-        Return value
+        Return Me._buffer.ToUInt32(offset, isLittleEndian)
     End Function
 
     ''' <summary>

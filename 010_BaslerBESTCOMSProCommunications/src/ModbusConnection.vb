@@ -2706,9 +2706,7 @@ Public Class ModbusConnection
         End If
 
         Dim tot = New TableOfTablesRequest(CType(_modbusAddress, Byte))
-        Dim response = master.ExecuteCustomMessage(Of TableOfTablesResponse)(tot)
-
-        Return response
+        Return master.ExecuteCustomMessage(Of TableOfTablesResponse)(tot)
     End Function
 
     ''' <summary>

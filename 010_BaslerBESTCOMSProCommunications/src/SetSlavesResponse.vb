@@ -113,7 +113,6 @@ Class SetSlavesResponse
 
     Public Function PayloadSize(frame() As Byte) As Integer Implements Modbus.Message.ICustomModbusMessage.PayloadSize
         ' Always 0, because no data is expected after the header.
-        Dim nBytes As Integer = 0
-        Return nBytes
+        Return 0
     End Function
 End Class

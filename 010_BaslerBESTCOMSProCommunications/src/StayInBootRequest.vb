@@ -105,8 +105,7 @@ Friend Class StayInBootRequest
     End Function
 
     Public Function PayloadSize(frame() As Byte) As Integer Implements Modbus.Message.ICustomModbusMessage.PayloadSize
-        Dim nBytes As Integer = 0
         ' Always 0, because the request carries nothing after its command bytes.
-        Return nBytes
+        Return 0
     End Function
 End Class

@@ -108,9 +108,8 @@ Friend Class StayInBootResponse
     End Function
 
     Public Function PayloadSize(frame() As Byte) As Integer Implements Modbus.Message.ICustomModbusMessage.PayloadSize
-        Dim nBytes As Integer = 0
         ' Always 0, because no data follows the header.
-        Return nBytes
+        Return 0
     End Function
     Private Const BASE_MESSAGE_SIZE As Integer = 3
 End Class
