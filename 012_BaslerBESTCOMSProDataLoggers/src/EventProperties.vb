@@ -69,9 +69,9 @@ Friend Class EventProperties
   ''' </summary>
   Private Sub Export()
     'Export fremwork file
-    Dim fileName = uiHeader.Text
+    Dim header = uiHeader.Text
     Dim comments = uiComments.Text
-    FileUtils.CreateTextFile(fileName & comments)
+    FileUtils.CreateTextFile(header & comments)
     _dirty = False
   End Sub
 
