@@ -76,7 +76,7 @@ Friend Class FileTransferResponse
         If _byteCount > 0 Then
             ReDim _payload(CInt(_byteCount - 1))
             For i As Integer = 0 To _byteCount - 1
-                _payload(i) = frame(7 + i)
+                _payload(i) = frame(BASE_MESSAGE_SIZE + i)
             Next
         Else
             ' A count of zero, or a negative one from a length of &H8000 or more, leaves Payload

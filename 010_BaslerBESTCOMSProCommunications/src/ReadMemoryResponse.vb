@@ -71,7 +71,7 @@ Friend Class ReadMemoryResponse
 
         ' Populate the data array.
         For i As Integer = 0 To _byteCount - 1
-            _data(i) = frame(9 + i)
+            _data(i) = frame(BASE_MESSAGE_SIZE + i)
         Next
 
     End Sub
@@ -81,7 +81,7 @@ Friend Class ReadMemoryResponse
             ' Valid only after Initialize. The upper bound is 8 + count, so the copy is
             ' 9 + count bytes: the header plus the data.
             Dim bytes As Byte() = New Byte(8 + _byteCount) {}
-            Array.Copy(_frame, bytes, 9 + _byteCount)
+            Array.Copy(_frame, bytes, BASE_MESSAGE_SIZE + _byteCount)
 
             Return bytes
         End Get

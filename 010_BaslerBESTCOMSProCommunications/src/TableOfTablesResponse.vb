@@ -88,9 +88,9 @@ Friend Class TableOfTablesResponse
         Dim networkArray(_byteCount - 1) As Byte
 
         ' Populate the data array.
-        For i As Integer = 4 To BASE_MESSAGE_SIZE + (_byteCount - 1)
+        For i As Integer = BASE_MESSAGE_SIZE To BASE_MESSAGE_SIZE + (_byteCount - 1)
             ' Copies frame offsets 4 to 11 into positions 0 to 7.
-            networkArray(i - 4) = frame(i)
+            networkArray(i - BASE_MESSAGE_SIZE) = frame(i)
         Next
 
         ' Each pair of bytes becomes one UInt16 in host order. The high byte comes first on
