@@ -45,8 +45,7 @@ Namespace ArchiveSerialization
 
             ' A negative count reads no items.
             For a As Integer = 1 To Cnt
-               Dim ADD = ar.Read(Of T)()
-               Me.Add(ADD)
+               Me.Add(ar.Read(Of T)())
             Next
 
          End If
