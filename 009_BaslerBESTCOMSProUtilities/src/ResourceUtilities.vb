@@ -71,10 +71,9 @@ Public NotInheritable Class ResourceUtilities
         Dim assem As System.Reflection.Assembly = reflection.Assembly.GetCallingAssembly
         Dim assemblyName As String = GetAssemblyName(assem)
         Dim embStream As IO.Stream = assem.GetManifestResourceStream(String.Format("{0}.{1}", assemblyName, resourceName))
-        Dim oFile As IO.File
         Dim oFileStream As IO.FileStream = Nothing
         Try
-            oFileStream = oFile.Create(fileName)
+            oFileStream = IO.File.Create(fileName)
             Dim nLen As Integer = CInt(embStream.Length)
             Dim data(nLen) As Byte
             embStream.Read(data, 0, nLen)
