@@ -23,7 +23,7 @@ partial class Module1
         return *(double*)((IntPtr)b + 392);
     }
 
-    internal static unsafe int dbn(CDWordArray* b)
+    internal static unsafe int CDWordArrayGetSize(CDWordArray* b)
     {
         return *(int*)((IntPtr)b + 8);
     }
@@ -48,7 +48,7 @@ partial class Module1
         return num;
     }
 
-    internal static unsafe CWaitCursor* dbr(CWaitCursor* b)
+    internal static unsafe CWaitCursor* ConstructCWaitCursor(CWaitCursor* b)
     {
         hkz(*(int*)((IntPtr)AfxGetModuleState() + 4));
         return b;
@@ -320,7 +320,7 @@ partial class Module1
         hiv((ATL.bu*)((IntPtr)b + 168), name);
     }
 
-    internal static unsafe int ddf(CWordArray* b, ushort newElement)
+    internal static unsafe int CWordArrayAdd(CWordArray* b, ushort newElement)
     {
         // The count is read before the insert, so the return value is the index the new element
         // takes.
@@ -349,7 +349,7 @@ partial class Module1
         *(int*)((IntPtr)b + 12) = value;
     }
 
-    internal static unsafe void ddm(CWordArray* b)
+    internal static unsafe void CWordArrayRemoveAll(CWordArray* b)
     {
         // Passes a count of -1 to hle, together with start index 0.
         hle(b, 0, -1);
@@ -781,12 +781,12 @@ partial class Module1
         hjc((CObList*)b);
     }
 
-    internal static unsafe int dgk(CSyncObject* b, int count, int* previousCount)
+    internal static unsafe int CSyncObjectUnlock(CSyncObject* b, int count, int* previousCount)
     {
         return 1;
     }
 
-    internal static unsafe int dgl(CCriticalSection* b)
+    internal static unsafe int CCriticalSectionInit(CCriticalSection* b)
     {
         // A spin count of 0 is passed. The critical section lives at offset 8 of the object.
         if (InitializeCriticalSectionAndSpinCount((_RTL_CRITICAL_SECTION*)((IntPtr)b + 8), 0u) == 0)
@@ -811,14 +811,14 @@ partial class Module1
         return 0;
     }
 
-    internal static unsafe int dgp(CCriticalSection* b, uint dwTimeout)
+    internal static unsafe int CCriticalSectionLock(CCriticalSection* b, uint dwTimeout)
     {
         // dwTimeout is ignored. The call blocks until the section is entered and always returns 1.
         EnterCriticalSection((_RTL_CRITICAL_SECTION*)((IntPtr)b + 8));
         return 1;
     }
 
-    internal static unsafe int dgq(CCriticalSection* b)
+    internal static unsafe int CCriticalSectionUnlock(CCriticalSection* b)
     {
         LeaveCriticalSection((_RTL_CRITICAL_SECTION*)((IntPtr)b + 8));
         return 1;
