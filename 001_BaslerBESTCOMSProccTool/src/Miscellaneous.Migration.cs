@@ -298,7 +298,7 @@ partial class Module1
         hjc((CObList*)((IntPtr)b + 4));
     }
 
-    internal static unsafe int dda(CBlockList* b)
+    internal static unsafe int BlockListGetCount(CBlockList* b)
     {
         return *(int*)((IntPtr)b + 16);
     }
@@ -588,17 +588,17 @@ partial class Module1
         return WordBitsAsFloat((uint)*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe ushort dfo(CBlockInputConfiguration* b)
+    internal static unsafe ushort BlockInputConfigurationGetBlockNum(CBlockInputConfiguration* b)
     {
         return *(ushort*)((IntPtr)b + 4);
     }
 
-    internal static unsafe __POSITION* dfp(CApplicationConfigurationTable* b)
+    internal static unsafe __POSITION* ApplicationConfigurationTableGetHeadPosition(CApplicationConfigurationTable* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CBlockInputConfiguration* dfq(CApplicationConfigurationTable* b, __POSITION** pos)
+    internal static unsafe CBlockInputConfiguration* ApplicationConfigurationTableGetNext(CApplicationConfigurationTable* b, __POSITION** pos)
     {
         // The position value is the list node itself. The first field of the node is the next
         // pointer and the field at offset 8 is the stored object.
@@ -611,7 +611,7 @@ partial class Module1
         return (CBlockInputConfiguration*)(*(int*)((IntPtr)p + 8));
     }
 
-    internal static unsafe CBlockInputConfiguration* dfs(CApplicationConfigurationTable* b, ushort blockNum)
+    internal static unsafe CBlockInputConfiguration* ApplicationConfigurationTableFindConfiguration(CApplicationConfigurationTable* b, ushort blockNum)
     {
         // A linear search from the head of the list. It returns the first configuration whose
         // block number at offset 4 matches, or null when the list is empty or nothing matches.
@@ -632,7 +632,7 @@ partial class Module1
         return null;
     }
 
-    internal static unsafe int dfw(CBlockInputConfiguration* b, CBlockInputRecord* inputRecord)
+    internal static unsafe int BlockInputConfigurationAddRecord(CBlockInputConfiguration* b, CBlockInputRecord* inputRecord)
     {
         // When the count at offset 20 is zero, the configuration has no records yet, and the first
         // record added sets the block number of the configuration.
@@ -647,7 +647,7 @@ partial class Module1
         return num;
     }
 
-    internal static unsafe void dfx(CBlockInputConfiguration* b, __POSITION** pos, ushort* inputNum, ushort* blockNum, CNumberIO* outputNum, uint* configurationAddress, ATL.bu* initials)
+    internal static unsafe void BlockInputConfigurationGetNextRecord(CBlockInputConfiguration* b, __POSITION** pos, ushort* inputNum, ushort* blockNum, CNumberIO* outputNum, uint* configurationAddress, ATL.bu* initials)
     {
         CObList.CNode* node = (CObList.CNode*)(*(int*)pos);
         CBlockInputRecord* record;
@@ -683,12 +683,12 @@ partial class Module1
         return 1;
     }
 
-    internal static unsafe void dge(CAddressListEntry* b)
+    internal static unsafe void AddressListEntryDestroy(CAddressListEntry* b)
     {
         hje((ATL.bu*)((IntPtr)b + 4));
     }
 
-    internal static unsafe uint dgg(CAddressList* b, ATL.bu* name, int getStart)
+    internal static unsafe uint AddressListGetAddress(CAddressList* b, ATL.bu* name, int getStart)
     {
         // The default of uint.MaxValue is returned when no entry name matches.
         uint address = uint.MaxValue;
@@ -714,7 +714,7 @@ partial class Module1
         return address;
     }
 
-    internal static unsafe int dgg(CAddressList* b, ATL.bu* name, uint* startAddress, uint* endAddress)
+    internal static unsafe int AddressListGetAddress(CAddressList* b, ATL.bu* name, uint* startAddress, uint* endAddress)
     {
         __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
 
@@ -739,7 +739,7 @@ partial class Module1
         return 0;
     }
 
-    internal static unsafe void dgh(CAddressList* b, ATL.bu* name, uint* address, int setStartAddress)
+    internal static unsafe void AddressListSetAddress(CAddressList* b, ATL.bu* name, uint* address, int setStartAddress)
     {
         __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
 
@@ -764,7 +764,7 @@ partial class Module1
         }
     }
 
-    internal static unsafe CAddressListEntry* dgi(CAddressList* b, int index)
+    internal static unsafe CAddressListEntry* AddressListGetAt(CAddressList* b, int index)
     {
         // hkd maps an index to a node position. A null result yields null here instead of an
         // exception.
@@ -858,23 +858,23 @@ partial class Module1
         return num;
     }
 
-    internal static unsafe CAddressList* dgs(CAddressList* b)
+    internal static unsafe CAddressList* ConstructAddressList(CAddressList* b)
     {
         hke((CObList*)b, 10);
         return b;
     }
 
-    internal static unsafe void dgt(CAddressList* b, CAddressListEntry* entry)
+    internal static unsafe void AddressListAddEntry(CAddressList* b, CAddressListEntry* entry)
     {
         hjb((CObList*)b, (CObject*)entry);
     }
 
-    internal static unsafe __POSITION* dgu(CAddressList* b)
+    internal static unsafe __POSITION* AddressListGetHeadPosition(CAddressList* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CAddressListEntry* dgv(CAddressList* b, __POSITION** pos)
+    internal static unsafe CAddressListEntry* AddressListGetNext(CAddressList* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
@@ -948,17 +948,17 @@ partial class Module1
         return erv(b, 0) * 14;
     }
 
-    internal static unsafe void dhq(CBlockList* b, CProgramBlock* block)
+    internal static unsafe void BlockListAddBlock(CBlockList* b, CProgramBlock* block)
     {
         hjb((CObList*)((IntPtr)b + 4), (CObject*)block);
     }
 
-    internal static unsafe __POSITION* dhr(CBlockList* b)
+    internal static unsafe __POSITION* BlockListGetHeadPosition(CBlockList* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 8));
     }
 
-    internal static unsafe CProgramBlock* dhs(CBlockList* b, __POSITION** pos)
+    internal static unsafe CProgramBlock* BlockListGetNext(CBlockList* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
@@ -997,23 +997,23 @@ partial class Module1
         return (ATL.bu*)((IntPtr)b + 8);
     }
 
-    internal static unsafe CExecutionStrategyTable* dhx(CExecutionStrategyTable* b)
+    internal static unsafe CExecutionStrategyTable* ConstructExecutionStrategyTable(CExecutionStrategyTable* b)
     {
         hke((CObList*)b, 10);
         return b;
     }
 
-    internal static unsafe void dhy(CExecutionStrategyTable* b, CExecutionStrategy* strategy)
+    internal static unsafe void ExecutionStrategyTableAddStrategy(CExecutionStrategyTable* b, CExecutionStrategy* strategy)
     {
         hjb((CObList*)b, (CObject*)strategy);
     }
 
-    internal static unsafe __POSITION* dhz(CExecutionStrategyTable* b)
+    internal static unsafe __POSITION* ExecutionStrategyTableGetHeadPosition(CExecutionStrategyTable* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CExecutionStrategy* dia(CExecutionStrategyTable* b, __POSITION** pos)
+    internal static unsafe CExecutionStrategy* ExecutionStrategyTableGetNext(CExecutionStrategyTable* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
@@ -1024,7 +1024,7 @@ partial class Module1
         return (CExecutionStrategy*)(*(int*)((IntPtr)p + 8));
     }
 
-    internal static unsafe int dib(CExecutionStrategyTable* b)
+    internal static unsafe int ExecutionStrategyTableGetCount(CExecutionStrategyTable* b)
     {
         return *(int*)((IntPtr)b + 12);
     }
@@ -1054,23 +1054,23 @@ partial class Module1
         return (uint)*(int*)((IntPtr)b + 16);
     }
 
-    internal static unsafe CBlockPosTable* dih(CBlockPosTable* b)
+    internal static unsafe CBlockPosTable* ConstructBlockPosTable(CBlockPosTable* b)
     {
         hke((CObList*)b, 10);
         return b;
     }
 
-    internal static unsafe void dii(CBlockPosTable* b, CBlockPos* blockPos)
+    internal static unsafe void BlockPosTableAddBlockPos(CBlockPosTable* b, CBlockPos* blockPos)
     {
         hjb((CObList*)b, (CObject*)blockPos);
     }
 
-    internal static unsafe __POSITION* dij(CBlockPosTable* b)
+    internal static unsafe __POSITION* BlockPosTableGetHeadPosition(CBlockPosTable* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CBlockPos* dik(CBlockPosTable* b, __POSITION** pos)
+    internal static unsafe CBlockPos* BlockPosTableGetNext(CBlockPosTable* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
@@ -1146,23 +1146,23 @@ partial class Module1
         return *(int*)((IntPtr)b + 84);
     }
 
-    internal static unsafe CBlockInputConnectionTable* diz(CBlockInputConnectionTable* b)
+    internal static unsafe CBlockInputConnectionTable* ConstructBlockInputConnectionTable(CBlockInputConnectionTable* b)
     {
         hke((CObList*)b, 10);
         return b;
     }
 
-    internal static unsafe void dja(CBlockInputConnectionTable* b, CBlockInputConnection* connect)
+    internal static unsafe void BlockInputConnectionTableAddConnection(CBlockInputConnectionTable* b, CBlockInputConnection* connect)
     {
         hjb((CObList*)b, (CObject*)connect);
     }
 
-    internal static unsafe __POSITION* djb(CBlockInputConnectionTable* b)
+    internal static unsafe __POSITION* BlockInputConnectionTableGetHeadPosition(CBlockInputConnectionTable* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CBlockInputConnection* djc(CBlockInputConnectionTable* b, __POSITION** pos)
+    internal static unsafe CBlockInputConnection* BlockInputConnectionTableGetNext(CBlockInputConnectionTable* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
@@ -1199,23 +1199,23 @@ partial class Module1
     {
     }
 
-    internal static unsafe CBlockIndexTable* djj(CBlockIndexTable* b)
+    internal static unsafe CBlockIndexTable* ConstructBlockIndexTable(CBlockIndexTable* b)
     {
         hke((CObList*)b, 10);
         return b;
     }
 
-    internal static unsafe void djk(CBlockIndexTable* b, CBlockIndexTableEntry* entry)
+    internal static unsafe void BlockIndexTableAddEntry(CBlockIndexTable* b, CBlockIndexTableEntry* entry)
     {
         hjb((CObList*)b, (CObject*)entry);
     }
 
-    internal static unsafe __POSITION* djl(CBlockIndexTable* b)
+    internal static unsafe __POSITION* BlockIndexTableGetHeadPosition(CBlockIndexTable* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CBlockIndexTableEntry* djm(CBlockIndexTable* b, __POSITION** pos)
+    internal static unsafe CBlockIndexTableEntry* BlockIndexTableGetNext(CBlockIndexTable* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
@@ -1226,7 +1226,7 @@ partial class Module1
         return (CBlockIndexTableEntry*)(*(int*)((IntPtr)p + 8));
     }
 
-    internal static unsafe int djn(CBlockIndexTable* b)
+    internal static unsafe int BlockIndexTableGetCount(CBlockIndexTable* b)
     {
         return *(int*)((IntPtr)b + 12);
     }
@@ -1251,23 +1251,23 @@ partial class Module1
         return *(ushort*)((IntPtr)b + 16);
     }
 
-    internal static unsafe CUserAreaBlockInfoTable* djs(CUserAreaBlockInfoTable* b)
+    internal static unsafe CUserAreaBlockInfoTable* ConstructUserAreaBlockInfoTable(CUserAreaBlockInfoTable* b)
     {
         hke((CObList*)b, 10);
         return b;
     }
 
-    internal static unsafe void djt(CUserAreaBlockInfoTable* b, CUserAreaBlockInfo* blockInfo)
+    internal static unsafe void UserAreaBlockInfoTableAddBlockInfo(CUserAreaBlockInfoTable* b, CUserAreaBlockInfo* blockInfo)
     {
         hjb((CObList*)b, (CObject*)blockInfo);
     }
 
-    internal static unsafe __POSITION* dju(CUserAreaBlockInfoTable* b)
+    internal static unsafe __POSITION* UserAreaBlockInfoTableGetHeadPosition(CUserAreaBlockInfoTable* b)
     {
         return (__POSITION*)(*(int*)((IntPtr)b + 4));
     }
 
-    internal static unsafe CUserAreaBlockInfo* djv(CUserAreaBlockInfoTable* b, __POSITION** pos)
+    internal static unsafe CUserAreaBlockInfo* UserAreaBlockInfoTableGetNext(CUserAreaBlockInfoTable* b, __POSITION** pos)
     {
         CObList.CNode* p = (CObList.CNode*)(*(int*)pos);
 
