@@ -181,7 +181,7 @@ partial class Module1
         }
     }
 
-    internal static unsafe void cwa(CNumberIO* b, float* value)
+    internal static unsafe void NumberIOSetValue(CNumberIO* b, float* value)
     {
         *(float*)((IntPtr)b + 8) = *value;
     }
@@ -329,12 +329,12 @@ partial class Module1
         return num;
     }
 
-    internal static unsafe void ddh(CUserDefsEntry* b, ATL.bu* defName)
+    internal static unsafe void UserDefsEntrySetName(CUserDefsEntry* b, ATL.bu* defName)
     {
         hiv((ATL.bu*)((IntPtr)b + 4), defName);
     }
 
-    internal static unsafe void ddj(CUserDefsEntry* b, ATL.bu* description)
+    internal static unsafe void UserDefsEntrySetDescription(CUserDefsEntry* b, ATL.bu* description)
     {
         hiv((ATL.bu*)((IntPtr)b + 8), description);
     }
@@ -355,7 +355,7 @@ partial class Module1
         hle(b, 0, -1);
     }
 
-    internal static unsafe CAttnInfo* ddn(CProgramBlock* b)
+    internal static unsafe CAttnInfo* ProgramBlockGetAttnInfo(CProgramBlock* b)
     {
         return (CAttnInfo*)(*(int*)((IntPtr)b + 360));
     }
@@ -366,13 +366,13 @@ partial class Module1
         return b;
     }
 
-    internal static unsafe void cwa(CNumberIO* b, uint* intValue, float floatValue)
+    internal static unsafe void NumberIOSetValue(CNumberIO* b, uint* intValue, float floatValue)
     {
         *(int*)((IntPtr)b + 4) = *(int*)intValue;
         *(float*)((IntPtr)b + 8) = floatValue;
     }
 
-    internal static unsafe void ddu(CAttnInfo* b, EventDataType type)
+    internal static unsafe void AttnInfoSetEventDataType(CAttnInfo* b, EventDataType type)
     {
         *(int*)((IntPtr)b + 68) = (int)type;
     }
@@ -885,14 +885,14 @@ partial class Module1
         return (CAddressListEntry*)(*(int*)((IntPtr)p + 8));
     }
 
-    internal static unsafe int dgw(CEngineerUnits* b)
+    internal static unsafe int EngineerUnitsIsNotDefault(CEngineerUnits* b)
     {
         // Returns 0 only when the text at offset 12 passes hjn, the int at 8 is 0, the scale float
         // at 4 is exactly 1, and the flag byte at 16 is 0. Any other combination returns 1.
         return hjn((ATL.ci*)((IntPtr)b + 12)) && *(int*)((IntPtr)b + 8) == 0 && (*(float*)((IntPtr)b + 4) == 1f && *(byte*)((IntPtr)b + 16) == 0) ? 0 : 1;
     }
 
-    internal static unsafe void dgy(CProgramBlockIOContext* b)
+    internal static unsafe void IOContextReset(CProgramBlockIOContext* b)
     {
         *(int*)((IntPtr)b + 4) = 0;
         *(int*)((IntPtr)b + 12) = 0;
@@ -921,22 +921,22 @@ partial class Module1
         return *(int*)((IntPtr)b + 32);
     }
 
-    internal static unsafe int dhl(CAttnInfo* b)
+    internal static unsafe int AttnInfoGetVisited(CAttnInfo* b)
     {
         return *(int*)((IntPtr)b + 64);
     }
 
-    internal static unsafe void dhm(CAttnInfo* b, int visited)
+    internal static unsafe void AttnInfoSetVisited(CAttnInfo* b, int visited)
     {
         *(int*)((IntPtr)b + 64) = visited;
     }
 
-    internal static unsafe EventDataType dhn(CAttnInfo* b)
+    internal static unsafe EventDataType AttnInfoGetEventDataType(CAttnInfo* b)
     {
         return (EventDataType)*(int*)((IntPtr)b + 68);
     }
 
-    internal static unsafe void dho(CProgramBlock* b, int blockID)
+    internal static unsafe void ProgramBlockSetBlockID(CProgramBlock* b, int blockID)
     {
         *(int*)((IntPtr)b + 240) = blockID;
     }

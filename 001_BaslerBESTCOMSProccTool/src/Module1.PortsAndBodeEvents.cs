@@ -414,7 +414,7 @@ internal partial class Module1
         if (type == ConfigurationTypeLegacy.Digital)
         {
             uint units = (uint) *(int*) ((IntPtr) self + 544);
-            if (units != 0U && Module1.dgw(units) != 0)
+            if (units != 0U && Module1.EngineerUnitsIsNotDefault(units) != 0)
             {
                 if (outputUnits != null)
                     *outputUnits = 1;
