@@ -383,25 +383,25 @@ partial class Module1
         return c;
     }
 
-    internal static unsafe std.fb* ddz(std.ek* b, std.fb* c, ushort* _Keyval)
+    internal static unsafe std.fb* AttnTreeEqualRange(std.ek* b, std.fb* c, ushort* _Keyval)
     {
         ded(b, c, _Keyval);
         return c;
     }
 
-    internal static unsafe ushort* dea(std.en._Node* _Pnode)
+    internal static unsafe ushort* AttnTreeNodeKey(std.en._Node* _Pnode)
     {
         return (ushort*)((IntPtr)_Pnode + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool deb(std.ei* b, ushort* _Left, ushort* _Right)
+    internal static unsafe bool UShortLessCall(std.ei* b, ushort* _Left, ushort* _Right)
     {
         // An unsigned 16-bit less-than comparison. It orders the map keys.
         return (byte)((uint)*_Left < (uint)*_Right ? 1 : 0) != 0;
     }
 
-    internal static unsafe std.em* dec(std.em* b, ushort* _Val1, CAttnInfo** _Val2)
+    internal static unsafe std.em* ConstructAttnEntry(std.em* b, ushort* _Val1, CAttnInfo** _Val2)
     {
         *(ushort*)b = *_Val1;
         *(int*)((IntPtr)b + 4) = *(int*)_Val2;
@@ -415,13 +415,13 @@ partial class Module1
         return b;
     }
 
-    internal static unsafe std.el* deh(std.ek* b, std.el* c, std.eg _Where, std.em* _Val)
+    internal static unsafe std.el* AttnTreeInsert(std.ek* b, std.el* c, std.eg _Where, std.em* _Val)
     {
         dem(b, c, _Where, dew((std.eo*)b, _Val));
         return c;
     }
 
-    internal static unsafe ushort* dej(std.em* _Val)
+    internal static unsafe ushort* AttnTreeValueKey(std.em* _Val)
     {
         return (ushort*)_Val;
     }
@@ -443,9 +443,9 @@ partial class Module1
         return b;
     }
 
-    internal static unsafe uint dep(std.ek* b)
+    internal static unsafe uint AttnTreeMaxSize(std.ek* b)
     {
-        // A fixed maximum element count. The same constant is returned by det below.
+        // A fixed maximum element count. The same constant is returned by AttnEntryAllocatorMaxSize below.
         return 536870911u;
     }
 
@@ -461,7 +461,7 @@ partial class Module1
         return b;
     }
 
-    internal static unsafe uint det(std.ep* b)
+    internal static unsafe uint AttnEntryAllocatorMaxSize(std.ep* b)
     {
         return 536870911u;
     }
@@ -527,7 +527,7 @@ partial class Module1
         return _Arg;
     }
 
-    internal static unsafe void dfi(std.ep* b, std.em* _Ptr, std.em* _Val)
+    internal static unsafe void AttnEntryAllocatorConstruct(std.ep* b, std.em* _Ptr, std.em* _Val)
     {
         std.em* Ptr = _Ptr;
         bool flag = false;
@@ -549,7 +549,7 @@ partial class Module1
         }
     }
 
-    internal static unsafe std.em* ibw(std.em* b, std.em* _Right)
+    internal static unsafe std.em* AssignAttnEntry(std.em* b, std.em* _Right)
     {
         *(ushort*)b = *(ushort*)_Right;
         *(int*)((IntPtr)b + 4) = *(int*)((IntPtr)_Right + 4);
