@@ -723,8 +723,8 @@ Public Class AppDatabase
         ' Properties are handled first. An exception that escapes this block returns False before
         ' any field is touched.
         Try
-            Dim property1Info() As System.Reflection.PropertyInfo = objType.GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            For Each p As System.Reflection.PropertyInfo In property1Info
+            Dim properties() As System.Reflection.PropertyInfo = objType.GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each p As System.Reflection.PropertyInfo In properties
                 'reading and saving/resets
                 Dim attributes() As [Attribute] = [Attribute].GetCustomAttributes(p)
                 For Each a As [Attribute] In attributes
