@@ -392,11 +392,9 @@ Public Class AppDatabase
                 Dim dataViewCommand As String
 
                 dataViewCommand = ReadAllDataFromTableCommand("AppSettings")
-                Dim reader As SqlServerCe.SqlCeDataReader
                 CheckConnection()
                 Using cmd As New SqlServerCe.SqlCeCommand(dataViewCommand, Connection)
-                    reader = cmd.ExecuteReader
-                    Using reader
+                    Using reader As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While reader.Read
                             ' Dictionary.Add throws ArgumentException when two rows share a
                             ' SettingName, so names must be unique in the table.
@@ -568,11 +566,9 @@ Public Class AppDatabase
 
         Dim query As String = String.Format("SettingName='{0}'", If(settingName, String.Empty).Replace("'", "''"))
         Dim dataViewCommand As String = ReadAllDataFromTableWhereCommand("SystemSettings", query)
-        Dim reader As SqlServerCe.SqlCeDataReader
         CheckConnection()
         Using cmd As New SqlServerCe.SqlCeCommand(dataViewCommand, Connection)
-            reader = cmd.ExecuteReader
-            Using reader
+            Using reader As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                 While reader.Read
                     result = reader("Value").ToString
 
@@ -605,11 +601,9 @@ Public Class AppDatabase
         Dim sqlSettingName As String = If(settingName, String.Empty).Replace("'", "''")
         Dim query As String = String.Format("SettingName='{0}'", sqlSettingName)
         Dim dataViewCommand As String = ReadAllDataFromTableWhereCommand("SystemSettings", query)
-        Dim reader As SqlServerCe.SqlCeDataReader
         CheckConnection()
         Using cmd As New SqlServerCe.SqlCeCommand(dataViewCommand, Connection)
-            reader = cmd.ExecuteReader
-            Using reader
+            Using reader As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                 While reader.Read
                     actualValue = reader("Value").ToString
                     readFirst = True
