@@ -272,11 +272,9 @@ Public Class MainDatabase
         CheckConnection()
 
         Dim schemaTable As New DataTable()
-        Dim schemaDR As SqlCeDataReader = Nothing
 
         Using cmd As New SqlCeCommand(sqlCommand, _connection)
-            schemaDR = cmd.ExecuteReader()
-            schemaTable.Load(schemaDR)
+            schemaTable.Load(cmd.ExecuteReader())
             Return schemaTable
         End Using
     End Function
@@ -289,11 +287,9 @@ Public Class MainDatabase
         CheckConnection()
 
         Dim schemaTable As New DataTable()
-        Dim schemaDR As SqlCeDataReader = Nothing
 
         Using cmd As New SqlCeCommand(String.Format(SQL_SELECT_ALL_FROM_TABLE_COMMAND, tableName), _connection)
-            schemaDR = cmd.ExecuteReader()
-            schemaTable.Load(schemaDR)
+            schemaTable.Load(cmd.ExecuteReader())
             Return schemaTable
         End Using
     End Function
