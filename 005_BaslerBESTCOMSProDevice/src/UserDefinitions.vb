@@ -94,14 +94,14 @@ Friend NotInheritable Class UserDefinitions
             ' Maps a position in the file to the name that was kept. A duplicate name is
             ' skipped and gets no entry, so a selection that points at it is ignored.
             Dim indexDictionary As New Dictionary(Of Integer, String)
-            For loop_index = 0 To count - 1
+            For position = 0 To count - 1
                Dim def As New UserDefinition
                def.Serialize(ar)
                ' The list is not cleared here, and a name already present keeps its earlier
                ' definition. Callers clear first when they need a fresh load.
                If _list.ContainsKey(def.Name) = False Then
                   _list(def.Name) = def
-                  indexDictionary.Add(loop_index, def.Name)
+                  indexDictionary.Add(position, def.Name)
                End If
             Next
 
