@@ -127,7 +127,7 @@ Friend NotInheritable Class BlockOutputList
                 ' reading.
                 Dim Output As New BlockOutput(_device, BlockNumber)
                 Output.Serialize(ar)
-                Add(DirectCast(Output, BlockOutput))
+                Add(Output)
             Next
             ' Outputs read so far stay in the list even when validation throws.
             If Not ValidatePorts() Then
