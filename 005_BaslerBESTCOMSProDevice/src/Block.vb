@@ -774,10 +774,10 @@ Friend Class Block
 
     Public Function SetExecutionSlot(configType As ConfigType, slotNumber As Integer) As UInt16 Implements IBlock.SetExecutionSlot
         ' Move the execution strategy to the specified slot, store it and return it.
-        Dim ns = ExecutionStrategy(configType)
-        ns = SetExecutionSlot(ns, slotNumber)
-        Me.SetExecutionStrategy(configType, ns)
-        Return ns
+        Dim strategy = ExecutionStrategy(configType)
+        strategy = SetExecutionSlot(strategy, slotNumber)
+        Me.SetExecutionStrategy(configType, strategy)
+        Return strategy
     End Function
 
     Public Sub SetExecutionsPerCycle(configType As ConfigType, slotNumber As Integer, executionsPerCycle As Integer) Implements IBlock.SetExecutionsPerCycle
@@ -863,9 +863,9 @@ Friend Class Block
             End If
             If ExistingPort IsNot Nothing Then  'Clear if the data types are different
                 filledPortList.Add(CInt(ExistingPort.PortNumber))
-                Dim t1 As IODataType = Input.DataType
-                Dim t2 As IODataType = ExistingPort.DataType
-                If t1 <> t2 AndAlso ((BlockIO.Is16BitDataType(t1) <> BlockIO.Is16BitDataType(t2)) OrElse (t1 = IODataType.ArrayBool) OrElse (t2 = IODataType.ArrayBool)) Then
+                Dim fromType As IODataType = Input.DataType
+                Dim existingType As IODataType = ExistingPort.DataType
+                If fromType <> existingType AndAlso ((BlockIO.Is16BitDataType(fromType) <> BlockIO.Is16BitDataType(existingType)) OrElse (fromType = IODataType.ArrayBool) OrElse (existingType = IODataType.ArrayBool)) Then
                     DirectCast(ExistingPort, BlockInput).Clear(config)
                     ExistingPort = Nothing
                 End If
@@ -892,9 +892,9 @@ Friend Class Block
             End If
             If ExistingPort IsNot Nothing Then  'Clear if the data types are different
                 filledPortList.Add(CInt(ExistingPort.PortNumber))
-                Dim t1 As IODataType = Output.DataType
-                Dim t2 As IODataType = ExistingPort.DataType
-                If t1 <> t2 AndAlso ((BlockIO.Is16BitDataType(t1) <> BlockIO.Is16BitDataType(t2)) OrElse (t1 = IODataType.ArrayBool) OrElse (t2 = IODataType.ArrayBool)) Then
+                Dim fromType As IODataType = Output.DataType
+                Dim existingType As IODataType = ExistingPort.DataType
+                If fromType <> existingType AndAlso ((BlockIO.Is16BitDataType(fromType) <> BlockIO.Is16BitDataType(existingType)) OrElse (fromType = IODataType.ArrayBool) OrElse (existingType = IODataType.ArrayBool)) Then
                     DirectCast(ExistingPort, BlockOutput).Clear(config)
                     ExistingPort = Nothing
                 End If
@@ -972,21 +972,21 @@ Friend Class Block
     End Sub
 
     Friend Sub UpdateBlockPosition(configType As ConfigType, position As BlockPosition)
-        Dim retVal = GetConfigData(configType)
-        retVal.DiagramInfo.Origin = position.Coordinate
-        retVal.DiagramInfo.IsVisible = position.IsVisible()
-        retVal.DiagramInfo.UserAreaAddress = position.TableAddress
+        Dim configData = GetConfigData(configType)
+        configData.DiagramInfo.Origin = position.Coordinate
+        configData.DiagramInfo.IsVisible = position.IsVisible()
+        configData.DiagramInfo.UserAreaAddress = position.TableAddress
 
-        Debug.Assert(retVal.DiagramInfo.UserAreaAddress <> UInt32.MaxValue)
+        Debug.Assert(configData.DiagramInfo.UserAreaAddress <> UInt32.MaxValue)
     End Sub
 
     Friend Sub UpdateBlockInfo(configType As ConfigType, info As BlockInfo)
-        Dim retVal As BlockContext.UserDescriptionInfo = GetConfigData(configType).UserDescription
-        retVal.Description = info.Description.Trim
-        retVal.UserAreaAddress = info.TableAddress
-        retVal.CurrentBufferSize = info.RecordSize
+        Dim descriptionInfo As BlockContext.UserDescriptionInfo = GetConfigData(configType).UserDescription
+        descriptionInfo.Description = info.Description.Trim
+        descriptionInfo.UserAreaAddress = info.TableAddress
+        descriptionInfo.CurrentBufferSize = info.RecordSize
 
-        Debug.Assert(retVal.UserAreaAddress <> UInt32.MaxValue)
+        Debug.Assert(descriptionInfo.UserAreaAddress <> UInt32.MaxValue)
     End Sub
 
     Friend Sub UpdateBlockConnection(configType As ConfigType, info As BlockConnection)
