@@ -199,7 +199,7 @@ Friend Class Block
                     ar.Write(CType(Me.BlockDate.Year - 2000, Byte))
             End Select
 
-            ar.Write(CType(_typeByte, Byte))
+            ar.Write(_typeByte)
             ar.Write(Me.ExecutionTime)
             ar.Write(Me.MaxExecutions)
             ar.Write(Me.SpecialFunction)
