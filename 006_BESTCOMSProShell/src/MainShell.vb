@@ -626,7 +626,7 @@ Partial Friend Class MainShell
         companyInfo.Fax = "555-0101"
         companyInfo.WebsiteInfo = companyWebsiteInfo
 
-        Return CType(companyInfo, AboutView.CompanyInformation)
+        Return companyInfo
     End Function
 
     Private Shared Function GetProductInfo() As AboutView.ProductInformation
@@ -636,7 +636,7 @@ Partial Friend Class MainShell
         productInfo.CopyrightYears = "2010-2022"
         productInfo.CatalogNumber = "BESTCOMS™Pro"
 
-        Return CType(productInfo, AboutView.ProductInformation)
+        Return productInfo
     End Function
 
     Private Function GetBuildInfo() As AboutView.BuildInformation

@@ -189,7 +189,7 @@ Friend Module MainStartup
 
         'If VerboseLoggingEnabled then override the binary trace level
         If ConfigSettings.UserSettings.Get.Core.VerboseLoggingEnabled Then
-            Logger.Root.BinaryFileTraceLevel = CType(Basler.TracerX.TraceLevel.Verbose, Basler.TracerX.TraceLevel)
+            Logger.Root.BinaryFileTraceLevel = Basler.TracerX.TraceLevel.Verbose
             _disableVerboseLogging = True
         End If
 
