@@ -36,8 +36,7 @@ Public Class SplashScreen
 
         'italicize the "Pro"  -  (minus change "PRO" to "Pro" so it doesn't find "PRODUCT", if it is still there)
         Me.uiProduct.SelectionStart = Me.uiProduct.Find("Pro")
-        Dim with_3 As New Font(Me.uiProduct.Font, FontStyle.Italic)
-        Me.uiProduct.SelectionFont = with_3
+        Me.uiProduct.SelectionFont = New Font(Me.uiProduct.Font, FontStyle.Italic)
 
         'set the version
         Me.uiVersion.Text = String.Format(MLString.ml_string(122, "Version {0}"), info.Version)
