@@ -115,13 +115,12 @@ Public Class PluginCollection
                 Try
                     Dim languages = CType(ShellPlugins.CreateInstance(plugin, PluginType.DevicePlugin), IDevicePlugin).SupportedLanguages
                     For Each language In languages
-                        Dim l = language
-                        If (From c In allCultures Where c.Name = l).FirstOrDefault() Is Nothing Then
-                            log.WarnFormat("The supported language string '{0}' is invalid.", l)
+                        If (From c In allCultures Where c.Name = language).FirstOrDefault() Is Nothing Then
+                            log.WarnFormat("The supported language string '{0}' is invalid.", language)
                             Continue For
                         End If
-                        Dim isInstalled As Boolean = (Directory.Exists(Path.Combine(appDir, l)) AndAlso _
-                                                      File.Exists(Path.Combine(appDir, l, String.Format(resourcesFileMask, plugin.DeviceName))))
+                        Dim isInstalled As Boolean = (Directory.Exists(Path.Combine(appDir, language)) AndAlso _
+                                                      File.Exists(Path.Combine(appDir, language, String.Format(resourcesFileMask, plugin.DeviceName))))
                         plugin.SupportedLanguages.Add(New SupportedLanguageItem(language, isInstalled))
                     Next
                 Catch ex As Exception
