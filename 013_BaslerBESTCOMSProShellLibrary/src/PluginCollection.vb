@@ -41,7 +41,7 @@ Public Class PluginCollection
     Public ReadOnly Property Item(deviceName As String) As PluginItem
         Get
             If _plugins.ContainsKey(deviceName) Then
-                Return CType(_plugins(deviceName), PluginItem)
+                Return _plugins(deviceName)
             End If
             Throw New Exception(String.Format(MLString.ml_string(119, "Device Key '{0}' does not exist."), deviceName))
         End Get
