@@ -267,7 +267,6 @@ Public NotInheritable Class ShellUtils
     End Function
 
     Public Shared Function GetConfigFile() As String
-        Dim openfile As OpenFileDialog
         Dim filter As String
         Dim result As String = String.Empty
         Dim dialogpath As String = ccToolWrapper.LastAdminPath
@@ -287,14 +286,12 @@ Public NotInheritable Class ShellUtils
         End If
 
         ' FilterIndex is 1-based, so the .bpf filter is preselected.
-        openfile = New OpenFileDialog With {
+        Using dlg As New OpenFileDialog With {
             .Filter = filter,
             .FilterIndex = 1,
             .Title = result,
             .InitialDirectory = dialogpath
         }
-
-        Using dlg As OpenFileDialog = openfile
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 filename = dlg.FileName
             End If
@@ -448,15 +445,12 @@ Public NotInheritable Class ShellUtils
             End Select
         End If
 
-        Dim openfile As OpenFileDialog
-        openfile = New OpenFileDialog With {
+        Using dlg As New OpenFileDialog With {
             .Filter = filter,
             .FilterIndex = 1,
             .Title = title,
             .InitialDirectory = initDir
         }
-
-        Using dlg As OpenFileDialog = openfile
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 latestFile = dlg.FileName
             End If
