@@ -268,14 +268,14 @@ Public NotInheritable Class ShellUtils
 
     Public Shared Function GetConfigFile() As String
         Dim filter As String
-        Dim result As String = String.Empty
+        Dim title As String = String.Empty
         Dim dialogpath As String = ccToolWrapper.LastAdminPath
         Dim filename As String = String.Empty
 
         filter = ml_string(201, "BESTCOMSPro Configuration File (*.bpf)|*.bpf")
         filter &= "|"
         filter &= ml_string(202, "Controller Configuration File (*.ccf)|*.ccf")
-        result = ml_string(121, "Open Configuration File")
+        title = ml_string(121, "Open Configuration File")
 
         ' The last-used folder wins. The stored default is used only when no last folder is set
         ' and the default directory exists.
@@ -289,7 +289,7 @@ Public NotInheritable Class ShellUtils
         Using dlg As New OpenFileDialog With {
             .Filter = filter,
             .FilterIndex = 1,
-            .Title = result,
+            .Title = title,
             .InitialDirectory = dialogpath
         }
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
