@@ -381,26 +381,21 @@ Friend NotInheritable Class VersionUpgrade
                 'copy files from old folder to new
                 ccToolUpgrade.CopyConfigFiles()
 
-                Dim tmp As String
-
                 'upgrade config files path settings in database only if the config files path is the previous default (under installation)
-                tmp = oldConfigPath
                 ' A path outside the common application data folder is left as the user set
                 ' it. Monitor and workspace paths further down are overwritten
                 ' unconditionally.
-                If tmp.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) Then
+                If oldConfigPath.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) Then
                     AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.ConfigFilePath, paths.configPath)
                 End If
 
                 'upgrade event files path settings in database only if the event files path is the previous default (under installation)
-                tmp = oldEventPath
-                If tmp.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) Then
+                If oldEventPath.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) Then
                     AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.EventFilePath, paths.eventPath)
                 End If
 
                 'upgrade firmware files path settings in database only if the firmware files path is the previous default (under installation)
-                tmp = oldFirmwarePath
-                If tmp.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) Then
+                If oldFirmwarePath.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) Then
                     AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.FirmwareDownloadPath, paths.firmwarePath)
                 End If
 
