@@ -353,11 +353,11 @@ Friend NotInheritable Class VersionUpgrade
 
     Private Shared Sub UpdateConfigFilesPath()
         'Move the Config files from application path to common application data path
-        Dim strFile As String = AppDatabase.ReadSettingShared(AppSettingsEnum.SelectedDeviceName, String.Empty)
+        Dim selectedDeviceName As String = AppDatabase.ReadSettingShared(AppSettingsEnum.SelectedDeviceName, String.Empty)
 
         ' Migration only happens for an installation that has already stored a selected device
         ' name; "Not Found" counts the same as none.
-        If Not String.IsNullOrEmpty(strFile) AndAlso strFile <> "Not Found" Then
+        If Not String.IsNullOrEmpty(selectedDeviceName) AndAlso selectedDeviceName <> "Not Found" Then
 
             Dim targetFilePath As String = ccToolUpgrade.GetFilePath()
 
