@@ -60,14 +60,14 @@ Friend NotInheritable Class ccToolUpgrade
 #Region "Methods"
 
   Friend Shared Sub CopyccToolSettings()
-    Dim pathName As String
+    Dim lastFirmwareVersionCheck As String
 
-    pathName = AppDatabase.ReadSettingShared(AppSettingsEnum.LastFirmwareVersionCheck, String.Empty)
+    lastFirmwareVersionCheck = AppDatabase.ReadSettingShared(AppSettingsEnum.LastFirmwareVersionCheck, String.Empty)
 
     ' LastFirmwareVersionCheck doubles as the first-run marker. The migration runs only while it
     ' is empty or "Not Found", and it is written last, so if anything before it throws, the whole
     ' migration runs again on the next start.
-    If String.IsNullOrEmpty(pathName) OrElse pathName = "Not Found" Then
+    If String.IsNullOrEmpty(lastFirmwareVersionCheck) OrElse lastFirmwareVersionCheck = "Not Found" Then
 
       Dim configPaths As New ConfigFilePaths
       CreateConfigFolders(configPaths)
