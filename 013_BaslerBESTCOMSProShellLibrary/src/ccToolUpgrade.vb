@@ -619,8 +619,8 @@ Friend NotInheritable Class ccToolUpgrade
       If Not IO.Directory.Exists(target.FullName) Then
         Try
           IO.Directory.CreateDirectory(target.FullName)
-        Catch ex1 As Exception
-          log.Warn(ex1)
+        Catch ex As Exception
+          log.Warn(ex)
         End Try
       End If
 
