@@ -230,7 +230,7 @@ Friend Class AlarmsDialog
 
     Private Sub LoadAlarms(ByVal table As DataTable)
 
-        Dim _levelFormat As String = DateTimeUtils.GetGeneralFormatWithMsec()
+        Dim timeFormat As String = DateTimeUtils.GetGeneralFormatWithMsec()
         Dim addedControllerTitles As New List(Of String)
 
 
@@ -276,13 +276,13 @@ Friend Class AlarmsDialog
                                             ' DateTime.MinValue means no time was recorded, and it
                                             ' is shown as blank.
                                             If alEntry.SetTime > DateTime.MinValue Then
-                                                dtrow.Item(TableColumns.SetDate.ToString) = alEntry.SetTime.ToString(_levelFormat, CultureInfo.InvariantCulture)
+                                                dtrow.Item(TableColumns.SetDate.ToString) = alEntry.SetTime.ToString(timeFormat, CultureInfo.InvariantCulture)
                                             Else
                                                 dtrow.Item(TableColumns.SetDate.ToString) = String.Empty
                                             End If
 
                                             If alEntry.ClearTime > DateTime.MinValue Then
-                                                dtrow.Item(TableColumns.ClearedDate.ToString) = alEntry.ClearTime.ToString(_levelFormat, CultureInfo.InvariantCulture)
+                                                dtrow.Item(TableColumns.ClearedDate.ToString) = alEntry.ClearTime.ToString(timeFormat, CultureInfo.InvariantCulture)
                                             Else
                                                 dtrow.Item(TableColumns.ClearedDate.ToString) = String.Empty
                                             End If
@@ -306,7 +306,7 @@ Friend Class AlarmsDialog
 
     Private Sub LoadEvents(ByVal plugIn As IDevicePlugin, ByVal table As DataTable)
 
-        Dim _levelFormat As String = DateTimeUtils.GetGeneralFormatWithMsec()
+        Dim timeFormat As String = DateTimeUtils.GetGeneralFormatWithMsec()
         ' All event rows share this localized source name, which is part of the row key.
         Dim sourceName As String = MLString.ml_string(178, "Events")
 
@@ -321,7 +321,7 @@ Friend Class AlarmsDialog
                 If foundRow IsNot Nothing Then
                     If itm.State = AlarmState.UNACKNOWLEDGED_EVENT Then
                         foundRow(TableColumns.Status.ToString) = itm.GetStatusDescription
-                        foundRow(TableColumns.SetDate.ToString) = itm.EntryTime.ToString(_levelFormat, CultureInfo.InvariantCulture)
+                        foundRow(TableColumns.SetDate.ToString) = itm.EntryTime.ToString(timeFormat, CultureInfo.InvariantCulture)
                     Else
                         foundRow.Delete()
                     End If
@@ -339,7 +339,7 @@ Friend Class AlarmsDialog
                         newRow.Item(TableColumns.Status.ToString) = itm.GetStatusDescription
 
                         If itm.EntryTime > DateTime.MinValue Then
-                            newRow.Item(TableColumns.SetDate.ToString) = itm.EntryTime.ToString(_levelFormat, CultureInfo.InvariantCulture)
+                            newRow.Item(TableColumns.SetDate.ToString) = itm.EntryTime.ToString(timeFormat, CultureInfo.InvariantCulture)
                         Else
                             newRow.Item(TableColumns.SetDate.ToString) = String.Empty
                         End If
