@@ -28,7 +28,7 @@ Public NotInheritable Class ShellPlugins
         ' Nothing.
         Dim Instance As Object = Nothing
         Dim workingDLL As Assembly
-        Dim DevicePluginClassName As String
+        Dim className As String
 
         If plugin Is Nothing Then
             Return Nothing
@@ -46,13 +46,13 @@ Public NotInheritable Class ShellPlugins
             workingDLL = Assembly.LoadFrom(plugin.AssemblyPath)
             If pluginType = PluginType.DevicePlugin Then
                 ' Create device plugin
-                DevicePluginClassName = plugin.DevicePluginClassName
+                className = plugin.DevicePluginClassName
                 ' Needs a public parameterless constructor on the named class.
-                Instance = (workingDLL.CreateInstance(DevicePluginClassName))
+                Instance = (workingDLL.CreateInstance(className))
             Else
                 ' Create version plugin
-                DevicePluginClassName = plugin.VersionCheckClassName
-                Instance = (workingDLL.CreateInstance(DevicePluginClassName))
+                className = plugin.VersionCheckClassName
+                Instance = (workingDLL.CreateInstance(className))
             End If
 
         Catch ex As Exception
