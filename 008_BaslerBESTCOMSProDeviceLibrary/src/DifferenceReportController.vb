@@ -210,21 +210,21 @@ Friend Class DifferenceReportController
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function AllowQuestion(direction As CopyDirection, fromColumn As String, rowData As DataRow, grid As GridView) As Boolean
-        ' deviceData is Nothing for block rows. When AllowCopy returns False, the row must
+        ' portRow is Nothing for block rows. When AllowCopy returns False, the row must
         ' therefore be a port row, or the checks below fail.
-        Dim deviceData = TryCast(rowData, ConfigDifferences.PortDifferencesRow)
+        Dim portRow = TryCast(rowData, ConfigDifferences.PortDifferencesRow)
         Dim Allow = Not Me.AllowCopy(direction, fromColumn, rowData, grid)
 
         ' A '?' is shown only where copying is refused on an assignment column, that side is
         ' assigned, the port is not disabled and the two assignments differ. These are the
         ' cases where GetDisallowedReason has something to explain.
         If (Allow = True) Then
-            Allow = Not deviceData.PortType = PortType.disabled
+            Allow = Not portRow.PortType = PortType.disabled
             Allow = (Allow AndAlso (fromColumn = ConfigDifferences.PortDifferences.LeftAssignmentColumn.ColumnName OrElse
                       fromColumn = ConfigDifferences.PortDifferences.RightAssignmentColumn.ColumnName))
-            Allow = (Allow AndAlso ((fromColumn = ConfigDifferences.PortDifferences.LeftAssignmentColumn.ColumnName AndAlso deviceData.LeftAssigned) OrElse
-                     (fromColumn = ConfigDifferences.PortDifferences.RightAssignmentColumn.ColumnName AndAlso deviceData.RightAssigned)))
-            Allow = Allow AndAlso deviceData.AssignmentDifferenceExists
+            Allow = (Allow AndAlso ((fromColumn = ConfigDifferences.PortDifferences.LeftAssignmentColumn.ColumnName AndAlso portRow.LeftAssigned) OrElse
+                     (fromColumn = ConfigDifferences.PortDifferences.RightAssignmentColumn.ColumnName AndAlso portRow.RightAssigned)))
+            Allow = Allow AndAlso portRow.AssignmentDifferenceExists
         End If
 
         Return Allow
