@@ -415,11 +415,11 @@ Friend Class TextReportGenerator
                                     String.Format("{0} - {1}", leftDevice.ProductInfo.FormattedAppVersion(False), leftDevice.ProductInfo.GetAppVersionDate().ToShortDateString()),
                                     String.Format("{0} - {1}", rightDevice.ProductInfo.FormattedAppVersion(False), rightDevice.ProductInfo.GetAppVersionDate().ToShortDateString()))
                 output.AppendLine()
-                Dim s2 = String.Empty
+                Dim secondCaptionLine = String.Empty
                 If FirmwareVerWords.Count > 1 Then
-                    s2 = FirmwareVerWords(1)
+                    secondCaptionLine = FirmwareVerWords(1)
                 End If
-                output.AppendFormat("{0,-25}{1,8}{2}{3,-40}{4}", s2, MLString.ml_string(172, "Boot"), Space(2),
+                output.AppendFormat("{0,-25}{1,8}{2}{3,-40}{4}", secondCaptionLine, MLString.ml_string(172, "Boot"), Space(2),
                                        String.Format("{0} - {1}", leftDevice.ProductInfo.FormattedBootVersion(False), leftDevice.ProductInfo.GetBootVersionDate().ToShortDateString()),
                                        String.Format("{0} - {1}", rightDevice.ProductInfo.FormattedBootVersion(False), rightDevice.ProductInfo.GetBootVersionDate().ToShortDateString()))
                 output.AppendLine()
