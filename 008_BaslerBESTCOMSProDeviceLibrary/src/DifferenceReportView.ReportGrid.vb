@@ -169,24 +169,24 @@ Partial Class DifferenceReportView
                         ' When both rows are blank in the sorted column, both rows take their
                         ' numbers from the other column, so the pair still has a definite order.
                         If e.Column.FieldName = "LeftBlockNumber" Then
-                            value1 = CType(CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber, String)
-                            value2 = CType(CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber, String)
+                            value1 = CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber
+                            value2 = CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber
                         Else
-                            value1 = CType(CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber, String)
-                            value2 = CType(CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber, String)
+                            value1 = CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber
+                            value2 = CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber
                         End If
 
                     ElseIf e.Column.FieldName = "LeftBlockNumber" Then
                         If String.IsNullOrWhiteSpace(value1) Then
-                            value1 = CType(CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber, String)
+                            value1 = CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber
                         Else
-                            value2 = CType(CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber, String)
+                            value2 = CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).RightBlockNumber
                         End If
                     Else
                         If String.IsNullOrWhiteSpace(value1) Then
-                            value1 = CType(CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber, String)
+                            value1 = CType(CType(e.RowObject1, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber
                         Else
-                            value2 = CType(CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber, String)
+                            value2 = CType(CType(e.RowObject2, DataRowView).Row, ConfigDifferences.BlockDifferencesRow).LeftBlockNumber
                         End If
                     End If
 
