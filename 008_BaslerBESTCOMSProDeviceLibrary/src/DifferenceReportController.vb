@@ -639,7 +639,7 @@ Friend Class DifferenceReportController
             Dim blockData As ConfigDifferences.BlockDifferencesRow = _model.GetBlockRow(portData.BlockNumber, portData.BlockName)
             If blockData IsNot Nothing Then
                 Dim directionSide As DeviceSide = If(direction = CopyDirection.CopyRight, DeviceSide.DeviceLeft, DeviceSide.DeviceRight)
-                Dim reverseSide As DeviceSide = CType(If(directionSide = DeviceSide.DeviceLeft, DeviceSide.DeviceRight, DeviceSide.DeviceLeft), DeviceSide)
+                Dim reverseSide As DeviceSide = If(directionSide = DeviceSide.DeviceLeft, DeviceSide.DeviceRight, DeviceSide.DeviceLeft)
                 Dim blockNameExists As Boolean = (reverseSide = DeviceSide.DeviceLeft AndAlso Not String.IsNullOrEmpty(blockData.LeftBlockName)) OrElse (reverseSide = DeviceSide.DeviceRight AndAlso Not String.IsNullOrEmpty(blockData.RightBlockName))
                 Dim blockAssigned As Boolean = (reverseSide = DeviceSide.DeviceLeft AndAlso blockData.LeftAssigned) OrElse (reverseSide = DeviceSide.DeviceRight AndAlso blockData.RightAssigned)
                 Dim portNameExists As Boolean = (reverseSide = DeviceSide.DeviceLeft AndAlso Not String.IsNullOrEmpty(portData.LeftPortName)) OrElse (reverseSide = DeviceSide.DeviceRight AndAlso Not String.IsNullOrEmpty(portData.RightPortName))
