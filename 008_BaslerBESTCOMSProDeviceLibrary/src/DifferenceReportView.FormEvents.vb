@@ -473,26 +473,26 @@ Partial Friend Class DifferenceReportView
    Private Sub uiCopy_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles uiCopyRightButton.ButtonClick, uiCopyLeftButton.ButtonClick
       Using log.VerboseCall
          ' Buttons without a tag carry no copy information and are ignored.
-         Dim b As ButtonEdit = TryCast(sender, ButtonEdit)
-         If b Is Nothing OrElse b.Tag Is Nothing Then
+         Dim button As ButtonEdit = TryCast(sender, ButtonEdit)
+         If button Is Nothing OrElse button.Tag Is Nothing Then
             Exit Sub
          End If
 
-         Dim ci As CopyInfo = DirectCast(b.Tag, CopyInfo)
-         If ci Is Nothing OrElse Not ci.Valid OrElse _controller Is Nothing Then
+         Dim copyInfo As CopyInfo = DirectCast(button.Tag, CopyInfo)
+         If copyInfo Is Nothing OrElse Not copyInfo.Valid OrElse _controller Is Nothing Then
             Exit Sub
          End If
 
          ' The row is read from the view stored in the tag, which may be a detail view rather than
          ' the main report.
-         Dim row As DataRow = ci.View.GetDataRow(ci.RowHandle)
+         Dim row As DataRow = copyInfo.View.GetDataRow(copyInfo.RowHandle)
 
          ' On success both the source view and the main report are repainted, and this button is
          ' hidden. On failure the user gets a generic message and the button stays.
-         If _controller.Copy(ci.CopyDirection, ci.FromColumnFieldName, row, ci.View) Then
-            ci.View.Invalidate()
+         If _controller.Copy(copyInfo.CopyDirection, copyInfo.FromColumnFieldName, row, copyInfo.View) Then
+            copyInfo.View.Invalidate()
             uiReportData.Invalidate()
-            b.Visible = False
+            button.Visible = False
          Else
             MessageBox.Show(MLString.ml_string(161, "An unexpected error occurred.  Please try again."))
          End If
