@@ -956,7 +956,7 @@ Friend Class DifferenceReportController
                 ConfigSettings.UserSettings.Get.Core.LoadBlockDefinitionsFromConfigFile = False
 
                 Using dialog As New LoadTableOfTablesDialog With {.HideCancelButton = True, .IgnoreMessages = True}
-                    ' A partial load counts as success. Only a non-OK result or AllFailed is
+                    ' A partial load counts as success. Only a non-OK result or Err is
                     ' treated as failure.
                     If dialog.ShowDialog(_view, device) = DialogResult.OK AndAlso dialog.State <> BConfig.LoaderState.Err Then
                         retVal = True
