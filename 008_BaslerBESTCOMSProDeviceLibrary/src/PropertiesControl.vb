@@ -163,29 +163,29 @@ Friend Class PropertiesControl
         'Clear last selected area to white
         uiProperties.SelectionBackColor = Color.White
 
-        Dim len As Integer = 0
+        Dim matchIndex As Integer = 0
         Dim NumOfMatch = 0
 
         If _findButtonClicked = True Then
             If txtFind.Text.Length > 0 Then
-                ' With an empty search box the search is skipped and len stays 0, so HighlightChar
+                ' With an empty search box the search is skipped and matchIndex stays 0, so HighlightChar
                 ' selects nothing and sets _start back to 0.
-                len = FindText(txtFind.Text.Trim, _start, uiProperties.Text.Length)
+                matchIndex = FindText(txtFind.Text.Trim, _start, uiProperties.Text.Length)
             End If
 
-            HighlightChar(len)
+            HighlightChar(matchIndex)
             ' Brings the highlighted match into view.
             uiProperties.ScrollToCaret()
             Exit Sub
         End If
         While _findButtonClicked = False
             If txtFind.Text.Length > 0 Then
-                len = FindText(txtFind.Text.Trim, _start, uiProperties.Text.Length)
+                matchIndex = FindText(txtFind.Text.Trim, _start, uiProperties.Text.Length)
 
-                If len >= 0 Then
+                If matchIndex >= 0 Then
                     NumOfMatch += 1
                 End If
-                If len = -1 Then
+                If matchIndex = -1 Then
                     If NumOfMatch = 0 Then
                         MessageBox.Show("There are no matches for " & txtFind.Text, "Can't Find", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                         _indexOfSearchText = 0
@@ -199,7 +199,7 @@ Friend Class PropertiesControl
                 uiProperties.SelectionBackColor = Color.White
                 Exit Sub
             End If
-            HighlightChar(len)
+            HighlightChar(matchIndex)
 
         End While
     End Sub
