@@ -34,16 +34,16 @@ Friend Class DisallowedReasonsCollection
     ''' This returns an empty string when no reason is recorded for that port on that side.
     ''' </summary>
     Public Function GetMessage(ByVal portName As String, ByVal side As DifferenceReportController.DeviceSide) As String
-        Dim _disallowedReason As DisallowedReason = Nothing
+        Dim reason As DisallowedReason = Nothing
         Dim message As String = String.Empty
         Select Case side
             Case DifferenceReportController.DeviceSide.DeviceLeft
-                If _leftReasons.TryGetValue(portName, _disallowedReason) Then
-                    message = _disallowedReason.GetMessage()
+                If _leftReasons.TryGetValue(portName, reason) Then
+                    message = reason.GetMessage()
                 End If
             Case DifferenceReportController.DeviceSide.DeviceRight
-                If _rightReasons.TryGetValue(portName, _disallowedReason) Then
-                    message = _disallowedReason.GetMessage()
+                If _rightReasons.TryGetValue(portName, reason) Then
+                    message = reason.GetMessage()
                 End If
         End Select
         Return message
