@@ -39,9 +39,8 @@ Friend Class BlockConnection
                 bIsValid = True
             End If
         ElseIf (nFlags And UserAreaConstants.UserAreaType.OutputUnits) > 0 Then
-            ' &H4B is USER_AREA_OUTPUT_INVALID_BITS; an output record must have none of these bits
-            ' set.
-            If (nFlags And &H4B) = 0 Then
+            ' An output record must have none of these bits set.
+            If (nFlags And UserAreaConstants.USER_AREA_OUTPUT_INVALID_BITS) = 0 Then
                 bIsValid = True
             End If
         End If
@@ -168,8 +167,7 @@ Friend Class BlockConnection
     End Function
 
     Public Function IncludesBlockNumber() As Boolean
-        ' &H80 is USER_AREA_BLOCKNUM.
-        Return (Flags And &H80) <> 0
+        Return (Flags And UserAreaConstants.USER_AREA_BLOCKNUM) <> 0
     End Function
 
     Public Function IsInput() As Boolean
@@ -181,8 +179,7 @@ Friend Class BlockConnection
     End Function
 
     Public Function IsInsertedPoint() As Boolean
-        ' &H40 is USER_AREA_SINGLE_POINT.
-        Return (Flags And &H40) <> 0
+        Return (Flags And UserAreaConstants.USER_AREA_SINGLE_POINT) <> 0
     End Function
 
     Public Function IsVisible() As Boolean
