@@ -25,7 +25,7 @@ Friend Class BlockInfo
 
         ' A record counts as block info only when its first byte equals UserAreaType.BlockInfo
         ' (8).
-        If deviceData.ReadByte(currentPosition) = &H8 Then
+        If deviceData.ReadByte(currentPosition) = UserAreaConstants.UserAreaType.BlockInfo Then
             bReturn = True
         End If
         Return bReturn

@@ -24,13 +24,13 @@ Class BlockPosition
         Dim bytePadding As Byte
         deviceData.Read(bytePadding, currentPosition + 1)
 
-        If (userAreaType And 1) <> 0 AndAlso bytePadding = 0 Then
+        If (userAreaType And UserAreaConstants.UserAreaType.BlockPosition) <> 0 AndAlso bytePadding = 0 Then
             Dim x, y As UShort
             deviceData.Read(x, currentPosition + 4)
             deviceData.Read(y, currentPosition + 6)
             ' Bit 0 must be set and mask &HEE must be clear, so only bits 0 and 4 may be set: &H11
             ' passes and &H13 fails. A coordinate of &HFFFF rejects the record.
-            If (userAreaType And 1) <> 0 AndAlso bytePadding = 0 AndAlso (userAreaType And &HEE) = 0 AndAlso x <> UShort.MaxValue AndAlso y <> UShort.MaxValue Then
+            If (userAreaType And UserAreaConstants.UserAreaType.BlockPosition) <> 0 AndAlso bytePadding = 0 AndAlso (userAreaType And UserAreaConstants.USER_AREA_BLOCKPOS_INVALID_BITS) = 0 AndAlso x <> UShort.MaxValue AndAlso y <> UShort.MaxValue Then
                 result = True
             End If
         End If
@@ -39,7 +39,7 @@ Class BlockPosition
 
     Public Function IsVisible() As Boolean
         ' Bit 4 (16) is the only flag bit, other than bit 0, that Isvalid allows.
-        Return (Me.Flags And 16) <> 0
+        Return (Me.Flags And UserAreaConstants.USER_AREA_VISIBLE) <> 0
     End Function
 
     Public Sub Parse(deviceData As DeviceReadData, Optional currentPosition As Integer = 0, Optional currentAddress As UInteger = 0)

@@ -18,8 +18,7 @@ Friend Class ConnectionInfo
 
     Public Shared Function IsValidInputInfo(deviceData As DeviceReadData, Optional currentPosition As Integer = 0) As Boolean
         Dim bReturn As Boolean = False
-        ' 16 is UserAreaType.InputInfo.
-        If deviceData.ReadByte(currentPosition) = 16 Then
+        If deviceData.ReadByte(currentPosition) = UserAreaConstants.UserAreaType.InputInfo Then
             bReturn = True
         End If
         Return bReturn
@@ -27,8 +26,7 @@ Friend Class ConnectionInfo
 
     Public Shared Function IsValidOutputInfo(deviceData As DeviceReadData, Optional currentPosition As Integer = 0) As Boolean
         Dim bReturn As Boolean = False
-        ' 32 is UserAreaType.OutputInfo.
-        If deviceData.ReadByte(currentPosition) = 32 Then
+        If deviceData.ReadByte(currentPosition) = UserAreaConstants.UserAreaType.OutputInfo Then
             bReturn = True
         End If
         Return bReturn
