@@ -35,7 +35,7 @@ Friend Class BlockConnection
         ' Input bits are tested first, so a flags byte with both the input and output bits set is
         ' judged only as an input. An input needs bit 0 clear and a zero second byte.
         If (nFlags And UserAreaConstants.UserAreaType.InputConnection) > 0 Then
-            If ((nFlags And 1) = 0) AndAlso (deviceData.ReadByte(currentPosition + 1) = 0) Then
+            If ((nFlags And UserAreaConstants.USER_AREA_INPUT_INVALID_BITS) = 0) AndAlso (deviceData.ReadByte(currentPosition + 1) = 0) Then
                 bIsValid = True
             End If
         ElseIf (nFlags And UserAreaConstants.UserAreaType.OutputUnits) > 0 Then
