@@ -837,9 +837,7 @@ Friend Class Block
 
 #Region "Internal interfaces"
     Friend Shared Function AreBlockTypesCompatible(fromBlock As IBlock, Optional config As ConfigType = ConfigType.File) As Boolean
-        Dim retVal As Boolean = True   'Make true until proven not so
-
-        Return retVal
+        Return True   'Make true until proven not so
 
     End Function
 
