@@ -142,7 +142,7 @@ Friend Class BlockConnection
                     ' A point with either coordinate at &HFFFF is not stored, but its 4 bytes are
                     ' still skipped. Stored grid units are scaled to diagram units, so (3,5)
                     ' becomes (27,45).
-                    If (diagramCoord.X <> CInt(&HFFFF)) AndAlso (diagramCoord.Y <> CInt(&HFFFF)) Then
+                    If (diagramCoord.X <> &HFFFF) AndAlso (diagramCoord.Y <> &HFFFF) Then
                         diagramCoord.X *= UserAreaConstants.DEFAULT_GRID_SPACING
                         diagramCoord.Y *= UserAreaConstants.DEFAULT_GRID_SPACING
                         _points.Add(diagramCoord)
