@@ -150,11 +150,10 @@ Public Class MainView
     Private Sub uiDetailReport_Click(sender As Object, e As EventArgs) Handles uiDetailReport.Click
 
         If _device IsNot Nothing Then
-            Const reportType As ReportViewer.ReportTypes = ReportViewer.ReportTypes.Detail
             Dim reportForm = New ReportViewer() With {
                 .Device = _device,
                 .ConfigurationType = _configType,
-                .ReportType = reportType
+                .ReportType = ReportViewer.ReportTypes.Detail
             }
             reportForm.Show()
         End If
