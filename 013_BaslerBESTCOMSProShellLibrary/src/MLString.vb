@@ -43,31 +43,31 @@ Friend Module MLString
     ''' lookup returns text, which defaults to an empty string.
     ''' </summary>
     Public Function ml_string(ByVal stringID As Integer, Optional ByVal text As String = "") As String
-        Dim s As String = Nothing
+        Dim result As String = Nothing
         Try
-            s = ResMgr.GetString(String.Format("_{0}", stringID))
+            result = ResMgr.GetString(String.Format("_{0}", stringID))
         Catch ex As Exception
-            s = text
+            result = text
 
         End Try
-        If s Is Nothing Then s = text
-        Return s
+        If result Is Nothing Then result = text
+        Return result
     End Function
 
     ''' <summary>
     ''' Same lookup without a fallback. It never returns Nothing, only the resource or String.Empty.
     ''' </summary>
     Public Function ml_resource(ByVal StringID As Integer) As String
-        Dim s As String = Nothing
+        Dim result As String = Nothing
         Try
-            s = ResMgr.GetString(String.Format("_{0}", StringID))
+            result = ResMgr.GetString(String.Format("_{0}", StringID))
         Catch ex As Exception
-            s = String.Empty
+            result = String.Empty
         End Try
-        If s Is Nothing Then
-            s = String.Empty
+        If result Is Nothing Then
+            result = String.Empty
         End If
-        Return s
+        Return result
     End Function
 #End Region
 
