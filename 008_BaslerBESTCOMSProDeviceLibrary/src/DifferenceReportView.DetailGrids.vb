@@ -180,7 +180,6 @@ Partial Friend Class DifferenceReportView
     Private Sub uiProductInfoView_CustomDrawCardCaption(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Card.CardCaptionCustomDrawEventArgs) Handles uiProductInfoView.CustomDrawCardCaption
 
         Dim view As DevExpress.XtraGrid.Views.Card.CardView
-        Dim value As String
 
         view = TryCast(sender, DevExpress.XtraGrid.Views.Card.CardView)
 
@@ -190,9 +189,7 @@ Partial Friend Class DifferenceReportView
 
         ' The caption comes from the row's own caption column rather than the default card
         ' caption.
-        value = view.GetRowCellValue(e.RowHandle, ConfigDifferences.ProductInfo.CaptionColumn.ToString).ToString
-
-        e.CardCaption = value
+        e.CardCaption = view.GetRowCellValue(e.RowHandle, ConfigDifferences.ProductInfo.CaptionColumn.ToString).ToString
 
     End Sub
 
