@@ -202,19 +202,19 @@ Partial Friend Class DifferenceReportView
         ' "1.2", "1.2" and "1.3", all three cards show the field red, because each value differs
         ' from at least one row.
         If TypeOf sender Is DevExpress.XtraGrid.Views.Card.CardView Then
-            Dim contains As Boolean = True
+            Dim allRowsEqual As Boolean = True
 
             For Each modbusRow As ConfigDifferences.ProductInfoRow In ConfigDifferences.ProductInfo.Rows
                 ' This stops at the first mismatch, since one differing row is enough. A field
                 ' holding Nothing would make Equals throw, so product-info fields must be
                 ' non-null.
                 If Not modbusRow.Field(Of String)(e.Column.FieldName).Equals(e.CellValue.ToString) Then
-                    contains = False
+                    allRowsEqual = False
                     Exit For
                 End If
             Next
 
-            If Not contains Then
+            If Not allRowsEqual Then
                 e.Appearance.ForeColor = Color.Red
             End If
         End If
