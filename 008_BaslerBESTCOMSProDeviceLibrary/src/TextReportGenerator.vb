@@ -172,14 +172,14 @@ Friend Class TextReportGenerator
     Private Sub AddBlockDifferences(output As StringBuilder)
         ' Append differences between blocks
         Dim rows As New List(Of RowEntry)()
-        Dim leftValue As String = String.Empty
+        Dim blankValue As String = String.Empty
         ' The placeholder for a block that exists on one side only. It reads "Not Assigned"
         ' unless IncludeNotAssignedBlocks switches it to "Does not exist". This is the only
         ' effect of that flag.
-        Dim rightValue As String = MLString.ml_string(92, "Not Assigned")
+        Dim placeholder As String = MLString.ml_string(92, "Not Assigned")
 
         If IncludeNotAssignedBlocks Then
-            rightValue = MLString.ml_string(165, "Does not exist")
+            placeholder = MLString.ml_string(165, "Does not exist")
         End If
 
         ' Blocks are listed by BlockNumber, whatever order the difference table holds.
@@ -191,8 +191,8 @@ Friend Class TextReportGenerator
                 rows.Add(New RowEntry() With {
                     .Level = RowLevel.Level0,
                     .Caption = row.LeftBlockName,
-                    .LeftValue = leftValue,
-                    .RightValue = rightValue
+                    .LeftValue = blankValue,
+                    .RightValue = placeholder
                 })
 
             ElseIf String.IsNullOrEmpty(row.LeftBlockName) AndAlso Not String.IsNullOrEmpty(row.RightBlockName) Then
@@ -201,8 +201,8 @@ Friend Class TextReportGenerator
                 rows.Add(New RowEntry() With {
                     .Level = RowLevel.Level0,
                     .Caption = row.RightBlockName,
-                    .LeftValue = rightValue,
-                    .RightValue = leftValue
+                    .LeftValue = placeholder,
+                    .RightValue = blankValue
                 })
             Else
                 ' Add the children
