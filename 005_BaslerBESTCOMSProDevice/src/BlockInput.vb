@@ -210,7 +210,7 @@ Friend Class BlockInput
             CType(Me.Device, BaseBaslerDevice).DeviceInfo.Assignments.AddAssignment(ConfigType.Source, PortName, blockNumber, intValue, floatValue, IsAssigned(ConfigType.Source))
 
             ar.Read(segmentNumber)
-            For loop1 As Integer = 1 To segmentNumber
+            For segment As Integer = 1 To segmentNumber
                 Dim x, y As Integer
                 ar.Read(x)
                 ar.Read(y)

@@ -91,13 +91,13 @@ Friend NotInheritable Class BlockInputList
             ' Read
             Dim inputs As Short
             ar.Read(inputs)
-            For loop1 As Integer = 1 To inputs
+            For iInput As Integer = 1 To inputs
                 ' BlockNumber must be set before reading, because every input is created with
                 ' it.
                 Dim input As New BlockInput(_device, BlockNumber)
                 input.Serialize(ar)
                 Add(input)
-            Next loop1
+            Next iInput
 
             ' Validate ports based on block type
             If Not ValidatePorts() Then

@@ -226,7 +226,7 @@ Friend Class ConfigFile
                _deviceInfo.BlockIndexTable.Clear()
                Dim BlockIndexListItemCount As Integer
                ar.Read(BlockIndexListItemCount)
-               For loop_index As Integer = 1 To BlockIndexListItemCount
+               For index As Integer = 1 To BlockIndexListItemCount
                   Dim blockNumberIndex As Int16
                   Dim blockAddress As UInt32
                   ar.Read(blockNumberIndex)
