@@ -120,9 +120,9 @@ Friend NotInheritable Class BlockOutputList
                 _list(iOutput).Serialize(ar)
             Next
         Else
-            Dim cItems As Short
-            ar.Read(cItems)
-            For iOutput As Integer = 1 To cItems
+            Dim outputs As Short
+            ar.Read(outputs)
+            For iOutput As Integer = 1 To outputs
                 ' Outputs take the current BlockNumber, so BlockNumber must be set before
                 ' reading.
                 Dim Output As New BlockOutput(_device, BlockNumber)
