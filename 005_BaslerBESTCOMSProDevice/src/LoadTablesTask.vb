@@ -243,16 +243,16 @@ Friend NotInheritable Class LoadTablesTask : Implements ILoadTablesTask
                     {taskFile, taskRAMConfiguration, taskFlashConfiguration, taskConfigTable},
                     Sub(antecedents)
                         token.ThrowIfCancellationRequested()
-                        ' fault stays True only while no antecedent is faulted, so the diagram
+                        ' noneFaulted stays True only while no antecedent is faulted, so the diagram
                         ' data is processed only when both configuration reads finished; False
                         ' means at least one of them failed.
-                        Dim fault As Boolean = True
+                        Dim noneFaulted As Boolean = True
                         For Each antecedentTask In antecedents
                             If antecedentTask.IsFaulted Then
-                                fault = False
+                                noneFaulted = False
                             End If
                         Next
-                        If fault Then
+                        If noneFaulted Then
                             ProcessDiagramData(token)
                         End If
                     End Sub, token).ContinueWith(AddressOf HandleError, TaskContinuationOptions.OnlyOnFaulted)
