@@ -101,11 +101,11 @@ partial class Module1
         }
     }
 
-    internal static unsafe ATL.bu* dca(CStringArray* b, int nIndex)
+    internal static unsafe ATL.CStringW* dca(CStringArray* b, int nIndex)
     {
         if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
         {
-            return (ATL.bu*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+            return (ATL.CStringW*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
         }
         else
         {
@@ -114,11 +114,11 @@ partial class Module1
         }
     }
 
-    internal static unsafe ATL.bu* dcb(CStringArray* b, int nIndex)
+    internal static unsafe ATL.CStringW* dcb(CStringArray* b, int nIndex)
     {
         if (nIndex >= 0 && nIndex < *(int*)((IntPtr)b + 8))
         {
-            return (ATL.bu*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
+            return (ATL.CStringW*)((IntPtr)(*(int*)((IntPtr)b + 4)) + nIndex * 4);
         }
         else
         {
@@ -315,9 +315,9 @@ partial class Module1
         return (uint*)((IntPtr)b + 164);
     }
 
-    internal static unsafe void dde(CSecurity* b, ATL.bu* name)
+    internal static unsafe void dde(CSecurity* b, ATL.CStringW* name)
     {
-        hiv((ATL.bu*)((IntPtr)b + 168), name);
+        hiv((ATL.CStringW*)((IntPtr)b + 168), name);
     }
 
     internal static unsafe int CWordArrayAdd(CWordArray* b, ushort newElement)
@@ -329,14 +329,14 @@ partial class Module1
         return num;
     }
 
-    internal static unsafe void UserDefsEntrySetName(CUserDefsEntry* b, ATL.bu* defName)
+    internal static unsafe void UserDefsEntrySetName(CUserDefsEntry* b, ATL.CStringW* defName)
     {
-        hiv((ATL.bu*)((IntPtr)b + 4), defName);
+        hiv((ATL.CStringW*)((IntPtr)b + 4), defName);
     }
 
-    internal static unsafe void UserDefsEntrySetDescription(CUserDefsEntry* b, ATL.bu* description)
+    internal static unsafe void UserDefsEntrySetDescription(CUserDefsEntry* b, ATL.CStringW* description)
     {
-        hiv((ATL.bu*)((IntPtr)b + 8), description);
+        hiv((ATL.CStringW*)((IntPtr)b + 8), description);
     }
 
     internal static unsafe int ddk(CUserDefsEntry* b)
@@ -647,7 +647,7 @@ partial class Module1
         return num;
     }
 
-    internal static unsafe void BlockInputConfigurationGetNextRecord(CBlockInputConfiguration* b, __POSITION** pos, ushort* inputNum, ushort* blockNum, CNumberIO* outputNum, uint* configurationAddress, ATL.bu* initials)
+    internal static unsafe void BlockInputConfigurationGetNextRecord(CBlockInputConfiguration* b, __POSITION** pos, ushort* inputNum, ushort* blockNum, CNumberIO* outputNum, uint* configurationAddress, ATL.CStringW* initials)
     {
         CObList.CNode* node = (CObList.CNode*)(*(int*)pos);
         CBlockInputRecord* record;
@@ -662,7 +662,7 @@ partial class Module1
         *(int*)((IntPtr)outputNum + 4) = *(int*)((IntPtr)record + 16 + 4);
         *(float*)((IntPtr)outputNum + 8) = *(float*)((IntPtr)record + 16 + 8);
         *(int*)configurationAddress = *(int*)((IntPtr)record + 4);
-        hiv(initials, (ATL.bu*)((IntPtr)record + 28));
+        hiv(initials, (ATL.CStringW*)((IntPtr)record + 28));
     }
 
     internal static unsafe int dgb(CBlockInputRecord* b, CDeviceData* dataPtr)
@@ -685,10 +685,10 @@ partial class Module1
 
     internal static unsafe void AddressListEntryDestroy(CAddressListEntry* b)
     {
-        hje((ATL.bu*)((IntPtr)b + 4));
+        hje((ATL.CStringW*)((IntPtr)b + 4));
     }
 
-    internal static unsafe uint AddressListGetAddress(CAddressList* b, ATL.bu* name, int getStart)
+    internal static unsafe uint AddressListGetAddress(CAddressList* b, ATL.CStringW* name, int getStart)
     {
         // The default of uint.MaxValue is returned when no entry name matches.
         uint address = uint.MaxValue;
@@ -702,7 +702,7 @@ partial class Module1
 
             // hjq returning 0 is treated as names being equal. The loop does not break on a match,
             // so with duplicate names the last matching entry wins.
-            if ((byte)(hjq((ATL.bu*)((IntPtr)entry + 4), hiw((ATL.ci*)name)) == 0 ? 1 : 0) != 0)
+            if ((byte)(hjq((ATL.CStringW*)((IntPtr)entry + 4), hiw((ATL.CSimpleStringW*)name)) == 0 ? 1 : 0) != 0)
             {
                 if (getStart != 0)
                     address = (uint)*(int*)((IntPtr)entry + 8);
@@ -714,7 +714,7 @@ partial class Module1
         return address;
     }
 
-    internal static unsafe int AddressListGetAddress(CAddressList* b, ATL.bu* name, uint* startAddress, uint* endAddress)
+    internal static unsafe int AddressListGetAddress(CAddressList* b, ATL.CStringW* name, uint* startAddress, uint* endAddress)
     {
         __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
 
@@ -726,7 +726,7 @@ partial class Module1
 
             // Unlike the overload above, this one stops at the first match. When nothing matches,
             // both outputs are set to uint.MaxValue and 0 is returned.
-            if ((byte)(hjq((ATL.bu*)((IntPtr)entry + 4), hiw((ATL.ci*)name)) == 0 ? 1 : 0) != 0)
+            if ((byte)(hjq((ATL.CStringW*)((IntPtr)entry + 4), hiw((ATL.CSimpleStringW*)name)) == 0 ? 1 : 0) != 0)
             {
                 *(int*)startAddress = *(int*)((IntPtr)entry + 8);
                 *(int*)endAddress = *(int*)((IntPtr)entry + 12);
@@ -739,7 +739,7 @@ partial class Module1
         return 0;
     }
 
-    internal static unsafe void AddressListSetAddress(CAddressList* b, ATL.bu* name, uint* address, int setStartAddress)
+    internal static unsafe void AddressListSetAddress(CAddressList* b, ATL.CStringW* name, uint* address, int setStartAddress)
     {
         __POSITION* pos = (__POSITION*)(*(int*)((IntPtr)b + 4));
 
@@ -749,7 +749,7 @@ partial class Module1
             pos = (__POSITION*)(*(int*)pos);
             CAddressListEntry* entry = (CAddressListEntry*)(*(int*)((IntPtr)p + 8));
 
-            if ((byte)(hjq((ATL.bu*)((IntPtr)entry + 4), hiw((ATL.ci*)name)) == 0 ? 1 : 0) != 0)
+            if ((byte)(hjq((ATL.CStringW*)((IntPtr)entry + 4), hiw((ATL.CSimpleStringW*)name)) == 0 ? 1 : 0) != 0)
             {
                 // Writing the end address stops at the first matching entry. Writing the start
                 // address does not return, so every entry with a matching name gets the new start.
@@ -889,7 +889,7 @@ partial class Module1
     {
         // Returns 0 only when the text at offset 12 passes hjn, the int at 8 is 0, the scale float
         // at 4 is exactly 1, and the flag byte at 16 is 0. Any other combination returns 1.
-        return hjn((ATL.ci*)((IntPtr)b + 12)) && *(int*)((IntPtr)b + 8) == 0 && (*(float*)((IntPtr)b + 4) == 1f && *(byte*)((IntPtr)b + 16) == 0) ? 0 : 1;
+        return hjn((ATL.CSimpleStringW*)((IntPtr)b + 12)) && *(int*)((IntPtr)b + 8) == 0 && (*(float*)((IntPtr)b + 4) == 1f && *(byte*)((IntPtr)b + 16) == 0) ? 0 : 1;
     }
 
     internal static unsafe void IOContextReset(CProgramBlockIOContext* b)
@@ -897,7 +897,7 @@ partial class Module1
         *(int*)((IntPtr)b + 4) = 0;
         *(int*)((IntPtr)b + 12) = 0;
         *(float*)((IntPtr)b + 16) = 0.0f;
-        hji((ATL.ci*)((IntPtr)b + 20));
+        hji((ATL.CSimpleStringW*)((IntPtr)b + 20));
         *(int*)((IntPtr)b + 24) = 0;
         *(int*)((IntPtr)b + 28) = 0;
     }
@@ -911,9 +911,9 @@ partial class Module1
         *(int*)((IntPtr)b + 460) = value;
     }
 
-    internal static unsafe ATL.bu* dhe(CAssignmentInfo* b)
+    internal static unsafe ATL.CStringW* dhe(CAssignmentInfo* b)
     {
-        return (ATL.bu*)((IntPtr)b + 12);
+        return (ATL.CStringW*)((IntPtr)b + 12);
     }
 
     internal static unsafe int dhk(CAttnInfo* b)
@@ -992,9 +992,9 @@ partial class Module1
         return *(ushort*)((IntPtr)b + 6);
     }
 
-    internal static unsafe ATL.bu* dhw(CExecutionStrategy* b)
+    internal static unsafe ATL.CStringW* dhw(CExecutionStrategy* b)
     {
-        return (ATL.bu*)((IntPtr)b + 8);
+        return (ATL.CStringW*)((IntPtr)b + 8);
     }
 
     internal static unsafe CExecutionStrategyTable* ConstructExecutionStrategyTable(CExecutionStrategyTable* b)
@@ -1236,9 +1236,9 @@ partial class Module1
         return *(ushort*)((IntPtr)b + 4);
     }
 
-    internal static unsafe ATL.bu* djp(CUserAreaBlockInfo* b)
+    internal static unsafe ATL.CStringW* djp(CUserAreaBlockInfo* b)
     {
-        return (ATL.bu*)((IntPtr)b + 8);
+        return (ATL.CStringW*)((IntPtr)b + 8);
     }
 
     internal static unsafe uint djq(CUserAreaBlockInfo* b)

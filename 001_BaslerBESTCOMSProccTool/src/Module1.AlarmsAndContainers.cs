@@ -19,7 +19,7 @@ internal partial class Module1
     {
         if (lpszNewName != null)
         {
-            hiv((ATL.bu*)((nint)b + 12), lpszNewName);
+            hiv((ATL.CStringW*)((nint)b + 12), lpszNewName);
         }
         else
         {
@@ -120,9 +120,9 @@ internal partial class Module1
         return *(int*)((nint)b + 72);
     }
 
-    internal unsafe static ATL.bu* dxm(CDocument* b)
+    internal unsafe static ATL.CStringW* dxm(CDocument* b)
     {
-        return (ATL.bu*)((nint)b + 32);
+        return (ATL.CStringW*)((nint)b + 32);
     }
 
     internal unsafe static ATL.CTime* ConstructCTime(ATL.CTime* b, long time)
@@ -141,7 +141,7 @@ internal partial class Module1
     /// Appends at the current end and returns the new element's index; for example, a count of 5
     /// places the element at index 5.
     /// </summary>
-    internal unsafe static int CStringArrayAdd(CStringArray* b, ATL.bu* newElement)
+    internal unsafe static int CStringArrayAdd(CStringArray* b, ATL.CStringW* newElement)
     {
         int num = *(int*)((nint)b + 8);
         hnj(b, num, newElement);
@@ -201,7 +201,7 @@ internal partial class Module1
         return (uint*)((nint)b + 28);
     }
 
-    internal unsafe static void AlarmSetOverride(CAlarm* b, int index, ATL.bu* @override)
+    internal unsafe static void AlarmSetOverride(CAlarm* b, int index, ATL.CStringW* @override)
     {
         hnj((CStringArray*)((nint)b + 208), index, @override);
     }
@@ -436,32 +436,32 @@ internal partial class Module1
 
     internal unsafe static void DestroyStringTreeEntry(std.hs* b)
     {
-        hje((ATL.bu*)b);
+        hje((ATL.CStringW*)b);
     }
 
     internal unsafe static void DestroyStringTreeEntry(std.ht* b)
     {
-        hje((ATL.bu*)b);
+        hje((ATL.CStringW*)b);
     }
 
     internal unsafe static void DestroyStringTreeEntry(std.hu* b)
     {
-        hje((ATL.bu*)b);
+        hje((ATL.CStringW*)b);
     }
 
     internal unsafe static void ear(std.hw* b)
     {
-        hje((ATL.bu*)b);
+        hje((ATL.CStringW*)b);
     }
 
     internal unsafe static void eas(std.hx* b)
     {
-        hje((ATL.bu*)b);
+        hje((ATL.CStringW*)b);
     }
 
     internal unsafe static void eat(std.hy* b)
     {
-        hje((ATL.bu*)b);
+        hje((ATL.CStringW*)b);
     }
 
     internal unsafe static std.ic* StringTreeEnd(std.hm* b, std.ic* c)
@@ -470,13 +470,13 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.ic* eaw(std.hm* b, std.ic* c, ATL.bu* @_Keyval)
+    internal unsafe static std.ic* eaw(std.hm* b, std.ic* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = ecv(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.ie* StringTreeEqualRange(std.hm* b, std.ie* c, ATL.bu* @_Keyval)
+    internal unsafe static std.ie* StringTreeEqualRange(std.hm* b, std.ie* c, ATL.CStringW* @_Keyval)
     {
         ecu(b, c, @_Keyval);
         return c;
@@ -487,9 +487,9 @@ internal partial class Module1
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* StringTreeNodeKey(std.ih._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.ih._Node* @_Pnode)
     {
-        return (ATL.bu*)((nint)@_Pnode + 12);
+        return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
     internal unsafe static std.hz* ebb(std.hz* b)
@@ -502,9 +502,9 @@ internal partial class Module1
     /// ordering. Equal strings give false.
     /// </summary>
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool CStringLessCall(std.hh* b, ATL.bu* @_Left, ATL.bu* @_Right)
+    internal unsafe static bool CStringLessCall(std.hh* b, ATL.CStringW* @_Left, ATL.CStringW* @_Right)
     {
-        return hjq(@_Left, hiw((ATL.ci*)@_Right)) < 0;
+        return hjq(@_Left, hiw((ATL.CSimpleStringW*)@_Right)) < 0;
     }
 
     internal unsafe static std.il* StringTreeEnd(std.hn* b, std.il* c)
@@ -513,13 +513,13 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.il* ebf(std.hn* b, std.il* c, ATL.bu* @_Keyval)
+    internal unsafe static std.il* ebf(std.hn* b, std.il* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = edc(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.im* StringTreeEqualRange(std.hn* b, std.im* c, ATL.bu* @_Keyval)
+    internal unsafe static std.im* StringTreeEqualRange(std.hn* b, std.im* c, ATL.CStringW* @_Keyval)
     {
         edb(b, c, @_Keyval);
         return c;
@@ -530,9 +530,9 @@ internal partial class Module1
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* StringTreeNodeKey(std.iq._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.iq._Node* @_Pnode)
     {
-        return (ATL.bu*)((nint)@_Pnode + 12);
+        return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
     internal unsafe static std.ii* ebk(std.ii* b)
@@ -546,13 +546,13 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.iv* ebn(std.ho* b, std.iv* c, ATL.bu* @_Keyval)
+    internal unsafe static std.iv* ebn(std.ho* b, std.iv* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = edj(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.iw* StringTreeEqualRange(std.ho* b, std.iw* c, ATL.bu* @_Keyval)
+    internal unsafe static std.iw* StringTreeEqualRange(std.ho* b, std.iw* c, ATL.CStringW* @_Keyval)
     {
         edi(b, c, @_Keyval);
         return c;
@@ -563,9 +563,9 @@ internal partial class Module1
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* StringTreeNodeKey(std.iy._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.iy._Node* @_Pnode)
     {
-        return (ATL.bu*)((nint)@_Pnode + 12);
+        return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
     internal unsafe static std.ir* ebs(std.ir* b)
@@ -579,13 +579,13 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static std.jc* ebv(std.hp* b, std.jc* c, ATL.bu* @_Keyval)
+    internal unsafe static std.jc* ebv(std.hp* b, std.jc* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = edq(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.jd* StringTreeEqualRange(std.hp* b, std.jd* c, ATL.bu* @_Keyval)
+    internal unsafe static std.jd* StringTreeEqualRange(std.hp* b, std.jd* c, ATL.CStringW* @_Keyval)
     {
         edp(b, c, @_Keyval);
         return c;
@@ -596,9 +596,9 @@ internal partial class Module1
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.bu* StringTreeNodeKey(std.jf._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.jf._Node* @_Pnode)
     {
-        return (ATL.bu*)((nint)@_Pnode + 12);
+        return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
     internal unsafe static std.iz* eca(std.iz* b)
@@ -674,9 +674,9 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool CStringLessThan(ATL.bu* str1, ATL.bu* str2)
+    internal unsafe static bool CStringLessThan(ATL.CStringW* str1, ATL.CStringW* str2)
     {
-        return hjq(str1, hiw((ATL.ci*)str2)) < 0;
+        return hjq(str1, hiw((ATL.CSimpleStringW*)str2)) < 0;
     }
 
     internal unsafe static std.hq* StringTreeNodeValue(std.ih._Node* @_Pnode)
@@ -1060,7 +1060,7 @@ internal partial class Module1
                 // once it is deleted.
                 ptr = *(std.iq._Node**)ptr;
                 // The string key at offset 12 is destroyed before its node memory is released.
-                hje((ATL.bu*)((nint)@_Rootnode + 12));
+                hje((ATL.CStringW*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
                 @_Rootnode = ptr;
             }
@@ -1090,7 +1090,7 @@ internal partial class Module1
             {
                 StringTreeEraseSubtree(b, *(std.iy._Node**)((nint)ptr + 8));
                 ptr = *(std.iy._Node**)ptr;
-                hje((ATL.bu*)((nint)@_Rootnode + 12));
+                hje((ATL.CStringW*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
                 @_Rootnode = ptr;
             }
@@ -1120,7 +1120,7 @@ internal partial class Module1
             {
                 StringTreeEraseSubtree(b, *(std.jf._Node**)((nint)ptr + 8));
                 ptr = *(std.jf._Node**)ptr;
-                hje((ATL.bu*)((nint)@_Rootnode + 12));
+                hje((ATL.CStringW*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
                 @_Rootnode = ptr;
             }
@@ -1210,27 +1210,27 @@ internal partial class Module1
         return c;
     }
 
-    internal unsafe static ATL.bu* StringTreeValueKey(std.hq* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.hq* @_Val)
     {
-        return (ATL.bu*)(void*)@_Val;
+        return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* StringTreeValueKey(std.hs* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.hs* @_Val)
     {
-        return (ATL.bu*)(void*)@_Val;
+        return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* StringTreeValueKey(std.ht* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.ht* @_Val)
     {
-        return (ATL.bu*)(void*)@_Val;
+        return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* StringTreeValueKey(std.hu* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.hu* @_Val)
     {
-        return (ATL.bu*)(void*)@_Val;
+        return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.bu* eic(ATL.bu* @_Arg)
+    internal unsafe static ATL.CStringW* eic(ATL.CStringW* @_Arg)
     {
         return @_Arg;
     }

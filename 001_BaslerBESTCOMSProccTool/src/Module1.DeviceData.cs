@@ -29,7 +29,7 @@ internal partial class Module1
 			if (feof(*(int*)((nint)b + 20)) == 0)
 			{
 				clearerr(*(int*)((nint)b + 20));
-				AfxThrowFileException(1, *(int*)__doserrno(), hiw((ci*)((byte*)b + 12)));
+				AfxThrowFileException(1, *(int*)__doserrno(), hiw((CSimpleStringW*)((byte*)b + 12)));
 			}
 			result = null;
 		}
@@ -91,7 +91,7 @@ internal partial class Module1
 		// fputs returns -1 on failure. The buffer is freed only when no exception is thrown.
 		if (fputs(ptr, *(int*)((nint)b + 20)) == -1)
 		{
-			AfxThrowFileException(13, *(int*)__doserrno(), hiw((ci*)((byte*)b + 12)));
+			AfxThrowFileException(13, *(int*)__doserrno(), hiw((CSimpleStringW*)((byte*)b + 12)));
 		}
 		hiy(ptr);
 	}
@@ -662,9 +662,9 @@ internal partial class Module1
 		*(ushort*)((nint)b + 132) = value;
 	}
 
-	internal unsafe static bu* cmu(CUserAreaCommentInfo* b)
+	internal unsafe static CStringW* cmu(CUserAreaCommentInfo* b)
 	{
-		return (bu*)((byte*)b + 148);
+		return (CStringW*)((byte*)b + 148);
 	}
 
 	/// <summary>
@@ -702,7 +702,7 @@ internal partial class Module1
 
 	internal unsafe static void cnf(CUserAreaCommentInfo* b)
 	{
-		hje((bu*)((byte*)b + 148));
+		hje((CStringW*)((byte*)b + 148));
 	}
 
 	internal unsafe static __POSITION* UserAreaCommentInfoTableGetHeadPosition(CUserAreaCommentInfoTable* b)
@@ -860,17 +860,17 @@ internal partial class Module1
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal unsafe static bool CStringEqual(bu* str1, bu* str2)
+	internal unsafe static bool CStringEqual(CStringW* str1, CStringW* str2)
 	{
-		return (byte)((hjq(str1, hiw((ci*)str2)) == 0) ? 1 : 0) != 0;
+		return (byte)((hjq(str1, hiw((CSimpleStringW*)str2)) == 0) ? 1 : 0) != 0;
 	}
 
-	internal unsafe static CArchive* ArchiveWriteStringA(CArchive* b, cl* str)
+	internal unsafe static CArchive* ArchiveWriteStringA(CArchive* b, CStringA* str)
 	{
 		// The length prefix is written first and the characters after it. Readers depend on this
 		// order.
-		AfxWriteStringLength(b, (uint)hjr((ck*)str), 0);
-		hjx(b, hjj((ck*)str), (uint)hjr((ck*)str));
+		AfxWriteStringLength(b, (uint)hjr((CSimpleStringA*)str), 0);
+		hjx(b, hjj((CSimpleStringA*)str), (uint)hjr((CSimpleStringA*)str));
 		return b;
 	}
 
@@ -878,7 +878,7 @@ internal partial class Module1
 	/// Buffers of up to 128 bytes use the inline storage right after the pointer slot. Larger ones
 	/// are allocated from the heap, and DestroyTempBuffer frees only in that case.
 	/// </summary>
-	internal unsafe static db* ConstructTempBuffer(db* b, uint nElements)
+	internal unsafe static CTempBufferA* ConstructTempBuffer(CTempBufferA* b, uint nElements)
 	{
 		*(int*)b = 0;
 		uint num = 0u;
@@ -903,7 +903,7 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static void DestroyTempBuffer(db* b)
+	internal unsafe static void DestroyTempBuffer(CTempBufferA* b)
 	{
 		nint num = (nint)b + 4;
 		nint num2 = *(int*)b;
@@ -913,7 +913,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static sbyte* TempBufferGetBuffer(db* b)
+	internal unsafe static sbyte* TempBufferGetBuffer(CTempBufferA* b)
 	{
 		return (sbyte*)*(int*)b;
 	}
@@ -959,7 +959,7 @@ internal partial class Module1
 		return (char*)*(int*)b;
 	}
 
-	internal unsafe static sbyte* TempBufferAllocate(db* b, uint nElements)
+	internal unsafe static sbyte* TempBufferAllocate(CTempBufferA* b, uint nElements)
 	{
 		uint num = 0u;
 		ulong num2 = (ulong)nElements;
@@ -982,7 +982,7 @@ internal partial class Module1
 		return (sbyte*)*(int*)b;
 	}
 
-	internal unsafe static void TempBufferFreeHeap(db* b)
+	internal unsafe static void TempBufferFreeHeap(CTempBufferA* b)
 	{
 		free((void*)*(int*)b);
 	}
@@ -1015,7 +1015,7 @@ internal partial class Module1
 		free((void*)*(int*)b);
 	}
 
-	internal unsafe static sbyte* TempBufferAllocateBytes(db* b, uint nBytes)
+	internal unsafe static sbyte* TempBufferAllocateBytes(CTempBufferA* b, uint nBytes)
 	{
 		if (nBytes > 128u)
 		{
@@ -1044,7 +1044,7 @@ internal partial class Module1
 	/// <summary>
 	/// A malloc failure throws a memory exception through AtlThrow, so the stored pointer is never null.
 	/// </summary>
-	internal unsafe static void TempBufferAllocateHeap(db* b, uint nBytes)
+	internal unsafe static void TempBufferAllocateHeap(CTempBufferA* b, uint nBytes)
 	{
 		sbyte* ptr = (sbyte*)malloc(nBytes);
 		if ((nint)ptr == 0)

@@ -408,7 +408,7 @@ internal partial class Module1
 	/// Appends one entry to each of the three parallel arrays, with the name, description and type
 	/// at the same index. It returns that index, which is the old count of the type array.
 	/// </summary>
-	internal unsafe static int SymbolsAdd(CSymbols* b, bu* name, bu* description, SymbolType type)
+	internal unsafe static int SymbolsAdd(CSymbols* b, CStringW* name, CStringW* description, SymbolType type)
 	{
 		hnj((CStringArray*)((nint)b + 4), *(int*)((nint)b + 4 + 8), name);
 		hnj((CStringArray*)((nint)b + 24), *(int*)((nint)b + 24 + 8), description);
@@ -532,17 +532,17 @@ internal partial class Module1
 
 	internal unsafe static void UserAreaBlockInfoDestroy(CUserAreaBlockInfo* b)
 	{
-		hje((bu*)((nint)b + 8));
+		hje((CStringW*)((nint)b + 8));
 	}
 
 	internal unsafe static void UserAreaInputInfoDestroy(CUserAreaInputInfo* b)
 	{
-		hje((bu*)((nint)b + 12));
+		hje((CStringW*)((nint)b + 12));
 	}
 
 	internal unsafe static void UserAreaOutputInfoDestroy(CUserAreaOutputInfo* b)
 	{
-		hje((bu*)((nint)b + 8));
+		hje((CStringW*)((nint)b + 8));
 	}
 
 	/// <summary>
@@ -696,14 +696,14 @@ internal partial class Module1
 		return (CPoint*)((nint)b + 8);
 	}
 
-	internal unsafe static bu* glx(CDrawInfo* b)
+	internal unsafe static CStringW* glx(CDrawInfo* b)
 	{
-		return (bu*)((nint)b + 16);
+		return (CStringW*)((nint)b + 16);
 	}
 
-	internal unsafe static bu* gly(CDrawInfo* b)
+	internal unsafe static CStringW* gly(CDrawInfo* b)
 	{
-		return (bu*)((nint)b + 20);
+		return (CStringW*)((nint)b + 20);
 	}
 
 	internal unsafe static int glz(CDrawInfo* b)
@@ -956,14 +956,14 @@ internal partial class Module1
 		return *(int*)((nint)b + 44);
 	}
 
-	internal unsafe static bu* gpd(CAssignmentInfo* b)
+	internal unsafe static CStringW* gpd(CAssignmentInfo* b)
 	{
-		return (bu*)((nint)b + 4);
+		return (CStringW*)((nint)b + 4);
 	}
 
-	internal unsafe static void AssignmentInfoSetMessage(CAssignmentInfo* b, bu* msg)
+	internal unsafe static void AssignmentInfoSetMessage(CAssignmentInfo* b, CStringW* msg)
 	{
-		hiv((bu*)((nint)b + 12), msg);
+		hiv((CStringW*)((nint)b + 12), msg);
 	}
 
 	internal unsafe static uint gpf(CDLBlock* b)
@@ -1069,11 +1069,11 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static void DLBlockCopyToEventInfo(CDLBlock* b, int* eventInfo)
 	{
-		hiv((bu*)((nint)eventInfo + 64), (bu*)((nint)b + 32));
+		hiv((CStringW*)((nint)eventInfo + 64), (CStringW*)((nint)b + 32));
 		*(int*)((nint)eventInfo + 68) = *(int*)((nint)b + 36);
 		*(ushort*)((nint)eventInfo + 72) = *(ushort*)((nint)b + 40);
-		hiv((bu*)((nint)eventInfo + 76), (bu*)((nint)b + 44));
-		hiv((bu*)((nint)eventInfo + 60), (bu*)((nint)b + 104));
+		hiv((CStringW*)((nint)eventInfo + 76), (CStringW*)((nint)b + 44));
+		hiv((CStringW*)((nint)eventInfo + 60), (CStringW*)((nint)b + 104));
 		hqj((CStringArray*)((nint)eventInfo + 100), (CStringArray*)((nint)b + 108));
 		hqj((CStringArray*)((nint)eventInfo + 180), (CStringArray*)((nint)b + 128));
 		hqj((CStringArray*)((nint)eventInfo + 200), (CStringArray*)((nint)b + 148));

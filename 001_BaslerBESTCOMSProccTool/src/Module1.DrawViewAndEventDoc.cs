@@ -214,14 +214,14 @@ internal partial class Module1
     /// If a linked object is set at offset 8, its label at +4 is returned instead of this cursor's
     /// own label. The pointer is held as a 32-bit value, so this layout assumes a 32-bit process.
     /// </summary>
-    internal static unsafe ATL.bu* EventCursor_GetLabel(CEventCursor* b)
+    internal static unsafe ATL.CStringW* EventCursor_GetLabel(CEventCursor* b)
     {
         uint linked = (uint)(*(int*)((nint)b + 8));
         if (linked != 0u)
         {
-            return (ATL.bu*)(linked + 4u);
+            return (ATL.CStringW*)(linked + 4u);
         }
-        return (ATL.bu*)((nint)b + 4);
+        return (ATL.CStringW*)((nint)b + 4);
     }
 
     /// <summary>
@@ -263,7 +263,7 @@ internal partial class Module1
 
     internal static unsafe void ConfigListEntry_ClearValue(CConfigListEntry* b)
     {
-        hje((ATL.bu*)((nint)b + 16));
+        hje((ATL.CStringW*)((nint)b + 16));
     }
 
     /// <summary>
@@ -289,7 +289,7 @@ internal partial class Module1
     /// Linear search of the block's input list for a case-sensitive name match, using a zero
     /// compare result. Returns the first match, or null if none is found.
     /// </summary>
-    internal static unsafe CCOEConstInput* COEConstBlock_FindInput(CCOEConstBlock* b, ATL.bu* inputName)
+    internal static unsafe CCOEConstInput* COEConstBlock_FindInput(CCOEConstBlock* b, ATL.CStringW* inputName)
     {
         __POSITION* position = *(__POSITION**)((nint)b + 12);
         while (position != null)
@@ -299,7 +299,7 @@ internal partial class Module1
             // GetNext.
             position = *(__POSITION**)position;
             CCOEConstInput* input = *(CCOEConstInput**)((nint)node + 8);
-            if (hjq((ATL.bu*)((nint)input + 8), hiw((ATL.ci*)inputName)) == 0)
+            if (hjq((ATL.CStringW*)((nint)input + 8), hiw((ATL.CSimpleStringW*)inputName)) == 0)
             {
                 return input;
             }
@@ -311,7 +311,7 @@ internal partial class Module1
     /// Returns the first block whose name matches. When createNew is non-zero and no match exists,
     /// it builds a block with that name and appends it to this list.
     /// </summary>
-    internal static unsafe CCOEConstBlock* COEConstBlockList_FindBlock(CCOEConstBlockList* b, ATL.bu* blockName, int createNew)
+    internal static unsafe CCOEConstBlock* COEConstBlockList_FindBlock(CCOEConstBlockList* b, ATL.CStringW* blockName, int createNew)
     {
         __POSITION* position = *(__POSITION**)((nint)b + 4);
         while (position != null)
@@ -319,7 +319,7 @@ internal partial class Module1
             CObList.CNode* node = (CObList.CNode*)position;
             position = *(__POSITION**)position;
             CCOEConstBlock* block = *(CCOEConstBlock**)((nint)node + 8);
-            if (hjq((ATL.bu*)((nint)block + 4), hiw((ATL.ci*)blockName)) == 0)
+            if (hjq((ATL.CStringW*)((nint)block + 4), hiw((ATL.CSimpleStringW*)blockName)) == 0)
             {
                 return block;
             }
@@ -987,7 +987,7 @@ internal partial class Module1
     /// </summary>
     internal static unsafe int EngineerUnits_IsEqual(CEngineerUnits* b, CEngineerUnits* other)
     {
-        if (*(float*)((nint)b + 4) == *(float*)((nint)other + 4) && *(int*)((nint)b + 8) == *(int*)((nint)other + 8) && hjq((ATL.bu*)((nint)b + 12), hiw((ATL.ci*)((nint)other + 12))) == 0 && *(byte*)((nint)b + 16) == *(byte*)((nint)other + 16))
+        if (*(float*)((nint)b + 4) == *(float*)((nint)other + 4) && *(int*)((nint)b + 8) == *(int*)((nint)other + 8) && hjq((ATL.CStringW*)((nint)b + 12), hiw((ATL.CSimpleStringW*)((nint)other + 12))) == 0 && *(byte*)((nint)b + 16) == *(byte*)((nint)other + 16))
         {
             return 1;
         }
@@ -1150,14 +1150,14 @@ internal partial class Module1
         *(int*)((nint)b + 292) = *(int*)size;
     }
 
-    internal static unsafe void ChannelData_SetName(CChannelData* b, ATL.bu* name)
+    internal static unsafe void ChannelData_SetName(CChannelData* b, ATL.CStringW* name)
     {
-        hiv((ATL.bu*)((nint)b + 8), name);
+        hiv((ATL.CStringW*)((nint)b + 8), name);
     }
 
-    internal static unsafe void ChannelData_SetUnits(CChannelData* b, ATL.bu* name)
+    internal static unsafe void ChannelData_SetUnits(CChannelData* b, ATL.CStringW* name)
     {
-        hiv((ATL.bu*)((nint)b + 12), name);
+        hiv((ATL.CStringW*)((nint)b + 12), name);
     }
 
     internal static unsafe void ChannelData_GetRange(CChannelData* b, float* min, float* max)

@@ -7,11 +7,11 @@ internal partial class Module1 {
     /// differ, so each pair must be changed together with both layouts.
     /// </summary>
     internal static unsafe void ERBlockCopyToEventInfo(CERBlock* b, int* eventInfo) {
-        hiv((ATL.bu*)((nint)eventInfo + 64), (ATL.bu*)((nint)b + 32));
+        hiv((ATL.CStringW*)((nint)eventInfo + 64), (ATL.CStringW*)((nint)b + 32));
         *(int*)((nint)eventInfo + 68) = *(int*)((nint)b + 36);
         *(ushort*)((nint)eventInfo + 72) = *(ushort*)((nint)b + 40);
-        hiv((ATL.bu*)((nint)eventInfo + 76), (ATL.bu*)((nint)b + 44));
-        hiv((ATL.bu*)((nint)eventInfo + 60), (ATL.bu*)((nint)b + 104));
+        hiv((ATL.CStringW*)((nint)eventInfo + 76), (ATL.CStringW*)((nint)b + 44));
+        hiv((ATL.CStringW*)((nint)eventInfo + 60), (ATL.CStringW*)((nint)b + 104));
         hqj((CStringArray*)((nint)eventInfo + 100), (CStringArray*)((nint)b + 108));
         hqj((CStringArray*)((nint)eventInfo + 180), (CStringArray*)((nint)b + 128));
         hqj((CStringArray*)((nint)eventInfo + 200), (CStringArray*)((nint)b + 148));
@@ -143,7 +143,7 @@ internal partial class Module1 {
         return (CObArray*)((nint)b + 268);
     }
 
-    internal static unsafe int guo(CLogicBlock* b, ATL.bu* fileName) {
+    internal static unsafe int guo(CLogicBlock* b, ATL.CStringW* fileName) {
         return 0;
     }
 
@@ -153,8 +153,8 @@ internal partial class Module1 {
     internal static unsafe void guq(CLogicBlock* b, int* infoPtr) {
     }
 
-    internal static unsafe ATL.bu* LogicBlockGetName(CLogicBlock* b) {
-        return (ATL.bu*)((nint)b + 104);
+    internal static unsafe ATL.CStringW* LogicBlockGetName(CLogicBlock* b) {
+        return (ATL.CStringW*)((nint)b + 104);
     }
 
     internal static unsafe CTimeMSec* LogicBlockGetStartTime(CLogicBlock* b) {
@@ -359,11 +359,11 @@ internal partial class Module1 {
     /// instead of 220, and a second time stamp and value written to 364 and 380.
     /// </summary>
     internal static unsafe void SEBlockCopyToEventInfo(CSEBlock* b, int* eventInfo) {
-        hiv((ATL.bu*)((nint)eventInfo + 64), (ATL.bu*)((nint)b + 32));
+        hiv((ATL.CStringW*)((nint)eventInfo + 64), (ATL.CStringW*)((nint)b + 32));
         *(int*)((nint)eventInfo + 68) = *(int*)((nint)b + 36);
         *(ushort*)((nint)eventInfo + 72) = *(ushort*)((nint)b + 40);
-        hiv((ATL.bu*)((nint)eventInfo + 76), (ATL.bu*)((nint)b + 44));
-        hiv((ATL.bu*)((nint)eventInfo + 60), (ATL.bu*)((nint)b + 104));
+        hiv((ATL.CStringW*)((nint)eventInfo + 76), (ATL.CStringW*)((nint)b + 44));
+        hiv((ATL.CStringW*)((nint)eventInfo + 60), (ATL.CStringW*)((nint)b + 104));
         hqj((CStringArray*)((nint)eventInfo + 100), (CStringArray*)((nint)b + 108));
         hqj((CStringArray*)((nint)eventInfo + 180), (CStringArray*)((nint)b + 128));
         hqj((CStringArray*)((nint)eventInfo + 200), (CStringArray*)((nint)b + 148));
@@ -384,7 +384,7 @@ internal partial class Module1 {
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool CStringNotEqual(ATL.bu* str1, char* psz2) {
+    internal static unsafe bool CStringNotEqual(ATL.CStringW* str1, char* psz2) {
         int result;
         if (hjq(str1, psz2) == 0) {
             result = 0;
@@ -558,7 +558,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe CArchive* CArchiveCopyConstruct(CArchive* b, CArchive* arSrc) {
-        hjd((ATL.bu*)((nint)b + 20));
+        hjd((ATL.CStringW*)((nint)b + 20));
         return b;
     }
 
@@ -760,7 +760,7 @@ internal partial class Module1 {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventNumPtsForTimeGap(*(int*)numPts);
     }
 
-    internal static unsafe void AppSetDefaultEventPath(ccToolApp* b, ATL.bu* file) {
+    internal static unsafe void AppSetDefaultEventPath(ccToolApp* b, ATL.CStringW* file) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultEventPath(file);
     }
 
@@ -880,7 +880,7 @@ internal partial class Module1 {
         return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).AlarmLogEnabled();
     }
 
-    internal static unsafe void AppSetDefaultRHXFolder(ccToolApp* b, ATL.bu* folder) {
+    internal static unsafe void AppSetDefaultRHXFolder(ccToolApp* b, ATL.CStringW* folder) {
         ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultRHXFolder(folder);
     }
 

@@ -128,7 +128,7 @@ internal partial class Module1
     /// </summary>
     internal static unsafe void EngineerUnitsReset(CEngineerUnits* self)
     {
-        Module1.hji((ATL.ci*) ((IntPtr) self + 12));
+        Module1.hji((ATL.CSimpleStringW*) ((IntPtr) self + 12));
         *(int*) ((IntPtr) self + 8) = 0;
         *(float*) ((IntPtr) self + 4) = 1f;
         *(sbyte*) ((IntPtr) self + 16) = (sbyte) 0;
@@ -142,7 +142,7 @@ internal partial class Module1
     {
         *(float*) ((IntPtr) self + 4) = *(float*) ((IntPtr) other + 4);
         *(int*) ((IntPtr) self + 8) = *(int*) ((IntPtr) other + 8);
-        Module1.hiv((ATL.bu*) ((IntPtr) self + 12), (ATL.bu*) ((IntPtr) other + 12));
+        Module1.hiv((ATL.CStringW*) ((IntPtr) self + 12), (ATL.CStringW*) ((IntPtr) other + 12));
         *(byte*) ((IntPtr) self + 16) = *(byte*) ((IntPtr) other + 16);
         return self;
     }
@@ -175,7 +175,7 @@ internal partial class Module1
         *(float*) ((IntPtr) self + 8 + 8) = *(float*) ((IntPtr) ioNum + 8);
     }
 
-    internal static unsafe void IOContextSetInitials(CProgramBlockIOContext* self, ATL.bu* initials) => Module1.hiv((ATL.bu*) ((IntPtr) self + 20), initials);
+    internal static unsafe void IOContextSetInitials(CProgramBlockIOContext* self, ATL.CStringW* initials) => Module1.hiv((ATL.CStringW*) ((IntPtr) self + 20), initials);
 
     internal static unsafe CPoint* InsertedPointGetPoint(CInsertedConnectionPoint* self) => *(CPoint**) ((IntPtr) self + 4);
 
@@ -218,7 +218,7 @@ internal partial class Module1
 
     internal static unsafe CRuntimeClass* ProgramBlockIOGetRuntimeClass() => Module1.hot();
 
-    internal static unsafe void EngineerUnitsDestroy(CEngineerUnits* self) => Module1.hje((ATL.bu*) ((IntPtr) self + 12));
+    internal static unsafe void EngineerUnitsDestroy(CEngineerUnits* self) => Module1.hje((ATL.CStringW*) ((IntPtr) self + 12));
 
     /// <summary>
     /// Reads the byte just after the name (offset ioNameSize + 1). Only its low 4 bits count, and
@@ -229,18 +229,18 @@ internal partial class Module1
     /// <summary>
     /// An unknown configuration type falls back to the analog label. getPropagateValue is not read.
     /// </summary>
-    internal static unsafe ATL.bu* ProgramBlockIOGetLabel(CProgramBlockIO* self, ConfigurationTypeLegacy configType, int getPropagateValue)
+    internal static unsafe ATL.CStringW* ProgramBlockIOGetLabel(CProgramBlockIO* self, ConfigurationTypeLegacy configType, int getPropagateValue)
     {
         switch (configType)
         {
             case ConfigurationTypeLegacy.Analog:
-                return (ATL.bu*) ((IntPtr) self + 20);
+                return (ATL.CStringW*) ((IntPtr) self + 20);
             case ConfigurationTypeLegacy.Digital:
-                return (ATL.bu*) ((IntPtr) self + 24);
+                return (ATL.CStringW*) ((IntPtr) self + 24);
             case ConfigurationTypeLegacy.Host:
-                return (ATL.bu*) ((IntPtr) self + 28);
+                return (ATL.CStringW*) ((IntPtr) self + 28);
             default:
-                return (ATL.bu*) ((IntPtr) self + 20);
+                return (ATL.CStringW*) ((IntPtr) self + 20);
         }
     }
 
@@ -540,10 +540,10 @@ internal partial class Module1
       int y,
       uint nOptions,
       tagRECT* lpRect,
-      ATL.bu* str,
+      ATL.CStringW* str,
       int* lpDxWidths)
     {
-        return Module1.ExtTextOutW(*(int*) ((IntPtr) self + 4), x, y, nOptions, lpRect, Module1.hiw((ATL.ci*) str), (uint) Module1.hit((ATL.ci*) str), lpDxWidths);
+        return Module1.ExtTextOutW(*(int*) ((IntPtr) self + 4), x, y, nOptions, lpRect, Module1.hiw((ATL.CSimpleStringW*) str), (uint) Module1.hit((ATL.CSimpleStringW*) str), lpDxWidths);
     }
 
     internal static unsafe int RgnCreateFromPath(CRgn* self, CDC* pDC) => Module1.hjy((CGdiObject*) self, (void*) Module1.PathToRegion(*(int*) ((IntPtr) pDC + 4)));
@@ -645,7 +645,7 @@ internal partial class Module1
         Module1.ckb(array, (ushort) (*(int*) ((IntPtr) origin + 4) / 9));
     }
 
-    internal static unsafe ATL.bu* EventCursorGetName(CEventCursor* self) => (ATL.bu*) ((IntPtr) self + 4);
+    internal static unsafe ATL.CStringW* EventCursorGetName(CEventCursor* self) => (ATL.CStringW*) ((IntPtr) self + 4);
 
     internal static unsafe CChannelData* EventCursorGetChannel(CEventCursor* self) => *(CChannelData**) ((IntPtr) self + 8);
 
@@ -794,13 +794,13 @@ internal partial class Module1
 
     internal static float log10(float _X) => (float) Math.Log10((double) _X);
 
-    internal static unsafe ATL.bu* EventInfoGetName(CEventInfo* self) => (ATL.bu*) ((IntPtr) self + 60);
+    internal static unsafe ATL.CStringW* EventInfoGetName(CEventInfo* self) => (ATL.CStringW*) ((IntPtr) self + 60);
 
-    internal static unsafe ATL.bu* EventInfoGetDescription(CEventInfo* self) => (ATL.bu*) ((IntPtr) self + 64);
+    internal static unsafe ATL.CStringW* EventInfoGetDescription(CEventInfo* self) => (ATL.CStringW*) ((IntPtr) self + 64);
 
     internal static unsafe uint EventInfoGetNumber(CEventInfo* self) => (uint) *(int*) ((IntPtr) self + 68);
 
-    internal static unsafe ATL.bu* EventInfoGetDevice(CEventInfo* self) => (ATL.bu*) ((IntPtr) self + 76);
+    internal static unsafe ATL.CStringW* EventInfoGetDevice(CEventInfo* self) => (ATL.CStringW*) ((IntPtr) self + 76);
 
     internal static unsafe CTimeMSec* EventInfoGetStartTime(CEventInfo* self) => (CTimeMSec*) ((IntPtr) self + 344);
 
@@ -915,10 +915,10 @@ internal partial class Module1
     /// The length prefix is in characters, but the payload is in bytes at 2 per UTF-16 character.
     /// For example, 5 characters write 10 bytes.
     /// </summary>
-    internal static unsafe CArchive* ArchiveWriteString(CArchive* archive, ATL.bu* str)
+    internal static unsafe CArchive* ArchiveWriteString(CArchive* archive, ATL.CStringW* str)
     {
-        Module1.AfxWriteStringLength(archive, (uint) Module1.hit((ATL.ci*) str), (byte) 1);
-        Module1.hjx(archive, (void*) Module1.hiw((ATL.ci*) str), (uint) (Module1.hit((ATL.ci*) str) << 1));
+        Module1.AfxWriteStringLength(archive, (uint) Module1.hit((ATL.CSimpleStringW*) str), (byte) 1);
+        Module1.hjx(archive, (void*) Module1.hiw((ATL.CSimpleStringW*) str), (uint) (Module1.hit((ATL.CSimpleStringW*) str) << 1));
         return archive;
     }
 
@@ -934,7 +934,7 @@ internal partial class Module1
         return ar;
     }
 
-    internal static unsafe ATL.bu* RecordControlGetText(CSRecordControl* self) => (ATL.bu*) ((IntPtr) self + 72);
+    internal static unsafe ATL.CStringW* RecordControlGetText(CSRecordControl* self) => (ATL.CStringW*) ((IntPtr) self + 72);
 
     internal static unsafe void BootDlgDoDataExchange(CBootDlg* self, CDataExchange* pDX)
     {
@@ -943,8 +943,8 @@ internal partial class Module1
         Module1.DDX_Control(pDX, 3, (CWnd*) ((IntPtr) self + 380));
         Module1.DDX_Control(pDX, 2, (CWnd*) ((IntPtr) self + 496));
         Module1.DDX_Control(pDX, 1277, (CWnd*) ((IntPtr) self + 612));
-        Module1.DDX_Text(pDX, 1276, (ATL.bu*) ((IntPtr) self + 728));
-        Module1.DDX_Text(pDX, 1278, (ATL.bu*) ((IntPtr) self + 732));
+        Module1.DDX_Text(pDX, 1276, (ATL.CStringW*) ((IntPtr) self + 728));
+        Module1.DDX_Text(pDX, 1278, (ATL.CStringW*) ((IntPtr) self + 732));
     }
 
     internal static unsafe AFX_MSGMAP* BootDlgGetMessageMap(CBootDlg* self) => Module1.fig();
@@ -957,8 +957,8 @@ internal partial class Module1
     {
         Module1.hpj((CDialog*) self);
         CBootDlg* fileName = (CBootDlg*) ((IntPtr) self + 728);
-        Module1.hiv((ATL.bu*) fileName, *(int*) ((IntPtr) self + 740) + 72);
-        if (Module1.hjn((ATL.ci*) fileName))
+        Module1.hiv((ATL.CStringW*) fileName, *(int*) ((IntPtr) self + 740) + 72);
+        if (Module1.hjn((ATL.CSimpleStringW*) fileName))
             Module1.hpi((CWnd*) ((IntPtr) self + 612), 0);
         Module1.hph((CWnd*) self, 0);
         return 1;
@@ -971,7 +971,7 @@ internal partial class Module1
     internal static unsafe void BootDlgOnFileChanged(CBootDlg* self)
     {
         Module1.hph((CWnd*) self, 1);
-        int enable = !Module1.hjn((ATL.ci*) ((IntPtr) self + 728)) ? 1 : 0;
+        int enable = !Module1.hjn((ATL.CSimpleStringW*) ((IntPtr) self + 728)) ? 1 : 0;
         Module1.hpi((CWnd*) ((IntPtr) self + 612), enable);
     }
 
@@ -979,19 +979,19 @@ internal partial class Module1
     {
         // Each progress step replaces the status text at offset 732 with a formatted resource
         // string and then calls with 0.
-        Module1.hkg((ATL.bu*) ((IntPtr) self + 732), 664U);
+        Module1.hkg((ATL.CStringW*) ((IntPtr) self + 732), 664U);
         Module1.hph((CWnd*) self, 0);
     }
 
     internal static unsafe void BootDlgOnProgress(CBootDlg* self, int dataSize, uint destAddress)
     {
-        Module1.hjw((ATL.bu*) ((IntPtr) self + 732), 669U, dataSize, destAddress);
+        Module1.hjw((ATL.CStringW*) ((IntPtr) self + 732), 669U, dataSize, destAddress);
         Module1.hph((CWnd*) self, 0);
     }
 
     internal static unsafe void BootDlgOnComplete(CBootDlg* self)
     {
-        Module1.hkg((ATL.bu*) ((IntPtr) self + 732), 671U);
+        Module1.hkg((ATL.CStringW*) ((IntPtr) self + 732), 671U);
         Module1.hph((CWnd*) self, 0);
     }
 
