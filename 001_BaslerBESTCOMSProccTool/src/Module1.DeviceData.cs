@@ -485,9 +485,9 @@ internal partial class Module1
 	internal unsafe static uint DeviceDataGetStartAddress(CDeviceData* b)
 	{
 		CDeviceData* ptr = (CDeviceData*)((byte*)b + 4);
-		if (DeviceReadDataRootGetTarget((cw*)ptr) != null)
+		if (DeviceReadDataRootGetTarget((GcRootDeviceReadData*)ptr) != null)
 		{
-			return DeviceReadDataRootOperatorArrow((cw*)ptr).StartAddress;
+			return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)ptr).StartAddress;
 		}
 		return 0u;
 	}
@@ -495,43 +495,43 @@ internal partial class Module1
 	internal unsafe static int DeviceDataGetCount(CDeviceData* b)
 	{
 		CDeviceData* ptr = (CDeviceData*)((byte*)b + 4);
-		if (DeviceReadDataRootGetTarget((cw*)ptr) != null)
+		if (DeviceReadDataRootGetTarget((GcRootDeviceReadData*)ptr) != null)
 		{
-			return DeviceReadDataRootOperatorArrow((cw*)ptr).Count;
+			return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)ptr).Count;
 		}
 		return 0;
 	}
 
 	internal unsafe static byte DeviceDataReadByte(CDeviceData* b, int offset)
 	{
-		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadByte(offset);
+		return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4)).ReadByte(offset);
 	}
 
 	internal unsafe static uint DeviceDataReadUInt32(CDeviceData* b, int offset)
 	{
-		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt32(offset);
+		return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4)).ReadUInt32(offset);
 	}
 
 	internal unsafe static uint DeviceDataReadUInt32(CDeviceData* b, int offset, int isLittleEndian)
 	{
 		bool flag = isLittleEndian != 0;
-		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt32(offset, flag);
+		return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4)).ReadUInt32(offset, flag);
 	}
 
 	internal unsafe static ushort DeviceDataReadUInt16(CDeviceData* b, int offset)
 	{
-		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt16(offset);
+		return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4)).ReadUInt16(offset);
 	}
 
 	internal unsafe static ushort DeviceDataReadUInt16(CDeviceData* b, int offset, int isLittleEndian)
 	{
 		bool flag = isLittleEndian != 0;
-		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadUInt16(offset, flag);
+		return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4)).ReadUInt16(offset, flag);
 	}
 
 	internal unsafe static float DeviceDataReadSingle(CDeviceData* b, int offset)
 	{
-		return DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4)).ReadSingle(offset);
+		return DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4)).ReadSingle(offset);
 	}
 
 	/// <summary>
@@ -540,8 +540,8 @@ internal partial class Module1
 	/// </summary>
 	internal unsafe static void DeviceDataAppend(CDeviceData* b, CDeviceData* data)
 	{
-		DeviceReadData deviceReadData = DeviceReadDataRootOperatorArrow((cw*)((byte*)b + 4));
-		deviceReadData.Append(DeviceReadDataRootGetTarget((cw*)((byte*)data + 4)));
+		DeviceReadData deviceReadData = DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)((byte*)b + 4));
+		deviceReadData.Append(DeviceReadDataRootGetTarget((GcRootDeviceReadData*)((byte*)data + 4)));
 	}
 
 	/// <summary>
@@ -551,14 +551,14 @@ internal partial class Module1
 	internal unsafe static void DeviceDataCopyBytes(CDeviceData* b, byte* buffer)
 	{
 		CDeviceData* ptr = (CDeviceData*)((byte*)b + 4);
-		*(int*)((nint)b + 12) = (DeviceReadDataRootOperatorArrow((cw*)ptr).IsLittleEndian ? 1 : 0);
-		int count = DeviceReadDataRootOperatorArrow((cw*)ptr).Count;
+		*(int*)((nint)b + 12) = (DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)ptr).IsLittleEndian ? 1 : 0);
+		int count = DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)ptr).Count;
 		int i = 0;
 		if (0 < count)
 		{
 			do
 			{
-				*(byte*)(i + (nint)buffer) = DeviceReadDataRootOperatorArrow((cw*)ptr).ReadByte(i);
+				*(byte*)(i + (nint)buffer) = DeviceReadDataRootOperatorArrow((GcRootDeviceReadData*)ptr).ReadByte(i);
 				i++;
 			}
 			while (i < count);
@@ -595,7 +595,7 @@ internal partial class Module1
 	/// Stores a new GCHandle so native memory can keep the managed object alive. Each handle
 	/// created here must be released once with FreeDeviceReadDataRoot.
 	/// </summary>
-	internal unsafe static cw* ConstructDeviceReadDataRoot(cw* b, DeviceReadData t)
+	internal unsafe static GcRootDeviceReadData* ConstructDeviceReadDataRoot(GcRootDeviceReadData* b, DeviceReadData t)
 	{
 		IntPtr intPtr = (nint)GCHandle.Alloc(t);
 		*(int*)b = (int)intPtr.ToPointer();
@@ -603,7 +603,7 @@ internal partial class Module1
 	}
 
 	[SpecialName]
-	internal unsafe static cw* ConstructDeviceReadDataRoot(cw* b, cw* r)
+	internal unsafe static GcRootDeviceReadData* ConstructDeviceReadDataRoot(GcRootDeviceReadData* b, GcRootDeviceReadData* r)
 	{
 		nint handleValue = new IntPtr(*(int*)r);
 		IntPtr intPtr = (nint)GCHandle.Alloc(((GCHandle)handleValue).Target);
@@ -613,7 +613,7 @@ internal partial class Module1
 
 	[DebuggerStepThrough]
 	[SecurityCritical]
-	internal unsafe static void FreeDeviceReadDataRoot(cw* b)
+	internal unsafe static void FreeDeviceReadDataRoot(GcRootDeviceReadData* b)
 	{
 		// Frees the handle and zeroes the slot, so a later read sees no handle instead of a freed
 		// one.
@@ -624,7 +624,7 @@ internal partial class Module1
 
 	[DebuggerStepThrough]
 	[SecurityCritical]
-	internal unsafe static cw* AssignDeviceReadDataRoot(cw* b, DeviceReadData t)
+	internal unsafe static GcRootDeviceReadData* AssignDeviceReadDataRoot(GcRootDeviceReadData* b, DeviceReadData t)
 	{
 		// Retargets the existing handle and allocates nothing new.
 		nint handleValue = new IntPtr(*(int*)b);
@@ -634,14 +634,14 @@ internal partial class Module1
 	}
 
 	[SecuritySafeCritical]
-	internal unsafe static DeviceReadData DeviceReadDataRootGetTarget(cw* b)
+	internal unsafe static DeviceReadData DeviceReadDataRootGetTarget(GcRootDeviceReadData* b)
 	{
 		nint handleValue = new IntPtr(*(int*)b);
 		return (DeviceReadData)((GCHandle)handleValue).Target;
 	}
 
 	[SecuritySafeCritical]
-	internal unsafe static DeviceReadData DeviceReadDataRootOperatorArrow(cw* b)
+	internal unsafe static DeviceReadData DeviceReadDataRootOperatorArrow(GcRootDeviceReadData* b)
 	{
 		nint handleValue = new IntPtr(*(int*)b);
 		return (DeviceReadData)((GCHandle)handleValue).Target;

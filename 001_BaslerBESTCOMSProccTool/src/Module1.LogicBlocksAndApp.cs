@@ -665,20 +665,20 @@ internal partial class Module1 {
         AfxClassInit(hrk());
     }
 
-    internal static unsafe dm* ConstructApplicationInfoRoot(dm* b, Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo t) {
+    internal static unsafe GcRootApplicationInfo* ConstructApplicationInfoRoot(GcRootApplicationInfo* b, Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo t) {
         IntPtr p = (IntPtr)GCHandle.Alloc(t);
         *(int*)b = (int)((IntPtr)p).ToPointer();
         return b;
     }
 
-    internal static unsafe dm* ConstructApplicationInfoRoot(dm* b, dm* r) {
+    internal static unsafe GcRootApplicationInfo* ConstructApplicationInfoRoot(GcRootApplicationInfo* b, GcRootApplicationInfo* r) {
         GCHandle target = (GCHandle)new IntPtr(*(int*)r);
         IntPtr p = (IntPtr)GCHandle.Alloc(target.Target);
         *(int*)b = (int)((IntPtr)p).ToPointer();
         return b;
     }
 
-    internal static unsafe void FreeApplicationInfoRoot(dm* b) {
+    internal static unsafe void FreeApplicationInfoRoot(GcRootApplicationInfo* b) {
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         handle.Free();
         *(int*)b = 0;
@@ -745,67 +745,67 @@ internal partial class Module1 {
     /// offset 380.
     /// </summary>
     internal static unsafe int AppGetTablesVerification(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetTablesVerification();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetTablesVerification();
     }
 
     internal static unsafe float AppGetEventTintTime(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventTintTime();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventTintTime();
     }
 
     internal static unsafe int AppGetEventNumPtsForTimeGap(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventNumPtsForTimeGap();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventNumPtsForTimeGap();
     }
 
     internal static unsafe void AppSetEventNumPtsForTimeGap(ccToolApp* b, int* numPts) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventNumPtsForTimeGap(*(int*)numPts);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventNumPtsForTimeGap(*(int*)numPts);
     }
 
     internal static unsafe void AppSetDefaultEventPath(ccToolApp* b, ATL.CStringW* file) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultEventPath(file);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetDefaultEventPath(file);
     }
 
     internal static unsafe int AppGetEventDisplayDataPts(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayDataPts();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventDisplayDataPts();
     }
 
     internal static unsafe void AppSetEventDisplayDataPts(ccToolApp* b, int display) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayDataPts(display);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventDisplayDataPts(display);
     }
 
     internal static unsafe int AppGetEventDisplayLines(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayLines();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventDisplayLines();
     }
 
     internal static unsafe void AppSetEventDisplayLines(ccToolApp* b, int display) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayLines(display);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventDisplayLines(display);
     }
 
     internal static unsafe int AppGetEventHighlightSelected(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventHighlightSelected();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventHighlightSelected();
     }
 
     internal static unsafe void AppSetEventHighlightSelected(ccToolApp* b, int highlight) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventHighlightSelected(highlight);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventHighlightSelected(highlight);
     }
 
     internal static unsafe int AppGetEventSnapToPoint(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventSnapToPoint();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventSnapToPoint();
     }
 
     internal static unsafe void AppSetEventSnapToPoint(ccToolApp* b, int snap) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventSnapToPoint(snap);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventSnapToPoint(snap);
     }
 
     internal static unsafe int AppGetEventDisplayChnlNames(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDisplayChnlNames();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventDisplayChnlNames();
     }
 
     internal static unsafe void AppSetEventDisplayChnlNames(ccToolApp* b, int display) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDisplayChnlNames(display);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventDisplayChnlNames(display);
     }
 
     internal static unsafe uint AppGetEventDefaultVHeight(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDefaultVHeight();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventDefaultVHeight();
     }
 
     /// <summary>
@@ -813,55 +813,55 @@ internal partial class Module1 {
     /// int.MaxValue come back negative through the set path.
     /// </summary>
     internal static unsafe void AppSetEventDefaultVHeight(ccToolApp* b, uint height) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDefaultVHeight((int)height);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventDefaultVHeight((int)height);
     }
 
     internal static unsafe int AppGetEventDefaultVScaleType(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventDefaultVScaleType();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventDefaultVScaleType();
     }
 
     internal static unsafe void AppSetEventDefaultVScaleType(ccToolApp* b, int scaleType) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventDefaultVScaleType(scaleType);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventDefaultVScaleType(scaleType);
     }
 
     internal static unsafe int AppGetEventSaveSettings(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventSaveSettings();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventSaveSettings();
     }
 
     internal static unsafe void AppSetEventSaveSettings(ccToolApp* b, int save) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventSaveSettings(save);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventSaveSettings(save);
     }
 
     internal static unsafe int AppGetEventChannelListColors(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventChannelListColors();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventChannelListColors();
     }
 
     internal static unsafe void AppSetEventChannelListColors(ccToolApp* b, int chnlColors) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventChannelListColors(chnlColors);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventChannelListColors(chnlColors);
     }
 
     internal static unsafe int AppGetEventHideGrid(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventHideGrid();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventHideGrid();
     }
 
     internal static unsafe void AppSetEventHideGrid(ccToolApp* b, int hide) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventHideGrid(hide);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventHideGrid(hide);
     }
 
     internal static unsafe int AppGetEventShowDates(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventShowDates();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventShowDates();
     }
 
     internal static unsafe void AppSetEventShowDates(ccToolApp* b, int dates) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventShowDates(dates);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventShowDates(dates);
     }
 
     internal static unsafe uint AppGetEventBackgroundColor(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetEventBackgroundColor();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetEventBackgroundColor();
     }
 
     internal static unsafe void AppSetEventBackgroundColor(ccToolApp* b, uint color) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetEventBackgroundColor((int)color);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetEventBackgroundColor((int)color);
     }
 
     internal static unsafe void heg(ccToolApp* b) {
@@ -869,27 +869,27 @@ internal partial class Module1 {
     }
 
     internal static unsafe int hej(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetPCRegID();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetPCRegID();
     }
 
     internal static unsafe void hek(ccToolApp* b, int value) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetPCRegID(value);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetPCRegID(value);
     }
 
     internal static unsafe int AppAlarmLogEnabled(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).AlarmLogEnabled();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).AlarmLogEnabled();
     }
 
     internal static unsafe void AppSetDefaultRHXFolder(ccToolApp* b, ATL.CStringW* folder) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetDefaultRHXFolder(folder);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetDefaultRHXFolder(folder);
     }
 
     internal static unsafe int AppGetIncludeUserDscInDiffSearch(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetIncludeUserDscInDiffSearch();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetIncludeUserDscInDiffSearch();
     }
 
     internal static unsafe void AppSetIncludeUserDscInDiffSearch(ccToolApp* b, int include) {
-        ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).SetIncludeUserDscInDiffSearch(include);
+        ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).SetIncludeUserDscInDiffSearch(include);
     }
 
     internal static unsafe uint hes(ccToolApp* b) {
@@ -901,15 +901,15 @@ internal partial class Module1 {
     }
 
     internal static unsafe ViewUserDscMode AppGetDrawviewUserDescriptionMode(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetDrawviewUserDescriptionMode();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetDrawviewUserDescriptionMode();
     }
 
     internal static unsafe int AppGetDisplayUserDsc(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetDisplayUserDsc();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetDisplayUserDsc();
     }
 
     internal static unsafe int AppGetPropagateUserDsc(ccToolApp* b) {
-        return ApplicationInfoRootGetTarget((dm*)((nint)b + 380)).GetPropagateUserDsc();
+        return ApplicationInfoRootGetTarget((GcRootApplicationInfo*)((nint)b + 380)).GetPropagateUserDsc();
     }
 
     internal static unsafe void AppSetSaveFormat(ccToolApp* b, SaveFormat format) {
@@ -924,7 +924,7 @@ internal partial class Module1 {
     /// Allocates a handle with no target, which AssignApplicationInfoRoot later fills in place; ApplicationInfoRootGetTarget on it before that
     /// returns null.
     /// </summary>
-    internal static unsafe dm* ConstructApplicationInfoRoot(dm* b) {
+    internal static unsafe GcRootApplicationInfo* ConstructApplicationInfoRoot(GcRootApplicationInfo* b) {
         IntPtr p = (IntPtr)GCHandle.Alloc(null);
         *(int*)b = (int)((IntPtr)p).ToPointer();
         return b;
@@ -934,7 +934,7 @@ internal partial class Module1 {
     /// Assignment retargets the existing handle of b instead of allocating a new one, so b keeps
     /// its handle and no free is needed.
     /// </summary>
-    internal static unsafe dm* AssignApplicationInfoRoot(dm* b, dm* r) {
+    internal static unsafe GcRootApplicationInfo* AssignApplicationInfoRoot(GcRootApplicationInfo* b, GcRootApplicationInfo* r) {
         Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo value = hfh(r);
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         handle.Target = value;
@@ -944,7 +944,7 @@ internal partial class Module1 {
     /// <summary>
     /// The cast throws if the handle's target is not an ApplicationInfo.
     /// </summary>
-    internal static unsafe Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo ApplicationInfoRootGetTarget(dm* b) {
+    internal static unsafe Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo ApplicationInfoRootGetTarget(GcRootApplicationInfo* b) {
         GCHandle handle = (GCHandle)new IntPtr(*(int*)b);
         return (Basler.BESTCOMSPro.ccTool.Bridge.ApplicationInfo)handle.Target;
     }
