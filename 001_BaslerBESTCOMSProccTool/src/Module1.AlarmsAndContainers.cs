@@ -232,24 +232,24 @@ internal partial class Module1
         return *(CAlarmDscTable**)((nint)ptr + 8);
     }
 
-    internal unsafe static void DestroyStringMap(std.hi* b)
+    internal unsafe static void DestroyStringMap(std.StringMapA* b)
     {
-        dzy((std.hm*)b);
+        dzy((std.StringTreeA*)b);
     }
 
-    internal unsafe static void DestroyStringMap(std.hj* b)
+    internal unsafe static void DestroyStringMap(std.StringMapB* b)
     {
-        eac((std.hn*)b);
+        eac((std.StringTreeB*)b);
     }
 
-    internal unsafe static void DestroyStringMap(std.hk* b)
+    internal unsafe static void DestroyStringMap(std.StringMapC* b)
     {
-        eag((std.ho*)b);
+        eag((std.StringTreeC*)b);
     }
 
-    internal unsafe static void DestroyStringMap(std.hl* b)
+    internal unsafe static void DestroyStringMap(std.StringMapD* b)
     {
-        eak((std.hp*)b);
+        eak((std.StringTreeD*)b);
     }
 
     /// <summary>
@@ -434,17 +434,17 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static void DestroyStringTreeEntry(std.hs* b)
+    internal unsafe static void DestroyStringTreeEntry(std.StringTreeEntryB* b)
     {
         hje((ATL.CStringW*)b);
     }
 
-    internal unsafe static void DestroyStringTreeEntry(std.ht* b)
+    internal unsafe static void DestroyStringTreeEntry(std.StringTreeEntryC* b)
     {
         hje((ATL.CStringW*)b);
     }
 
-    internal unsafe static void DestroyStringTreeEntry(std.hu* b)
+    internal unsafe static void DestroyStringTreeEntry(std.StringTreeEntryD* b)
     {
         hje((ATL.CStringW*)b);
     }
@@ -464,35 +464,35 @@ internal partial class Module1
         hje((ATL.CStringW*)b);
     }
 
-    internal unsafe static std.ic* StringTreeEnd(std.hm* b, std.ic* c)
+    internal unsafe static std.StringTreeIteratorA* StringTreeEnd(std.StringTreeA* b, std.StringTreeIteratorA* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
     }
 
-    internal unsafe static std.ic* eaw(std.hm* b, std.ic* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorA* eaw(std.StringTreeA* b, std.StringTreeIteratorA* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = ecv(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.ie* StringTreeEqualRange(std.hm* b, std.ie* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorPairA* StringTreeEqualRange(std.StringTreeA* b, std.StringTreeIteratorPairA* c, ATL.CStringW* @_Keyval)
     {
         ecu(b, c, @_Keyval);
         return c;
     }
 
-    internal unsafe static void ReleaseStringTreeValue(std.ig* b)
+    internal unsafe static void ReleaseStringTreeValue(std.StringTreeValueA* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.ih._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.StringTreeNodesA._Node* @_Pnode)
     {
         return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
-    internal unsafe static std.hz* ebb(std.hz* b)
+    internal unsafe static std.StringTreeEntryAllocatorA* ebb(std.StringTreeEntryAllocatorA* b)
     {
         return b;
     }
@@ -507,101 +507,101 @@ internal partial class Module1
         return hjq(@_Left, hiw((ATL.CSimpleStringW*)@_Right)) < 0;
     }
 
-    internal unsafe static std.il* StringTreeEnd(std.hn* b, std.il* c)
+    internal unsafe static std.StringTreeIteratorB* StringTreeEnd(std.StringTreeB* b, std.StringTreeIteratorB* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
     }
 
-    internal unsafe static std.il* ebf(std.hn* b, std.il* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorB* ebf(std.StringTreeB* b, std.StringTreeIteratorB* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = edc(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.im* StringTreeEqualRange(std.hn* b, std.im* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorPairB* StringTreeEqualRange(std.StringTreeB* b, std.StringTreeIteratorPairB* c, ATL.CStringW* @_Keyval)
     {
         edb(b, c, @_Keyval);
         return c;
     }
 
-    internal unsafe static void ReleaseStringTreeValue(std.ip* b)
+    internal unsafe static void ReleaseStringTreeValue(std.StringTreeValueB* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.iq._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.StringTreeNodesB._Node* @_Pnode)
     {
         return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
-    internal unsafe static std.ii* ebk(std.ii* b)
+    internal unsafe static std.StringTreeEntryAllocatorB* ebk(std.StringTreeEntryAllocatorB* b)
     {
         return b;
     }
 
-    internal unsafe static std.iv* StringTreeEnd(std.ho* b, std.iv* c)
+    internal unsafe static std.StringTreeIteratorC* StringTreeEnd(std.StringTreeC* b, std.StringTreeIteratorC* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
     }
 
-    internal unsafe static std.iv* ebn(std.ho* b, std.iv* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorC* ebn(std.StringTreeC* b, std.StringTreeIteratorC* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = edj(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.iw* StringTreeEqualRange(std.ho* b, std.iw* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorPairC* StringTreeEqualRange(std.StringTreeC* b, std.StringTreeIteratorPairC* c, ATL.CStringW* @_Keyval)
     {
         edi(b, c, @_Keyval);
         return c;
     }
 
-    internal unsafe static void ReleaseStringTreeValue(std.ix* b)
+    internal unsafe static void ReleaseStringTreeValue(std.StringTreeValueC* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.iy._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.StringTreeNodesC._Node* @_Pnode)
     {
         return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
-    internal unsafe static std.ir* ebs(std.ir* b)
+    internal unsafe static std.StringTreeEntryAllocatorC* ebs(std.StringTreeEntryAllocatorC* b)
     {
         return b;
     }
 
-    internal unsafe static std.jc* StringTreeEnd(std.hp* b, std.jc* c)
+    internal unsafe static std.StringTreeIteratorD* StringTreeEnd(std.StringTreeD* b, std.StringTreeIteratorD* c)
     {
         *(int*)c = *(int*)((nint)b + 4);
         return c;
     }
 
-    internal unsafe static std.jc* ebv(std.hp* b, std.jc* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorD* ebv(std.StringTreeD* b, std.StringTreeIteratorD* c, ATL.CStringW* @_Keyval)
     {
         *(int*)c = edq(b, @_Keyval);
         return c;
     }
 
-    internal unsafe static std.jd* StringTreeEqualRange(std.hp* b, std.jd* c, ATL.CStringW* @_Keyval)
+    internal unsafe static std.StringTreeIteratorPairD* StringTreeEqualRange(std.StringTreeD* b, std.StringTreeIteratorPairD* c, ATL.CStringW* @_Keyval)
     {
         edp(b, c, @_Keyval);
         return c;
     }
 
-    internal unsafe static void ReleaseStringTreeValue(std.je* b)
+    internal unsafe static void ReleaseStringTreeValue(std.StringTreeValueD* b)
     {
         delete((void*)(*(int*)((nint)b + 4)));
     }
 
-    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.jf._Node* @_Pnode)
+    internal unsafe static ATL.CStringW* StringTreeNodeKey(std.StringTreeNodesD._Node* @_Pnode)
     {
         return (ATL.CStringW*)((nint)@_Pnode + 12);
     }
 
-    internal unsafe static std.iz* eca(std.iz* b)
+    internal unsafe static std.StringTreeEntryAllocatorD* eca(std.StringTreeEntryAllocatorD* b)
     {
         return b;
     }
@@ -609,68 +609,68 @@ internal partial class Module1
     /// <summary>
     /// The iterator holds a node pointer, and its value begins 12 bytes into that node.
     /// </summary>
-    internal unsafe static std.hq* StringTreeIteratorValue(std.ic* b)
+    internal unsafe static std.StringTreeEntryA* StringTreeIteratorValue(std.StringTreeIteratorA* b)
     {
-        return (std.hq*)(*(int*)b + 12);
+        return (std.StringTreeEntryA*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorEqual(std.hd* b, std.hd* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.StringTreeConstIteratorA* b, std.StringTreeConstIteratorA* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.ih._Node* StringTreeUncheckedIteratorNode(std.jg* b)
+    internal unsafe static std.StringTreeNodesA._Node* StringTreeUncheckedIteratorNode(std.StringTreeUncheckedIteratorA* b)
     {
-        return *(std.ih._Node**)b;
+        return *(std.StringTreeNodesA._Node**)b;
     }
 
-    internal unsafe static std.hs* StringTreeIteratorValue(std.il* b)
+    internal unsafe static std.StringTreeEntryB* StringTreeIteratorValue(std.StringTreeIteratorB* b)
     {
-        return (std.hs*)(*(int*)b + 12);
+        return (std.StringTreeEntryB*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorEqual(std.he* b, std.he* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.StringTreeConstIteratorB* b, std.StringTreeConstIteratorB* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.iq._Node* StringTreeUncheckedIteratorNode(std.jh* b)
+    internal unsafe static std.StringTreeNodesB._Node* StringTreeUncheckedIteratorNode(std.StringTreeUncheckedIteratorB* b)
     {
-        return *(std.iq._Node**)b;
+        return *(std.StringTreeNodesB._Node**)b;
     }
 
-    internal unsafe static std.ht* StringTreeIteratorValue(std.iv* b)
+    internal unsafe static std.StringTreeEntryC* StringTreeIteratorValue(std.StringTreeIteratorC* b)
     {
-        return (std.ht*)(*(int*)b + 12);
+        return (std.StringTreeEntryC*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorEqual(std.hf* b, std.hf* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.StringTreeConstIteratorC* b, std.StringTreeConstIteratorC* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.iy._Node* StringTreeUncheckedIteratorNode(std.ji* b)
+    internal unsafe static std.StringTreeNodesC._Node* StringTreeUncheckedIteratorNode(std.StringTreeUncheckedIteratorC* b)
     {
-        return *(std.iy._Node**)b;
+        return *(std.StringTreeNodesC._Node**)b;
     }
 
-    internal unsafe static std.hu* StringTreeIteratorValue(std.jc* b)
+    internal unsafe static std.StringTreeEntryD* StringTreeIteratorValue(std.StringTreeIteratorD* b)
     {
-        return (std.hu*)(*(int*)b + 12);
+        return (std.StringTreeEntryD*)(*(int*)b + 12);
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorEqual(std.hg* b, std.hg* @_Right)
+    internal unsafe static bool StringTreeConstIteratorEqual(std.StringTreeConstIteratorD* b, std.StringTreeConstIteratorD* @_Right)
     {
         return (*(int*)b == *(int*)@_Right);
     }
 
-    internal unsafe static std.jf._Node* StringTreeUncheckedIteratorNode(std.jj* b)
+    internal unsafe static std.StringTreeNodesD._Node* StringTreeUncheckedIteratorNode(std.StringTreeUncheckedIteratorD* b)
     {
-        return *(std.jf._Node**)b;
+        return *(std.StringTreeNodesD._Node**)b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
@@ -679,13 +679,13 @@ internal partial class Module1
         return hjq(str1, hiw((ATL.CSimpleStringW*)str2)) < 0;
     }
 
-    internal unsafe static std.hq* StringTreeNodeValue(std.ih._Node* @_Pnode)
+    internal unsafe static std.StringTreeEntryA* StringTreeNodeValue(std.StringTreeNodesA._Node* @_Pnode)
     {
-        return (std.hq*)((nint)@_Pnode + 12);
+        return (std.StringTreeEntryA*)((nint)@_Pnode + 12);
     }
 
     [System.Runtime.CompilerServices.SpecialName]
-    internal unsafe static std.hz* ebb(std.hz* b, std.hz* c)
+    internal unsafe static std.StringTreeEntryAllocatorA* ebb(std.StringTreeEntryAllocatorA* b, std.StringTreeEntryAllocatorA* c)
     {
         return b;
     }
@@ -693,147 +693,147 @@ internal partial class Module1
     /// <summary>
     /// Frees a single node; the count argument is ignored.
     /// </summary>
-    internal unsafe static void DeallocateStringTreeNode(std.jk* b, std.ih._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.StringTreeNodeAllocatorA* b, std.StringTreeNodesA._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.hs* StringTreeNodeValue(std.iq._Node* @_Pnode)
+    internal unsafe static std.StringTreeEntryB* StringTreeNodeValue(std.StringTreeNodesB._Node* @_Pnode)
     {
-        return (std.hs*)((nint)@_Pnode + 12);
+        return (std.StringTreeEntryB*)((nint)@_Pnode + 12);
     }
 
     [System.Runtime.CompilerServices.SpecialName]
-    internal unsafe static std.ii* ebk(std.ii* b, std.ii* c)
+    internal unsafe static std.StringTreeEntryAllocatorB* ebk(std.StringTreeEntryAllocatorB* b, std.StringTreeEntryAllocatorB* c)
     {
         return b;
     }
 
-    internal unsafe static void DeallocateStringTreeNode(std.jl* b, std.iq._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.StringTreeNodeAllocatorB* b, std.StringTreeNodesB._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.ht* StringTreeNodeValue(std.iy._Node* @_Pnode)
+    internal unsafe static std.StringTreeEntryC* StringTreeNodeValue(std.StringTreeNodesC._Node* @_Pnode)
     {
-        return (std.ht*)((nint)@_Pnode + 12);
+        return (std.StringTreeEntryC*)((nint)@_Pnode + 12);
     }
 
     [System.Runtime.CompilerServices.SpecialName]
-    internal unsafe static std.ir* ebs(std.ir* b, std.ir* c)
+    internal unsafe static std.StringTreeEntryAllocatorC* ebs(std.StringTreeEntryAllocatorC* b, std.StringTreeEntryAllocatorC* c)
     {
         return b;
     }
 
-    internal unsafe static void DeallocateStringTreeNode(std.jm* b, std.iy._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.StringTreeNodeAllocatorC* b, std.StringTreeNodesC._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.hu* StringTreeNodeValue(std.jf._Node* @_Pnode)
+    internal unsafe static std.StringTreeEntryD* StringTreeNodeValue(std.StringTreeNodesD._Node* @_Pnode)
     {
-        return (std.hu*)((nint)@_Pnode + 12);
+        return (std.StringTreeEntryD*)((nint)@_Pnode + 12);
     }
 
     [System.Runtime.CompilerServices.SpecialName]
-    internal unsafe static std.iz* eca(std.iz* b, std.iz* c)
+    internal unsafe static std.StringTreeEntryAllocatorD* eca(std.StringTreeEntryAllocatorD* b, std.StringTreeEntryAllocatorD* c)
     {
         return b;
     }
 
-    internal unsafe static void DeallocateStringTreeNode(std.jn* b, std.jf._Node* @_Ptr, uint __unnamed001)
+    internal unsafe static void DeallocateStringTreeNode(std.StringTreeNodeAllocatorD* b, std.StringTreeNodesD._Node* @_Ptr, uint __unnamed001)
     {
         delete((void*)@_Ptr);
     }
 
-    internal unsafe static std.ic* ConstructStringTreeIterator(std.ic* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    internal unsafe static std.StringTreeIteratorA* ConstructStringTreeIterator(std.StringTreeIteratorA* b, std.StringTreeNodesA._Node* @_Pnode, std.StringTreeValueA* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hq* StringTreeConstIteratorValue(std.hd* b)
+    internal unsafe static std.StringTreeEntryA* StringTreeConstIteratorValue(std.StringTreeConstIteratorA* b)
     {
-        return (std.hq*)(*(int*)b + 12);
+        return (std.StringTreeEntryA*)(*(int*)b + 12);
     }
 
-    internal unsafe static std.il* ConstructStringTreeIterator(std.il* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    internal unsafe static std.StringTreeIteratorB* ConstructStringTreeIterator(std.StringTreeIteratorB* b, std.StringTreeNodesB._Node* @_Pnode, std.StringTreeValueB* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hs* StringTreeConstIteratorValue(std.he* b)
+    internal unsafe static std.StringTreeEntryB* StringTreeConstIteratorValue(std.StringTreeConstIteratorB* b)
     {
-        return (std.hs*)(*(int*)b + 12);
+        return (std.StringTreeEntryB*)(*(int*)b + 12);
     }
 
-    internal unsafe static std.iv* ConstructStringTreeIterator(std.iv* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    internal unsafe static std.StringTreeIteratorC* ConstructStringTreeIterator(std.StringTreeIteratorC* b, std.StringTreeNodesC._Node* @_Pnode, std.StringTreeValueC* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.ht* StringTreeConstIteratorValue(std.hf* b)
+    internal unsafe static std.StringTreeEntryC* StringTreeConstIteratorValue(std.StringTreeConstIteratorC* b)
     {
-        return (std.ht*)(*(int*)b + 12);
+        return (std.StringTreeEntryC*)(*(int*)b + 12);
     }
 
-    internal unsafe static std.jc* ConstructStringTreeIterator(std.jc* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    internal unsafe static std.StringTreeIteratorD* ConstructStringTreeIterator(std.StringTreeIteratorD* b, std.StringTreeNodesD._Node* @_Pnode, std.StringTreeValueD* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hu* StringTreeConstIteratorValue(std.hg* b)
+    internal unsafe static std.StringTreeEntryD* StringTreeConstIteratorValue(std.StringTreeConstIteratorD* b)
     {
-        return (std.hu*)(*(int*)b + 12);
+        return (std.StringTreeEntryD*)(*(int*)b + 12);
     }
 
     /// <summary>
     /// The head node sits at offset 4; its first link is the root, and +1 and +2 give the next two
     /// links.
     /// </summary>
-    internal unsafe static std.ih._Node** StringTreeLeftmost(std.hm* b)
+    internal unsafe static std.StringTreeNodesA._Node** StringTreeLeftmost(std.StringTreeA* b)
     {
-        return *(std.ih._Node***)((nint)b + 4);
+        return *(std.StringTreeNodesA._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.ih._Node** StringTreeRoot(std.hm* b)
+    internal unsafe static std.StringTreeNodesA._Node** StringTreeRoot(std.StringTreeA* b)
     {
-        return *(std.ih._Node***)((nint)b + 4) + 1;
+        return *(std.StringTreeNodesA._Node***)((nint)b + 4) + 1;
     }
 
     /// <summary>
     /// Byte 20 of a tree node is its color flag and byte 21 is its end-marker flag. Links are at
     /// offsets 0, 4 and 8, and the value starts at offset 12.
     /// </summary>
-    internal unsafe static sbyte* StringTreeNodeColor(std.ih._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.StringTreeNodesA._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* StringTreeNodeIsNil(std.ih._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.StringTreeNodesA._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.ih._Node** StringTreeNodeLeft(std.ih._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesA._Node** StringTreeNodeLeft(std.StringTreeNodesA._Node* @_Pnode)
     {
-        return (std.ih._Node**)@_Pnode;
+        return (std.StringTreeNodesA._Node**)@_Pnode;
     }
 
-    internal unsafe static std.ih._Node** StringTreeNodeParent(std.ih._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesA._Node** StringTreeNodeParent(std.StringTreeNodesA._Node* @_Pnode)
     {
-        return (std.ih._Node**)((nint)@_Pnode + 4);
+        return (std.StringTreeNodesA._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.ih._Node** StringTreeNodeRight(std.ih._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesA._Node** StringTreeNodeRight(std.StringTreeNodesA._Node* @_Pnode)
     {
-        return (std.ih._Node**)((nint)@_Pnode + 8);
+        return (std.StringTreeNodesA._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.ih* ConstructStringTreeNodes(std.ih* b, std.hh* @_Parg, std.hz* @_Al)
+    internal unsafe static std.StringTreeNodesA* ConstructStringTreeNodes(std.StringTreeNodesA* b, std.hh* @_Parg, std.StringTreeEntryAllocatorA* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
@@ -842,203 +842,203 @@ internal partial class Module1
     /// <summary>
     /// Allocates storage for _Count nodes without building any of them.
     /// </summary>
-    internal unsafe static std.ih._Node* AllocateStringTreeNodes(std.jk* b, uint _Count)
+    internal unsafe static std.StringTreeNodesA._Node* AllocateStringTreeNodes(std.StringTreeNodeAllocatorA* b, uint _Count)
     {
         return eim(_Count, 0u);
     }
 
-    internal unsafe static std.iq._Node** StringTreeLeftmost(std.hn* b)
+    internal unsafe static std.StringTreeNodesB._Node** StringTreeLeftmost(std.StringTreeB* b)
     {
-        return *(std.iq._Node***)((nint)b + 4);
+        return *(std.StringTreeNodesB._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.iq._Node** StringTreeRoot(std.hn* b)
+    internal unsafe static std.StringTreeNodesB._Node** StringTreeRoot(std.StringTreeB* b)
     {
-        return *(std.iq._Node***)((nint)b + 4) + 1;
+        return *(std.StringTreeNodesB._Node***)((nint)b + 4) + 1;
     }
 
-    internal unsafe static sbyte* StringTreeNodeColor(std.iq._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.StringTreeNodesB._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* StringTreeNodeIsNil(std.iq._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.StringTreeNodesB._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.iq._Node** StringTreeNodeLeft(std.iq._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesB._Node** StringTreeNodeLeft(std.StringTreeNodesB._Node* @_Pnode)
     {
-        return (std.iq._Node**)@_Pnode;
+        return (std.StringTreeNodesB._Node**)@_Pnode;
     }
 
-    internal unsafe static std.iq._Node** StringTreeNodeParent(std.iq._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesB._Node** StringTreeNodeParent(std.StringTreeNodesB._Node* @_Pnode)
     {
-        return (std.iq._Node**)((nint)@_Pnode + 4);
+        return (std.StringTreeNodesB._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.iq._Node** StringTreeNodeRight(std.iq._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesB._Node** StringTreeNodeRight(std.StringTreeNodesB._Node* @_Pnode)
     {
-        return (std.iq._Node**)((nint)@_Pnode + 8);
+        return (std.StringTreeNodesB._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.iq* ConstructStringTreeNodes(std.iq* b, std.hh* @_Parg, std.ii* @_Al)
+    internal unsafe static std.StringTreeNodesB* ConstructStringTreeNodes(std.StringTreeNodesB* b, std.hh* @_Parg, std.StringTreeEntryAllocatorB* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
     }
 
-    internal unsafe static std.iq._Node* AllocateStringTreeNodes(std.jl* b, uint _Count)
+    internal unsafe static std.StringTreeNodesB._Node* AllocateStringTreeNodes(std.StringTreeNodeAllocatorB* b, uint _Count)
     {
         return eiq(_Count, 0u);
     }
 
-    internal unsafe static std.iy._Node** StringTreeLeftmost(std.ho* b)
+    internal unsafe static std.StringTreeNodesC._Node** StringTreeLeftmost(std.StringTreeC* b)
     {
-        return *(std.iy._Node***)((nint)b + 4);
+        return *(std.StringTreeNodesC._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.iy._Node** StringTreeRoot(std.ho* b)
+    internal unsafe static std.StringTreeNodesC._Node** StringTreeRoot(std.StringTreeC* b)
     {
-        return *(std.iy._Node***)((nint)b + 4) + 1;
+        return *(std.StringTreeNodesC._Node***)((nint)b + 4) + 1;
     }
 
-    internal unsafe static sbyte* StringTreeNodeColor(std.iy._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.StringTreeNodesC._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* StringTreeNodeIsNil(std.iy._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.StringTreeNodesC._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.iy._Node** StringTreeNodeLeft(std.iy._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesC._Node** StringTreeNodeLeft(std.StringTreeNodesC._Node* @_Pnode)
     {
-        return (std.iy._Node**)@_Pnode;
+        return (std.StringTreeNodesC._Node**)@_Pnode;
     }
 
-    internal unsafe static std.iy._Node** StringTreeNodeParent(std.iy._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesC._Node** StringTreeNodeParent(std.StringTreeNodesC._Node* @_Pnode)
     {
-        return (std.iy._Node**)((nint)@_Pnode + 4);
+        return (std.StringTreeNodesC._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.iy._Node** StringTreeNodeRight(std.iy._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesC._Node** StringTreeNodeRight(std.StringTreeNodesC._Node* @_Pnode)
     {
-        return (std.iy._Node**)((nint)@_Pnode + 8);
+        return (std.StringTreeNodesC._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.iy* ConstructStringTreeNodes(std.iy* b, std.hh* @_Parg, std.ir* @_Al)
+    internal unsafe static std.StringTreeNodesC* ConstructStringTreeNodes(std.StringTreeNodesC* b, std.hh* @_Parg, std.StringTreeEntryAllocatorC* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
     }
 
-    internal unsafe static std.iy._Node* AllocateStringTreeNodes(std.jm* b, uint _Count)
+    internal unsafe static std.StringTreeNodesC._Node* AllocateStringTreeNodes(std.StringTreeNodeAllocatorC* b, uint _Count)
     {
         return eiu(_Count, 0u);
     }
 
-    internal unsafe static std.jf._Node** StringTreeLeftmost(std.hp* b)
+    internal unsafe static std.StringTreeNodesD._Node** StringTreeLeftmost(std.StringTreeD* b)
     {
-        return *(std.jf._Node***)((nint)b + 4);
+        return *(std.StringTreeNodesD._Node***)((nint)b + 4);
     }
 
-    internal unsafe static std.jf._Node** StringTreeRoot(std.hp* b)
+    internal unsafe static std.StringTreeNodesD._Node** StringTreeRoot(std.StringTreeD* b)
     {
-        return *(std.jf._Node***)((nint)b + 4) + 1;
+        return *(std.StringTreeNodesD._Node***)((nint)b + 4) + 1;
     }
 
-    internal unsafe static sbyte* StringTreeNodeColor(std.jf._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeColor(std.StringTreeNodesD._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 20);
     }
 
-    internal unsafe static sbyte* StringTreeNodeIsNil(std.jf._Node* @_Pnode)
+    internal unsafe static sbyte* StringTreeNodeIsNil(std.StringTreeNodesD._Node* @_Pnode)
     {
         return (sbyte*)((nint)@_Pnode + 21);
     }
 
-    internal unsafe static std.jf._Node** StringTreeNodeLeft(std.jf._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesD._Node** StringTreeNodeLeft(std.StringTreeNodesD._Node* @_Pnode)
     {
-        return (std.jf._Node**)@_Pnode;
+        return (std.StringTreeNodesD._Node**)@_Pnode;
     }
 
-    internal unsafe static std.jf._Node** StringTreeNodeParent(std.jf._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesD._Node** StringTreeNodeParent(std.StringTreeNodesD._Node* @_Pnode)
     {
-        return (std.jf._Node**)((nint)@_Pnode + 4);
+        return (std.StringTreeNodesD._Node**)((nint)@_Pnode + 4);
     }
 
-    internal unsafe static std.jf._Node** StringTreeNodeRight(std.jf._Node* @_Pnode)
+    internal unsafe static std.StringTreeNodesD._Node** StringTreeNodeRight(std.StringTreeNodesD._Node* @_Pnode)
     {
-        return (std.jf._Node**)((nint)@_Pnode + 8);
+        return (std.StringTreeNodesD._Node**)((nint)@_Pnode + 8);
     }
 
-    internal unsafe static std.jf* ConstructStringTreeNodes(std.jf* b, std.hh* @_Parg, std.iz* @_Al)
+    internal unsafe static std.StringTreeNodesD* ConstructStringTreeNodes(std.StringTreeNodesD* b, std.hh* @_Parg, std.StringTreeEntryAllocatorD* @_Al)
     {
         std.hh hh = *@_Parg;
         return b;
     }
 
-    internal unsafe static std.jf._Node* AllocateStringTreeNodes(std.jn* b, uint _Count)
+    internal unsafe static std.StringTreeNodesD._Node* AllocateStringTreeNodes(std.StringTreeNodeAllocatorD* b, uint _Count)
     {
         return eiy(_Count, 0u);
     }
 
-    internal unsafe static std.hd* ConstructStringTreeConstIterator(std.hd* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    internal unsafe static std.StringTreeConstIteratorA* ConstructStringTreeConstIterator(std.StringTreeConstIteratorA* b, std.StringTreeNodesA._Node* @_Pnode, std.StringTreeValueA* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorNotEqual(std.hd* b, std.hd* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.StringTreeConstIteratorA* b, std.StringTreeConstIteratorA* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.he* ConstructStringTreeConstIterator(std.he* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    internal unsafe static std.StringTreeConstIteratorB* ConstructStringTreeConstIterator(std.StringTreeConstIteratorB* b, std.StringTreeNodesB._Node* @_Pnode, std.StringTreeValueB* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorNotEqual(std.he* b, std.he* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.StringTreeConstIteratorB* b, std.StringTreeConstIteratorB* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.hf* ConstructStringTreeConstIterator(std.hf* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    internal unsafe static std.StringTreeConstIteratorC* ConstructStringTreeConstIterator(std.StringTreeConstIteratorC* b, std.StringTreeNodesC._Node* @_Pnode, std.StringTreeValueC* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorNotEqual(std.hf* b, std.hf* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.StringTreeConstIteratorC* b, std.StringTreeConstIteratorC* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.hg* ConstructStringTreeConstIterator(std.hg* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    internal unsafe static std.StringTreeConstIteratorD* ConstructStringTreeConstIterator(std.StringTreeConstIteratorD* b, std.StringTreeNodesD._Node* @_Pnode, std.StringTreeValueD* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal unsafe static bool StringTreeConstIteratorNotEqual(std.hg* b, std.hg* @_Right)
+    internal unsafe static bool StringTreeConstIteratorNotEqual(std.StringTreeConstIteratorD* b, std.StringTreeConstIteratorD* @_Right)
     {
         return (*(int*)b != *(int*)@_Right);
     }
 
-    internal unsafe static std.ih._Node** StringTreeRightmost(std.hm* b)
+    internal unsafe static std.StringTreeNodesA._Node** StringTreeRightmost(std.StringTreeA* b)
     {
-        return *(std.ih._Node***)((nint)b + 4) + 2;
+        return *(std.StringTreeNodesA._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jo* ConstructStringTreeComparer(std.jo* b, std.hh @_Parg)
+    internal unsafe static std.StringTreeComparerA* ConstructStringTreeComparer(std.StringTreeComparerA* b, std.hh @_Parg)
     {
         return b;
     }
@@ -1048,17 +1048,17 @@ internal partial class Module1
     /// recursion depth follows only the right links. A node whose byte at offset 21 is nonzero
     /// marks the end and is never freed.
     /// </summary>
-    internal unsafe static void StringTreeEraseSubtree(std.hn* b, std.iq._Node* @_Rootnode)
+    internal unsafe static void StringTreeEraseSubtree(std.StringTreeB* b, std.StringTreeNodesB._Node* @_Rootnode)
     {
-        std.iq._Node* ptr = @_Rootnode;
+        std.StringTreeNodesB._Node* ptr = @_Rootnode;
         if (*(byte*)((nint)@_Rootnode + 21) == 0)
         {
             do
             {
-                StringTreeEraseSubtree(b, *(std.iq._Node**)((nint)ptr + 8));
+                StringTreeEraseSubtree(b, *(std.StringTreeNodesB._Node**)((nint)ptr + 8));
                 // The left link is saved before the node is freed, because the node cannot be read
                 // once it is deleted.
-                ptr = *(std.iq._Node**)ptr;
+                ptr = *(std.StringTreeNodesB._Node**)ptr;
                 // The string key at offset 12 is destroyed before its node memory is released.
                 hje((ATL.CStringW*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
@@ -1068,28 +1068,28 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static std.iq._Node** StringTreeRightmost(std.hn* b)
+    internal unsafe static std.StringTreeNodesB._Node** StringTreeRightmost(std.StringTreeB* b)
     {
-        return *(std.iq._Node***)((nint)b + 4) + 2;
+        return *(std.StringTreeNodesB._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jp* ConstructStringTreeComparer(std.jp* b, std.hh @_Parg)
+    internal unsafe static std.StringTreeComparerB* ConstructStringTreeComparer(std.StringTreeComparerB* b, std.hh @_Parg)
     {
         return b;
     }
 
     /// <summary>
-    /// Works like StringTreeEraseSubtree for the iy tree.
+    /// Works like StringTreeEraseSubtree for the StringTreeNodesC tree.
     /// </summary>
-    internal unsafe static void StringTreeEraseSubtree(std.ho* b, std.iy._Node* @_Rootnode)
+    internal unsafe static void StringTreeEraseSubtree(std.StringTreeC* b, std.StringTreeNodesC._Node* @_Rootnode)
     {
-        std.iy._Node* ptr = @_Rootnode;
+        std.StringTreeNodesC._Node* ptr = @_Rootnode;
         if (*(byte*)((nint)@_Rootnode + 21) == 0)
         {
             do
             {
-                StringTreeEraseSubtree(b, *(std.iy._Node**)((nint)ptr + 8));
-                ptr = *(std.iy._Node**)ptr;
+                StringTreeEraseSubtree(b, *(std.StringTreeNodesC._Node**)((nint)ptr + 8));
+                ptr = *(std.StringTreeNodesC._Node**)ptr;
                 hje((ATL.CStringW*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
                 @_Rootnode = ptr;
@@ -1098,28 +1098,28 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static std.iy._Node** StringTreeRightmost(std.ho* b)
+    internal unsafe static std.StringTreeNodesC._Node** StringTreeRightmost(std.StringTreeC* b)
     {
-        return *(std.iy._Node***)((nint)b + 4) + 2;
+        return *(std.StringTreeNodesC._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jq* ConstructStringTreeComparer(std.jq* b, std.hh @_Parg)
+    internal unsafe static std.StringTreeComparerC* ConstructStringTreeComparer(std.StringTreeComparerC* b, std.hh @_Parg)
     {
         return b;
     }
 
     /// <summary>
-    /// Works like StringTreeEraseSubtree for the jf tree.
+    /// Works like StringTreeEraseSubtree for the StringTreeNodesD tree.
     /// </summary>
-    internal unsafe static void StringTreeEraseSubtree(std.hp* b, std.jf._Node* @_Rootnode)
+    internal unsafe static void StringTreeEraseSubtree(std.StringTreeD* b, std.StringTreeNodesD._Node* @_Rootnode)
     {
-        std.jf._Node* ptr = @_Rootnode;
+        std.StringTreeNodesD._Node* ptr = @_Rootnode;
         if (*(byte*)((nint)@_Rootnode + 21) == 0)
         {
             do
             {
-                StringTreeEraseSubtree(b, *(std.jf._Node**)((nint)ptr + 8));
-                ptr = *(std.jf._Node**)ptr;
+                StringTreeEraseSubtree(b, *(std.StringTreeNodesD._Node**)((nint)ptr + 8));
+                ptr = *(std.StringTreeNodesD._Node**)ptr;
                 hje((ATL.CStringW*)((nint)@_Rootnode + 12));
                 delete((void*)@_Rootnode);
                 @_Rootnode = ptr;
@@ -1128,104 +1128,104 @@ internal partial class Module1
         }
     }
 
-    internal unsafe static std.jf._Node** StringTreeRightmost(std.hp* b)
+    internal unsafe static std.StringTreeNodesD._Node** StringTreeRightmost(std.StringTreeD* b)
     {
-        return *(std.jf._Node***)((nint)b + 4) + 2;
+        return *(std.StringTreeNodesD._Node***)((nint)b + 4) + 2;
     }
 
-    internal unsafe static std.jr* ConstructStringTreeComparer(std.jr* b, std.hh @_Parg)
+    internal unsafe static std.StringTreeComparerD* ConstructStringTreeComparer(std.StringTreeComparerD* b, std.hh @_Parg)
     {
         return b;
     }
 
-    internal unsafe static std.hd* efv(std.hd* b)
+    internal unsafe static std.StringTreeConstIteratorA* efv(std.StringTreeConstIteratorA* b)
     {
-        ehm((std.jg*)b);
+        ehm((std.StringTreeUncheckedIteratorA*)b);
         return b;
     }
 
-    internal unsafe static std.jg* ConstructStringTreeUncheckedIterator(std.jg* b, std.ih._Node* @_Pnode, std.ig* @_Plist)
+    internal unsafe static std.StringTreeUncheckedIteratorA* ConstructStringTreeUncheckedIterator(std.StringTreeUncheckedIteratorA* b, std.StringTreeNodesA._Node* @_Pnode, std.StringTreeValueA* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.he* efy(std.he* b)
+    internal unsafe static std.StringTreeConstIteratorB* efy(std.StringTreeConstIteratorB* b)
     {
-        ehn((std.jh*)b);
+        ehn((std.StringTreeUncheckedIteratorB*)b);
         return b;
     }
 
-    internal unsafe static std.jh* ConstructStringTreeUncheckedIterator(std.jh* b, std.iq._Node* @_Pnode, std.ip* @_Plist)
+    internal unsafe static std.StringTreeUncheckedIteratorB* ConstructStringTreeUncheckedIterator(std.StringTreeUncheckedIteratorB* b, std.StringTreeNodesB._Node* @_Pnode, std.StringTreeValueB* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hf* egb(std.hf* b)
+    internal unsafe static std.StringTreeConstIteratorC* egb(std.StringTreeConstIteratorC* b)
     {
-        eho((std.ji*)b);
+        eho((std.StringTreeUncheckedIteratorC*)b);
         return b;
     }
 
-    internal unsafe static std.ji* ConstructStringTreeUncheckedIterator(std.ji* b, std.iy._Node* @_Pnode, std.ix* @_Plist)
+    internal unsafe static std.StringTreeUncheckedIteratorC* ConstructStringTreeUncheckedIterator(std.StringTreeUncheckedIteratorC* b, std.StringTreeNodesC._Node* @_Pnode, std.StringTreeValueC* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.hg* ege(std.hg* b)
+    internal unsafe static std.StringTreeConstIteratorD* ege(std.StringTreeConstIteratorD* b)
     {
-        ehp((std.jj*)b);
+        ehp((std.StringTreeUncheckedIteratorD*)b);
         return b;
     }
 
-    internal unsafe static std.jj* ConstructStringTreeUncheckedIterator(std.jj* b, std.jf._Node* @_Pnode, std.je* @_Plist)
+    internal unsafe static std.StringTreeUncheckedIteratorD* ConstructStringTreeUncheckedIterator(std.StringTreeUncheckedIteratorD* b, std.StringTreeNodesD._Node* @_Pnode, std.StringTreeValueD* @_Plist)
     {
         *(int*)b = (int)(nint)@_Pnode;
         return b;
     }
 
-    internal unsafe static std.ic* StringTreeInsert(std.hm* b, std.ic* c, std.hd @_Where, std.hq* @_Val)
+    internal unsafe static std.StringTreeIteratorA* StringTreeInsert(std.StringTreeA* b, std.StringTreeIteratorA* c, std.StringTreeConstIteratorA @_Where, std.StringTreeEntryA* @_Val)
     {
-        eiz(b, c, @_Where, eks((std.ig*)b, @_Val));
+        eiz(b, c, @_Where, eks((std.StringTreeValueA*)b, @_Val));
         return c;
     }
 
-    internal unsafe static std.il* StringTreeInsert(std.hn* b, std.il* c, std.he @_Where, std.hs* @_Val)
+    internal unsafe static std.StringTreeIteratorB* StringTreeInsert(std.StringTreeB* b, std.StringTreeIteratorB* c, std.StringTreeConstIteratorB @_Where, std.StringTreeEntryB* @_Val)
     {
-        ejb(b, c, @_Where, ekw((std.ip*)b, @_Val));
+        ejb(b, c, @_Where, ekw((std.StringTreeValueB*)b, @_Val));
         return c;
     }
 
-    internal unsafe static std.iv* StringTreeInsert(std.ho* b, std.iv* c, std.hf @_Where, std.ht* @_Val)
+    internal unsafe static std.StringTreeIteratorC* StringTreeInsert(std.StringTreeC* b, std.StringTreeIteratorC* c, std.StringTreeConstIteratorC @_Where, std.StringTreeEntryC* @_Val)
     {
-        ejd(b, c, @_Where, ela((std.ix*)b, @_Val));
+        ejd(b, c, @_Where, ela((std.StringTreeValueC*)b, @_Val));
         return c;
     }
 
-    internal unsafe static std.jc* StringTreeInsert(std.hp* b, std.jc* c, std.hg @_Where, std.hu* @_Val)
+    internal unsafe static std.StringTreeIteratorD* StringTreeInsert(std.StringTreeD* b, std.StringTreeIteratorD* c, std.StringTreeConstIteratorD @_Where, std.StringTreeEntryD* @_Val)
     {
-        ejf(b, c, @_Where, ele((std.je*)b, @_Val));
+        ejf(b, c, @_Where, ele((std.StringTreeValueD*)b, @_Val));
         return c;
     }
 
-    internal unsafe static ATL.CStringW* StringTreeValueKey(std.hq* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.StringTreeEntryA* @_Val)
     {
         return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.CStringW* StringTreeValueKey(std.hs* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.StringTreeEntryB* @_Val)
     {
         return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.CStringW* StringTreeValueKey(std.ht* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.StringTreeEntryC* @_Val)
     {
         return (ATL.CStringW*)(void*)@_Val;
     }
 
-    internal unsafe static ATL.CStringW* StringTreeValueKey(std.hu* @_Val)
+    internal unsafe static ATL.CStringW* StringTreeValueKey(std.StringTreeEntryD* @_Val)
     {
         return (ATL.CStringW*)(void*)@_Val;
     }
