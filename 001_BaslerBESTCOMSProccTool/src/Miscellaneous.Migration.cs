@@ -383,7 +383,7 @@ partial class Module1
         return c;
     }
 
-    internal static unsafe std.fb* AttnTreeEqualRange(std.ek* b, std.fb* c, ushort* _Keyval)
+    internal static unsafe std.AttnIteratorPair* AttnTreeEqualRange(std.ek* b, std.AttnIteratorPair* c, ushort* _Keyval)
     {
         ded(b, c, _Keyval);
         return c;
