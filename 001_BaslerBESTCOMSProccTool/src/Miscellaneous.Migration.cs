@@ -377,13 +377,13 @@ partial class Module1
         *(int*)((IntPtr)b + 68) = (int)type;
     }
 
-    internal static unsafe std.el* ddy(std.ek* b, std.el* c, ushort* _Keyval)
+    internal static unsafe std.AttnIterator* ddy(std.AttnTree* b, std.AttnIterator* c, ushort* _Keyval)
     {
         *(int*)c = dee(b, _Keyval);
         return c;
     }
 
-    internal static unsafe std.AttnIteratorPair* AttnTreeEqualRange(std.ek* b, std.AttnIteratorPair* c, ushort* _Keyval)
+    internal static unsafe std.AttnIteratorPair* AttnTreeEqualRange(std.AttnTree* b, std.AttnIteratorPair* c, ushort* _Keyval)
     {
         ded(b, c, _Keyval);
         return c;
@@ -395,33 +395,33 @@ partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool UShortLessCall(std.ei* b, ushort* _Left, ushort* _Right)
+    internal static unsafe bool UShortLessCall(std.AttnKeyCompare* b, ushort* _Left, ushort* _Right)
     {
         // An unsigned 16-bit less-than comparison. It orders the map keys.
         return (byte)((uint)*_Left < (uint)*_Right ? 1 : 0) != 0;
     }
 
-    internal static unsafe std.em* ConstructAttnEntry(std.em* b, ushort* _Val1, CAttnInfo** _Val2)
+    internal static unsafe std.AttnEntry* ConstructAttnEntry(std.AttnEntry* b, ushort* _Val1, CAttnInfo** _Val2)
     {
         *(ushort*)b = *_Val1;
         *(int*)((IntPtr)b + 4) = *(int*)_Val2;
         return b;
     }
 
-    internal static unsafe std.ev* deg(std.ev* b, ushort* _Val1, CAttnInfo** _Val2)
+    internal static unsafe std.AttnPair* deg(std.AttnPair* b, ushort* _Val1, CAttnInfo** _Val2)
     {
         *(ushort*)b = *_Val1;
         *(int*)((IntPtr)b + 4) = *(int*)_Val2;
         return b;
     }
 
-    internal static unsafe std.el* AttnTreeInsert(std.ek* b, std.el* c, std.eg _Where, std.em* _Val)
+    internal static unsafe std.AttnIterator* AttnTreeInsert(std.AttnTree* b, std.AttnIterator* c, std.AttnConstIterator _Where, std.AttnEntry* _Val)
     {
-        dem(b, c, _Where, dew((std.eo*)b, _Val));
+        dem(b, c, _Where, dew((std.AttnTreeValue*)b, _Val));
         return c;
     }
 
-    internal static unsafe ushort* AttnTreeValueKey(std.em* _Val)
+    internal static unsafe ushort* AttnTreeValueKey(std.AttnEntry* _Val)
     {
         return (ushort*)_Val;
     }
@@ -431,57 +431,57 @@ partial class Module1
         return _Arg;
     }
 
-    internal static unsafe std.eg* cuj(std.eg* b)
+    internal static unsafe std.AttnConstIterator* cuj(std.AttnConstIterator* b)
     {
         *(int*)b = 0;
         return b;
     }
 
-    internal static unsafe std.eg* deo(std.eg* b)
+    internal static unsafe std.AttnConstIterator* deo(std.AttnConstIterator* b)
     {
-        der((std.et*)b);
+        der((std.AttnUncheckedIterator*)b);
         return b;
     }
 
-    internal static unsafe uint AttnTreeMaxSize(std.ek* b)
+    internal static unsafe uint AttnTreeMaxSize(std.AttnTree* b)
     {
         // A fixed maximum element count. The same constant is returned by AttnEntryAllocatorMaxSize below.
         return 536870911u;
     }
 
-    internal static unsafe std.el* deq(std.el* b)
+    internal static unsafe std.AttnIterator* deq(std.AttnIterator* b)
     {
-        der((std.et*)b);
+        der((std.AttnUncheckedIterator*)b);
         return b;
     }
 
-    internal static unsafe std.et* cuz(std.et* b)
+    internal static unsafe std.AttnUncheckedIterator* cuz(std.AttnUncheckedIterator* b)
     {
         *(int*)b = 0;
         return b;
     }
 
-    internal static unsafe uint AttnEntryAllocatorMaxSize(std.ep* b)
+    internal static unsafe uint AttnEntryAllocatorMaxSize(std.AttnEntryAllocator* b)
     {
         return 536870911u;
     }
 
-    internal static unsafe std.em* dev(std.em* _Arg)
+    internal static unsafe std.AttnEntry* dev(std.AttnEntry* _Arg)
     {
         return _Arg;
     }
 
-    internal static unsafe std.bidirectional_iterator_tag* dex(std.bidirectional_iterator_tag* b, std.eg* c)
+    internal static unsafe std.bidirectional_iterator_tag* dex(std.bidirectional_iterator_tag* b, std.AttnConstIterator* c)
     {
         return b;
     }
 
-    internal static unsafe std.eg* dez(std.eg* _Arg)
+    internal static unsafe std.AttnConstIterator* dez(std.AttnConstIterator* _Arg)
     {
         return _Arg;
     }
 
-    internal static unsafe std.el* dfc(std.el* _Arg)
+    internal static unsafe std.AttnIterator* dfc(std.AttnIterator* _Arg)
     {
         return _Arg;
     }
@@ -491,11 +491,11 @@ partial class Module1
         return _Arg;
     }
 
-    internal static unsafe void dfe(std.ep* _Alval, std.em* _Pdest, std.em* _Src)
+    internal static unsafe void dfe(std.AttnEntryAllocator* _Alval, std.AttnEntry* _Pdest, std.AttnEntry* _Src)
     {
         // The original pointer is kept so that the finally block can release it if the copy does
         // not complete.
-        std.em* Pdest = _Pdest;
+        std.AttnEntry* Pdest = _Pdest;
         bool flag = false;
 
         try
@@ -517,7 +517,7 @@ partial class Module1
         }
     }
 
-    internal static unsafe std.el* dff(std.el* _Arg)
+    internal static unsafe std.AttnIterator* dff(std.AttnIterator* _Arg)
     {
         return _Arg;
     }
@@ -527,9 +527,9 @@ partial class Module1
         return _Arg;
     }
 
-    internal static unsafe void AttnEntryAllocatorConstruct(std.ep* b, std.em* _Ptr, std.em* _Val)
+    internal static unsafe void AttnEntryAllocatorConstruct(std.AttnEntryAllocator* b, std.AttnEntry* _Ptr, std.AttnEntry* _Val)
     {
-        std.em* Ptr = _Ptr;
+        std.AttnEntry* Ptr = _Ptr;
         bool flag = false;
 
         try
@@ -549,14 +549,14 @@ partial class Module1
         }
     }
 
-    internal static unsafe std.em* AssignAttnEntry(std.em* b, std.em* _Right)
+    internal static unsafe std.AttnEntry* AssignAttnEntry(std.AttnEntry* b, std.AttnEntry* _Right)
     {
         *(ushort*)b = *(ushort*)_Right;
         *(int*)((IntPtr)b + 4) = *(int*)((IntPtr)_Right + 4);
         return b;
     }
 
-    internal static unsafe std.ev* icb(std.ev* b, ushort* _Val1, CAttnInfo** _Val2)
+    internal static unsafe std.AttnPair* icb(std.AttnPair* b, ushort* _Val1, CAttnInfo** _Val2)
     {
         *(ushort*)b = *_Val1;
         *(int*)((IntPtr)b + 4) = *(int*)_Val2;

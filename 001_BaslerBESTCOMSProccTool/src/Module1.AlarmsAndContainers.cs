@@ -4,7 +4,7 @@ internal partial class Module1
     /// Writes the 16-bit value at offset 0 and the pointer as 32 bits at offset 4. Offsets 2 to 3
     /// are padding and are left as they were.
     /// </summary>
-    internal unsafe static std.ev* dvs(std.ev* b, ushort* @_Val1, CAttnInfo** @_Val2)
+    internal unsafe static std.AttnPair* dvs(std.AttnPair* b, ushort* @_Val1, CAttnInfo** @_Val2)
     {
         *(ushort*)b = *@_Val1;
         *(int*)((nint)b + 4) = (int)(nint)(*@_Val2);

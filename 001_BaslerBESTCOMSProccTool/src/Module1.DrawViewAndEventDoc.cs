@@ -628,7 +628,7 @@ internal partial class Module1
                 break;
             }
         }
-        GetDrawViewEvents((ez*)((nint)b + 172)).OnKeyDown(nChar, nRepCnt, nFlags);
+        GetDrawViewEvents((GcRootDrawViewEvents*)((nint)b + 172)).OnKeyDown(nChar, nRepCnt, nFlags);
         // After the managed handler, key processing is passed to the base window through hod.
         hod((CWnd*)b);
     }
@@ -648,13 +648,13 @@ internal partial class Module1
                 break;
             }
         }
-        GetDrawViewEvents((ez*)((nint)b + 172)).OnKeyUp(nChar, nRepCnt, nFlags);
+        GetDrawViewEvents((GcRootDrawViewEvents*)((nint)b + 172)).OnKeyUp(nChar, nRepCnt, nFlags);
         hod((CWnd*)b);
     }
 
     internal static unsafe void DrawView_OnRButtonDown(CDrawView* b, uint nFlags, CPoint point)
     {
-        GetDrawViewEvents((ez*)((nint)b + 172)).OnRButtonDown((int)nFlags, point);
+        GetDrawViewEvents((GcRootDrawViewEvents*)((nint)b + 172)).OnRButtonDown((int)nFlags, point);
     }
 
     internal static unsafe void DrawView_OnLButtonDblClk(CDrawView* b, uint nFlags, CPoint point)
@@ -822,7 +822,7 @@ internal partial class Module1
     /// yields null.
     /// </summary>
     [System.Security.SecuritySafeCritical]
-    internal static unsafe DrawViewEvents GetDrawViewEvents(ez* b)
+    internal static unsafe DrawViewEvents GetDrawViewEvents(GcRootDrawViewEvents* b)
     {
         nint handleValue = new nint(*(void**)b);
         GCHandle handle = (GCHandle)handleValue;
