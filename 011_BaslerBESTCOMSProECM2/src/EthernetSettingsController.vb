@@ -76,9 +76,9 @@ Public Class EthernetSettingsController
       Try
         ' Convert.ToByte throws for a command code above 255. The Catch below logs that
         ' exception.
-        Dim flag = _app.Connection.SetEthernetConfiguration(Convert.ToByte(entry.CommandCode), config)
+        Dim written = _app.Connection.SetEthernetConfiguration(Convert.ToByte(entry.CommandCode), config)
 
-        If flag Then
+        If written Then
           ' Communications are resumed before the save prompt, so the save and the refresh run
           ' with communications on.
           _app.Connection.ToggleCommunications(True)

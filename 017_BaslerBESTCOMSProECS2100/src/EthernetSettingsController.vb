@@ -129,9 +129,9 @@ Friend Class EthernetSettingsController : Inherits BaseDataController
             _app.Connection.ToggleCommunications(False)
 
             Try
-                Dim configs = _app.Connection.SetEthernetConfiguration(CType(_ethernetConfigEntry.CommandCode, Byte), config)
+                Dim written = _app.Connection.SetEthernetConfiguration(CType(_ethernetConfigEntry.CommandCode, Byte), config)
 
-                If configs Then
+                If written Then
                     _app.Connection.ToggleCommunications(True)
 
                     ' A successful write reaches only RAM. SaveControllerState must run for
