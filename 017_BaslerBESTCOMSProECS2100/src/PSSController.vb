@@ -107,7 +107,7 @@ Friend Class PSSController
             fileRamUC.SelectFirstAvailableConfig()
 
             ' Update the file ram flash.
-            Dim newConfig As ConfigType = -1
+            Dim newConfig As ConfigType = ConfigType.NA
             GetConfigStateFromFileRAMFlashUC(newConfig)
             SetDomainProperty(PropBagId, newConfig)
             ' The screen shows the configuration selected now, not only from the next activation on.
@@ -228,8 +228,8 @@ Friend Class PSSController
 
         cfgType = fileRamUC.ConfigurationType
 
-        ' -1 means no configuration is selected.
-        Return (cfgType <> -1) ' make sure there is a valid config selected
+        ' NA means no configuration is selected.
+        Return (cfgType <> ConfigType.NA) ' make sure there is a valid config selected
     End Function
 
     Private Sub UpdateFileRAMFlashUCConfigType(cfg As ConfigType)
