@@ -112,8 +112,8 @@ Public Class PSSController
 		If Not ufrf.IsConfigSelected() Then
 			'force the FileRamFlash UC to select a config
 			ufrf.SelectFirstAvailableConfig()
-			' -1 marks no configuration and stays -1 if the control reports none.
-			Dim cfgType As ConfigType = -1
+			' NA marks no configuration and stays NA if the control reports none.
+			Dim cfgType As ConfigType = ConfigType.NA
 
 			'get the value from the FileRamFlash UC and set it as the View
 			'dash config for the domain object
@@ -223,7 +223,7 @@ Public Class PSSController
 		End If
 
 		cfgType = ufrf.ConfigurationType
-		Return cfgType <> -1
+		Return cfgType <> ConfigType.NA
 	End Function
 
 	Private Sub UpdateFileRAMFlashUCConfigType(ByVal cfg As ConfigType)
