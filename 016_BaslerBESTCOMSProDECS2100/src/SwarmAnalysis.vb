@@ -140,8 +140,8 @@ Friend MustInherit Class SwarmAnalysis
     End Function
 
     Protected Overridable Function CalParticlePosition() As Boolean
-        Dim minvel As Single
-        Dim maxvel As Single
+        Dim lowerLimit As Single
+        Dim upperLimit As Single
         For i As Integer = 0 To 1
             ' krand spans about -1 to 1, so the self and group terms can push a particle away from
             ' the best positions as well as toward them.
@@ -151,16 +151,16 @@ Friend MustInherit Class SwarmAnalysis
 
             ' The loop index i is passed as the iteration argument, so overrides receive 0 for the
             ' first dimension and 1 for the second.
-            minvel = GetParticleLimit(ParticleType.V, ParticleLimitType.Lower, i)
-            maxvel = GetParticleLimit(ParticleType.V, ParticleLimitType.Upper, i)
-            _v(_pIdx, i) = LimitDataToRange(_v(_pIdx, i), minvel, maxvel)
+            lowerLimit = GetParticleLimit(ParticleType.V, ParticleLimitType.Lower, i)
+            upperLimit = GetParticleLimit(ParticleType.V, ParticleLimitType.Upper, i)
+            _v(_pIdx, i) = LimitDataToRange(_v(_pIdx, i), lowerLimit, upperLimit)
 
             _x(_pIdx, i) += _v(_pIdx, i)
 
             'Keep x values with valid ranges
-            minvel = GetParticleLimit(ParticleType.X, ParticleLimitType.Lower, i)
-            maxvel = GetParticleLimit(ParticleType.X, ParticleLimitType.Upper, i)
-            _x(_pIdx, i) = LimitDataToRange(_x(_pIdx, i), minvel, maxvel)
+            lowerLimit = GetParticleLimit(ParticleType.X, ParticleLimitType.Lower, i)
+            upperLimit = GetParticleLimit(ParticleType.X, ParticleLimitType.Upper, i)
+            _x(_pIdx, i) = LimitDataToRange(_x(_pIdx, i), lowerLimit, upperLimit)
         Next
     End Function
 
@@ -222,15 +222,15 @@ Friend MustInherit Class SwarmAnalysis
     ''' <summary>
     ''' Function to return an x term for a particular prticle index.
     ''' </summary>
-    ''' <param name="num"></param>
+    ''' <param name="termIndex"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Protected Function GetCurrentXParticle(ByVal num As Integer) As Single
-        Return _x(_pIdx, num)
+    Protected Function GetCurrentXParticle(ByVal termIndex As Integer) As Single
+        Return _x(_pIdx, termIndex)
     End Function
 
-    Protected Function GetBestXParticle(ByVal num As Integer) As Single
-        Return _xGroupBest(num)
+    Protected Function GetBestXParticle(ByVal termIndex As Integer) As Single
+        Return _xGroupBest(termIndex)
     End Function
 
     ''' <summary>
@@ -320,7 +320,7 @@ Module SwarmUtils
                          Optional ByVal risingTime As Single = 0.2F) As Boolean
         Dim u1, b, c, e1, g1, g2, g3 As Single
         Dim gamma1, gamma2, gamma3, gamma4, gamma5, gamma6, gamma7, gamma8 As Single
-        Dim num, den, den2, num2 As Single
+        Dim realTerm, imagTerm, e1Term, gainDen As Single
         Dim kpNum, kiNum, kdNum As Single
 
         ' Any other exciter type or design mode leaves the ByRef gains unchanged and still returns
@@ -357,18 +357,18 @@ Module SwarmUtils
                         'Third row
                         gamma8 = g1 - g2
                         'Calculations of Kp, Ki, Kd
-                        num = -(b + (TpdoEst + TeEst) * gamma8 + TpdoEst * TeEst * (gamma1 - 3.0 * gamma6))
-                        den = -(c + 2.0 * gamma4 * (TpdoEst + TeEst) + TpdoEst * TeEst * (3.0 * gamma7 - gamma2))
-                        den2 = -(e1 * (1.0 + TpdoEst * e1) * (1.0 + TeEst * e1))
-                        num2 = -gamma2 - gamma5 - gamma7 + 2.0 * gamma3
-                        kpNum = -den * (g3 - gamma8) - 2.0 * gamma4 * (num - den2)
-                        kiNum = b * (g3 * den - 2.0 * gamma4 * den2) - num * (gamma5 - 2.0 * gamma3) + gamma8 * (c * den2 - e1 * den)
-                        kdNum = -c * (den2 - num) - den * (b - e1)
-                        ' num2 is the common divisor of all three gains; at zero the Single
+                        realTerm = -(b + (TpdoEst + TeEst) * gamma8 + TpdoEst * TeEst * (gamma1 - 3.0 * gamma6))
+                        imagTerm = -(c + 2.0 * gamma4 * (TpdoEst + TeEst) + TpdoEst * TeEst * (3.0 * gamma7 - gamma2))
+                        e1Term = -(e1 * (1.0 + TpdoEst * e1) * (1.0 + TeEst * e1))
+                        gainDen = -gamma2 - gamma5 - gamma7 + 2.0 * gamma3
+                        kpNum = -imagTerm * (g3 - gamma8) - 2.0 * gamma4 * (realTerm - e1Term)
+                        kiNum = b * (g3 * imagTerm - 2.0 * gamma4 * e1Term) - realTerm * (gamma5 - 2.0 * gamma3) + gamma8 * (c * e1Term - e1 * imagTerm)
+                        kdNum = -c * (e1Term - realTerm) - imagTerm * (b - e1)
+                        ' gainDen is the common divisor of all three gains; at zero the Single
                         ' division gives infinity or NaN rather than an exception.
-                        KpEst = kpNum / num2
-                        KiEst = kiNum / num2
-                        KdEst = kdNum / num2
+                        KpEst = kpNum / gainDen
+                        KiEst = kiNum / gainDen
+                        KdEst = kdNum / gainDen
                 End Select
 
             Case ATExciterType.Static
