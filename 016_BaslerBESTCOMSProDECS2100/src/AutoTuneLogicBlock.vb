@@ -103,13 +103,13 @@ Friend Class AutoTuneLogicBlock
     End Sub
 
     Public Function IsSteadyState() As Boolean
-        Dim num As Integer = 0
+        Dim hexValue As Integer = 0
         Dim val As String = GetValue(AUTOTUNE_KEY, AUTOTUNE_LogicBlockKeys.Status)
 
         ' A value that parses as hex counts only when it equals 1. Otherwise only the exact
         ' text "1" counts.
-        If DXBlock.IsHex(val, num) Then
-            Return num = 1
+        If DXBlock.IsHex(val, hexValue) Then
+            Return hexValue = 1
         Else
             Return val = "1"
         End If
