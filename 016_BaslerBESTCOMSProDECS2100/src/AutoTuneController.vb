@@ -657,7 +657,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
             End If
 
             If (Vr > 0 And Vt > 0) Then
-                Kg = CType(Vr / Vt, Single)
+                Kg = Vr / Vt
             End If
             Return Kg
         Catch ex As Exception
