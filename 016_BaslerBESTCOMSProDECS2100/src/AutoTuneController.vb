@@ -295,9 +295,9 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
 
         ' A selection value of 1 hides the Te result. GetPIDGains reads Te only for a rotary
         ' exciter.
-        Dim llchide As Boolean = (CInt(_AutoTuneScreen.uiExciterType.GetSelectedData()) = 1)
-        _AutoTuneScreen.uiResultsTeLabel.Visible = Not llchide
-        _AutoTuneScreen.uiResultsTe.Visible = Not llchide
+        Dim hideTe As Boolean = (CInt(_AutoTuneScreen.uiExciterType.GetSelectedData()) = 1)
+        _AutoTuneScreen.uiResultsTeLabel.Visible = Not hideTe
+        _AutoTuneScreen.uiResultsTe.Visible = Not hideTe
         PStartTest()
     End Sub
 
@@ -695,8 +695,8 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
                 End If
 
                 Dim designtype As Integer = _AutoTuneScreen.uiConfigDesignMethod.GetSelectedData()
-                Dim samplerate As Single = 0.2
-                SwarmUtils.CalPIDGains(Kg, ExciterTD, designtype, Tdo, Te, Kp, Ki, Kd, samplerate)
+                Dim risingTime As Single = 0.2
+                SwarmUtils.CalPIDGains(Kg, ExciterTD, designtype, Tdo, Te, Kp, Ki, Kd, risingTime)
 
                 ' Update values
                 .uiATResultsKp.Text = Kp.ToString()
@@ -1070,7 +1070,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
     ''' The interval is re-applied on each tick so a settings change takes effect without restarting
     ''' the test.
     ''' </summary>
-    Private Sub _screenUpdateTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _autoTuneUpdateTimer.Tick
+    Private Sub _autoTuneUpdateTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _autoTuneUpdateTimer.Tick
         If (Me._autoTuneUpdateTimer.Interval <> Me._autoTuneUpdateRate.TotalMilliseconds) Then
             Me._autoTuneUpdateTimer.Interval = CInt(Me._autoTuneUpdateRate.TotalMilliseconds)
         End If

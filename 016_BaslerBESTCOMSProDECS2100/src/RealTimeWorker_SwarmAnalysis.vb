@@ -77,9 +77,9 @@ Friend Class RealTimeWorker_SwarmAnalysis
             _atSwarm.ExciterType = _exciterType
             _atSwarm.SetGain(_kg)
             _atSwarm.SetTargetPercent(_vTargetSS)
-            Dim interrptedPts = New List(Of Utilities.ZGphPoint)
+            Dim convertedPts = New List(Of Utilities.ZGphPoint)
 
-            _atSwarm.SetDataPoints(_pts, interrptedPts)
+            _atSwarm.SetDataPoints(_pts, convertedPts)
 
             'Analyze swarm
             For ix = 0 To _numiterations
