@@ -293,9 +293,9 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
         ClearGraphs()
         ClearGainsAndTimeConstants()
 
-        ' A selection value of 1 hides the Te result. GetPIDGains reads Te only for a rotary
+        ' A Static selection hides the Te result. GetPIDGains reads Te only for a rotary
         ' exciter.
-        Dim hideTe As Boolean = (CInt(_AutoTuneScreen.uiExciterType.GetSelectedData()) = 1)
+        Dim hideTe As Boolean = (CInt(_AutoTuneScreen.uiExciterType.GetSelectedData()) = ATExciterType.Static)
         _AutoTuneScreen.uiResultsTeLabel.Visible = Not hideTe
         _AutoTuneScreen.uiResultsTe.Visible = Not hideTe
         PStartTest()
@@ -896,8 +896,8 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
     End Sub
 
     ''' <summary>
-    ''' Reads _SwarmStatus as last set by rtwSwarm_SwarmAnalysisComplete. 1 leads to the PID
-    ''' calculation, -50 asks first and only when a loop gain is shown, and -100 reports an error.
+    ''' Reads _SwarmStatus as last set by rtwSwarm_SwarmAnalysisComplete. Success leads to the PID
+    ''' calculation, Aborted asks first and only when a loop gain is shown, and InternalError reports an error.
     ''' Mode and screen are always reset afterwards.
     ''' </summary>
     Private Sub WorkComplete() Handles _rtfSwarm.WorkComplete
@@ -905,9 +905,9 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
             Case AutoTuneMode.Swarm
                 UpdateStatusLabel(MLString.ml_string(8183, "AT Complete"))
                 Select Case _SwarmStatus
-                    Case 1
+                    Case AutoTuneSwarmAnalysis.AnalysisResults.Success
                         CallFunctionWithDelay(AddressOf GetPIDGains, 1000)
-                    Case -50
+                    Case AutoTuneSwarmAnalysis.AnalysisResults.Aborted
                         If Not View.IsDisposing Then
                             Dim abortdialogtitile As String = MLString.ml_string(7555, "Interrupted")
                             Dim msg As String = MLString.ml_string(7556, "Time Constant Analysis was interrupted. Calculate PID?")
@@ -916,7 +916,7 @@ Public Class AutoTuneController : Inherits BaseEZSettingsController : Implements
                             End If
                         End If
 
-                    Case -100
+                    Case AutoTuneSwarmAnalysis.AnalysisResults.InternalError
                         Dim internalErrorTitle As String = MLString.ml_string(7561, "Internal Error")
                         MsgBox(MLString.ml_string(7562, "Unable to calculate accurate time constants.  An internal error has occurred"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, )
                 End Select

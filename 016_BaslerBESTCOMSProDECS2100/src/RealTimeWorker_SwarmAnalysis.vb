@@ -84,14 +84,14 @@ Friend Class RealTimeWorker_SwarmAnalysis
             'Analyze swarm
             For ix = 0 To _numiterations
                 If (InterruptionRequested) Then
-                    ' -50 marks an interrupted or aborted run, and -100 marks an exception.
-                    SwarmStatus = -50
+                    ' Aborted marks an interrupted or aborted run, and InternalError marks an exception.
+                    SwarmStatus = AutoTuneSwarmAnalysis.AnalysisResults.Aborted
                     Exit For
                 End If
 
                 SwarmStatus = _atSwarm.Analyze(ix)
                 If _atSwarm.Aborted Then
-                    SwarmStatus = -50
+                    SwarmStatus = AutoTuneSwarmAnalysis.AnalysisResults.Aborted
                     Exit For
                 End If
 
@@ -104,7 +104,7 @@ Friend Class RealTimeWorker_SwarmAnalysis
 
         Catch ex As Exception
             Utilities.EventUtils.AddExceptionToEventLog(ex, True)
-            RaiseEvent SwarmAnalysisComplete(-100, ex.Message)
+            RaiseEvent SwarmAnalysisComplete(AutoTuneSwarmAnalysis.AnalysisResults.InternalError, ex.Message)
         End Try
         ' Always 0. The outcome reaches listeners only through SwarmAnalysisComplete.
         Return 0
