@@ -87,7 +87,7 @@ Public Class HXLPLogicBlock : Inherits BaseLogicBlock
 
     ''' <summary>
     ''' Returns an empty list when the block is not valid. Otherwise it returns four points in
-    ''' ascending X, provided t4 is less than i1.
+    ''' ascending X, provided t4 is less than t3.
     ''' </summary>
     Public Function GetLimitCurve(settingsGroup As SettingsGroup) As IEnumerable(Of PointF)
 
@@ -95,7 +95,7 @@ Public Class HXLPLogicBlock : Inherits BaseLogicBlock
 
         If IsBlockValid() Then
 
-            Dim i1 As Single
+            Dim t3 As Single
             Dim t4 As Single
             Dim h1 As Single
             Dim h2 As Single
@@ -105,25 +105,25 @@ Public Class HXLPLogicBlock : Inherits BaseLogicBlock
             Select Case settingsGroup
 
                 Case SettingsGroup.SG0
-                    i1 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.T3_SG0, False))
+                    t3 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.T3_SG0, False))
                     t4 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.T4_SG0, False))
                     h1 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.V_H1_SG0, False))
                     h2 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.V_H2_SG0, False))
 
                 Case SettingsGroup.SG1
-                    i1 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.T3_SG1, False))
+                    t3 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.T3_SG1, False))
                     t4 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.T4_SG1, False))
                     h1 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.V_H1_SG1, False))
                     h2 = CSng(GetValue(BlockKeys(CInt(selectedBlock)), HXLP_SubKeys.V_H2_SG1, False))
             End Select
 
-            ' With t4=10, h2=1.2, i1=40 and h1=1.05 the points are (5,1.2), (10,1.2),
+            ' With t4=10, h2=1.2, t3=40 and h1=1.05 the points are (5,1.2), (10,1.2),
             ' (40,1.05) and (80,1.05). The halved and doubled X values extend each level to
             ' the left and to the right.
             list.Add(New PointF(t4 / 2.0F, h2))
             list.Add(New PointF(t4, h2))
-            list.Add(New PointF(i1, h1))
-            list.Add(New PointF(i1 * 2.0F, h1))
+            list.Add(New PointF(t3, h1))
+            list.Add(New PointF(t3 * 2.0F, h1))
 
         End If
 
