@@ -147,9 +147,9 @@ Public Class WhiteNoiseResponseController
     Private Function CheckRule_CheckBlockVersion(ByVal ruleID As String) As Boolean
         ' This screen requires a blocks that are at least version 3
         ' 1 = SSE
-        Dim b As Basler.BESTCOMSPro.ccTool.App.IBlock = App.BlockList.GetBlock(_sseBlock.BlockName)
+        Dim block As Basler.BESTCOMSPro.ccTool.App.IBlock = App.BlockList.GetBlock(_sseBlock.BlockName)
         ' Fails when the block is missing or its version is below 3; version 3 passes.
-        Dim result As Boolean = (Not (b Is Nothing)) AndAlso Not (b.Version < 3)
+        Dim result As Boolean = (Not (block Is Nothing)) AndAlso Not (block.Version < 3)
 
         If Not result Then
             Dim msg As String = ml_string(649, "This screen is disabled because one or more blocks associated with the screen have inappropriate version numbers")
@@ -175,24 +175,24 @@ Public Class WhiteNoiseResponseController
             For Each io As ccTool.App.BlockInput In sse.get_InputList(True)
                 If io Is Nothing Then Continue For
 
-                Dim a As ccTool.App.Assignment = io.get_Assignment(ConfigType.ProjectSettings)
-                If a Is Nothing Then Continue For
+                Dim assignment As ccTool.App.Assignment = io.get_Assignment(ConfigType.ProjectSettings)
+                If assignment Is Nothing Then Continue For
 
                 ' None assignments add nothing; Value assignments record the value; Port
                 ' assignments record the source block and port.
-                Select Case a.Type
+                Select Case assignment.Type
                     Case ccTool.App.AssignmentType.None
                         Continue For
                     Case ccTool.App.AssignmentType.Value
                         ' DisplayType is set before StringValue is read: Boolean and digital
                         ' inputs are recorded as hex, all other inputs as decimal.
-                        a.DisplayType = NumberBaseType.Decimal
+                        assignment.DisplayType = NumberBaseType.Decimal
                         If io.DataType = IODataType.IOBool OrElse io.DataType = IODataType.IODigital Then
-                            a.DisplayType = NumberBaseType.Hex
+                            assignment.DisplayType = NumberBaseType.Hex
                         End If
-                        wnrProps.AddAssignment(io.Name, io.DataType, String.Empty, String.Empty, a.Value.StringValue)
+                        wnrProps.AddAssignment(io.Name, io.DataType, String.Empty, String.Empty, assignment.Value.StringValue)
                     Case ccTool.App.AssignmentType.Port
-                        wnrProps.AddAssignment(io.Name, io.DataType, a.BlockName, a.PortName, String.Empty)
+                        wnrProps.AddAssignment(io.Name, io.DataType, assignment.BlockName, assignment.PortName, String.Empty)
                 End Select
             Next
 
@@ -218,10 +218,10 @@ Public Class WhiteNoiseResponseController
     End Sub
 
     Private Sub OnShowBlockHelp(ByVal sender As Object, ByVal e As EventArgs)
-        Dim b As ccTool.App.IBlock = App.BlockList.GetBlock(_sseBlock.BlockName)
-        If b Is Nothing Then Exit Sub
-        Dim v As New BlockHelpView
-        v.Show(View, App, b.BlockName)
+        Dim block As ccTool.App.IBlock = App.BlockList.GetBlock(_sseBlock.BlockName)
+        If block Is Nothing Then Exit Sub
+        Dim helpView As New BlockHelpView
+        helpView.Show(View, App, block.BlockName)
     End Sub
 
     Private Sub OnStartTest(ByVal sender As Object, ByVal e As System.EventArgs)
