@@ -1335,7 +1335,7 @@ Partial Public Class RTViewController
         _rtmUpdateRate = TimeSpan.FromMilliseconds(UserSettings.Get.RealTimeMonitor.PollRate_msec)
     End Sub
 
-    Private Sub _screenUpdateTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _rtmUpdateTimer.Tick
+    Private Sub _rtmUpdateTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _rtmUpdateTimer.Tick
         ' update app settings
         GetAppSettings()
 
@@ -1388,10 +1388,10 @@ Partial Public Class RTViewController
             Utilities.ZGphUtils.SetGraphScaleSettings(gph.GetZedGraph(), 1, Tuple.Create(automode, minscale, maxscale))
 
             ' gridlines
-            Dim gl As Boolean = True
+            Dim showGridLines As Boolean = True
             If dict.TryGetValue(gph.Name + SHOWGRIDLINES_KEY, value) Then
-                Boolean.TryParse(value, gl)
-                gph.uiGphUC.ShowGridLines = gl
+                Boolean.TryParse(value, showGridLines)
+                gph.uiGphUC.ShowGridLines = showGridLines
             End If
 
             ' line type
@@ -1402,17 +1402,17 @@ Partial Public Class RTViewController
             End If
 
             ' show point values
-            Dim vpv As Boolean
+            Dim showPointValues As Boolean
             If dict.TryGetValue(gph.Name + SHOWPOINTVALUES_KEY, value) Then
-                Boolean.TryParse(value, vpv)
-                gph.uiGphUC.ShowPointValues = vpv
+                Boolean.TryParse(value, showPointValues)
+                gph.uiGphUC.ShowPointValues = showPointValues
             End If
 
             ' show data points
-            Dim bSym As Boolean
+            Dim showDataPoints As Boolean
             If dict.TryGetValue(gph.Name + SHOWDATAPOINTS_KEY, value) Then
-                Boolean.TryParse(value, bSym)
-                gph.uiGphUC.DisplayDataPoints = bSym
+                Boolean.TryParse(value, showDataPoints)
+                gph.uiGphUC.DisplayDataPoints = showDataPoints
             End If
 
             ' dark background
