@@ -106,16 +106,16 @@ Public Class BaseTestInjectionController
 
                     Dim INT_SIG As IBlockIO = _switchTestBlock.GetPort(SwitchTestBlock.PortKeys.INT_SIG)
                     Dim _testintSIG As Assignment = _switchTestBlock.GetAssignment(SwitchTestBlock.PortKeys.INT_SIG)
-                    Dim _sseLogicTrue As IBlockIO = _sseBlock.GetPort(SSE_LogicBlockKeys.EXC_SIG)
+                    Dim _sseExcSig As IBlockIO = _sseBlock.GetPort(SSE_LogicBlockKeys.EXC_SIG)
 
                     If _testintSIG IsNot Nothing Then
                         If _testintSIG.Type = AssignmentType.IO Then
-                            If _sseLogicTrue IsNot Nothing Then
+                            If _sseExcSig IsNot Nothing Then
 
                                 ' A match needs both the block number and the port number to
                                 ' be equal.
-                                If Not _testintSIG.BlockNumber.Equals(CInt(_sseLogicTrue.ParentBlock.BlockNumber)) OrElse Not _testintSIG.PortNumber.Equals(CInt(_sseLogicTrue.IONumber)) Then
-                                    Dim _assign As New Assignment(CInt(_sseLogicTrue.ParentBlock.BlockNumber), CInt(_sseLogicTrue.IONumber), _sseLogicTrue.Type)
+                                If Not _testintSIG.BlockNumber.Equals(CInt(_sseExcSig.ParentBlock.BlockNumber)) OrElse Not _testintSIG.PortNumber.Equals(CInt(_sseExcSig.IONumber)) Then
+                                    Dim _assign As New Assignment(CInt(_sseExcSig.ParentBlock.BlockNumber), CInt(_sseExcSig.IONumber), _sseExcSig.Type)
                                     _result = INT_SIG.UpdateAssignment(_assign, ConfigurationType)
                                 Else
                                     _ignoreBlockConnectedWarning = False
