@@ -153,11 +153,11 @@ Public Class SwitchTestBlock
     ''' <returns>True if the block exists, false otherwise</returns>
     Public Function DoesBlockExist(ByVal config As ConfigType) As Boolean
         Dim result As Boolean = False
-        Dim ssd As IBlock = App.BlockList.GetBlock(GetBlockNumber(KEY))
+        Dim switchBlock As IBlock = App.BlockList.GetBlock(GetBlockNumber(KEY))
 
         ' A missing block counts as not existing rather than as an error.
-        If ssd IsNot Nothing Then
-            If ssd.get_IsAssigned(config) Then
+        If switchBlock IsNot Nothing Then
+            If switchBlock.get_IsAssigned(config) Then
                 result = True
             End If
         End If
@@ -168,12 +168,12 @@ Public Class SwitchTestBlock
     ''' <param name="config">The config.</param>
     ''' <returns>The slected block IO, null otherwise</returns>
     Public Function GetSelectedTestPort(ByVal config As ConfigType) As IBlockIO
-        Dim ssd As IBlock = App.BlockList.GetBlock(GetBlockNumber(KEY))
+        Dim switchBlock As IBlock = App.BlockList.GetBlock(GetBlockNumber(KEY))
         Dim FoundTestPoint As IBlockIO
 
 
-        If ssd IsNot Nothing Then
-            For Each bio As IBlockIO In DirectCast(ssd, Block).ParameterList
+        If switchBlock IsNot Nothing Then
+            For Each bio As IBlockIO In DirectCast(switchBlock, Block).ParameterList
                 If bio IsNot Nothing AndAlso bio.Type = PortType.Logic AndAlso bio.DataType = IODataType.DIS AndAlso Convert.ToBoolean(bio.get_Value(config).IntegerValue) = True Then
                     ' Matches the switch port to its definition by key, block number, version,
                     ' port number and port type.
@@ -181,17 +181,17 @@ Public Class SwitchTestBlock
                     If ObjDef IsNot Nothing Then
                         ' SubKey holds the PortKeys number of the switch, and CInt throws if
                         ' it is not numeric.
-                        Dim iNum As Integer = CInt(ObjDef.SubKey)
+                        Dim enableSubKey As Integer = CInt(ObjDef.SubKey)
                         ' The user switch maps straight to USER_TEST without the table. This
                         ' matches GetSwitchTestPorts, which routes sources without a table row
                         ' to USER.
-                        If iNum <> PortKeys.USER_EN Then
-                            Dim KeyLookup = (From item As TestInjectionSignals In _testInjectionList Where item.EnablePortSubKey = iNum Select item.TestPortSubKey).FirstOrDefault
+                        If enableSubKey <> PortKeys.USER_EN Then
+                            Dim KeyLookup = (From item As TestInjectionSignals In _testInjectionList Where item.EnablePortSubKey = enableSubKey Select item.TestPortSubKey).FirstOrDefault
                             If KeyLookup >= 0 Then
                                 Dim tpPort As SwitchTestBlock.PortKeys = KeyLookup
                                 FoundTestPoint = GetPort(tpPort)
                             End If
-                        ElseIf iNum = PortKeys.USER_EN Then
+                        ElseIf enableSubKey = PortKeys.USER_EN Then
                             FoundTestPoint = GetPort(PortKeys.USER_TEST)
                         End If
                     End If
@@ -272,11 +272,11 @@ Public Class SwitchTestBlock
         Dim portdefs As SwitchTestPorts = GetSwitchTestPorts(blockNumber, blockVersion, portNumber, portType)
         If portdefs.Valid Then
             'Make sure that no other ether switch is selected
-            Dim ssd = App.BlockList.GetBlock(GetBlockNumber(KEY))
-            If ssd IsNot Nothing Then
+            Dim switchBlock = App.BlockList.GetBlock(GetBlockNumber(KEY))
+            If switchBlock IsNot Nothing Then
                 ' Every switch that is set is cleared first, so after the call at most the one
                 ' switch enabled by CheckAndEnableOutput is on.
-                For Each bio As IBlockIO In DirectCast(ssd, Block).ParameterList
+                For Each bio As IBlockIO In DirectCast(switchBlock, Block).ParameterList
                     If bio IsNot Nothing AndAlso bio.Type = PortType.Logic AndAlso bio.DataType = IODataType.DIS AndAlso Convert.ToBoolean(bio.get_Value(config).IntegerValue) = True Then
                         'found a port that has been set to 1
                         bio.AssignLogicFalse(config)
