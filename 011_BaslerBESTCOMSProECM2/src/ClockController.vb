@@ -186,10 +186,10 @@ Public Class ClockController
 
     Private Function GetDefaultConfig() As ConfigType
 
-        Dim retConfig As ConfigType = 0 ' Setting screen config
+        Dim retConfig As ConfigType = ConfigType.Settings ' Setting screen config
 
         ' Logic is chosen only when connected and the RTC_SYNC block exists in the Logic
-        ' configuration. Otherwise the value stays 0.
+        ' configuration. Otherwise the value stays Settings.
         If Me.App.IsConnected AndAlso Me.LogBlockUtils.BlockExistsInConfiguration(ClockController.RTCBLOCKNAME, ConfigType.Logic) Then
             retConfig = ConfigType.Logic
 
