@@ -126,9 +126,7 @@ Public NotInheritable Class ProgramData
 
    Friend ReadOnly Property ConnList() As ConnectionMethod Implements MainLibrary.IProgramData.ConnList
       Get
-         ' CType accepts any integer for an enum without checking it, so this value must be
-         ' kept in step with the ConnectionMethod members by hand.
-         Return CType(22, ConnectionMethod)
+         Return ConnectionMethod.DECS2100
       End Get
    End Property
    ''' <summary>
