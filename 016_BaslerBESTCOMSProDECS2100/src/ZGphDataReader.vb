@@ -5,7 +5,7 @@
 Friend Class ZGphDataReader
 
     Private pts As List(Of Utilities.ZGphPoint)
-    Private x As Integer
+    Private nextIndex As Integer
 
     Public Sub New()
         pts = New List(Of Utilities.ZGphPoint)
@@ -60,16 +60,16 @@ Friend Class ZGphDataReader
         Try
 
             ' The upper bound is inclusive, so one call adds up to xSampleSize + 1 points. For
-            ' example, x = 0, size 10 and 100 points add indices 0..10 and leave x at 11.
-            For ix = x To Math.Min(x + xSampleSize, pts.Count - 1)
+            ' example, nextIndex = 0, size 10 and 100 points add indices 0..10 and leave nextIndex at 11.
+            For ix = nextIndex To Math.Min(nextIndex + xSampleSize, pts.Count - 1)
                 datapts.Add(pts(ix))
-                x += 1
+                nextIndex += 1
             Next
 
             ' False means the last point has been delivered, and the next call starts over
             ' from the first point. An empty list returns False at once.
-            If x >= pts.Count Then
-                x = 0
+            If nextIndex >= pts.Count Then
+                nextIndex = 0
                 Return False
             End If
 
@@ -82,7 +82,7 @@ Friend Class ZGphDataReader
     End Function
 
     Public Sub Reset()
-        x = 0
+        nextIndex = 0
     End Sub
 
 End Class
