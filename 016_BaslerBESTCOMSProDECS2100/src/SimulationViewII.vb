@@ -189,70 +189,70 @@ Friend Partial Class SimulationViewII
 
 #Region "Diagram Button Click Methods"
     Private Sub uiAcExciter_Click(sender As Object, e As System.EventArgs) Handles uiAcExciter.Click
-        Dim viewName As String = MLString.ml_string(7575, "AC Exciter")
+        Dim title As String = MLString.ml_string(7575, "AC Exciter")
         ' ShowView is keyed by the settings class name. Renaming the class changes which view
         ' opens.
-        ShowView(GetType(AcExciterSettings).Name, viewName)
+        ShowView(GetType(AcExciterSettings).Name, title)
     End Sub
 
     Private Sub uiDcExciter_Click(sender As Object, e As System.EventArgs) Handles uiDcExciter.Click
-        Dim viewName As String = MLString.ml_string(7576, "DC Exciter")
-        ShowView(GetType(DcExciterSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7576, "DC Exciter")
+        ShowView(GetType(DcExciterSettings).Name, title)
     End Sub
 
     Private Sub uiDieselEngine_Click(sender As Object, e As System.EventArgs) Handles uiDieselEngine.Click
-        Dim viewName As String = MLString.ml_string(8229, "Diesel Engine")
-        ShowView(GetType(DieselEngineSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(8229, "Diesel Engine")
+        ShowView(GetType(DieselEngineSettings).Name, title)
     End Sub
 
     Private Sub uiDynamicLoad_Click(sender As Object, e As System.EventArgs) Handles uiDynamicLoad.Click
-        Dim viewName As String = MLString.ml_string(7846, "Dynamic Load")
-        ShowView(GetType(DynamicLoadSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7846, "Dynamic Load")
+        ShowView(GetType(DynamicLoadSettings).Name, title)
     End Sub
 
     Private Sub uiFaults_Click(sender As Object, e As System.EventArgs) Handles uiFaults.Click
-        Dim viewName As String = MLString.ml_string(7578, "Simulated Faults")
-        ShowView(GetType(SimulatedFaultsSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7578, "Simulated Faults")
+        ShowView(GetType(SimulatedFaultsSettings).Name, title)
     End Sub
 
     Private Sub uiGasEngine_Click(sender As Object, e As System.EventArgs) Handles uiGasEngine.Click
-        Dim viewName As String = MLString.ml_string(7579, "Gas Turbine")
-        ShowView(GetType(GasTurbineSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7579, "Gas Turbine")
+        ShowView(GetType(GasTurbineSettings).Name, title)
     End Sub
 
     Private Sub uiGenerator_Click(sender As Object, e As System.EventArgs) Handles uiGenerator.Click
-        Dim viewName As String = MLString.ml_string(7580, "Generator Params")
-        ShowView(GetType(GeneratorParameters).Name, viewName)
+        Dim title As String = MLString.ml_string(7580, "Generator Params")
+        ShowView(GetType(GeneratorParameters).Name, title)
     End Sub
 
     Private Sub uiHydro_Click(sender As Object, e As System.EventArgs) Handles uiHydro.Click
-        Dim viewName As String = MLString.ml_string(7581, "Hydro Turbine")
-        ShowView(GetType(HydroTurbineSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7581, "Hydro Turbine")
+        ShowView(GetType(HydroTurbineSettings).Name, title)
     End Sub
 
     Private Sub uiStaticExciter_Click(sender As Object, e As System.EventArgs) Handles uiStaticExciter.Click
-        Dim viewName As String = MLString.ml_string(7582, "Static Exciter")
-        ShowView(GetType(StaticExciterSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7582, "Static Exciter")
+        ShowView(GetType(StaticExciterSettings).Name, title)
     End Sub
 
     Private Sub uiStaticLoad_Click(sender As Object, e As System.EventArgs) Handles uiStaticLoad.Click
-        Dim viewName As String = MLString.ml_string(7583, "Static Load")
-        ShowView(GetType(StaticLoadSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7583, "Static Load")
+        ShowView(GetType(StaticLoadSettings).Name, title)
     End Sub
 
     Private Sub uiSteam_Click(sender As Object, e As System.EventArgs) Handles uiSteam.Click
-        Dim viewName As String = MLString.ml_string(7584, "Steam Turbine")
-        ShowView(GetType(SteamTurbineSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7584, "Steam Turbine")
+        ShowView(GetType(SteamTurbineSettings).Name, title)
     End Sub
 
     Private Sub uiStepUp_Click(sender As Object, e As System.EventArgs) Handles uiStepUp.Click
-        Dim viewName As String = MLString.ml_string(8230, "StepUp Transformer")
-        ShowView(GetType(StepUpXformerView).Name, viewName)
+        Dim title As String = MLString.ml_string(8230, "StepUp Transformer")
+        ShowView(GetType(StepUpXformerView).Name, title)
     End Sub
 
     Private Sub uiSystem_Click(sender As Object, e As System.EventArgs) Handles uiSystem.Click
-        Dim viewName As String = MLString.ml_string(7585, "System Settings")
-        ShowView(GetType(SystemSettings).Name, viewName)
+        Dim title As String = MLString.ml_string(7585, "System Settings")
+        ShowView(GetType(SystemSettings).Name, title)
     End Sub
 
     Private Sub uiShowHelp_Click(sender As System.Object, e As System.EventArgs) Handles uiShowHelp.Click
