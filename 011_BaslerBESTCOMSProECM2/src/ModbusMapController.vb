@@ -267,7 +267,7 @@ Public Class ModbusMapController
 	''' <returns>Description of the port</returns>
 	Private Function GetPortDescription(ByVal port As IBlockIO) As String
 		Dim strDescription As String = String.Empty
-		Dim input As IBlockIO = Nothing
+		Dim outputPort As IBlockIO = Nothing
 		Dim block As IBlock = Nothing
 
 		If port IsNot Nothing Then
@@ -285,8 +285,8 @@ Public Class ModbusMapController
 								' output port and the source block is itself assigned.
 								' Otherwise the input keeps its own description.
 								If (block IsNot Nothing) AndAlso (_assignment.PortType = PortType.op) AndAlso block.get_IsAssigned(_config) Then
-									input = block.GetOutput(_assignment.PortNumber)
-									strDescription = input.get_UserDescription(_config)
+									outputPort = block.GetOutput(_assignment.PortNumber)
+									strDescription = outputPort.get_UserDescription(_config)
 								End If
 
 
