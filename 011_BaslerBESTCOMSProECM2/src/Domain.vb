@@ -133,10 +133,10 @@ Public MustInherit Class Domain
     End Function
 
     ''' <summary>
-    ''' This is a private interface implementation that forwards to the Friend member. IsActive1
+    ''' This is a private interface implementation that forwards to the Friend member. IFrequencyResponseApp_IsActive
     ''' does the same.
     ''' </summary>
-    Private Function GetState1() As IFrequencyResponseApp.TestState Implements IFrequencyResponseApp.GetState
+    Private Function IFrequencyResponseApp_GetState() As IFrequencyResponseApp.TestState Implements IFrequencyResponseApp.GetState
         Return GetState()
     End Function
 
@@ -145,7 +145,7 @@ Public MustInherit Class Domain
     End Function
 
 
-    Private Function IsActive1(ByVal type As IFrequencyResponseApp.TestType) As Boolean Implements IFrequencyResponseApp.IsActive
+    Private Function IFrequencyResponseApp_IsActive(ByVal type As IFrequencyResponseApp.TestType) As Boolean Implements IFrequencyResponseApp.IsActive
         Return IsActive(type)
     End Function
 End Class
