@@ -83,7 +83,7 @@ Partial Public Class BcmStatusView
     ''' This explicit interface member only forwards to the Friend GetViewBlockName. That way the
     ''' controller and the help button always use the same block name.
     ''' </summary>
-    Private Function GetViewBlockName1() As String Implements BridgeStatusController.IBridgeStatusView.GetViewBlockName
+    Private Function IBridgeStatusView_GetViewBlockName() As String Implements BridgeStatusController.IBridgeStatusView.GetViewBlockName
         Return Me.GetViewBlockName()
     End Function
 
