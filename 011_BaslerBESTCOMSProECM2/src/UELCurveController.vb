@@ -85,10 +85,9 @@ Public Class UELCurveController : Inherits BaseCapabilityCurveController
 				If group = BaseCapabilityCurveController.SettingsGroup.SG1 Then
 					sg = UEL_LogicBlock.SettingsGroup.SG1
 				End If
-				Dim gd As IEnumerable(Of UEL_LogicBlock.PQPoint) = uel.GetCurveList(sg)
 				' ToArray reads every point before the block is disposed, then copies it into
 				' the base class point type.
-				Array.ForEach(gd.ToArray, Sub(pt) result.Add(New BaseCapabilityCurveController.PQPoint With {.P = pt.P, .Q = pt.Q}))
+				Array.ForEach(uel.GetCurveList(sg).ToArray, Sub(pt) result.Add(New BaseCapabilityCurveController.PQPoint With {.P = pt.P, .Q = pt.Q}))
 			End If
 			Return result
 		End Using
@@ -104,8 +103,7 @@ Public Class UELCurveController : Inherits BaseCapabilityCurveController
 				If group = BaseCapabilityCurveController.SettingsGroup.SG1 Then
 					sg = UEL_LogicBlock.SettingsGroup.SG1
 				End If
-				Dim gd As IEnumerable(Of UEL_LogicBlock.PQPoint) = uel.GetTransferCurve(sg)
-				Array.ForEach(gd.ToArray, Sub(pt) result.Add(New BaseCapabilityCurveController.PQPoint With {.P = pt.P, .Q = pt.Q}))
+				Array.ForEach(uel.GetTransferCurve(sg).ToArray, Sub(pt) result.Add(New BaseCapabilityCurveController.PQPoint With {.P = pt.P, .Q = pt.Q}))
 			End If
 			Return result
 		End Using
@@ -121,8 +119,7 @@ Public Class UELCurveController : Inherits BaseCapabilityCurveController
 				If group = BaseCapabilityCurveController.SettingsGroup.SG1 Then
 					sg = UEL_LogicBlock.SettingsGroup.SG1
 				End If
-				Dim gd As IEnumerable(Of UEL_LogicBlock.PQPoint) = uel.GetTripCurve(sg)
-				Array.ForEach(gd.ToArray, Sub(pt) result.Add(New BaseCapabilityCurveController.PQPoint With {.P = pt.P, .Q = pt.Q}))
+				Array.ForEach(uel.GetTripCurve(sg).ToArray, Sub(pt) result.Add(New BaseCapabilityCurveController.PQPoint With {.P = pt.P, .Q = pt.Q}))
 			End If
 			Return result
 		End Using
