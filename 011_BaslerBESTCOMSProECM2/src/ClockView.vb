@@ -139,10 +139,10 @@ Public Class ClockView : Inherits BaseSettingsView
   End Sub
   ' updates the file ram flash component
   Private Sub EnableFileRamFlash()
-   Dim allDisabled As Boolean, allEnabled As Boolean, hasMixed As Boolean
+   Dim canFile As Boolean, canRam As Boolean, canFlash As Boolean
    ' The status covers only this view's one logic block, passed as a single-element array.
-   FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(_app, {GetViewBlockNum()}), allDisabled, allEnabled, hasMixed)
-   uiFileRamFlash.UpdateAvailableState(allDisabled, allEnabled, hasMixed)
+   FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(_app, {GetViewBlockNum()}), canFile, canRam, canFlash)
+   uiFileRamFlash.UpdateAvailableState(canFile, canRam, canFlash)
   End Sub
   ' gets the logic block number
   Private Function GetViewBlockNum() As Integer

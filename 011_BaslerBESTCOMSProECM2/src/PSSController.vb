@@ -186,12 +186,12 @@ Public Class PSSController
 	End Sub
 
 	Private Sub EnableFileRamFlash()
-		Dim file = False, ramifeat = False, ramreadonly = False
+		Dim canFile = False, canRam = False, canFlash = False
 		' Status is gathered only for this view's block.
-		FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(Me.App, {Me.GetViewBlockNum}), file, ramifeat, ramreadonly)
+		FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(Me.App, {Me.GetViewBlockNum}), canFile, canRam, canFlash)
 		Dim ufrf = GetFileRamFlashUC()
 		If ufrf IsNot Nothing Then
-			ufrf.UpdateAvailableState(file, ramifeat, ramreadonly)
+			ufrf.UpdateAvailableState(canFile, canRam, canFlash)
 		End If
 	End Sub
 

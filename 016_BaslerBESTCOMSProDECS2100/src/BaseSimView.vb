@@ -84,16 +84,16 @@ Friend Class BaseSimView
 #Region "Support"
 
     Private Sub EnableFileRamFlash()
-        Dim memoryExists As Boolean
-        Dim memoryAccessible As Boolean
-        Dim memoryActive As Boolean
+        Dim canFile As Boolean
+        Dim canRam As Boolean
+        Dim canFlash As Boolean
 
         ' The memory status query is skipped entirely while the selector is hidden.
         If ShowFileRamFlash Then
             ' Status is requested for this view's single block, and the per-memory results are
             ' merged into three flags for the selector.
-            FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(_app, New Integer() {GetViewBlockNum()}), memoryExists, memoryAccessible, memoryActive)
-            uiConfigSelect.UpdateAvailableState(memoryExists, memoryAccessible, memoryActive)
+            FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(_app, New Integer() {GetViewBlockNum()}), canFile, canRam, canFlash)
+            uiConfigSelect.UpdateAvailableState(canFile, canRam, canFlash)
         End If
     End Sub
 

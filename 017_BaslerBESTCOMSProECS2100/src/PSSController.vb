@@ -185,13 +185,13 @@ Friend Class PSSController
     End Sub
 
     Private Sub EnableFileRamFlash()
-        Dim isAvailable, isSelectable, isEditable As Boolean
+        Dim canFile, canRam, canFlash As Boolean
 
-        FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(App, New Integer() {GetViewBlockNum()}), isAvailable, isSelectable, isEditable)
+        FileRamFlashStatus.ConsolidateResults(FileRamFlashStatus.GetStatus(App, New Integer() {GetViewBlockNum()}), canFile, canRam, canFlash)
 
         Dim ucFlash = GetFileRamFlashUC()
         If Not ucFlash Is Nothing Then
-            ucFlash.UpdateAvailableState(isAvailable, isSelectable, isEditable)
+            ucFlash.UpdateAvailableState(canFile, canRam, canFlash)
         End If
     End Sub
 
