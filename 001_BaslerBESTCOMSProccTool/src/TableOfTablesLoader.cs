@@ -153,11 +153,11 @@ namespace Basler.BESTCOMSPro.ccTool
         /// </summary>
         [System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA1816:CallGCSuppressFinalizeCorrectly")]
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
             // Managed cleanup runs only on the explicit dispose path. On the finalizer path only
             // the base class runs.
-            if (b)
+            if (disposing)
             {
                 // The finally block ensures base disposal still happens if the field cleanup
                 // throws.

@@ -744,9 +744,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// Both branches behave the same. _disposing is set before Close so that a late Notify
         /// raises no event.
         /// </summary>
-        protected virtual void Dispose([MarshalAs(UnmanagedType.Bool)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.Bool)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 _disposing = true;
                 Close();

@@ -474,11 +474,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         /// <param name="b">If false, nothing is released.</param>
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
-                Cleanup(b);
+                Cleanup(disposing);
             }
         }
 
@@ -1241,11 +1241,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         /// <param name="b">If false, nothing is released.</param>
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
-                this.Cleanup(b);
+                this.Cleanup(disposing);
             }
         }
 
@@ -1321,11 +1321,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// Releases unmanaged resources. This method is protected so derived classes can call it.
         /// </summary>
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
-                Cleanup(b);
+                Cleanup(disposing);
                 return;
             }
             FinalCleanup();

@@ -328,9 +328,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         }
         
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 this.OnDisposing();
                 return;

@@ -26,10 +26,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         /// <param name="b">true if disposing; false if finalizing.</param>
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions()]
-        unsafe protected virtual void Dispose(bool b)
+        unsafe protected virtual void Dispose(bool disposing)
         {
             // Both branches only null the references; nothing native is freed here.
-            if (b)
+            if (disposing)
             {
                 // Free other state (managed objects).
                 _domain = null;

@@ -37,9 +37,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         /// <param name="b">true if disposing; false if finalizing.</param>
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions()]
-        unsafe protected override void Dispose(bool b)
+        unsafe protected override void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 // Dispose managed and native resources
                 try

@@ -108,10 +108,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         /// <param name="b">true if disposing; false if finalizing.</param>
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions()]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
             // Both the dispose path and the finalize path run the same cleanup.
-            if (b)
+            if (disposing)
             {
                 // Dispose managed and native resources
                 Cleanup();

@@ -344,8 +344,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     #region Block Members
 
     [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-    protected sealed override void Dispose(bool b) {
-      if (b) {
+    protected sealed override void Dispose(bool disposing) {
+      if (disposing) {
         try {
           // Put disposable class here..
           if (_task != null) { 

@@ -113,10 +113,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         /// <include file='XmlComments.xml' path='//item[@name="BaseLoggerBlockDispose"]/*' />
         [HandleProcessCorruptedStateExceptions]
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
             IDisposable disposePtr;
-            if (b)
+            if (disposing)
             {
                 try
                 {

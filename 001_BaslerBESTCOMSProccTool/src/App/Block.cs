@@ -953,10 +953,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
         // PURPOSE: Implicit clean-up
         //
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)]bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)]bool disposing)
         {
             // Both paths run the same cleanup; only the caller differs.
-            if (b)
+            if (disposing)
             {
                 ExplicitDispose();
                 return;

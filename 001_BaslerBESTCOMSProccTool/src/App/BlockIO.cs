@@ -852,11 +852,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         #region IDisposable Members
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
             // Both paths run the same cleanup, which touches only managed fields and nulls the
             // native pointer.
-            if (b)
+            if (disposing)
             {
                 this.Cleanup();
             }

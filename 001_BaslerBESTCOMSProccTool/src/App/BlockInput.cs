@@ -134,9 +134,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// </summary>
         /// <param name="b">Is true if user code called the dispose method.</param>
         [HandleProcessCorruptedStateExceptions]
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 // This has no cleanup of its own. The finally ensures the base cleanup always
                 // runs.

@@ -347,8 +347,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// Base disposal runs in finally, so it always happens even if cleanup throws.
         /// </summary>
         [HandleProcessCorruptedStateExceptions]
-        protected override void Dispose([MarshalAs(UnmanagedType.U1)]bool b) {
-            if (b == true) {
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)]bool disposing) {
+            if (disposing == true) {
                 try {
                     this.ExplicitDispose();
                 } finally {

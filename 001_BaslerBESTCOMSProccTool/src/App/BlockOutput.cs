@@ -21,9 +21,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// With b false, the managed Cleanup step is skipped and only the base is released.
         /// </summary>
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 try
                 {

@@ -124,9 +124,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
       /// Both branches run Cleanup first and pass the same flag to the base in a finally block, so
       /// the base is disposed even if Cleanup throws.
       /// </summary>
-      protected override void Dispose(bool b)
+      protected override void Dispose(bool disposing)
       {
-         if (b)
+         if (disposing)
          {
             try
             {

@@ -281,9 +281,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         // Performs explicit and garbage collector cleanup when being disposed of.
         //================================================================================================
         [HandleProcessCorruptedStateExceptions]
-        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 try
                 {

@@ -150,9 +150,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// Both branches run the same cleanup, so finalizer cleanup also touches managed fields and
         /// unsubscribes from the bridge.
         /// </summary>
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 // Explicit dispose
                 InternalDispose();

@@ -93,11 +93,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// blocks.
         /// </summary>
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
             // Explicit Dispose runs only the managed cleanup. The unmanaged path is reached only
             // when this is called with false.
-            if (b)
+            if (disposing)
             {
                 DisposeManaged();
             }

@@ -117,7 +117,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 
         #endregion
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
         }
         public void Dispose() {

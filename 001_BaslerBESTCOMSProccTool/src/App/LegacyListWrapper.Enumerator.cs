@@ -57,7 +57,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             /// Nothing to release here; the override point exists for derived enumerators.
             /// </summary>
             protected virtual void Dispose([System.Runtime.InteropServices.MarshalAs(
-            System.Runtime.InteropServices.UnmanagedType.U1)] bool b)
+            System.Runtime.InteropServices.UnmanagedType.U1)] bool disposing)
             {
             }
             /// <summary>

@@ -50,9 +50,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         }
 
         #endregion
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 _app = null;
                 return;

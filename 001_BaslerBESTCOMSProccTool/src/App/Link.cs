@@ -229,9 +229,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// Both paths run Cleanup, which disposes the owned point list. Afterwards the native point
         /// methods will fail because _app is null.
         /// </summary>
-        protected virtual void Dispose([MarshalAs(UnmanagedType.Bool)]bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.Bool)]bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 Cleanup();
             }

@@ -66,9 +66,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
          return BlockList.GetBlock(blockName);
       }
 
-      protected virtual void Dispose(bool b)
+      protected virtual void Dispose(bool disposing)
       {
-         if (b)
+         if (disposing)
          {
             Close();
          }

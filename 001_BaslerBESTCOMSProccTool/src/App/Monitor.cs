@@ -76,9 +76,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// Foundation Dispose.
         /// </summary>
         /// <param name="b">true if disposing; false if finalizing.</param>
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 // Dispose managed and native resources
                 if (_engUnits != null)
@@ -322,7 +322,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// Foundation Dispose.
         /// </summary>
         /// <param name="b">true if disposing; false if finalizing.</param>
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
         }
 

@@ -146,8 +146,8 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         #endregion
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)]bool b) {
-            if (b) {
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)]bool disposing) {
+            if (disposing) {
                 OnDisposing();
             }
             else {

@@ -128,9 +128,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 
         #region IDisposable Members =========================================================
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 this.hte();
                 return;

@@ -107,9 +107,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             this._block = null;
         }
 
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 try
                 {

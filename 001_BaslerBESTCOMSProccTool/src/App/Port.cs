@@ -114,9 +114,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         #region IDisposable Members
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.Bool)]bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.Bool)]bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 Cleanup();
             }

@@ -287,12 +287,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         [HandleProcessCorruptedStateExceptions]
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
             
             // Managed cleanup runs only on explicit dispose; the base is disposed even if cleanup
             // throws.
-            if (b) 
+            if (disposing) 
             {
                 try 
                 {

@@ -360,11 +360,11 @@ namespace Basler.BESTCOMSPro.ccTool.App
         // Performs explicit and garbage collector cleanup when being disposed of.
         //================================================================================================
         [HandleProcessCorruptedStateExceptions]
-        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
             // The task is disposed first, and the finally ensures the base cleanup still runs if
             // that throws.
-            if (b)
+            if (disposing)
             {
                 try
                 {

@@ -376,9 +376,9 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
         /// The flag is marshalled as a one-byte boolean. Only the true (managed) path does any work
         /// here.
         /// </summary>
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 DisposeManaged();
             }

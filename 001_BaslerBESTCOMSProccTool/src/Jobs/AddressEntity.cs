@@ -58,7 +58,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
 
         #region IDisposable Members
 
-        protected void Dispose(bool b)
+        protected void Dispose(bool disposing)
         {
         }
 

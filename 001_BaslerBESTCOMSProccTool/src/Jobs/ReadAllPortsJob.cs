@@ -611,11 +611,11 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// </summary>
         /// <param name="b">True to release just mgd code.  False to release mgd and native code.</param>
         [HandleProcessCorruptedStateExceptions]
-        protected sealed override void Dispose([MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]bool b)
+        protected sealed override void Dispose([MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]bool disposing)
         {
             // Both paths release the same resources; base.Dispose always runs, even if cleanup
             // throws.
-            if (b)
+            if (disposing)
             {
                 try
                 {

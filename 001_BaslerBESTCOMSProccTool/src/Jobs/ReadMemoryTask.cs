@@ -36,9 +36,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
 
         #region IDisposable Members
 
-        protected void Dispose(bool b)
+        protected void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 // free other state (managed objects).
                 if (_manager != null)

@@ -214,17 +214,17 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// Освобождает неуправляемые ресурсы.
         /// </summary>
         [HandleProcessCorruptedStateExceptions]
-        protected sealed override void Dispose(bool b)
+        protected sealed override void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 try
                 {
-                    //--- Освобождение управляемых объектов - вызывается из метода dispose(b) -> Dispose() ------------
+                    //--- Освобождение управляемых объектов - вызывается из метода dispose(disposing) -> Dispose() ------------
                 }
                 finally
                 {
-                    //--- Освобождение неуправляемых объектов - вызывается из метода dispose(b) и из деструктора ------------
+                    //--- Освобождение неуправляемых объектов - вызывается из метода dispose(disposing) и из деструктора ------------
                     base.Dispose(true);
                 }
                 return;

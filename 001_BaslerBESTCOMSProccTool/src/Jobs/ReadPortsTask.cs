@@ -215,7 +215,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
 		}
 
 		[System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-		protected void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+		protected void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
 		{
 			// Cleanup runs the same way from Dispose and from the finalizer.
 			Cleanup();

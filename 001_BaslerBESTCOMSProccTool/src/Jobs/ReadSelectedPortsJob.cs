@@ -715,11 +715,11 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
 
         #region IDisposable Members
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-        protected override void Dispose([MarshalAs(UnmanagedType.U1)]bool b)
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)]bool disposing)
         {
             // Both branches call Cleanup and then always dispose the base, even when Cleanup
             // throws.
-            if (b)
+            if (disposing)
             {
                 try
                 {
@@ -785,9 +785,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
 
         #region IDisposable Members
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)]bool b)
+        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)]bool disposing)
         {
-            if (b)
+            if (disposing)
             {
 				base.Dispose(true);
             }

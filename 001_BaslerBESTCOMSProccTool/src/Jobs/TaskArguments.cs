@@ -115,9 +115,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// </summary>
         /// <param name="b">True to release just mgd code.  False to release mgd and native code.</param>
         [HandleProcessCorruptedStateExceptions]
-        protected void Dispose([MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]bool b)
+        protected void Dispose([MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 DisposeNative();
             }

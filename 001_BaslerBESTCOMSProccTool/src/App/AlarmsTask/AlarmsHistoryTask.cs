@@ -47,9 +47,9 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
         /// <summary>
         /// Stops the worker and releases the manager, log and arguments.
         /// </summary>
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
             {
                 AsyncManager<bool, bool> man = _manager;
                 if (man != null)

@@ -131,9 +131,9 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             }
         }
 
-        protected void Dispose(bool b)
+        protected void Dispose(bool disposing)
         {
-            if (b)   // call from Dispose
+            if (disposing)   // call from Dispose
             {
                 DisposeManagedResources();
             }

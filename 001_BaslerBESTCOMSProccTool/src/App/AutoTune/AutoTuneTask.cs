@@ -23,8 +23,8 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     #region Private Methods
 
     // Protected implementation of Dispose pattern.
-    private void Dispose(bool b) { 
-      if (b) {
+    private void Dispose(bool disposing) { 
+      if (disposing) {
         // dispose managed resources
 
         // Unsubscribe to domain's events.
@@ -304,15 +304,15 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
 
     #region IDisposable Members
 
-    // Dispose(bool b) executes in two distinct scenarios.
-    // If b is true, the method has been called directly
+    // Dispose(bool disposing) executes in two distinct scenarios.
+    // If disposing is true, the method has been called directly
     // or indirectly by a user's code. Managed and unmanaged resources
     // can be disposed.
-    // If b is false, the method has been called by the
+    // If disposing is false, the method has been called by the
     // runtime from inside the finalizer and you should not reference
     // other objects. Only unmanaged resources can be disposed.
-    protected virtual void Dispose(bool b) {
-      if (b) {
+    protected virtual void Dispose(bool disposing) {
+      if (disposing) {
         // dispose managed resources
         if (_points != null) { 
           _points.Clear();
@@ -682,8 +682,8 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     #region Worker Base Members
 
     [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-    protected override void Dispose(bool b) {
-      if (b) {
+    protected override void Dispose(bool disposing) {
+      if (disposing) {
         try {
           // dispose managed resources
           AppDatabase.UnSubscribeToAppSettingsChanges(this);

@@ -378,10 +378,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         }
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
            
-            if (b)
+            if (disposing)
             {
                 this._Dispose();
             }
@@ -464,10 +464,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         }
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
             
-            if (b)
+            if (disposing)
             {
                 this._Dispose();
             }
@@ -547,10 +547,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
         }
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
             
-            if (b)
+            if (disposing)
             {
                 this._Dispose();
             }

@@ -355,9 +355,9 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
         /// Dispose.
         /// </summary>
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
                 Cleanup();
             else
                 Cleanup();

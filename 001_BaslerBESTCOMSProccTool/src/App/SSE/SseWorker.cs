@@ -121,9 +121,9 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
 
         /// <summary>The standard Dispose method in IDisposable</summary>
         [HandleProcessCorruptedStateExceptions]
-        protected override void Dispose(bool b)
+        protected override void Dispose(bool disposing)
         {
-            if (b)
+            if (disposing)
                 // This is the call that comes from the SDM worker thread wanting to
                 // clean up its object.  BTW, this particular thread does not reenter the
                 // worker object, so thread synchronization isn't needed here.

@@ -62,10 +62,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
         #region IDisposable Members
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual void Dispose(bool b)
+        protected virtual void Dispose(bool disposing)
         {
             // Both branches just drop references; nothing here is owned or released.
-            if (b)
+            if (disposing)
                 try
                 {
                     _domain = null;

@@ -48,10 +48,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.SSE
         #region IDisposable Members
 
         [HandleProcessCorruptedStateExceptions]
-        protected virtual unsafe void Dispose(bool b)
+        protected virtual unsafe void Dispose(bool disposing)
         {
             // Clearing the pointer only; the memory it pointed to is not released here.
-            if (b)
+            if (disposing)
                 try
                 {
                     _eventTime = null;
