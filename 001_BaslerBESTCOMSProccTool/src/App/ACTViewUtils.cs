@@ -698,7 +698,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             IBlock block = GetBlock(blockName);
             BlockInput input = (BlockInput)GetInput(blockName, portNumber);
             Assignment assignment = input.get_Assignment(source);
-            bool flag = true;
+            bool updated = true;
 
             unsafe
             {
@@ -730,10 +730,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
                         }
                     }
 
-                    flag = input.UpdateAssignment(assignment, destination);
+                    updated = input.UpdateAssignment(assignment, destination);
                 }
             }
-            return flag;
+            return updated;
         }
 
         #endregion

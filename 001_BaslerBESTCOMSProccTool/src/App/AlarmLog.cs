@@ -116,10 +116,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 // The control buffer is released only if it implements IDisposable. Otherwise the
                 // reference is simply left in place.
-                var buffer2 = this._controlBuffer as IDisposable;
-                if (buffer2 != null)
+                var disposableBuffer = this._controlBuffer as IDisposable;
+                if (disposableBuffer != null)
                 {
-                    buffer2.Dispose();
+                    disposableBuffer.Dispose();
                 }
             }
         }
@@ -185,12 +185,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     while (offset < buffer.Count)
                     {
                         //Build an AlarmLogEntry and add it to the LogEntry List
-                        var temp = LogEntry.ParseEntry(this._domain, buffer.Subset(offset, this._controlBuffer.EntrySize), parseDeviceLog);
+                        var entries = LogEntry.ParseEntry(this._domain, buffer.Subset(offset, this._controlBuffer.EntrySize), parseDeviceLog);
                         // ParseEntry never returns null as written, but it can return an empty
                         // list, which AddRange ignores.
-                        if (temp != null)
+                        if (entries != null)
                         {
-                            AddRange(temp);
+                            AddRange(entries);
                         }
                         offset = this._controlBuffer.EntrySize + offset;
                     }

@@ -137,12 +137,12 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     /// True, when the AutoTune control is ready to start.
     /// </returns>
     internal bool Start(AutoTuneMode mode, ref string statusMessage) {
-      bool b = false;
+      bool started = false;
       if (this.IsReady(mode, ref statusMessage) == true) {
         this.SetMode(mode);
-        b = true;
+        started = true;
       }
-      return b;
+      return started;
     }
 
     /// <summary>
@@ -150,13 +150,13 @@ namespace Basler.BESTCOMSPro.ccTool.App {
     /// </summary>
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
     internal bool IsActive() {
-      bool b = false;
+      bool active = false;
       if (this.get_IsAssigned(ConfigType.RunningConfig) == true) {
         if (_activeOutput != null) {
-          b = Convert.ToBoolean(_activeOutput.GetCurrentValue(ConfigType.Settings).IntegerValue);
+          active = Convert.ToBoolean(_activeOutput.GetCurrentValue(ConfigType.Settings).IntegerValue);
         }
       }
-      return b;
+      return active;
     }
 
     #endregion Internal Methods

@@ -34,15 +34,15 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             CFCAdminDoc* pInner = doc;
             unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
             this._context = context;
-            bool flag = false;
+            bool constructed = false;
             // If reading the configuration or the count throws, the base is disposed so a
             // half-built list does not stay registered.
             try {
                 this._config = this._context.Configuration;
                 this._blockCount = *(int*)((byte*)this.pInner + 16);
-                flag = true;
+                constructed = true;
             } finally {
-                if (!flag) {
+                if (!constructed) {
                     base.Dispose(true);
                 }
             }
@@ -55,7 +55,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             CFCAdminDoc* pInner = doc;
             unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
             this._context = null;
-            bool flag = false;
+            bool constructed = false;
             try {
                 if (_context == null) {
                     _context = new ContextFlags();
@@ -63,9 +63,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 this._context.Configuration = config;
                 this._config = config;
                 this._blockCount = *(int*)((byte*)this.pInner + 16);
-                flag = true;
+                constructed = true;
             } finally {
-                if (!flag) {
+                if (!constructed) {
                     base.Dispose(true);
                 }
             }
@@ -80,7 +80,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             CFCAdminDoc* pInner = doc;
             unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
             this._context = null;
-            bool flag = false;
+            bool constructed = false;
             try {
                 if (_context == null) {
                     _context = new ContextFlags();
@@ -88,9 +88,9 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                 this._context.Configuration = ConfigType.NA;
                 this._config = ConfigType.NA;
                 this._blockCount = *(int*)((byte*)this.pInner + 16);
-                flag = true;
+                constructed = true;
             } finally {
-                if (!flag) {
+                if (!constructed) {
                     base.Dispose(true);
                 }
             }

@@ -92,14 +92,14 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// </summary>
         /// <returns>A text string representing this instance.</returns>
         public unsafe override string ToString() {
-            string s = string.Empty;
+            string text = string.Empty;
             if (_connectionPoints != null) {
                 for (int i = 0; i < _connectionPoints->nUpperBound; i++) {
-                    s += GetEntry(ref i).ToString();
-                    s += ", ";
+                    text += GetEntry(ref i).ToString();
+                    text += ", ";
                 }
             }
-            return s;
+            return text;
         }
 
         #endregion

@@ -152,7 +152,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
          unsafe
          {
             EventType evType;
-            int count1 = 0;
+            int loggerCount = 0;
             foreach ( Block block in ( (Domain) domain ).BlockList )
             {
                if ( block.IsSpecialFunction() == true )
@@ -161,18 +161,18 @@ namespace Basler.BESTCOMSPro.ccTool.App
                   evType = (EventType) evtype;
                   if ( evType == EventType.EventRecorder || evType == EventType.DataLogger )
                   {
-                     // Only matching blocks advance count1, so a block's colour depends on its
+                     // Only matching blocks advance loggerCount, so a block's colour depends on its
                      // position among the loggers. Each channel steps between 0 and 127, because
-                     // 254 exceeds 130 and wraps to 0. For count1 0 to 4 the (R,G,B) values are
+                     // 254 exceeds 130 and wraps to 0. For loggerCount 0 to 4 the (R,G,B) values are
                      // (127,0,0), (127,0,127), (127,127,127), (0,127,127) and (0,0,127).
-                     if ( count1 % 3 == 0 )
+                     if ( loggerCount % 3 == 0 )
                      {
                         red = red + 127;
 
                         if ( red > 130 )
                            red = 0;
                      }
-                     else if ( ( count1 % 2 ) == 0 )
+                     else if ( ( loggerCount % 2 ) == 0 )
                      {
                         green = green + 127;
                         if ( green > 130 )
@@ -185,7 +185,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                            blue = 0;
                      }
 
-                     ++count1;
+                     ++loggerCount;
 
                      switch ( evType )
                      {

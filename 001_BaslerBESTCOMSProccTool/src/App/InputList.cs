@@ -253,12 +253,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 return false;
             }
-            uint num = 0;
+            uint inRange = 0;
             if (index <= inputCount)
             {
-                num = 1;
+                inRange = 1;
             }
-            return (num != 0);
+            return (inRange != 0);
         }
 
         internal ContextFlags Context

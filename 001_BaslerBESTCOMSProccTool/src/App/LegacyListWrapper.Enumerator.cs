@@ -42,9 +42,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 // The index advances before MoreEntries is asked, so a false result still leaves
                 // it one past the last entry.
-                int b = _index + 1;
-                _index = b;
-                return _List.MoreEntries(b);
+                int next = _index + 1;
+                _index = next;
+                return _List.MoreEntries(next);
             }
             /// <summary>
             /// Setting -1 puts the enumerator before the first entry, as IEnumerator requires.

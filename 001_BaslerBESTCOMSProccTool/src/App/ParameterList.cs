@@ -193,12 +193,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 return false;
             }
-            uint num = 0;
+            uint inRange = 0;
             if (index <= this._block.InputCount)
             {
-                num = 1;
+                inRange = 1;
             }
-            return (num != 0);
+            return (inRange != 0);
         }
 
         internal ContextFlags Context

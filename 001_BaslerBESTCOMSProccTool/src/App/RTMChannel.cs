@@ -210,9 +210,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             IODataType dt;
             // Warnings are always ignored for channels; the ignoreWarnings argument has no effect
             // here.
-            bool b = base.UpdateAssignment(assignment, config, true, ignoreDynamicAssgnmtWarning);
+            bool updated = base.UpdateAssignment(assignment, config, true, ignoreDynamicAssgnmtWarning);
 
-            if (b && config == ConfigType.RunningConfig && _assignmentChanged)
+            if (updated && config == ConfigType.RunningConfig && _assignmentChanged)
             {
                 RaiseAssignmentChanged();
             }
@@ -230,7 +230,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
             Utils.LogVerbose(string.Format("RTMChannel::UpdateAssignment {0}, DataType={1}", Name,dt));
 
-            return b;
+            return updated;
         }
 
         public override bool UpdateAssignment(Assignment assignment, ConfigType config, bool ignoreWarnings)

@@ -50,9 +50,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // Listeners are told only when the base accepted the update, it targeted the running
             // configuration and the base flagged a real change; edits to other configurations stay
             // silent.
-            bool b = base.UpdateAssignment(assignment, config, ignoreWarnings, ignoreDynamicAssgnmtWarning);
+            bool updated = base.UpdateAssignment(assignment, config, ignoreWarnings, ignoreDynamicAssgnmtWarning);
 
-            if (b && config == ConfigType.RunningConfig && _assignmentChanged)
+            if (updated && config == ConfigType.RunningConfig && _assignmentChanged)
             {
                 RTMAssignmentChangedHandler a = OnAssignmentChanged;
                 if (a != null)
@@ -61,7 +61,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 }
             }
 
-            return b;
+            return updated;
         }
 
         /// <summary>

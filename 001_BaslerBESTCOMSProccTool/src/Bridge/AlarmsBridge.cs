@@ -137,11 +137,11 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                                         "ControllerTypeID={0} and Name='{1}'", controllerIdentity, alarmName);
 
                 // is this alarm already in the database?
-                string cmdX = AlarmsDB.ReadAllDataFromTableWhereCommand("AlarmStructures",
+                string query = AlarmsDB.ReadAllDataFromTableWhereCommand("AlarmStructures",
                                                                          cmdWhereAlarms);
                 // An existing row with the same controller type and name is reused, so the same
                 // alarm name is never stored twice for one controller type.
-                dataReader = AlarmsDB.ReadData(cmdX);
+                dataReader = AlarmsDB.ReadData(query);
                 if (dataReader != null && dataReader.Read())
                 {
                     // The column value goes through ToString before conversion, so any numeric
@@ -181,7 +181,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                     if (AlarmsDB.ExecuteQuery(cmd.ToString()) > 0)
                     {
                         // find the alarm structure ID
-                        dataReader = AlarmsDB.ReadData(cmdX);
+                        dataReader = AlarmsDB.ReadData(query);
                         if (dataReader != null && dataReader.Read())
                         {
                             alarmID = Convert.ToInt32(dataReader["AlarmStructureID"].ToString(),
@@ -244,8 +244,8 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
 										time.ToString("s", CultureInfo.InvariantCulture)));
 				cmd.Append(string.Format(CultureInfo.InvariantCulture, " and TimeFraction={0}", time.Millisecond));
 
-				string cmdX = AlarmsDB.ReadAllDataFromTableWhereCommand("AlarmLog", cmd.ToString());
-				dataReader = AlarmsDB.ReadData(cmdX);
+				string query = AlarmsDB.ReadAllDataFromTableWhereCommand("AlarmLog", cmd.ToString());
+				dataReader = AlarmsDB.ReadData(query);
 				// Only the first matching row is used, and -1 means no match or a failed query.
 				if (dataReader != null && dataReader.Read())
 				{
@@ -598,8 +598,8 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                 cmd.Append(string.Format(CultureInfo.InvariantCulture, " and TimeFraction={0}", time.Millisecond));
 
                 // is this alarm already in the alarms database?
-                string cmdX = AlarmsDB.ReadAllDataFromTableWhereCommand("SOE", cmd.ToString());
-                dataReader = AlarmsDB.ReadData(cmdX);
+                string query = AlarmsDB.ReadAllDataFromTableWhereCommand("SOE", cmd.ToString());
+                dataReader = AlarmsDB.ReadData(query);
                 if (dataReader != null && dataReader.Read())
                 {
                     logID = Convert.ToInt32(dataReader["LogID"].ToString(),
@@ -684,8 +684,8 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                     cmd.Append(string.Format(CultureInfo.InvariantCulture, "AlarmID={0}", alarmID));
                     cmd.Append(string.Format(CultureInfo.InvariantCulture, " and SoeID={0}", soeID));
 
-                    string cmdX = _mainDb.ReadAllDataFromTableWhereCommand("AlarmSOE_SortIDs", cmd.ToString());
-                    dataReader = AlarmsDB.ReadData(cmdX);
+                    string query = _mainDb.ReadAllDataFromTableWhereCommand("AlarmSOE_SortIDs", cmd.ToString());
+                    dataReader = AlarmsDB.ReadData(query);
                     // -1 is returned when the insert affected no rows, or when no row matches the
                     // pair.
                     if (dataReader != null && dataReader.Read())
@@ -762,8 +762,8 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
                 cmd.Append(string.Format(CultureInfo.InvariantCulture, " and Value='{0}'", value.Replace("'", "''")));
 
                 // is this string already in the alarms database?
-                string cmdX = _mainDb.ReadAllDataFromTableWhereCommand("MLStrings", cmd.ToString());
-                dataReader = AlarmsDB.ReadData(cmdX);
+                string query = _mainDb.ReadAllDataFromTableWhereCommand("MLStrings", cmd.ToString());
+                dataReader = AlarmsDB.ReadData(query);
                 if (dataReader != null && dataReader.Read())
                 {
                     mlID = Convert.ToInt32(dataReader["MLStringID"].ToString(),
@@ -800,8 +800,8 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
             try
             {
                 // The result is aliased as "id" so it can be read by name below.
-                string cmdX = "Select MAX(MLStringID) id from MLStrings";
-                dataReader = AlarmsDB.ReadData(cmdX);
+                string query = "Select MAX(MLStringID) id from MLStrings";
+                dataReader = AlarmsDB.ReadData(query);
                 if (dataReader != null && dataReader.Read())
                 {
                     mlID = Convert.ToInt32(dataReader["id"].ToString(),

@@ -36,9 +36,9 @@ namespace Basler.BESTCOMSPro.ccTool.Engine
 
         internal static M Get<M>(void* p) where M : class
         {
-            object o = null;
-            if (p != null) lock (_objects) _objects.TryGetValue((IntPtr)p, out o);
-            return o as M;
+            object model = null;
+            if (p != null) lock (_objects) _objects.TryGetValue((IntPtr)p, out model);
+            return model as M;
         }
 
         internal static void Free(void* p)

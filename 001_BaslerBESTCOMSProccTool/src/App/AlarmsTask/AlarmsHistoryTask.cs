@@ -161,19 +161,19 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             [return: MarshalAs(UnmanagedType.U1)]
             get
             {
-                bool flag = false;
+                bool isSleeping = false;
 
                 System.Threading.Monitor.Enter(this);
                 try
                 {
-                    flag = _isSleeping;
+                    isSleeping = _isSleeping;
                 }
                 finally
                 {
                     System.Threading.Monitor.Exit(this);
                 }
 
-                return flag;
+                return isSleeping;
             }
             [param: MarshalAs(UnmanagedType.U1)]
             set

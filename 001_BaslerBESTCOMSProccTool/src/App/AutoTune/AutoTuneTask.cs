@@ -124,13 +124,13 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
     /// is needed for any reading.
     /// </summary>
     internal bool AttachedContexts() { 
-      bool b = false;
+      bool attached = false;
       lock (_lock) {
         if (_contextList != null && _contextList.Count > 0) { 
-          b = true;
+          attached = true;
         }
       }
-      return b;
+      return attached;
     }
 
     internal List<AutoTunePoint> GetNextBuffer() {

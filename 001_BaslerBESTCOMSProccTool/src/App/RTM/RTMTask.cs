@@ -143,18 +143,18 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
 
         internal bool AttachedContexts()
         {
-            bool b = false;
+            bool attached = false;
 
             lock (this)
             {
                 if (_contextList != null)
                 {
                     if (_contextList.Count > 0)
-                        b = true;
+                        attached = true;
                 }
             }
 
-            return b;
+            return attached;
         }
 
         /// <summary>
