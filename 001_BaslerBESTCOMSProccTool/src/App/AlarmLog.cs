@@ -1439,8 +1439,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                float f = *(float*)((byte*)this.pChannel + 0x2c);
-                return f;
+                return *(float*)((byte*)this.pChannel + 0x2c);
             }
             set
             {
@@ -1455,8 +1454,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             get
             {
-                float f = *(float*)((byte*)this.pChannel + 0x30);
-                return f;
+                return *(float*)((byte*)this.pChannel + 0x30);
             }
             set
             {

@@ -115,8 +115,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             // if there is a context, copy that too.
             ContextFlags flags = copy._context;
             if (flags != null) {
-                ContextFlags c = flags;
-                _context = new ContextFlags(c);
+                _context = new ContextFlags(flags);
             }
         }
 

@@ -74,8 +74,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             // The source port is given a context if it has none, so the copy below always has one
             // to clone.
             if (port._context == null) port._context = new ContextFlags();
-            ContextFlags ctx = port._context;
-            this._context = new ContextFlags(ctx);
+            this._context = new ContextFlags(port._context);
             // The native pointer is shared, not duplicated, so both wrappers refer to the same
             // native port. Cleanup only nulls the pointer and never frees it.
             this.pInner = port.pInner;
@@ -674,8 +673,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         {
             if (this._context == null) this._context = new ContextFlags();
             // Change notification is on unless the context disables it.
-            byte b = (byte)(!this._context.DisableAssignmentChangeNotification ? 1 : 0);
-            return this.UpdateAssignment(assignment, config, ignoreWarnings, b != 0, ignoreDynamicAssgnmtWarning);
+            return this.UpdateAssignment(assignment, config, ignoreWarnings, !this._context.DisableAssignmentChangeNotification, ignoreDynamicAssgnmtWarning);
         }
 
         public virtual bool UpdateAssignment(Assignment assignment, ConfigType config, bool ignoreWarnings)
@@ -692,8 +690,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual bool UpdateAssignment(Assignment assignment)
         {
             if (this._context == null) this._context = new ContextFlags();
-            ContextFlags ctx = this._context;
-            return this.UpdateAssignment(assignment, ctx.Configuration);
+            return this.UpdateAssignment(assignment, this._context.Configuration);
         }
 
         /// <summary>
@@ -843,8 +840,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         internal virtual NumericValue get_Value(bool showEngineerUnits)
         {
             if(this._context == null) this._context = new ContextFlags();
-            ContextFlags ctx = this._context;
-            return this.get_Value(ctx.Configuration, showEngineerUnits);
+            return this.get_Value(this._context.Configuration, showEngineerUnits);
         }
 
         #endregion

@@ -307,8 +307,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     _context = new ContextFlags();
                 }
 
-                ContextFlags context = _context;
-                if (CProgramBlock_GetAssigned(program, context.NativeConfiguration) != 0){
+                if (CProgramBlock_GetAssigned(program, _context.NativeConfiguration) != 0){
                     if(_context==null){
                         _context = new ContextFlags();
                     }
@@ -322,8 +321,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                     return block;
                 }else{
                     index += 1;
-                    int tIndex = index;
-                    if(this.MoreEntries(tIndex)){
+                    if(this.MoreEntries(index)){
                         return this.GetEntry(ref index);
                     }
                 }

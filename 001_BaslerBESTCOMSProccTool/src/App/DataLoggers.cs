@@ -157,8 +157,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                if ( block.IsSpecialFunction() == true )
                {
-                  ushort evtype = ((CProgramBlock*) block.WrappedBlock)->m_iBlockType;
-                  evType = (EventType) evtype;
+                  evType = (EventType) ((CProgramBlock*) block.WrappedBlock)->m_iBlockType;
                   if ( evType == EventType.EventRecorder || evType == EventType.DataLogger )
                   {
                      // Only matching blocks advance loggerCount, so a block's colour depends on its

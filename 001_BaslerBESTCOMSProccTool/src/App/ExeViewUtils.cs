@@ -231,8 +231,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         _context = new ContextFlags();
                     }
-                    ContextFlags temp = _context;
-                    _blockList = new BlockList(_domain, temp);
+                    _blockList = new BlockList(_domain, _context);
                 }
                 if (_context == null)
                 {

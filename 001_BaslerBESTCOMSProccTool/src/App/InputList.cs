@@ -213,8 +213,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                         return (BlockInput)this._block.GetInput(cProgramBlockInputPtr);
                     }
                     index++;
-                    int num = index;
-                    if (this.MoreEntries(num))
+                    if (this.MoreEntries(index))
                     {
                         // Recurses once per consecutive hidden port; it stops when the index
                         // passes the input count cached in Initialize, returning null.

@@ -158,8 +158,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                         return new BlockInput(cProgramBlockInputPtr, base.App, this._block, PortType.Setpoint, context);
                     }
                     index++;
-                    int num = index;
-                    if (this.MoreEntries(num))
+                    if (this.MoreEntries(index))
                     {
                         // Recurses past visible ports until a hidden one is found or the index
                         // passes InputCount.

@@ -144,8 +144,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
 
 			// Resolves by name so that RTM channels and ports come back as their wrapper objects
 			// instead of the base input.
-			IBlockIO retVal = FindInput(inp.Name);
-			return retVal;
+			return FindInput(inp.Name);
 		}
 
 		public sealed override IBlockIO FindInput(string inputName) {

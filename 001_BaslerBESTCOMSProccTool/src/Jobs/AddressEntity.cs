@@ -97,8 +97,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// </summary>
         public AddressEntity Clone()
         {
-            int val = _value;
-            return new AddressEntity(_address, _dataType, val);
+            return new AddressEntity(_address, _dataType, _value);
         }
 
         #endregion

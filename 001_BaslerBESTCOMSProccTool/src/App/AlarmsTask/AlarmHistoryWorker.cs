@@ -181,8 +181,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             if (int.TryParse(sEnable, out iEnable))
             {
                 // The setting is stored as an integer. Store it as "True/False".
-                byte dbInt = (byte)(Convert.ToBoolean(iEnable) ? 1 : 0);
-                this._enabled = dbInt != 0;
+                this._enabled = Convert.ToBoolean(iEnable);
                 AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.AlarmsHistoryEnable, this._enabled.ToString());
             }
             else

@@ -570,8 +570,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
         private bool ReadEntireBuffer()
         {
             int addr;
-            object[] x = new object[] { _bufferStart, _bufferEnd, _bufferPtr, _entrySize };
-            log.VerboseFormat("Read Entire Alarms Buffer, start {0:X}, end {1:X}, current {2:X}, entrySize {3}", x);
+            log.VerboseFormat("Read Entire Alarms Buffer, start {0:X}, end {1:X}, current {2:X}, entrySize {3}", _bufferStart, _bufferEnd, _bufferPtr, _entrySize);
 
             DeviceReadData readDevData;
             UInt32 numEntries;

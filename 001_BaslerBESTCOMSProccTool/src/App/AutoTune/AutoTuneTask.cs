@@ -396,8 +396,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
 
       // The interval is waited out in 50 ms sleeps so interruption is seen quickly; 250 ms gives 5
       // sleeps. Integer division rounds down, so 270 ms also gives 5.
-      int count1 = _interval / 50;
-      int countDown = Convert.ToInt32(Math.Ceiling((double)count1));
+      int countDown = Convert.ToInt32(Math.Ceiling((double)(_interval / 50)));
       int lastInterval = _interval;
       int counter = 0;
       bool doSleep = false;
