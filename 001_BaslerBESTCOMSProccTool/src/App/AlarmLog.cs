@@ -143,12 +143,12 @@ namespace Basler.BESTCOMSPro.ccTool.App
                         // entry clears the bit, using the entry's time.
                         if (entry.State == AlarmState.Alarm || entry.State == AlarmState.AckAlarm)
                         {
-                            DateTime alarmDT = ((LogEntry)entry).EntryTime;
+                            DateTime alarmDT = entry.EntryTime;
                             ((Domain)_domain).Alarms.SetAlarm(((AlarmLogEntry)entry).AlarmID, ((AlarmLogEntry)entry).BitNumber, alarmDT);
                         }
                         else
                         {
-                            DateTime clearedDT = ((LogEntry)entry).EntryTime;
+                            DateTime clearedDT = entry.EntryTime;
                             ((Domain)_domain).Alarms.ClearAlarm(((AlarmLogEntry)entry).AlarmID, ((AlarmLogEntry)entry).BitNumber, clearedDT);
                         }
                     }

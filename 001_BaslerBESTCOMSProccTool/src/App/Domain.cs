@@ -1586,7 +1586,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
             // Halt additional background jobs
             if (_ramRefreshJob != null)
-                ((ReadAllPortsJob)_ramRefreshJob).Halt();
+                _ramRefreshJob.Halt();
 
             if (_selectedPortsJob != null)
                 ((ReadSelectedPortsJob)_selectedPortsJob).Halt();

@@ -19,9 +19,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 unsafe
                 {
-                    uint temp = (uint)(*(int*)((byte*)pInner + 0x8));
-                    _startAddress = (int)temp;
-                    return (int)temp;
+                    int address = *(int*)((byte*)pInner + 0x8);
+                    _startAddress = address;
+                    return address;
                 }
             }
         }
@@ -32,9 +32,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 unsafe
                 {
-                    uint temp = (uint)(*(int*)((byte*)pInner + 0xc));
-                    _endAddress = (int)temp;
-                    return (int)temp;
+                    int address = *(int*)((byte*)pInner + 0xc);
+                    _endAddress = address;
+                    return address;
                 }
             }
         }

@@ -123,7 +123,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
         {
             // Copying the event into a local before the null check means a handler removed on
             // another thread between the check and the call cannot cause a null invocation.
-            AssignmentChangedHandler handler = (AssignmentChangedHandler)OnAssignmentChanged;
+            AssignmentChangedHandler handler = OnAssignmentChanged;
             if (handler != null)
             {
                 handler();
@@ -136,7 +136,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
             // Subscribers receive a fresh ControllerState built from the device state rather than
             // the instance passed in.
             ControllerState arg = new ControllerState(newState.State);
-            StateChangeHandler handler = (StateChangeHandler)OnStateChange;
+            StateChangeHandler handler = OnStateChange;
             if (handler != null)
             {
                 handler(arg);
@@ -147,7 +147,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
         /// <summary> Notify Refresh Display. </summary>
         public void RefreshDisplay()
         {
-            RefreshDisplayHandler handler = (RefreshDisplayHandler)OnRefreshDisplay;
+            RefreshDisplayHandler handler = OnRefreshDisplay;
             if (handler != null)
             {
                 handler();
@@ -159,7 +159,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
         /// </summary>
         public void UpdateSecurityLevel(int newSecurityLevel)
         {
-            SecurityLevelChangedHandler handler = (SecurityLevelChangedHandler)OnSecurityLevelChanged;
+            SecurityLevelChangedHandler handler = OnSecurityLevelChanged;
             if (handler != null)
             {
                 handler(newSecurityLevel);

@@ -125,7 +125,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                                 // The value is written straight into the native port object at
                                 // fixed byte offsets 76 and 80, so those offsets must match that
                                 // object's native layout.
-                                CProgramBlockIO* port = (CProgramBlockIO*)((BlockInput)input).WrappedInput;
+                                CProgramBlockIO* port = (CProgramBlockIO*)input.WrappedInput;
                                 // this function can apparently convert both float and int, so I'm choosing to convert the current int
                                 // value to float
                                 float data = Module1.WordBitsAsFloat((uint)value);
@@ -138,7 +138,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                             BlockOutput output = (BlockOutput)block.FindOutput(p.PortNumber);
                             if (output != null)
                             {
-                                CProgramBlockIO* port = (CProgramBlockIO*)((BlockOutput)output).WrappedOutput;
+                                CProgramBlockIO* port = (CProgramBlockIO*)output.WrappedOutput;
                                 // this function can apparently convert both float and int, so I'm choosing to convert the current int
                                 // value to float
                                 float data = Module1.WordBitsAsFloat((uint)value);
