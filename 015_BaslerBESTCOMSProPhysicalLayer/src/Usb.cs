@@ -221,8 +221,7 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
             // through unchanged.
             if (_client != null)
             {
-                Int32 iStatus = _client.Read(buffer, offset, size);
-                return iStatus;
+                return _client.Read(buffer, offset, size);
             }
             return -1;
         }
