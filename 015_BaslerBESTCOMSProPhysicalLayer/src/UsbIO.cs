@@ -260,7 +260,7 @@ namespace Basler.BESTCOMSPro.PhysicalLayer
                         // SERIAL_SETUP_TIMEOUT for a reply of at least SERIAL_MODEL_REPLY bytes.
                         // bufferSize is not reset between passes, so after one reply is long
                         // enough the later passes only write and skip the wait.
-                        for (int shotguns = 0; shotguns < 3; shotguns++)
+                        for (int attempt = 0; attempt < 3; attempt++)
                         {
                             stopWatch = new Stopwatch();
                             stopWatch.Reset();
