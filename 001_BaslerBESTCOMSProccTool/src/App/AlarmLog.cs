@@ -378,10 +378,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     controlBuffer = this._controlBuffer;
                     var newerLength = controlBuffer.BufferPointer - controlBuffer.BufferStart;
                     var instanceAddress = controlBuffer.BufferStart;
-                    var deviceReadData2 = this._domain.ReadMemory(instanceAddress, newerLength);
-                    if (deviceReadData2.Status == ConnectStatus.Success)
+                    var newerReadData = this._domain.ReadMemory(instanceAddress, newerLength);
+                    if (newerReadData.Status == ConnectStatus.Success)
                     {
-                        deviceReadData.Append(deviceReadData2);
+                        deviceReadData.Append(newerReadData);
                         // The wrapped data is parsed only when both reads succeed. A partial read
                         // is dropped and only a warning is logged.
                         ParseBuffer(deviceReadData, true);

@@ -185,10 +185,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         protected void raise_OnAssignmentChanged(string blockName)
         {
-			BlockAssignmentChangedHandler temp = OnAssignmentChanged;
-			if (temp != null)
+			BlockAssignmentChangedHandler handler = OnAssignmentChanged;
+			if (handler != null)
 			{
-				temp(blockName);
+				handler(blockName);
 			}
         }
         #endregion

@@ -195,24 +195,24 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         }
 
         private unsafe IBlock GetBlock(CProgramBlock* block, ContextFlags context) {
-            IBlock block2 = ((Domain)this.App).BlockFactory.CreateBlock(block, context.Configuration);
-            if (block2 != null) {
-                ((Block)block2).SetContext(context);
+            IBlock created = ((Domain)this.App).BlockFactory.CreateBlock(block, context.Configuration);
+            if (created != null) {
+                ((Block)created).SetContext(context);
             }
-            return block2;
+            return created;
         }
 
         private unsafe IBlock GetBlock(CProgramBlock* block) {
-            IBlock block2;
+            IBlock created;
             if (_context == null) {
                 _context = new ContextFlags();
             }
             ContextFlags context = _context;
-            block2 = ((Domain)this.App).BlockFactory.CreateBlock(block, _context.Configuration);
-            if (block2 != null) {
-                ((Block)block2).SetContext(context);
+            created = ((Domain)this.App).BlockFactory.CreateBlock(block, _context.Configuration);
+            if (created != null) {
+                ((Block)created).SetContext(context);
             }
-            return block2;
+            return created;
         }
 
         public IBlock GetBlock(int blockNumber, int version) {

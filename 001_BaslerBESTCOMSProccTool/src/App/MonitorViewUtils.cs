@@ -1065,22 +1065,22 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         // Subscribers get fresh single-point channels for this sample, not the accumulated series.
         List<MonitorChannel> newChannels = new List<MonitorChannel>();
-        MonitorChannel channel2;
+        MonitorChannel newChannel;
 
-        List<MonitorEntry>.Enumerator enumer2 = monitorList.GetEnumerator();
+        List<MonitorEntry>.Enumerator samples = monitorList.GetEnumerator();
 
-        if (enumer2.MoveNext())
+        if (samples.MoveNext())
         {
-          MonitorEntry entry2 = null;
+          MonitorEntry sample = null;
 
           do
           {
-            entry2 = enumer2.Current;
+            sample = samples.Current;
 
-            channel2 = new MonitorChannel (_domain, entry2);
+            newChannel = new MonitorChannel (_domain, sample);
 
-            newChannels.Add (channel2);
-          } while (enumer2.MoveNext());
+            newChannels.Add (newChannel);
+          } while (samples.MoveNext());
         }
 
         if (this.OnDataPointsAdded != null)

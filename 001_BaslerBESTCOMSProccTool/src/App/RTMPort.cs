@@ -38,10 +38,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
         protected void RaiseAssignmentChanged()
         {
-            RTMAssignmentChangedHandler a = OnAssignmentChanged;
-            if (a != null)
+            RTMAssignmentChangedHandler handler = OnAssignmentChanged;
+            if (handler != null)
             {
-                a();
+                handler();
             }
         }
 
@@ -54,10 +54,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
             if (updated && config == ConfigType.RunningConfig && _assignmentChanged)
             {
-                RTMAssignmentChangedHandler a = OnAssignmentChanged;
-                if (a != null)
+                RTMAssignmentChangedHandler handler = OnAssignmentChanged;
+                if (handler != null)
                 {
-                    a();
+                    handler();
                 }
             }
 

@@ -291,9 +291,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
                 lock (this)
                 {
                     Port port;
-                    foreach (Port tempPort1 in _portsList)
+                    foreach (Port listedPort in _portsList)
                     {
-                        port = tempPort1;
+                        port = listedPort;
                         if (port != null)
                         {
                             port.Dispose();

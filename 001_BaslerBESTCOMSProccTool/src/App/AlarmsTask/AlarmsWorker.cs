@@ -355,7 +355,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             else
             {
                 int start;
-                DeviceReadData devData2;
+                DeviceReadData headData;
 
                 // Wrap to the end of the buffer and read that first...
                 numEntries = startAddress - currentEntry + lastEntry;
@@ -368,16 +368,16 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
                     numEntries = (UInt32)((int)_bufferPtr - (int)startAddress);
                     readCount = startAddress;
 
-                    devData2 = _arguments.GetDomain().
+                    headData = _arguments.GetDomain().
                                ReadMemory((Int32)readCount, (Int32)numEntries);
 
                     log.VerboseFormat("ReadLastAlarms (wrap #2), start {0:X}, byteCount {1:X}", (Int32)readCount, (Int32)numEntries);
 
-                    if (devData2.Status == ConnectStatus.Success)
+                    if (headData.Status == ConnectStatus.Success)
                     {
                         // The tail is read first and the head is appended after it, so entries
                         // stay oldest first.
-                        readDevData.Append(devData2);
+                        readDevData.Append(headData);
                         isOk = ParseBuffer(readDevData);
                     }
                     else
@@ -588,17 +588,17 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
             {
                 if (!this.InterruptionRequested)
                 {
-                    DeviceReadData readDevData2;
+                    DeviceReadData headData;
 
                     addr = (int)_bufferStart;
                     numEntries = (UInt32)(_bufferPtr - addr);
                 
                     log.VerboseFormat("ReadEntireBuffer 2, start {0:X}, readCount {1}", addr, numEntries);
 
-                    readDevData2 = _arguments.GetDomain().ReadMemory(addr, (Int32)numEntries);
-                    if (readDevData2.Status == ConnectStatus.Success)
+                    headData = _arguments.GetDomain().ReadMemory(addr, (Int32)numEntries);
+                    if (headData.Status == ConnectStatus.Success)
                     {
-                        readDevData.Append(readDevData2);
+                        readDevData.Append(headData);
                     }
                     else
                     {
