@@ -49,9 +49,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 {
                     _task = new ReadSelectedPortsJob(_domain);
                 }
-                ReadSelectedPortsJob job = _task;
-
-                ((Domain)_domain).JobScheduler.SubmitJob(job);
+                ((Domain)_domain).JobScheduler.SubmitJob(_task);
 
                 // _task was set just above, so this second null check never creates a job here.
                 // The attach goes to the same job that was submitted.

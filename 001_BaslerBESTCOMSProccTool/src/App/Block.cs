@@ -349,8 +349,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return get_Initials (context.Configuration);
+                return get_Initials (_context.Configuration);
             }
         }
 
@@ -407,8 +406,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (_context == null) {
                 _context = new ContextFlags();
             }
-            ContextFlags context = _context;
-            return get_InputList(context.Configuration, includeParameters);
+            return get_InputList(_context.Configuration, includeParameters);
         }
 
         /// <summary>
@@ -425,8 +423,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return get_InputList(context.Configuration, false);
+                return get_InputList(_context.Configuration, false);
             }
         }
 
@@ -469,8 +466,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (_context == null) {
                 _context = new ContextFlags();
             }
-            ContextFlags context = _context;
-            return get_OutputList(context.Configuration, includeHiddenPorts);
+            return get_OutputList(_context.Configuration, includeHiddenPorts);
         }
 
         public OutputList OutputList {
@@ -511,8 +507,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return get_ParameterList(context.Configuration);
+                return get_ParameterList(_context.Configuration);
             }
         }
 
@@ -524,8 +519,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 if (_context == null) {
                     _context = new ContextFlags();
                 }
-                ContextFlags context = _context;
-                return get_Visible (context.Configuration);
+                return get_Visible (_context.Configuration);
             }
             [param: MarshalAs(UnmanagedType.U1)]
             set {
@@ -706,8 +700,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (_context == null) {
                 _context = new ContextFlags();
             }
-            ContextFlags context = _context;
-            return IsVisible (context.Configuration);
+            return IsVisible (_context.Configuration);
         }
 
         /// <summary>
@@ -851,9 +844,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 		/// </summary>
 		public virtual unsafe void PurchaseBlock()
 		{
-			CProgramBlock* tBlock = this.pInner;
-
-            *((int*)((byte*)tBlock + 336)) = 1;
+            *((int*)((byte*)this.pInner + 336)) = 1;
 
 			((Domain)_app).Security.PurchaseBlock(this.BlockNumber);
 		}
@@ -892,8 +883,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             if (_context == null) {
                 _context = new ContextFlags();
             }
-            ContextFlags context = _context;
-            return AreInputsConfigured (context.Configuration);
+            return AreInputsConfigured (_context.Configuration);
         }
 
         /// <summary>

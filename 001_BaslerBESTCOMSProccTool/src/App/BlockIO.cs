@@ -292,8 +292,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual NumericValue get_Value(ConfigType type)
         {
             if (this._context == null) this._context = new ContextFlags();
-            ContextFlags ctx = this._context;
-            return this.get_Value(type, ctx.ShowEngineeringUnits);
+            return this.get_Value(type, this._context.ShowEngineeringUnits);
         }
 
         /// <summary>
@@ -305,9 +304,8 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 if (this._context == null) this._context = new ContextFlags();
-                ContextFlags ctx = this._context;
                 if (this._context == null) this._context = new ContextFlags();
-                return this.get_Value(this._context.Configuration, ctx.ShowEngineeringUnits);
+                return this.get_Value(this._context.Configuration, this._context.ShowEngineeringUnits);
             }
         }
 
@@ -474,10 +472,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 CProgramBlockIO* ptrWrapped = this.pInner;
-                CProgramBlockIO* xPtr = ptrWrapped;
                 // A new list is built on every access over the native word array at offset 176.
                 // The caller owns it and must dispose it.
-                return new UserDefinitionsList(this._domain, ptrWrapped, (CWordArray*)((IntPtr)xPtr + 176));
+                return new UserDefinitionsList(this._domain, ptrWrapped, (CWordArray*)((IntPtr)ptrWrapped + 176));
             }
         }
 
@@ -547,8 +544,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public Assignment get_Assignment(ConfigType config)
         {
             if (this._context == null) this._context = new ContextFlags();
-            ContextFlags ctx = this._context;
-            return this.get_Assignment(config, ctx.ShowEngineeringUnits);
+            return this.get_Assignment(config, this._context.ShowEngineeringUnits);
         }
 
         /// <summary>
@@ -559,10 +555,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 if (this._context == null) this._context = new ContextFlags();
-                ContextFlags ctx = this._context;
                 if(this._context == null)
                     this._context = new ContextFlags();
-                return get_Assignment(this._context.Configuration, ctx.ShowEngineeringUnits);
+                return get_Assignment(this._context.Configuration, this._context.ShowEngineeringUnits);
             }
         }
 
@@ -593,8 +588,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual bool IsAssigned()
         {
             if (this._context == null) this._context = new ContextFlags();
-            ContextFlags ctx = this._context;
-            return this.IsAssigned(ctx.Configuration);
+            return this.IsAssigned(this._context.Configuration);
         }
 
         public virtual bool IsConnectionVisible(ConfigType config)
@@ -614,8 +608,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         public virtual bool IsConnectionVisible()
         {
             if (this._context == null) this._context = new ContextFlags();
-            ContextFlags ctx = this._context;
-            return this.IsConnectionVisible(ctx.Configuration);
+            return this.IsConnectionVisible(this._context.Configuration);
         }
 
         /// <summary>
@@ -635,8 +628,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             get
             {
                 if (this._context == null) this._context = new ContextFlags();
-                ContextFlags ctx = this._context;
-                return this[ctx.Configuration];
+                return this[this._context.Configuration];
             }
         }
 

@@ -141,8 +141,6 @@ namespace Basler.BESTCOMSPro.ccTool.App
       /// </summary>
       unsafe void Initialize()
       {
-         IDomain domain = _domain;
-
          _list = new List<ILoggerBlock>();
 
          /* Traverse the Block List of the Domain */
@@ -153,7 +151,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
          {
             EventType evType;
             int loggerCount = 0;
-            foreach ( Block block in ( (Domain) domain ).BlockList )
+            foreach ( Block block in ( (Domain) _domain ).BlockList )
             {
                if ( block.IsSpecialFunction() == true )
                {

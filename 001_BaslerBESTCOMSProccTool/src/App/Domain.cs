@@ -667,10 +667,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     if (_bridge == null)
                         _bridge = new Bridge.Bridge();
 
-                    Bridge.Bridge bridge = _bridge;
                     // Write verification is taken from the bridge application settings only when
                     // the server connection is first created.
-                    _srv.SetWriteVerification(bridge.AppInfo.GetWriteVerification());
+                    _srv.SetWriteVerification(_bridge.AppInfo.GetWriteVerification());
             }
 
             return _srv;

@@ -106,8 +106,6 @@ namespace Basler.BESTCOMSPro.ccTool.App
 		#region Helper methods
 		private unsafe void Initialize ()
 		{
-			IDomain domain = _domain;
-
 			this._list = new List<EventRecorderBlock>();
 
 			Int32 total = 0;
@@ -116,7 +114,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 			Int32 green = 0;
 			Int32 blue = 0;
 
-			foreach (Block block in ((Domain)domain).BlockList)
+			foreach (Block block in ((Domain)_domain).BlockList)
 			{
 				if (block.IsSpecialFunction())
 				{

@@ -194,10 +194,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     {
                         _context = new ContextFlags();
                     }
-                    ContextFlags temp = _context;
                     // The same context object is handed to the list and reapplied below, so later
                     // configuration changes reach the list.
-                    _blockList = new BlockList(_domain, temp);
+                    _blockList = new BlockList(_domain, _context);
                 }
                 if (_context == null)
                 {

@@ -152,10 +152,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
                         {
                             this._context = new ContextFlags();
                         }
-                        ContextFlags context = this._context;
                         // Each returned port shares this list's context, so ports and list see the
                         // same configuration.
-                        return new BlockInput(cProgramBlockInputPtr, base.App, this._block, PortType.Setpoint, context);
+                        return new BlockInput(cProgramBlockInputPtr, base.App, this._block, PortType.Setpoint, this._context);
                     }
                     index++;
                     if (this.MoreEntries(index))

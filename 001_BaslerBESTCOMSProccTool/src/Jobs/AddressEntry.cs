@@ -164,8 +164,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         internal string GetDescription(IDomain app)
         {
             StringBuilder sb = new StringBuilder();
-            int address = _address;
-            sb.Append(string.Format("Address {0}", address.ToString("X")));
+            sb.Append(string.Format("Address {0}", _address.ToString("X")));
             sb.Append(System.Environment.NewLine);
 
             // Like UpdateValue, this needs at least one port to have been added. Site port types

@@ -535,12 +535,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
 
             int numEntries;
 
-            TaskArguments tArgs = _arguments;
-
             // The buffer counts as wrapped if any byte in the last five entries before _bufferEnd
             // is non-zero. This treats never-written memory as zeros.
             numEntries = _entrySize * 5;
-            deviceData = tArgs.GetDomain().ReadMemory
+            deviceData = _arguments.GetDomain().ReadMemory
                 ((int)this._bufferEnd - numEntries, numEntries);
 
             if (deviceData.Status == ConnectStatus.Success)
