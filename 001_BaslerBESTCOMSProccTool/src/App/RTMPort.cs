@@ -94,7 +94,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 NumericContext context = null;
                 Assignment rtAssignment = null;
                 EngineeringUnits eu = null;
-                NumericValue rl = null;
+                NumericValue runningValue = null;
                 bool showEUs = Context.ShowEngineeringUnits;
 
                 try
@@ -107,31 +107,31 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     }
 
                     // get the port being observed and get the data from the running buffer
-                    IBlockIO o = _domain.BlockList.GetBlock(rtAssignment.BlockName).GetPort(rtAssignment.PortNumber, rtAssignment.PortType);
+                    IBlockIO observed = _domain.BlockList.GetBlock(rtAssignment.BlockName).GetPort(rtAssignment.PortNumber, rtAssignment.PortType);
 
                     // The observed port may no longer exist; callers must handle a null value.
-                    if (o == null)
+                    if (observed == null)
                     {
                         return null;
                     }
 
                     // The observed port is switched to the running configuration so its display
                     // base and type match the running data.
-                    ((BlockIO)o).Context.Configuration = ConfigType.RunningConfig;
+                    ((BlockIO)observed).Context.Configuration = ConfigType.RunningConfig;
 
                     eu = get_EngineerUnits(ConfigType.RunningConfig);
                     context = new NumericContext(Context)
                     {
                         Configuration = ConfigType.RunningConfig,
-                        DefaultBase = o.DefaultDisplayBase,
-                        DisplayBase = o.DisplayBase,
+                        DefaultBase = observed.DefaultDisplayBase,
+                        DisplayBase = observed.DisplayBase,
                         EngUnits = eu,
                         ShowEngineeringUnits = showEUs
                     };
 
                     unsafe
                     {
-                        rl = new NumericValue(&(pInner->leg.val), o.DataType, context);
+                        runningValue = new NumericValue(&(pInner->leg.val), observed.DataType, context);
                     }
                 }
                 finally
@@ -146,7 +146,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                         eu.Dispose();
                 }
 
-                return rl;
+                return runningValue;
             }
         }
     }

@@ -184,13 +184,13 @@ namespace Basler.BESTCOMSPro.ccTool.App.RTM
 
                 if (_currentBuffer != null)
                 {
-                    RTMChannel nc;
+                    RTMChannel copy;
                     foreach (RTMChannel c in _currentBuffer)
                     {
-                        nc = new RTMChannel(c);
-                        nc.Data.AddRange(c.Data);
-                        nc.SequenceNumbers.AddRange(c.SequenceNumbers);
-                        _returnBuffer.Add(nc);
+                        copy = new RTMChannel(c);
+                        copy.Data.AddRange(c.Data);
+                        copy.SequenceNumbers.AddRange(c.SequenceNumbers);
+                        _returnBuffer.Add(copy);
                         c.Reset();
                     }
                 }
