@@ -92,9 +92,7 @@ namespace Basler.BESTCOMSPro.ccTool.Shell
 
         public virtual unsafe Domain createDomain()
         {
-            Domain domain = null;
-            domain = new Domain(_app);
-            return domain;
+            return new Domain(_app);
         }
 
         /// <summary>
