@@ -17,7 +17,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
             {
                 get   
                 {
-                    return _List.GetEntry(ref _index);
+                    return _list.GetEntry(ref _index);
                 }
             }
             object System.Collections.IEnumerator.Current
@@ -30,10 +30,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
             /// <summary>
             /// Reset is called here so the first MoveNext lands on index 0.
             /// </summary>
-            public Enumerator(LegacyListWrapper<K> _list, IDomain app)
+            public Enumerator(LegacyListWrapper<K> list, IDomain app)
             {
                 _app = app;
-                _List = _list;
+                _list = list;
                 Reset();
             }
             [return: System.Runtime.InteropServices.MarshalAs(
@@ -44,7 +44,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 // it one past the last entry.
                 int next = _index + 1;
                 _index = next;
-                return _List.MoreEntries(next);
+                return _list.MoreEntries(next);
             }
             /// <summary>
             /// Setting -1 puts the enumerator before the first entry, as IEnumerator requires.

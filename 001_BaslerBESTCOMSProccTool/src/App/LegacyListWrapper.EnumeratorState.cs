@@ -6,7 +6,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         private partial class Enumerator
         {
             private IDomain _app;
-            private LegacyListWrapper<K> _List;
+            private LegacyListWrapper<K> _list;
             private int _index;
         }
     }
