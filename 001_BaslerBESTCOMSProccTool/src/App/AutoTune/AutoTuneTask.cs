@@ -434,7 +434,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
               // A pointer that has not moved since the last read means no new samples, so nothing
               // is read.
               if (lastReadPtr != _lastRead) {
-                Basler.BESTCOMSPro.Communications.ConnectStatus s =
+                Basler.BESTCOMSPro.Communications.ConnectStatus status =
                   Basler.BESTCOMSPro.Communications.ConnectStatus.NO_CONNECTION;
 
                 // Are we reading for the first time.
@@ -455,7 +455,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
 
                     // Read the data.
                     dataPoints = _arguments.GetDomain().ReadMemory(countOffset, count);
-                    s = dataPoints.Status;
+                    status = dataPoints.Status;
                   }
                 } else if (lastReadPtr > _lastRead) { 
                   // Read from this point to the last read point.
@@ -463,21 +463,21 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
                   
                   // Read the data.
                   dataPoints = _arguments.GetDomain().ReadMemory(_lastRead, count);
-                  s = dataPoints.Status;
+                  status = dataPoints.Status;
                 } else if (lastReadPtr < _lastRead) {
                   // Wraparound case..
                   count = _bufferEnd - _lastRead;
                   dataPoints = _arguments.GetDomain().ReadMemory(_lastRead, count);
-                  s = dataPoints.Status;
+                  status = dataPoints.Status;
 
-                  if (s == Communications.ConnectStatus.Success) { 
+                  if (status == Communications.ConnectStatus.Success) { 
                     int countOffset = _bufferStart;
                     int newCount = _bufferPtr - countOffset;
                     
                     DeviceReadData wrappedData = _arguments.GetDomain().ReadMemory(countOffset, newCount);
-                    s = wrappedData.Status;
+                    status = wrappedData.Status;
                     
-                    if (s == Communications.ConnectStatus.Success) { 
+                    if (status == Communications.ConnectStatus.Success) { 
                       dataPoints.Append(wrappedData);
                     }
                   }
@@ -489,7 +489,7 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
                 }
 
                 // If everything worked, parse the values and update the task progress.
-                if (s == Communications.ConnectStatus.Success) {
+                if (status == Communications.ConnectStatus.Success) {
                   // The read position advances only on a successful read, so a failed read is
                   // tried again from the same point next time.
                   _lastRead = _bufferPtr;
