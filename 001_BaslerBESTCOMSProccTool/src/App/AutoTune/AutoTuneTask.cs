@@ -284,10 +284,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
       }
     }
 
-    public void AddPoint(float value1, float value2) {
+    public void AddPoint(float genVolts, float regVolts) {
       System.Threading.Monitor.Enter(this);
       try {
-        _points.Add(new AutoTunePoint(value1, value2));
+        _points.Add(new AutoTunePoint(genVolts, regVolts));
       } finally {
         System.Threading.Monitor.Exit(this);
       }
@@ -621,9 +621,9 @@ namespace Basler.BESTCOMSPro.ccTool.App.AutoTune {
             break;
           }
 
-          float value1 = data.ReadSingle(index);
-          float value2 = data.ReadSingle(index + 4);
-          _currentBuffer.Add(new AutoTunePoint(value1, value2));
+          float genVolts = data.ReadSingle(index);
+          float regVolts = data.ReadSingle(index + 4);
+          _currentBuffer.Add(new AutoTunePoint(genVolts, regVolts));
           index = nextIndex;
         }
       } finally {
