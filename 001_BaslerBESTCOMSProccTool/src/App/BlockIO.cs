@@ -526,8 +526,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 context = new ContextFlags(this.Context);
                 context.Configuration = config;
                 context.ShowEngineeringUnits = showEngineerUnits;
-                CProgramBlockIO* ptrWrapped = this.pInner;
-                result = new Assignment(this._domain, (CProgramBlockInput*)ptrWrapped, context);
+                result = new Assignment(this._domain, (CProgramBlockInput*)this.pInner, context);
             }
 
             finally

@@ -31,8 +31,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             : base(app) {
             CFCAdminDoc* doc = app.GetDocument();
             this._doc = doc;
-            CFCAdminDoc* pInner = doc;
-            unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
+            unsafe { this.pInner = (CBlockList*)((byte*)doc + 548); }
             this._context = context;
             bool constructed = false;
             // If reading the configuration or the count throws, the base is disposed so a
@@ -52,8 +51,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
             : base(app) {
             CFCAdminDoc* doc = app.GetDocument();
             this._doc = doc;
-            CFCAdminDoc* pInner = doc;
-            unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
+            unsafe { this.pInner = (CBlockList*)((byte*)doc + 548); }
             this._context = null;
             bool constructed = false;
             try {
@@ -77,8 +75,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         internal unsafe BlockList(IDomain app) : base(app) {
             CFCAdminDoc* doc = app.GetDocument();
             this._doc = doc;
-            CFCAdminDoc* pInner = doc;
-            unsafe { this.pInner = (CBlockList*)((byte*)pInner + 548); }
+            unsafe { this.pInner = (CBlockList*)((byte*)doc + 548); }
             this._context = null;
             bool constructed = false;
             try {
@@ -154,8 +151,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// null.
         /// </summary>
         public unsafe IBlock FindBlock(int blockNumber, int version) {
-            CBlockList* pInner = this.pInner;
-            CProgramBlock* program = CBlockList_GetBlock(pInner, (ushort)blockNumber, 0);
+            CProgramBlock* program = CBlockList_GetBlock(this.pInner, (ushort)blockNumber, 0);
             if (program != null && *((byte*)program + 150) == version) {
                 IBlock block;
                 ContextFlags context;
@@ -179,8 +175,7 @@ namespace Basler.BESTCOMSPro.ccTool.App {
         /// CreateBlock treats a null pointer.
         /// </summary>
         public unsafe IBlock FindBlock(int blockNumber) {
-            CBlockList* pInner = this.pInner;
-            CProgramBlock* program = CBlockList_GetBlock(pInner, (ushort)blockNumber, 0);
+            CProgramBlock* program = CBlockList_GetBlock(this.pInner, (ushort)blockNumber, 0);
             IBlock block;
             ContextFlags context;
             if (_context == null) {
