@@ -259,10 +259,10 @@ namespace Basler.BESTCOMSPro.ccTool.App
             int minute = 0;
             int second = 0;
             int millisecond = 0;
-            DateTime temp;
+            DateTime result;
             Exception e = null;
 
-            temp = DateTime.MinValue;
+            result = DateTime.MinValue;
 
             try
             {
@@ -328,7 +328,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 
                     // The value is marked as local time. The clamps above guarantee every field is
                     // in range except the day-of-month versus month combination.
-                    temp = new DateTime(year, month, day, hour, minute, second, millisecond, DateTimeKind.Local);
+                    result = new DateTime(year, month, day, hour, minute, second, millisecond, DateTimeKind.Local);
                 }
             }
             catch (Exception exc)
@@ -339,7 +339,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                 Utils.AddExceptionToEventsLog(e, true);
             }
 
-            return temp;
+            return result;
         }
         private static Basler.TracerX.Logger log = Basler.TracerX.Logger.GetLogger("ccTool.App.AlarmEntry");
     }

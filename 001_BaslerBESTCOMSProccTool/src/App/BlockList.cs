@@ -307,11 +307,11 @@ namespace Basler.BESTCOMSPro.ccTool.App {
                         _context = new ContextFlags();
                     }
                     
-                    ContextFlags tContext = _context;
+                    ContextFlags context = _context;
                     
-                    block = ((Domain)this.App).BlockFactory.CreateBlock(program, tContext.Configuration);
+                    block = ((Domain)this.App).BlockFactory.CreateBlock(program, context.Configuration);
                     if ( block != null){
-                        ((Block)block).SetContext(tContext);
+                        ((Block)block).SetContext(context);
                     }
                     return block;
                 }else{

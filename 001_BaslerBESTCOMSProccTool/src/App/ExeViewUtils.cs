@@ -101,19 +101,19 @@ namespace Basler.BESTCOMSPro.ccTool.App
             //Get the Tint rate from the product and if it is not valid use the default setting
             TimeSpan DEFAULT_TINT_RATE = TimeSpan.FromTicks(Convert.ToInt64(10240.0));
             _tintRate = DEFAULT_TINT_RATE;
-            TimeSpan tempTintRate;
+            TimeSpan tintRate;
             // The rate is rounded to whole milliseconds first, so any product rate under 0.5 ms
             // also falls back to app.config.
             if (Convert.ToInt32(((Domain)_domain).ProductInfo.TintRate.TotalMilliseconds) == 0)
             {
                 //Get TINT from app.config 
-                tempTintRate = TimeSpan.FromTicks(Convert.ToInt64(Convert.ToDouble(UserSettings.Get().Core.TINTusec) / 1000.0 * 10000.0));               
-                _tintRate = tempTintRate;
+                tintRate = TimeSpan.FromTicks(Convert.ToInt64(Convert.ToDouble(UserSettings.Get().Core.TINTusec) / 1000.0 * 10000.0));               
+                _tintRate = tintRate;
             }
             else
             {
-                tempTintRate = ((Domain)_domain).ProductInfo.TintRate;
-                _tintRate = tempTintRate;
+                tintRate = ((Domain)_domain).ProductInfo.TintRate;
+                _tintRate = tintRate;
             }
 
             //Get the max exe slice from app.config or database according to whether the device is legacy or not

@@ -107,9 +107,9 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             Port port;
             // Entries that are not Port are skipped rather than disposed; the list is cleared
             // either way.
-            foreach (IDisposable tempPort in _portsList)
+            foreach (IDisposable entry in _portsList)
             {
-                port = tempPort as Port;
+                port = entry as Port;
                 if (port != null)
                 {
                     port.Dispose();
