@@ -32,8 +32,7 @@ namespace Basler.BESTCOMSPro.ccTool
         public TableOfTablesLoader(IDomain app) : base(app)
         {
             // Populate the Guid to return.
-            Guid guid = Guid.NewGuid();
-            _guid = guid;
+            _guid = Guid.NewGuid();
         }
 
         /// <summary>

@@ -743,8 +743,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
                     parsedTime = 0;
                 }
 
-                DateTime entryTime = new DateTime(parsedYear, parsedMonth, parsedDay, parsedHour, parsedMinutes, parsedSeconds, parsedTime, DateTimeKind.Local);
-                _entryTime = entryTime;
+                _entryTime = new DateTime(parsedYear, parsedMonth, parsedDay, parsedHour, parsedMinutes, parsedSeconds, parsedTime, DateTimeKind.Local);
             }
             catch (Exception exc)
             {

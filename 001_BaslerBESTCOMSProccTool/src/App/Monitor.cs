@@ -34,8 +34,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
 			// rely on it.
 			this._engUnits = new EngineeringUnits();
 
-			Guid uniqueID = Guid.NewGuid();
-            _id = uniqueID.ToString();
+            _id = Guid.NewGuid().ToString();
 
             _value = new NumericValue();
         }

@@ -995,8 +995,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         // Always overrides the name passed in.
         _monitorName = "Monitor";
 
-				DateTime eventTime = DateTime.Now;
-        _eventTime = eventTime;
+        _eventTime = DateTime.Now;
 
         _channelList = new Dictionary<string, MonitorChannel>();
       }

@@ -16,8 +16,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
       internal PageProperties(int pageNumber, float scaleFactorX, float scaleFactorY, Rectangle bounds)
       {
          // Stores its own Rectangle built from the location and size of the one passed in.
-         Rectangle rect = new Rectangle(bounds.Location, bounds.Size);
-         m_bounds = rect;
+         m_bounds = new Rectangle(bounds.Location, bounds.Size);
          m_pageNumber = pageNumber;
          m_scaleFactorX = scaleFactorX;
          m_scaleFactorY = scaleFactorY;

@@ -290,10 +290,8 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             {
                 lock (this)
                 {
-                    Port port;
-                    foreach (Port listedPort in _portsList)
+                    foreach (Port port in _portsList)
                     {
-                        port = listedPort;
                         if (port != null)
                         {
                             port.Dispose();
