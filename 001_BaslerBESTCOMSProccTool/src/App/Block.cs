@@ -844,7 +844,9 @@ namespace Basler.BESTCOMSPro.ccTool.App
 		/// </summary>
 		public virtual unsafe void PurchaseBlock()
 		{
-            *((int*)((byte*)this.pInner + 336)) = 1;
+			CProgramBlock* tBlock = this.pInner;
+
+            *((int*)((byte*)tBlock + 336)) = 1;
 
 			((Domain)_app).Security.PurchaseBlock(this.BlockNumber);
 		}

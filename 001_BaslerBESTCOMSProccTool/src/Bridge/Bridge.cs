@@ -159,7 +159,7 @@ namespace Basler.BESTCOMSPro.ccTool.Bridge
         /// </summary>
         public void UpdateSecurityLevel(int newSecurityLevel)
         {
-            SecurityLevelChangedHandler handler = OnSecurityLevelChanged;
+            SecurityLevelChangedHandler handler = (SecurityLevelChangedHandler)OnSecurityLevelChanged;
             if (handler != null)
             {
                 handler(newSecurityLevel);
