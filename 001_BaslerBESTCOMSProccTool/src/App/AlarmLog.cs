@@ -472,7 +472,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Dispose to free any unmanaged resources
         /// </summary>
-        /// <param name="b">If false, nothing is released.</param>
+        /// <param name="disposing">If false, nothing is released.</param>
 
         protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
@@ -1238,7 +1238,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Dispose to free any unmanaged resources
         /// </summary>
-        /// <param name="b">If false, nothing is released.</param>
+        /// <param name="disposing">If false, nothing is released.</param>
 
         protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {

@@ -106,7 +106,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Foundation Dispose.
         /// </summary>
-        /// <param name="b">true if disposing; false if finalizing.</param>
+        /// <param name="disposing">true if disposing; false if finalizing.</param>
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions()]
         protected virtual void Dispose(bool disposing)
         {

@@ -132,7 +132,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Releases unmanaged resources
         /// </summary>
-        /// <param name="b">Is true if user code called the dispose method.</param>
+        /// <param name="disposing">Is true if user code called the dispose method.</param>
         [HandleProcessCorruptedStateExceptions]
         protected override void Dispose(bool disposing)
         {

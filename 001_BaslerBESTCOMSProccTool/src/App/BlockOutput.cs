@@ -19,7 +19,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         }
 
         /// <summary>
-        /// With b false, the managed Cleanup step is skipped and only the base is released.
+        /// With disposing false, the managed Cleanup step is skipped and only the base is released.
         /// </summary>
         protected override void Dispose(bool disposing)
         {

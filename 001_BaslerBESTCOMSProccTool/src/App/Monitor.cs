@@ -74,7 +74,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Foundation Dispose.
         /// </summary>
-        /// <param name="b">true if disposing; false if finalizing.</param>
+        /// <param name="disposing">true if disposing; false if finalizing.</param>
         protected virtual void Dispose(bool disposing)
         {
             if (disposing)
@@ -320,7 +320,7 @@ namespace Basler.BESTCOMSPro.ccTool.App
         /// <summary>
         /// Foundation Dispose.
         /// </summary>
-        /// <param name="b">true if disposing; false if finalizing.</param>
+        /// <param name="disposing">true if disposing; false if finalizing.</param>
         protected virtual void Dispose(bool disposing)
         {
         }

@@ -609,7 +609,7 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// <summary>
         /// Called when the object is being disposed of or garbage collected.
         /// </summary>
-        /// <param name="b">True to release just mgd code.  False to release mgd and native code.</param>
+        /// <param name="disposing">True to release just mgd code.  False to release mgd and native code.</param>
         [HandleProcessCorruptedStateExceptions]
         protected sealed override void Dispose([MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]bool disposing)
         {
