@@ -103,9 +103,10 @@ Namespace Worker
             End Get
         End Property
 
+        ''' <summary>Waits for the run's thread to end: by its state, as Thread.Join under Mono can crash on a thread just starting or ending.</summary>
         Private Sub Join() Implements IManagedWorker(Of TProgress, TResult).Join
             Dim t = _thread
-            If t IsNot Nothing AndAlso t IsNot Thread.CurrentThread Then t.Join()
+            If t IsNot Nothing AndAlso t IsNot Thread.CurrentThread Then SpinWait.SpinUntil(Function() Not t.IsAlive)
         End Sub
 
         ''' <summary>Ends a run on its own thread at once; the run reports itself interrupted.</summary>
@@ -114,7 +115,7 @@ Namespace Worker
             Dim t = _thread
             If t IsNot Nothing AndAlso t.IsAlive AndAlso t IsNot Thread.CurrentThread Then
                 t.Abort()
-                t.Join()
+                SpinWait.SpinUntil(Function() Not t.IsAlive)
             End If
         End Sub
 
