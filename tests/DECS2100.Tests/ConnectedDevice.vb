@@ -24,8 +24,8 @@ Friend NotInheritable Class ConnectedDevice
 
     ''' <summary>The plug-in's domain on the stand-in, initialized; with change, at the change level of the program's security object.</summary>
     Friend Function Open(Optional ByVal change As Boolean = False) As Domain
-        ' The shell's UI thread runs Application.Run's context: the jobs' results come back through its message loop
-        ' (here Application.DoEvents), not on a test runner's thread while the screens are in use.
+        ' The shell's UI thread has WinForms' synchronization context (its first control installs it): the jobs' results
+        ' come back through its message loop (here Application.DoEvents), not on a test runner's thread.
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim tool As New Basler.BESTCOMSPro.ccTool.Shell.ccTool(Globalization.CultureInfo.InvariantCulture)
         If change Then tool.AppSecurity.SecurityLevel = CByte(Basler.BESTCOMSPro.Utilities.SecurityLevel.Change)

@@ -15,7 +15,7 @@ Public Class ScreenTests
     Private ReadOnly _connections As New List(Of Basler.BESTCOMSPro.Communications.IConnection)
 
     Private Function Connect() As Basler.BESTCOMSPro.Communications.IConnection
-        ' The shell's UI thread runs Application.Run's context: the jobs' results come back through its message loop.
+        ' The shell's UI thread has WinForms' synchronization context: the jobs' results come back through its message loop.
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         _devices.Add(New StandIn("ECS-2100"))
         _connections.Add(_devices.Last().Connect())
