@@ -115,7 +115,7 @@ Namespace Worker
             Dim t = _thread
             If t IsNot Nothing AndAlso t.IsAlive AndAlso t IsNot Thread.CurrentThread Then
                 t.Abort()
-                SpinWait.SpinUntil(Function() Not t.IsAlive)
+                Join()
             End If
         End Sub
 
