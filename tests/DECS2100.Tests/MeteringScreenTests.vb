@@ -387,12 +387,18 @@ Public Class MeteringScreenTests
         Dim screen As BaseDataController = OpenScreen(_device.Open(), "BridgeStatusController", "BridgeStatusView")
         Dim led As Control = Find(Of Control)(Find(Of Control)(screen.View, "uiRunningState"), "uiLED")
 
+        ' The LED shows a state once the device's values have come back through the message loop.
         Dim shown As Object = Nothing
-        For Each container As Object In led.Controls
-            For Each shape As Object In container.Shapes
-                If shape.Visible Then shown = shape
+        Dim until As Date = Now.AddSeconds(10)
+        While shown Is Nothing AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+            For Each container As Object In led.Controls
+                For Each shape As Object In container.Shapes
+                    If shape.Visible Then shown = shape
+                Next
             Next
-        Next
+        End While
         Assert.NotEqual(Drawing.Color.Transparent, CType(shown.FillColor, Drawing.Color))
         screen.View.Close()
     End Sub
