@@ -675,6 +675,8 @@ namespace ccTool.Tests
                 ReadDevice(domain);
                 BlockInput count = (BlockInput)domain.RTMBlock.FindInput("RTM_NSIGNALS");
                 Assert.True(count.UpdateAssignment(new Assignment("5", count.DataType, NumberBaseType.Decimal), ConfigType.Default));
+                // Closed as the program closes a device's window before it opens the device again: its RTM task no longer reads over the connection.
+                domain.ClosePlugin();
 
                 Domain again = NewDomain();
                 again.Connection = domain.Connection;
