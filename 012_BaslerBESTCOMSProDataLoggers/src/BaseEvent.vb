@@ -629,17 +629,18 @@ Friend MustInherit Class BaseEvent : Implements IEvent
                 Exit While
             End If
 
-            Dim value As Single
+            Dim values(Me.ChannelCount - 1) As Single
             For index As Integer = 0 To Me.ChannelCount - 1
                 ' A comma is replaced with the invariant decimal point, so "1,5" and "1.5"
                 ' both load as 1.5. Exit While here ends the whole data loop, not only this
-                ' row.
-                If Single.TryParse(words(index).Replace(",", CultureInfo.InvariantCulture.NumberFormat.NumberDecimalSeparator), NumberStyles.Float, CultureInfo.InvariantCulture, value) Then
-                    CType(Channels(index), EventChannel).Add(value)
-                Else
+                ' row, before any of the row's values are added.
+                If Not Single.TryParse(words(index).Replace(",", CultureInfo.InvariantCulture.NumberFormat.NumberDecimalSeparator), NumberStyles.Float, CultureInfo.InvariantCulture, values(index)) Then
                     Me.ErrorString = String.Format(INVALID_LOADFILE, Me.LineCounter)
                     Exit While
                 End If
+            Next
+            For index As Integer = 0 To Me.ChannelCount - 1
+                CType(Channels(index), EventChannel).Add(values(index))
             Next
 
             numSamples += 1

@@ -259,17 +259,19 @@ Friend Class SEBlockEvent
                 ' Values are taken by position from the raw split, so each of the first
                 ' ChannelCount fields must be a number. An empty field between two tabs fails
                 ' TryParse even when the non-blank count passed.
+                Dim numbers(ChannelCount - 1) As Single
                 For i As Integer = 0 To ChannelCount - 1
-                    Dim number As Single
                     ' Commas become the invariant decimal point, so "1,5" reads as 1.5.
                     ' NumberStyles.Float accepts the exponent form that SaveTextFile writes.
-                    If Single.TryParse(lineSplit(i).Replace(",", CultureInfo.InvariantCulture.NumberFormat.NumberDecimalSeparator), System.Globalization.NumberStyles.Float, CultureInfo.InvariantCulture, number) Then
-                        DirectCast(Channels(i), SSEEventChannel).Add(number)
-                    Else
+                    ' A value that fails ends the read before any of the row's values are added.
+                    If Not Single.TryParse(lineSplit(i).Replace(",", CultureInfo.InvariantCulture.NumberFormat.NumberDecimalSeparator), System.Globalization.NumberStyles.Float, CultureInfo.InvariantCulture, numbers(i)) Then
                         ErrorString = String.Format(INVALID_LOADFILE, LineCounter)
                         log.ErrorFormat("{0}.  unable to parse {1}", ErrorString, lineSplit(i))
                         Exit While
                     End If
+                Next
+                For i As Integer = 0 To ChannelCount - 1
+                    DirectCast(Channels(i), SSEEventChannel).Add(numbers(i))
                 Next
 
                 line = reader.ReadLine

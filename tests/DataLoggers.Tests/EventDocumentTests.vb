@@ -268,6 +268,29 @@ Public Class EventDocumentTests
         Assert.Equal(views, shown)
     End Sub
 
+    ''' <summary>
+    ''' The last row's second value is no number: the data ends before that row in every channel
+    ''' (a data log asks whether to go on with the two rows read, and the user answers Yes).
+    ''' </summary>
+    <Theory>
+    <InlineData(IEventDocument.EventDataType.DataLogger, 2)>
+    <InlineData(IEventDocument.EventDataType.SSEBlockEvent, 1)>
+    Public Sub RowWithAnUnreadableValueIsLeftOutOfEveryChannel(type As IEventDocument.EventDataType, rows As Integer)
+        Dim fileName As String = If(type = IEventDocument.EventDataType.DataLogger, WriteTextLog("Data Logged: "), WriteSsePlot("plot.txt", SSE_BLOCK_LINE))
+        Dim lines As String() = File.ReadAllLines(fileName)
+        lines(lines.Length - 1) = "4.0" & vbTab & "abc" & vbTab & "4"
+        File.WriteAllLines(fileName, lines)
+        Dim answerYes As EventHandler = Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).SelectMany(Function(f) f.Controls.OfType(Of Button)).Where(Function(b) b.Text = "Yes").ToList().ForEach(Sub(b) b.PerformClick())
+        AddHandler Application.Idle, answerYes
+        Try
+            Using doc As IEventDocument = DocumentFactory.OpenDocument(fileName, type)
+                Assert.All(doc.Channels, Sub(c) Assert.Equal(rows, c.ChannelData.Count()))
+            End Using
+        Finally
+            RemoveHandler Application.Idle, answerYes
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RefusedImportNamesTheBadRowsLineInTheFile()
         Assert.Contains(String.Format("Error uploading data!{0}{0}Error reading file on line 13.", Environment.NewLine), ImportDataLogWithABadRow("No"))
