@@ -44,15 +44,15 @@ Public Class LogonPasswordView
         Dim result As DialogResult = MessageBox.Show(message, caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If result = Windows.Forms.DialogResult.Yes Then
-            ' The session ends before the change, in line with the warning that connected users
-            ' must log in again.
-            ForceLogOut()
             ' The boxes are cleared only when the device accepts the empty password. On failure
             ' the entries stay.
             If _controller.UpdatePassword(String.Empty) Then
                 uiPassword.Text = String.Empty
                 uiPasswordVerify.Text = String.Empty
             End If
+            ' The session ends after the change, which it sends with its own access, in line with
+            ' the warning that connected users must log in again.
+            ForceLogOut()
         End If
     End Sub
 
@@ -67,9 +67,9 @@ Public Class LogonPasswordView
         Dim result As DialogResult = MessageBox.Show(message, caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If result = Windows.Forms.DialogResult.Yes Then
-            ' Log out before sending, as when clearing.
-            ForceLogOut()
             _controller.UpdatePassword(uiPassword.Text)
+            ' Log out after sending, as when clearing.
+            ForceLogOut()
         End If
     End Sub
 

@@ -20,6 +20,11 @@ Friend NotInheritable Class Ecm2Domain
         ProcessShellCommand(ShellCommands.Command.Initialize)
     End Sub
 
+    ''' <summary>The domain on a connected device, as the plug-in is handed the shell's connection.</summary>
+    Friend Sub New(ByVal connection As IConnection)
+        MyBase.New(TestDomain.LoggedOnTool(), Nothing, connection)
+    End Sub
+
     Protected Overrides ReadOnly Property Device As IDevice
         Get
             If _device Is Nothing Then
