@@ -87,8 +87,10 @@ Public Class BridgeConnectDialog
     ''' </summary>
     Private Sub uiAlternatePaths_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiAlternatePaths.Click
         Using AltPath As New AlternatePaths
-            ' Using disposes the paths dialog once it closes.
-            AltPath.ShowDialog(_connectParms)
+            ' Using disposes the paths dialog once it closes; the addresses confirmed with OK are kept.
+            If AltPath.ShowDialog(_connectParms) = Windows.Forms.DialogResult.OK Then
+                _alternatePaths = AltPath.uiSelected.Items.Cast(Of ModBusAddressEntry)().Select(Function(entry) entry.Address).ToList()
+            End If
         End Using
     End Sub
 

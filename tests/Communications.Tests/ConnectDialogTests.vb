@@ -53,6 +53,36 @@ Public Class ConnectDialogTests
         End Using
     End Sub
 
+    ''' <summary>The addresses the user adds in the alternate paths dialog and confirms are the bridge dialog's alternate paths.</summary>
+    <Fact>
+    Public Sub BridgeDialogGivesTheAlternatePathsChosen()
+        HostListTests.EmptyHostTables()
+        Dim parms As New ConnectionParameters()
+        DirectCast(parms, IConnectionParms).ConnectionHost = New EthernetHost With {.Description = "device", .IPAddressText = "127.0.0.1", .Protocol = EthernetProtocol.TCP}
+        Dim choose As EventHandler = Nothing
+        choose = Sub()
+                     Dim paths As AlternatePaths = Application.OpenForms.OfType(Of AlternatePaths)().FirstOrDefault(Function(f) f.Visible)
+                     If paths Is Nothing Then Return
+                     RemoveHandler Application.Idle, choose
+                     paths.uiControllerAddress.Text = "7"
+                     paths.uiAddBtn.PerformClick()
+                     paths.uiOKBtn.PerformClick()
+                 End Sub
+        AddHandler Application.Idle, choose
+        Using dlg As New BridgeConnectDialog()
+            AddHandler dlg.Shown, Sub()
+                                      dlg.uiAlternatePaths.PerformClick()
+                                      dlg.uiOk.PerformClick()
+                                  End Sub
+            Try
+                Assert.Equal(DialogResult.OK, dlg.Initialize(parms))
+            Finally
+                RemoveHandler Application.Idle, choose
+            End Try
+            Assert.Equal({7}, dlg.AlternatePaths)
+        End Using
+    End Sub
+
     ''' <summary>An address beyond the Integer range typed in the alternate paths dialog is not added, and Add does not throw.</summary>
     <Fact>
     Public Sub AlternatePathAddressBeyondIntegerIsNotAdded()
