@@ -229,6 +229,28 @@ namespace ccTool.Tests
             }
         }
 
+        private sealed class Observer : Basler.BESTCOMSPro.Utilities.IObserver
+        {
+            public readonly System.Threading.ManualResetEvent Told = new System.Threading.ManualResetEvent(false);
+            public string ID { get; } = Guid.NewGuid().ToString();
+            public void Notify(object context) { Told.Set(); }
+        }
+
+        /// <summary>A screen that attaches to the metering job and detaches again before its next read is not told of that read.</summary>
+        [Fact]
+        public void AnObserverAttachedAndDetachedBeforeAMeteringReadIsNotToldOfIt()
+        {
+            Basler.BESTCOMSPro.ccTool.Jobs.ReadMeteringPorts job = NewDomain().ReadSelectedPortsTask;
+            Observer first = new Observer(), second = new Observer();
+            job.Attach(first, null);
+            job.Attach(second, null);
+            job.Detach(second, null);
+
+            job.RunOnce();
+            Assert.True(first.Told.WaitOne(10000));
+            Assert.False(second.Told.WaitOne(0));
+        }
+
         /// <summary>The refresh job made on connecting survives the SSE block adding its settings to a new application database.</summary>
         [Fact]
         public void StartsTheRefreshWhileTheSseBlockAddsItsSettings()

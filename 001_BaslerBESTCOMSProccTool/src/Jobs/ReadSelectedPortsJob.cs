@@ -340,6 +340,8 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
         /// <param name="observer">IObserver derived interface</param>
         public override void Detach(IObserver observer, object context)
         {
+            // An attach of the observer still waiting is dropped, so the later detach wins.
+            _addObserverList.RemoveAll(obsCon => obsCon.Observer.ID == observer.ID);
             // While polling, removal is deferred to the end of the next read for the same reason
             // additions are.
             if (Enabled && State != JobState.Idle)
@@ -675,8 +677,8 @@ namespace Basler.BESTCOMSPro.ccTool.Jobs
             // Completion after Halt or disposal leaves the state Dead, so nothing below runs.
             if (State == JobState.Executing)
             {
-                // Deferred detaches run before deferred attaches, so an observer both added and
-                // removed during one read stays attached.
+                // Deferred detaches run before deferred attaches, so an observer removed and added
+                // again during one read stays attached.
                 foreach (ObserverContext obsCon in _removeObserverList)
                 {
                     base.Detach(obsCon.Observer, obsCon.Context);
