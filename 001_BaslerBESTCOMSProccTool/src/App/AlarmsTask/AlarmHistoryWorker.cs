@@ -120,10 +120,10 @@ namespace Basler.BESTCOMSPro.ccTool.App.AlarmsTask
                                     Save(log);
 
                                 }
+                                // ReadAndClearLogs has already cleared the shared log. This clears the
+                                // local copy.
+                                log.Clear();
                             }
-                            // ReadAndClearLogs has already cleared the shared log. This clears the
-                            // local copy.
-                            log.Clear();
                         }
                         if (InterruptionRequested)
                             break;
