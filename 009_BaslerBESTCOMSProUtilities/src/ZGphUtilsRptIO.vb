@@ -172,7 +172,7 @@ Public NotInheritable Class ZGphUtilsRptIO
     ''' <param name="fullFileName">File name</param>
     ''' <remarks>Throws exceptions at SerializationException </remarks>
     Private Shared Function Deserialize(ByVal fullFileName As String) As Object
-        Dim formatter As BinaryFormatter = New BinaryFormatter()
+        Dim formatter As BinaryFormatter = New BinaryFormatter() With {.Binder = New GraphFileBinder()}
         Dim returnObj As Object
 
         Dim stream As Stream = Nothing
@@ -190,6 +190,25 @@ Public NotInheritable Class ZGphUtilsRptIO
 
         Return returnObj
     End Function
+
+    ''' <summary>
+    ''' Lets a graph file build only what an export writes into it: the list of panes, ZedGraph's
+    ''' own types and the System.Drawing colours, sizes and enums they hold.
+    ''' </summary>
+    Private NotInheritable Class GraphFileBinder
+        Inherits Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim t As Type = Type.GetType(typeName & ", " & assemblyName, Function(name) AppDomain.CurrentDomain.GetAssemblies().FirstOrDefault(Function(a) a.GetName().Name = name.Name), Nothing)
+            If t Is Nothing OrElse Not IsGraphType(t) Then Throw New Runtime.Serialization.SerializationException("A graph file holds no " & typeName)
+            Return t
+        End Function
+
+        Private Shared Function IsGraphType(ByVal t As Type) As Boolean
+            If t.IsGenericType AndAlso t.GetGenericTypeDefinition() Is GetType(List(Of )) Then Return IsGraphType(t.GetGenericArguments()(0))
+            Return t.Assembly Is GetType(MasterPane).Assembly OrElse (t.Assembly Is GetType(Color).Assembly AndAlso t.IsValueType)
+        End Function
+    End Class
 
 #Region "Not use"
     ''' <summary>

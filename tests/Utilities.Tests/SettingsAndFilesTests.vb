@@ -70,6 +70,24 @@ Public Class SettingsAndFilesTests
         Assert.Equal({1.25F, -2.0F}, pts.Select(Function(p) p.Y))
     End Sub
 
+    ''' <summary>Real Time Monitor > Open: a graph file the export wrote loads; one holding a type no export writes is refused.</summary>
+    <Fact>
+    Public Sub GraphFileLoadsWhatTheExportWroteAndNothingElse()
+        Dim source As New ZedGraphControl(), target As New ZedGraphControl()
+        ZGphUtils.Line.Show(source, New List(Of ZGphPoint) From {New ZGphPoint(0.5, 1.25)}, Color.Black, "curve", "")
+        Dim file As String = Path.GetTempFileName()
+        Try
+            ZGphUtilsRptIO.ExportToFileSystem(New List(Of ZedGraphControl) From {source}, file)
+            ZGphUtilsRptIO.ImportFile(New List(Of ZedGraphControl) From {target}, file)
+            Assert.Equal(1.25, ZGphUtils.FindCurve(target, "curve").Points(0).Y)
+            source.GraphPane.Tag = New Uri("file:///graph.gph")
+            ZGphUtilsRptIO.ExportToFileSystem(New List(Of ZedGraphControl) From {source}, file)
+            Assert.Throws(Of Runtime.Serialization.SerializationException)(Sub() ZGphUtilsRptIO.ImportFile(New List(Of ZedGraphControl) From {target}, file))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PortValuesShowInHexAndBinaryOverTheirWidth()
         Dim value As New NumericValue(&HFFFEUI, IODataType.UInt_16)
