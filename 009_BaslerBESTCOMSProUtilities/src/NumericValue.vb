@@ -101,13 +101,15 @@ Public Class NumericValue
         Select Case Context.DisplayBase
 
             Case NumberBaseType.Decimal, NumberBaseType.SignedDecimal
+                ' Plain decimal shows an unsigned type unsigned; signed decimal keeps the sign.
+                Dim unsigned As Boolean = Context.DisplayBase = NumberBaseType.Decimal AndAlso (DataType = IODataType.UInt_16 OrElse DataType = IODataType.UInt_32)
                 Select Case DataType
                     Case IODataType.Logic_16, IODataType.Int_16, IODataType.UInt_16
                         valueString = String.Format(New CustomNumericFormatter, "{0}",
-                                                    BitConverter.ToInt16(BitConverter.GetBytes(IntegerValue), 0))
+                                                    If(unsigned, IntegerValue And &HFFFF, BitConverter.ToInt16(BitConverter.GetBytes(IntegerValue), 0)))
                     Case IODataType.Logic_32, IODataType.Int_32, IODataType.UInt_32
                         valueString = String.Format(New CustomNumericFormatter, "{0}",
-                                                    IntegerValue)
+                                                    If(unsigned, IntegerValue And &HFFFFFFFFL, IntegerValue))
                     Case IODataType.Float
                         Dim useInvariant As Boolean = False
                         If formatProvider IsNot Nothing AndAlso TypeOf (formatProvider) Is Globalization.CultureInfo Then

@@ -98,6 +98,17 @@ Public Class SettingsAndFilesTests
         Assert.Equal(New String("0"c, 29) & "101", value.StringValue(Globalization.CultureInfo.InvariantCulture))
     End Sub
 
+    ''' <summary>An unsigned port value with the top bit set, in Decimal and in Signed Decimal.</summary>
+    <Fact>
+    Public Sub UnsignedPortValueShowsUnsignedInDecimal()
+        Dim value As New NumericValue(&HFFFEUI, IODataType.UInt_16)
+        Assert.Equal("65534", value.StringValue(Globalization.CultureInfo.InvariantCulture))
+        value = New NumericValue(&HFFFFFFFEUI, IODataType.UInt_32)
+        Assert.Equal("4294967294", value.StringValue(Globalization.CultureInfo.InvariantCulture))
+        value.Context.DisplayBase = NumberBaseType.SignedDecimal
+        Assert.Equal("-2", value.StringValue(Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
     ''' <summary>Help > About lists the parts by their company and file version.</summary>
     <Fact>
     Public Sub PartsCarryTheCompanyAndVersionAboutLists()
