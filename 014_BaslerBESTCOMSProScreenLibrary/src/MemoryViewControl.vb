@@ -211,6 +211,7 @@ Friend Class MemoryViewControl
       _isEditable = _app.SecurityLevel > 1
 
       If _isEditable = False Then
+         uiViewEditMode.Enabled = False
          uiData.EditMode = DataGridViewEditMode.EditProgrammatically
       End If
 

@@ -66,6 +66,19 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>At security level 1 a click on the memory view's View Edit Mode leaves its cells closed to typing.</summary>
+    <Fact>
+    Public Sub TheMemoryViewTakesNoEditModeAtLevelOne()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open()
+            Dim control As Object = Nothing
+            Dim grid As DataGridView = ReadMemoryView(device.Shell.MdiChildren.Single(), control)
+            CType(control.GetType().GetProperty("uiViewEditMode", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DevExpress.XtraBars.BarCheckItem).PerformClick()
+            Assert.Equal(DataGridViewEditMode.EditProgrammatically, grid.EditMode)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The memory view's Tools menu opened and left with Escape, then the view closed: its disposed menu strip is not left as
     ''' the keyboard capture that the message loop asks for a handle at the next click (Mono: Cannot access a disposed object).
