@@ -1347,9 +1347,11 @@ Public MustInherit Class BaseMainMDIViewController
                                 CType(controller.View, System.Windows.Forms.Form).Close()
                             Else
                                 ' Any view that refuses to close cancels the whole shutdown, and
-                                ' views already closed earlier in the loop stay closed. The Return
+                                ' views already closed earlier in the loop stay closed. The flag is
+                                ' cleared so a later close attempt is handled. The Return
                                 ' still runs the Finally below, so MainMDIViewClosing is raised
                                 ' with e.Cancel = True and listeners must check it.
+                                ClosingMainMDI = False
                                 e.Cancel = True
                                 Return
                             End If
@@ -1365,6 +1367,7 @@ Public MustInherit Class BaseMainMDIViewController
                                 ' Remove the controller from the collection
                                 CType(controller.View, System.Windows.Forms.Form).Close()
                             Else
+                                ClosingMainMDI = False
                                 e.Cancel = True
                                 Return
                             End If

@@ -8,6 +8,31 @@ Imports Basler.BESTCOMSPro.Communications
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>A settings screen holding changes the user has not yet dealt with while Ready is False.</summary>
+Public Class UnsavedView
+    Inherits BaseSettingsView
+
+    Public Property Ready As Boolean
+
+    Public Overrides Function IsReadyToClose() As Boolean
+        Return Ready
+    End Function
+End Class
+
+''' <summary>The main window's controller with one settings screen open and the window shown.</summary>
+Public Class OneScreenMDIController
+    Inherits MainMDIViewController
+
+    Public Sub Open(ByVal controller As BaseController)
+        SettingControllers.Add(controller)
+        View.Show()
+    End Sub
+
+    Public Sub CloseWindow()
+        View.Close()
+    End Sub
+End Class
+
 ''' <summary>The shell's commands as the device domain carries them out.</summary>
 Public Class DomainTests
 
@@ -53,6 +78,28 @@ Public Class DomainTests
         Dim avr As IBlock = app.BlockList(ConfigType.File).GetBlock("AVR")
         Assert.Equal("Regulator", avr.get_UserDescription(ConfigType.File))
         Assert.Equal("Enable input", avr.FindInput("ENABLE").get_UserDescription(ConfigType.File))
+    End Sub
+
+    ''' <summary>The user closes the main window while a screen is not ready to close, then again once it is: the second close shuts the screens down.</summary>
+    <Fact>
+    Public Sub ClosingTheMainWindowAgainAfterAScreenRefusedShutsTheScreensDown()
+        Dim app As New TestDomain(StandIn.SettingsFile)
+        app.DatabaseFile = TestDomain.MakeDatabase()
+        GetType(BaseDomain).GetMethod("OnInitializationComplete", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(app, {False, False})
+        Dim mdi As New OneScreenMDIController()
+        mdi.Initialize(app, False, False)
+        Dim controller As New SetpointController()
+        Dim screen As UnsavedView = CType(controller.CreateEZView(app, "UnsavedView", "Unsaved"), UnsavedView)
+        screen.Tag = "Unsaved"
+        Dim closings As Integer = 0
+        AddHandler mdi.MainMDIViewClosing, Sub(e) closings += 1
+        mdi.Open(controller)
+        mdi.CloseWindow()
+        Assert.False(screen.IsDisposed)
+        screen.Ready = True
+        mdi.CloseWindow()
+        Assert.Equal(2, closings)
+        Assert.True(screen.IsDisposed)
     End Sub
 
     ''' <summary>Connecting over a connection that is not valid tells the user and reports the start as ended.</summary>
