@@ -193,8 +193,8 @@ Public Class ComTradeFile
 
     Public Class Data
         ''' <summary>
-        ''' Return False to skip one channel value. Return True with endofdata set to stop
-        ''' writing.
+        ''' Return False when one channel value cannot be had; it is written as 0. Return True
+        ''' with endofdata set to stop writing.
         ''' </summary>
         Public Delegate Function GetChannelDataDelegate(ByVal chl As Integer, ByVal i As Integer, ByRef datapoint As Double, ByRef endofdata As Boolean, ByVal userObject As Object) As Boolean
 
@@ -217,7 +217,7 @@ Public Class ComTradeFile
                 Using fs = IO.File.Open(fileName, IO.FileMode.Create)
                     ' Only numeric values are written, so the encoding does not affect the
                     ' bytes. BinaryWriter writes little-endian. Each record is a UInt32 record
-                    ' number, a UInt32 timestamp, then one Int16 per returned channel value.
+                    ' number, a UInt32 timestamp, then one Int16 per channel.
                     Using bw As New IO.BinaryWriter(fs, System.Text.Encoding.Unicode)
                         Dim i As Integer = 0
                         ' Ends only when the delegate reports end of data. A delegate that
@@ -225,54 +225,53 @@ Public Class ComTradeFile
                         While True
                             Dim ptStarted As Boolean = False
                             Dim recstr As String = String.Empty
-                            ' A channel whose delegate returns False writes nothing, so that
-                            ' record is shorter. If every channel fails, no record header is
-                            ' written for that index.
+                            ' A channel whose delegate returns False is written as 0, so every
+                            ' record has the same size.
                             For c As Integer = 0 To channelCount - 1
                                 'read record data one point at a time
                                 If Not fnGetData(c, i, dataPt, endOfData, userObj) Then
-                                    'bad datapoint, skip it 
-                                Else
-                                    ' Leaving on a channel after the first leaves that
-                                    ' record's header and earlier values already in the file.
-                                    If endOfData Then Exit While
-                                    If Not ptStarted Then
-                                        ' Timestamp units per sample index. For a 0.001 s
-                                        ' period and factor 1 this is 1000, so index 5 is
-                                        ' stamped 5000. With factor 1000 it becomes 1.
-                                        Dim tfact As Double = 1000000 * sampleRateInSecs / timeStampFactor
-                                        Dim tsamp As UInt32 = CUInt(i * tfact)
-                                        'Write the first item of the point which is the record ID 
-                                        bw.Write(CUInt(i + 1))
-                                        If RecIdErrors Then
-                                            recstr = recstr & CUInt(i + 1) & ","
-                                        End If
-                                        'Write the second item, timestamp
-                                        bw.Write(tsamp)
-                                        If RecIdErrors Then
-                                            recstr = recstr & tsamp & ","
-                                        End If
-                                        ptStarted = True
+                                    'bad datapoint, written as 0 so that the record keeps its size
+                                    dataPt = 0
+                                End If
+                                ' Leaving on a channel after the first leaves that
+                                ' record's header and earlier values already in the file.
+                                If endOfData Then Exit While
+                                If Not ptStarted Then
+                                    ' Timestamp units per sample index. For a 0.001 s
+                                    ' period and factor 1 this is 1000, so index 5 is
+                                    ' stamped 5000. With factor 1000 it becomes 1.
+                                    Dim tfact As Double = 1000000 * sampleRateInSecs / timeStampFactor
+                                    Dim tsamp As UInt32 = CUInt(i * tfact)
+                                    'Write the first item of the point which is the record ID 
+                                    bw.Write(CUInt(i + 1))
+                                    If RecIdErrors Then
+                                        recstr = recstr & CUInt(i + 1) & ","
                                     End If
-                                    If channelMult(c) > Math.Pow(10, -10) Then
-                                        Try
-                                            ' For example, 300.4 with multiplier 0.01 gives
-                                            ' 30040. A value outside the Int16 range throws, and
-                                            ' the function returns False with the file partly
-                                            ' written.
-                                            bw.Write(CShort(dataPt / channelMult(c)))
-                                            If RecIdErrors Then
-                                                recstr = recstr & CInt(CShort(dataPt / channelMult(c))) & ","
-                                            End If
-                                        Catch ex As Exception
-                                            EventUtils.AddExceptionToEventLog(ex, False)
-                                            Return False
-                                        End Try
-                                    Else 'mult could be negative if the value param is not set
-                                        bw.Write(CShort(0))
+                                    'Write the second item, timestamp
+                                    bw.Write(tsamp)
+                                    If RecIdErrors Then
+                                        recstr = recstr & tsamp & ","
+                                    End If
+                                    ptStarted = True
+                                End If
+                                If channelMult(c) > Math.Pow(10, -10) Then
+                                    Try
+                                        ' For example, 300.4 with multiplier 0.01 gives
+                                        ' 30040. A value outside the Int16 range throws, and
+                                        ' the function returns False with the file partly
+                                        ' written.
+                                        bw.Write(CShort(dataPt / channelMult(c)))
                                         If RecIdErrors Then
-                                            recstr = recstr & "0,"
+                                            recstr = recstr & CInt(CShort(dataPt / channelMult(c))) & ","
                                         End If
+                                    Catch ex As Exception
+                                        EventUtils.AddExceptionToEventLog(ex, False)
+                                        Return False
+                                    End Try
+                                Else 'mult could be negative if the value param is not set
+                                    bw.Write(CShort(0))
+                                    If RecIdErrors Then
+                                        recstr = recstr & "0,"
                                     End If
                                 End If
                             Next

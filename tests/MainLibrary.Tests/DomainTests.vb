@@ -147,6 +147,19 @@ Public Class DomainTests
         Assert.Contains("17/12/2026,04:05:06.007", lines)
     End Sub
 
+    ''' <summary>A COMTRADE data file (.dat) keeps every record at its full size when one channel's value of a sample cannot be had.</summary>
+    <Fact>
+    Public Sub ComtradeDataKeepsEveryRecordWhenAValueIsMissing()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".dat")
+        Assert.True(ComTradeFile.Data.Save(file, Nothing, Function(chl As Integer, i As Integer, ByRef value As Double, ByRef eod As Boolean, o As Object)
+                                                             eod = i = 3
+                                                             value = i
+                                                             Return Not (chl = 1 AndAlso i = 1)
+                                                         End Function, 2, 0.001, 1, New List(Of Double) From {0.01, 0.01}))
+        ' Three records of a record number, a timestamp and two values.
+        Assert.Equal(3L * (4 + 4 + 2 + 2), New FileInfo(file).Length)
+    End Sub
+
     ''' <summary>Each graph of a real-time graph worker gets every point of its own mapping, the last partial batch too.</summary>
     <Fact>
     Public Sub EachGraphGetsAllItsOwnPoints()
