@@ -305,31 +305,31 @@ Public NotInheritable Class ComTradeUtils
                             Dim dataGenerated As Boolean = False
                             Dim debugL As String = String.Empty
                             For c As Integer = 0 To channelCount - 1
-                                If fnGetData(c, index, pt, isEndOfData, userObj) Then
-                                    If isEndOfData Then
-                                        Exit Do
+                                ' A value the callback cannot give is written as 0, so every record keeps its size.
+                                If Not fnGetData(c, index, pt, isEndOfData, userObj) Then pt = 0
+                                If isEndOfData Then
+                                    Exit Do
+                                Else
+                                    If dataGenerated = False Then
+                                        Dim usec As Double = (1000000.0 * sampleRateInSecs) / timeStampFactor
+                                        Dim timestamp As UInt32 = CUInt(index * usec)
+                                        writer.Write(CType(index + 1, UInt32))
+                                        If writeDebug Then debugL &= CType(index + 1, UInt32) & ","
+                                        writer.Write(timestamp)
+                                        If writeDebug Then debugL &= timestamp & ","
+                                        dataGenerated = True
+                                    End If
+                                    If channelMult(c) > 0.0000000001 Then
+                                        Try
+                                            writer.Write(CType(pt / channelMult(c), Int16))
+                                            If writeDebug Then debugL &= CType(pt / channelMult(c), Int16) & ","
+                                        Catch ex As Exception
+                                            EventUtils.AddExceptionToEventLog(ex, False)
+                                            Return False
+                                        End Try
                                     Else
-                                        If dataGenerated = False Then
-                                            Dim usec As Double = (1000000.0 * sampleRateInSecs) / timeStampFactor
-                                            Dim timestamp As UInt32 = CUInt(index * usec)
-                                            writer.Write(CType(index + 1, UInt32))
-                                            If writeDebug Then debugL &= CType(index + 1, UInt32) & ","
-                                            writer.Write(timestamp)
-                                            If writeDebug Then debugL &= timestamp & ","
-                                            dataGenerated = True
-                                        End If
-                                        If channelMult(c) > 0.0000000001 Then
-                                            Try
-                                                writer.Write(CType(pt / channelMult(c), Int16))
-                                                If writeDebug Then debugL &= CType(pt / channelMult(c), Int16) & ","
-                                            Catch ex As Exception
-                                                EventUtils.AddExceptionToEventLog(ex, False)
-                                                Return False
-                                            End Try
-                                        Else
-                                            writer.Write(CType(0, Int16))
-                                            If writeDebug Then debugL &= 0 & ","
-                                        End If
+                                        writer.Write(CType(0, Int16))
+                                        If writeDebug Then debugL &= 0 & ","
                                     End If
                                 End If
                             Next

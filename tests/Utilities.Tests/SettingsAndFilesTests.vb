@@ -135,6 +135,21 @@ Public Class SettingsAndFilesTests
         End Try
     End Sub
 
+    ''' <summary>Export > COMTRADE: the data file (.dat) keeps every record at its full size when one channel's value of a sample cannot be had.</summary>
+    <Fact>
+    Public Sub ComtradeDataKeepsEveryRecordWhenAValueIsMissing()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".dat")
+        Dim cfg As New ComTradeUtils.ConfigFile With {.SampleRateSec = 0.001F, .PointCount = 3, .TimeStampFactor = 1}
+        Assert.True(cfg.Save(file, New List(Of ComTradeUtils.ConfigChannel) From {New ComTradeUtils.ConfigChannel With {.Multiplier = 0.01}, New ComTradeUtils.ConfigChannel With {.Multiplier = 0.01}}))
+        Assert.True(ComTradeUtils.DataFile.Save(file, Nothing, Function(chl As Integer, i As Integer, ByRef value As Double, ByRef eod As Boolean, o As Object)
+                                                                   eod = i = 3
+                                                                   value = i
+                                                                   Return Not (chl = 1 AndAlso i = 1)
+                                                               End Function, cfg))
+        ' Three records of a record number, a timestamp and two values.
+        Assert.Equal(3L * (4 + 4 + 2 + 2), New FileInfo(file).Length)
+    End Sub
+
     ''' <summary>The communication metrics screen: Reset clears every counter, and a side not counted yet adds nothing.</summary>
     <Fact>
     Public Sub MetricTotalsCountOnlyTrafficSinceTheReset()
