@@ -64,9 +64,9 @@ Public Class EZIPAddressControl
 
             ShowWarning(Me.uiIP4, String.Empty)
 
-            ' A negative or non-numeric string throws out of this method. For "16909060", the
-            ' bytes come back lowest first as 04 03 02 01 00 00 00 00.
-            Dim ips As Byte() = BitConverter.GetBytes(Convert.ToUInt64(val))
+            ' A negative or non-numeric string throws out of this method; a blank one reads as 0.
+            ' For "16909060", the bytes come back lowest first as 04 03 02 01 00 00 00 00.
+            Dim ips As Byte() = BitConverter.GetBytes(If(String.IsNullOrEmpty(val), 0UL, Convert.ToUInt64(val)))
 
             ' Need to stick them in backwards,
             Dim revips = New Byte(3) {}

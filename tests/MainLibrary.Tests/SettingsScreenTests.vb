@@ -285,6 +285,16 @@ Public Class SettingsScreenTests
         Assert.Equal("True", saved)
     End Sub
 
+    ''' <summary>A blank address from the settings, with no blank warning asked for, shows as 0.0.0.0.</summary>
+    <Fact>
+    Public Sub IPAddressShowsABlankValueAsZeros()
+        Using ip As New EZIPAddressControl()
+            ip.DXSetValue("16909060")
+            ip.DXSetValue("")
+            Assert.Equal("0.0.0.0", ip.IPAddressText)
+        End Using
+    End Sub
+
     ''' <summary>Find in a window the dialog does not offer (Mainline Execution, not a FCIM or BCM device) finds the focused block there.</summary>
     <Fact>
     Public Sub FindInAWindowTheDialogDoesNotOfferFindsTheFocusedBlock()
