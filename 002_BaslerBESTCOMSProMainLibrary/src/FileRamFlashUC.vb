@@ -156,14 +156,11 @@ Public Class FileRamFlashUC
             If enableFile <> uiRBFile.Enabled Then
                 Dim CurrentState As Boolean = uiRBFile.Checked
                 uiRBFile.Enabled = enableFile
-                ' A checked button that becomes enabled is recorded as the current choice, and the
-                ' method stops. RAM and Flash are then not updated in this call, although Finally
-                ' still clears the flag.
+                ' A checked button that becomes enabled is recorded as the current choice.
                 If enableFile And CurrentState Then
                     uiRBFile.Checked = True
                     IgnoreCheckedChanged = False
                     _currentConfig = ConfigType.FileCfg
-                    Exit Sub
                 ElseIf (Not enableFile) And CurrentState Then
                     uiRBFile.Checked = False
                 Else
@@ -178,7 +175,6 @@ Public Class FileRamFlashUC
                     uiRBRam.Checked = True
                     IgnoreCheckedChanged = False
                     _currentConfig = ConfigType.RamCfg
-                    Exit Sub
                 ElseIf (Not enableRAM) And CurrentState Then
                     uiRBRam.Checked = False
                 Else
@@ -193,7 +189,6 @@ Public Class FileRamFlashUC
                     uiRBFlash.Checked = True
                     IgnoreCheckedChanged = False
                     _currentConfig = ConfigType.FlashCfg
-                    Exit Sub
                 ElseIf (Not enableFlash) And CurrentState Then
                     uiRBFlash.Checked = False
                 Else

@@ -295,6 +295,19 @@ Public Class SettingsScreenTests
         End Using
     End Sub
 
+    ''' <summary>File, checked while its screen's rules had disabled it, comes back with RAM and Flash taken away in the same call.</summary>
+    <Fact>
+    Public Sub FileRamFlashTakesEveryStateOfOneCall()
+        Using frf As New FileRamFlashUC()
+            frf.ConfigurationType = ConfigType.FileCfg
+            frf.Controls.Find("uiRBFile", True).Single().Enabled = False
+            frf.UpdateAvailableState(True, False, False)
+            Dim file, ram, flash As Boolean
+            frf.GetEnabledStates(file, ram, flash)
+            Assert.Equal({True, False, False}, {file, ram, flash})
+        End Using
+    End Sub
+
     ''' <summary>Find in a window the dialog does not offer (Mainline Execution, not a FCIM or BCM device) finds the focused block there.</summary>
     <Fact>
     Public Sub FindInAWindowTheDialogDoesNotOfferFindsTheFocusedBlock()
