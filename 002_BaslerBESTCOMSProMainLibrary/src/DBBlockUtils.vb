@@ -373,16 +373,16 @@ Public Class DBBlockUtils
     End Function
 
     Public Function BlockExistsInAnyConfiguration(name As String) As Boolean
-        ' Returns True only when the block is assigned in STANDARD, A and B alike. A single miss
+        ' Returns True when the block is assigned in STANDARD, A or B. Only a miss in all three
         ' gives False.
-        If BlockExistsInConfiguration(name, ConfigType.STANDARD) = False Then
-            Return False
-        ElseIf BlockExistsInConfiguration(name, ConfigType.A) = False Then
-            Return False
-        ElseIf BlockExistsInConfiguration(name, ConfigType.B) = False Then
-            Return False
+        If BlockExistsInConfiguration(name, ConfigType.STANDARD) Then
+            Return True
+        ElseIf BlockExistsInConfiguration(name, ConfigType.A) Then
+            Return True
+        ElseIf BlockExistsInConfiguration(name, ConfigType.B) Then
+            Return True
         End If
-        Return True
+        Return False
     End Function
 
     Public Function DoViewBlocksExistForAnyConfigType(formName As String) As Boolean
