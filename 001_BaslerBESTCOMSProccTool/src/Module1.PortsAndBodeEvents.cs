@@ -998,13 +998,14 @@ internal partial class Module1
     internal static unsafe void BootDlgGetModuleState(CBootDlg* self) => Module1.AfxGetModuleState();
 
     /// <summary>
-    /// Takes a DC of the dialog window and repaints it with UpdateColors using that DC's output
-    /// handle.
+    /// Takes a DC of the dialog window, repaints it with UpdateColors using that DC's output
+    /// handle, and releases the DC.
     /// </summary>
     internal static unsafe void BootDlgOnSetFocus(CBootDlg* self, CWnd* pFocusWnd)
     {
         CDC* cdc = Module1.hoe(Module1.GetDC(*(int*) ((IntPtr) self + 32)));
         Module1.UpdateColors(*(int*) ((IntPtr) cdc + 4));
+        Module1.CWnd_ReleaseDC((CWnd*) self, cdc);
     }
 
     internal static unsafe int DialogCreate(CDialog* self, uint nIDTemplate, CWnd* pParentWnd)
