@@ -136,14 +136,15 @@ Friend MustInherit Class BaseEvent : Implements IEvent
 #Region "Methods"
 
     ''' <summary>
-    ''' Only the channel list is emptied here. Header fields, TotalSamples, the assignment lists
-    ''' and ErrorString keep their values until a parse step overwrites them.
+    ''' Only the channel list and ChannelCount are emptied here. Header fields, TotalSamples, the
+    ''' assignment lists and ErrorString keep their values until a parse step overwrites them.
     ''' </summary>
     Protected Sub Clear()
 
         If _channels IsNot Nothing Then
             _channels.Clear()
         End If
+        ChannelCount = 0
 
     End Sub
 

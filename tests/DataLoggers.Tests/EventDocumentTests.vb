@@ -437,6 +437,33 @@ Public Class EventDocumentTests
         End Using
     End Sub
 
+    ''' <summary>Reads a text file again into the event the document opened, as a second file is read; returns whether it opened.</summary>
+    Private Shared Function ReadAgain(doc As IEventDocument, fileName As String) As Boolean
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim ev As Object = doc.GetType().GetField("_event", flags).GetValue(doc)
+        Return CBool(ev.GetType().GetMethod("OpenTextFile", flags).Invoke(ev, {fileName}))
+    End Function
+
+    ''' <summary>A data log followed by a file of the same log without its data rows: that file opens with no channels.</summary>
+    <Fact>
+    Public Sub SecondDataLogFileWithoutDataOpensWithNoChannels()
+        Dim fileName As String = WriteTextLog("Data Logged: ")
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(fileName, IEventDocument.EventDataType.DataLogger)
+            File.WriteAllLines(fileName, File.ReadAllLines(fileName).Take(7))
+            Assert.False(ReadAgain(doc, fileName))
+            Assert.Equal(0, doc.GetChannelCount())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SsePlotReadAgainKeepsItsData()
+        Dim fileName As String = WriteSsePlot("plot.txt", SSE_BLOCK_LINE)
+        Using doc As IEventDocument = DocumentFactory.OpenDocument(fileName, IEventDocument.EventDataType.SSEBlockEvent)
+            Assert.True(ReadAgain(doc, fileName))
+            Assert.Equal({-10.0F, -45.0F}, doc.Channels(2).ChannelData)
+        End Using
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
