@@ -178,12 +178,12 @@ Partial Friend Class GphChannelHeaderUC
 		If Not _ignoreEvents Then
 			_gcuc.ProcessAction(GphChannelUCActionEnum.Zoom, uiTBSelChannelZoom.Value)
 			' A zoom of 0 is shown as 1, e.g. zoom 20 with factor 5 shows "x 100%".
-			Me.uiToolTip.SetToolTip(Me.uiTBSelChannelZoom, String.Format("x {0}%", (If(uiTBSelChannelZoom.Value = 0, 1, uiTBSelChannelZoom.Value)) * CInt(uiZoomFactor.Text)))
+			Me.uiToolTip.SetToolTip(Me.uiTBSelChannelZoom, String.Format("x {0}%", (If(uiTBSelChannelZoom.Value = 0, 1, uiTBSelChannelZoom.Value)) * CSng(uiZoomFactor.Text)))
 		End If
 	End Sub
 
 	Private Sub uiZoomFactor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiZoomFactor.SelectedIndexChanged
-		_gcuc.SetOption(GraphOption.ZoomFactor, CInt(uiZoomFactor.Text), True)
+		_gcuc.SetOption(GraphOption.ZoomFactor, CSng(uiZoomFactor.Text), True)
 	End Sub
 
 #End Region

@@ -1558,9 +1558,9 @@ Partial Friend Class GphChannelUC
             yOffset = ZGphUtils.GetCurveYStart(uiGph, crv.Id.ToString())
         End If
 
-        crv.ZoomFactor = Options.ValueInteger(GraphOption.ZoomFactor, 0).ToString
+        crv.ZoomFactor = Options.ValueNumeric(GraphOption.ZoomFactor, 0).ToString
 
-        newScale = crv.LineGain + (((crv.LineGain * zoomValue / 100) * Options.ValueInteger(GraphOption.ZoomFactor, 0)))
+        newScale = crv.LineGain + (((crv.LineGain * zoomValue / 100) * Options.ValueNumeric(GraphOption.ZoomFactor, 0)))
 
         ' Redraws only when the scale changes by more than 1e-10.
         If Math.Abs(newScale - crv.ZoomScale) > (10 ^ -10) Then
@@ -1573,7 +1573,7 @@ Partial Friend Class GphChannelUC
             ZGphUtils.Refresh(uiGph)
 
             crv.ZoomVal = zoomValue.ToString
-            crv.ZoomFactor = Options.ValueInteger(GraphOption.ZoomFactor, 0).ToString
+            crv.ZoomFactor = Options.ValueNumeric(GraphOption.ZoomFactor, 0).ToString
             crv.ZoomScale = newScale
             UpdateScaleInfo(crv.Id)
 

@@ -206,6 +206,25 @@ Public Class EventDocumentTests
         Assert.DoesNotContain(" Error ", File.ReadAllText(logFile.FullPath))
     End Sub
 
+    ''' <summary>The selected channel zoomed 100 steps (twice its height at factor 1) takes 1.5 times its height at factor .5.</summary>
+    <Fact>
+    Public Sub FractionalZoomFactorZoomsTheSelectedChannel()
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        DocumentFactory.ShowDocument(WriteTextLog("Data Logged: "), Nothing, IEventDocument.EventDataType.DataLogger)
+        Dim view As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+        Try
+            Dim curve As ZedGraph.CurveItem = FindGraph(view).GraphPane.CurveList.First(Function(c) CStr(c.Tag) = "0")
+            Dim height As Func(Of Double) = Function() curve.Points(2).Y - curve.Points(0).Y
+            Dim plain As Double = height()
+            CType(view.Controls.Find("uiTBSelChannelZoom", True).Single(), TrackBar).Value = 100
+            CType(view.Controls.Find("uiZoomFactor", True).Single(), ComboBox).SelectedItem = ".5"
+            Assert.Equal(1.5 * plain, height(), 6)
+        Finally
+            view.Close()
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveMainLibrary
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Rows of numbers with no header: a data log asks whether to read on (the user answers No),
     ''' an SSE plot finds no data. Neither opens a view.
