@@ -48,15 +48,15 @@ Friend Class WhiteNoiseResponseDownLoader
                 headerData = connection.ReadDevice(noiseSourceTable.StartAddress, noiseSourceTable.ByteCount)
 
                 ' At least 14 bytes are needed for the UInt32 fields at offsets 2, 6 and 10 (10 +
-                ' 4 = 14). The timestamp at offset 14 is parsed only when more than 31 bytes are
-                ' present.
+                ' 4 = 14). The start and end times at offsets 14 and 22 are parsed only when more
+                ' than 31 bytes are present.
                 If headerData IsNot Nothing AndAlso headerData.Status = ConnectStatus.Success AndAlso headerData.Count > 13 Then
                     startAddress = headerData.ReadUInt32(2)
                     Dim physicalquantity = headerData.ReadUInt32(6)
                     endAddress = headerData.ReadUInt32(10)
                     If headerData.Count > 31 Then
                         doc.EventData.StartTime = TimeUtils.ParseDateTime(headerData, 14)
-                        doc.EventData.EndTime = TimeUtils.ParseDateTime(headerData, 14)
+                        doc.EventData.EndTime = TimeUtils.ParseDateTime(headerData, 22)
                     End If
                     noiseSourceReadSucessful = True
                 End If

@@ -483,6 +483,47 @@ Public Class EventDocumentTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Stands in for a device connection, its tables and the wait dialog: ReadDevice gives the
+    ''' header, GetDeviceTable a table of its size, and any other call its type's default.
+    ''' </summary>
+    Private Class DeviceStub
+        Inherits Runtime.Remoting.Proxies.RealProxy
+
+        Private ReadOnly _header As Byte()
+
+        Public Sub New(type As Type, header As Byte())
+            MyBase.New(type)
+            _header = header
+        End Sub
+
+        Public Overrides Function Invoke(msg As Runtime.Remoting.Messaging.IMessage) As Runtime.Remoting.Messaging.IMessage
+            Dim request = CType(msg, Runtime.Remoting.Messaging.IMethodCallMessage)
+            Dim returnType As Type = CType(request.MethodBase, Reflection.MethodInfo).ReturnType
+            Dim result As Object = If(returnType.IsValueType AndAlso returnType IsNot GetType(Void), Activator.CreateInstance(returnType), Nothing)
+            Select Case request.MethodName
+                Case "GetDeviceTable" : result = New DeviceStub(GetType(Basler.BESTCOMSPro.Communications.IDeviceTable), _header).GetTransparentProxy()
+                Case "ReadDevice" : result = New Basler.BESTCOMSPro.Communications.DeviceReadData(_header, 0UI, False)
+                Case "get_ByteCount" : result = _header.Length
+            End Select
+            Return New Runtime.Remoting.Messaging.ReturnMessage(result, Nothing, 0, request.LogicalCallContext, request)
+        End Function
+    End Class
+
+    ''' <summary>A white noise header with its start time at offset 14 and its end time, 30 s later, at offset 22.</summary>
+    <Fact>
+    Public Sub WhiteNoiseDownloadTakesTheEndTimeFromTheHeader()
+        ' Month, day, year after 2000, hour, minute, second, then the milliseconds in two bytes.
+        Dim header As Byte() = New Byte(13) {}.Concat({12, 1, 26, 10, 20, 30, 1, 244, 12, 1, 26, 10, 21, 0, 0, 0, 0, 0}.Select(Function(b) CByte(b))).ToArray()
+        Dim asm As Reflection.Assembly = GetType(DocumentFactory).Assembly
+        Using doc As IEventDocument = CType(Activator.CreateInstance(asm.GetType("Basler.BESTCOMSPro.DataLoggers.WhiteNoiseDocument")), IEventDocument),
+              downloader As IDisposable = CType(Activator.CreateInstance(asm.GetType("Basler.BESTCOMSPro.DataLoggers.WhiteNoiseResponseDownLoader"), True), IDisposable)
+            downloader.GetType().GetMethod("DownloadDeviceData").Invoke(downloader, {New DeviceStub(GetType(Basler.BESTCOMSPro.Utilities.IStatusView), header).GetTransparentProxy(),
+                New DeviceStub(GetType(Basler.BESTCOMSPro.Communications.IConnection), header).GetTransparentProxy(), doc, Threading.CancellationToken.None})
+            Assert.Equal(New DateTime(2026, 12, 1, 10, 21, 0), doc.EndTime)
+        End Using
+    End Sub
+
     Private Shared Function FindGraph(parent As Control) As ZedGraph.ZedGraphControl
         For Each child As Control In parent.Controls
             Dim graph As ZedGraph.ZedGraphControl = If(TryCast(child, ZedGraph.ZedGraphControl), FindGraph(child))
