@@ -142,7 +142,11 @@ Friend Class MemoryViewControl
       Dim errorText As String = String.Empty
       Dim newVal As String = e.FormattedValue.ToString
       If Not String.IsNullOrEmpty(newVal) Then
-         If e.ColumnIndex <> uiData.ColumnCount - 1 And Not ValidateCellData(newVal, errorText) Then
+         ' Only the cell being edited is checked, as only it is written (CellValidated).
+         If e.ColumnIndex <> uiData.ColumnCount - 1 And e.ColumnIndex = _editingColumn And e.RowIndex = _editingRow And Not ValidateCellData(newVal, errorText) Then
+            ' The edit stays open with the error shown, so CellValidated writes nothing.
+            uiDataSetError(e.RowIndex, errorText)
+            e.Cancel = True
          End If
 
       End If

@@ -66,6 +66,24 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>A value too long for a byte, 1234 typed at 0x2 in the memory view, is refused: the device keeps its bytes at 0x2 and 0x3.</summary>
+    <Fact>
+    Public Sub AValueTooLongForAByteIsNotWrittenToTheDevice()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open(change:=True)
+            Dim control As Object = Nothing
+            Dim grid As DataGridView = ReadMemoryView(device.Shell.MdiChildren.Single(), control)
+            Dim before As Byte() = device.Connection.ReadDevice(2, 2).Buffer.ToArray()
+            CType(control.GetType().GetProperty("uiViewEditMode", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), DevExpress.XtraBars.BarCheckItem).Checked = True
+            grid.CurrentCell = grid(2, 0)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "1234"
+            grid.EndEdit()
+            Assert.Equal(before, device.Connection.ReadDevice(2, 2).Buffer.ToArray())
+        End Using
+    End Sub
+
     ''' <summary>At security level 1 a click on the memory view's View Edit Mode leaves its cells closed to typing.</summary>
     <Fact>
     Public Sub TheMemoryViewTakesNoEditModeAtLevelOne()
