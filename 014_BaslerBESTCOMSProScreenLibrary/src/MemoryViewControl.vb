@@ -312,26 +312,32 @@ Friend Class MemoryViewControl
 
       Dim endAddress As Long
 
-      ' The text carries a two-character prefix such as "0x". With nothing after it, the previous
-      ' start address is kept.
-      If uiStartAddress.EditValue.ToString.Length > 2 Then
-         _startAddress = Long.Parse(uiStartAddress.EditValue.ToString.Substring(2), System.Globalization.NumberStyles.AllowHexSpecifier)
-      End If
+      Try
+         ' The text carries a two-character prefix such as "0x". With nothing after it, the previous
+         ' start address is kept.
+         If uiStartAddress.EditValue.ToString.Length > 2 Then
+            _startAddress = Long.Parse(uiStartAddress.EditValue.ToString.Substring(2), System.Globalization.NumberStyles.AllowHexSpecifier)
+         End If
 
-      If uiEndAddressRadio.Checked Then
-         endAddress = Long.Parse(uiEndAddress.EditValue.ToString.Substring(2), System.Globalization.NumberStyles.AllowHexSpecifier)
-         ' The end address is exclusive: 0x0 to 0x100 reads 256 bytes.
-         _byteCount = Convert.ToInt32(endAddress - _startAddress)
-      Else
-         _byteCount = Convert.ToInt32(uiNumBytes.EditValue)
-         endAddress = _startAddress + _byteCount
-      End If
+         If uiEndAddressRadio.Checked Then
+            endAddress = Long.Parse(uiEndAddress.EditValue.ToString.Substring(2), System.Globalization.NumberStyles.AllowHexSpecifier)
+            ' The end address is exclusive: 0x0 to 0x100 reads 256 bytes.
+            _byteCount = Convert.ToInt32(endAddress - _startAddress)
+         Else
+            _byteCount = Convert.ToInt32(uiNumBytes.EditValue)
+            endAddress = _startAddress + _byteCount
+         End If
 
-      If uiDisplayMode.SelectedIndex > 0 Then
-         ' Index 1 (words) gives 2 bytes per item and index 2 (double words) gives 4. Bytes need
-         ' no alignment.
-         SetVariablesForMode(uiDisplayMode.SelectedIndex * 2)
-      End If
+         If uiDisplayMode.SelectedIndex > 0 Then
+            ' Index 1 (words) gives 2 bytes per item and index 2 (double words) gives 4. Bytes need
+            ' no alignment.
+            SetVariablesForMode(uiDisplayMode.SelectedIndex * 2)
+         End If
+      Catch ex As Exception
+         ' A mistyped address or count, such as 0x1O0, reads nothing.
+         MessageBox.Show(DEFAULT_ERROR_TEXT)
+         Exit Sub
+      End Try
 
       ReadMemory()
    End Sub

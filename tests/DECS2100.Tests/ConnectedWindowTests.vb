@@ -84,6 +84,32 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>Read with a mistyped start address, 0x1O0 (a letter O), tells the user the entry is not valid and reads nothing.</summary>
+    <Fact>
+    Public Sub AMistypedStartAddressIsReportedWhenReadIsPressed()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open()
+            Dim control As Object = Nothing
+            ReadMemoryView(device.Shell.MdiChildren.Single(), control)
+            control.GetType().GetProperty("uiStartAddress", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control).EditValue = "0x1O0"
+            Dim told As Boolean = False
+            Dim answer As EventHandler = Sub(sender, e)
+                                             Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(form) form.GetType().Name = "MessageBoxForm" AndAlso form.Visible)
+                                             If box Is Nothing Then Return
+                                             told = True
+                                             box.Close()
+                                         End Sub
+            AddHandler Application.Idle, answer
+            Try
+                CType(control.GetType().GetProperty("uiRead", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), Button).PerformClick()
+            Finally
+                RemoveHandler Application.Idle, answer
+            End Try
+            Assert.True(told)
+        End Using
+    End Sub
+
     ''' <summary>At security level 1 a click on the memory view's View Edit Mode leaves its cells closed to typing.</summary>
     <Fact>
     Public Sub TheMemoryViewTakesNoEditModeAtLevelOne()
