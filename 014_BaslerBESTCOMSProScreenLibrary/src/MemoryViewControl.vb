@@ -478,7 +478,8 @@ Friend Class MemoryViewControl
             uiData.ResumeLayout()
          End If
 
-         If uiEnableRefresh.Checked Then
+         ' A read still running when the view was closed finds its timer released by Cleanup.
+         If uiEnableRefresh.Checked AndAlso _timer IsNot Nothing Then
             _timer.Start()
          End If
 
