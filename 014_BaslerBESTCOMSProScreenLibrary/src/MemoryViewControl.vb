@@ -51,9 +51,10 @@ Friend Class MemoryViewControl
 
    Private Sub uiData_CellValidated(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles uiData.CellValidated
       Try
-         ' Validation fires for any cell the user leaves. Only the cell recorded in CellBeginEdit
-         ' is written, and CellEndEdit clears that record.
-         If _editingColumn <> e.ColumnIndex Or _editingRow <> e.RowIndex Then
+         ' Validation fires for any cell the user leaves, and for a cell being typed in when a read
+         ' rebuilds the grid (DisableValidation), which writes nothing. Only the cell recorded in
+         ' CellBeginEdit is written, and CellEndEdit clears that record.
+         If DisableValidation Or _editingColumn <> e.ColumnIndex Or _editingRow <> e.RowIndex Then
             Exit Sub
          End If
 

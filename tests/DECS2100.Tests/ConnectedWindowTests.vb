@@ -110,6 +110,35 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With auto refresh on (interval 0), a value being typed when the refresh shows its read, 5 of 5A at 0x2, is not
+    ''' written to the device.
+    ''' </summary>
+    <Fact>
+    Public Sub AValueBeingTypedWhenTheAutoRefreshShowsItsReadIsNotWritten()
+        Using device As New ConnectedDevice(withShell:=True)
+            device.Connection.ConnectionParms.ViewMemoryOnly = True
+            device.Open(change:=True)
+            Dim control As Object = Nothing
+            Dim grid As DataGridView = ReadMemoryView(device.Shell.MdiChildren.Single(), control)
+            Dim before As Byte = device.Connection.ReadDevice(2, 1).Buffer.Single()
+            Dim item As Func(Of String, Object) = Function(name) control.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control)
+            CType(item("uiViewEditMode"), DevExpress.XtraBars.BarCheckItem).Checked = True
+            item("uiRefreshInterval").EditValue = 0
+            CType(item("uiEnableRefresh"), CheckBox).Checked = True
+            grid.CurrentCell = grid(2, 0)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "5"
+            Dim until As Date = Now.AddSeconds(10)
+            While grid.IsCurrentCellInEditMode AndAlso Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.False(grid.IsCurrentCellInEditMode)
+            Assert.Equal(before, device.Connection.ReadDevice(2, 1).Buffer.Single())
+        End Using
+    End Sub
+
     ''' <summary>At security level 1 a click on the memory view's View Edit Mode leaves its cells closed to typing.</summary>
     <Fact>
     Public Sub TheMemoryViewTakesNoEditModeAtLevelOne()
