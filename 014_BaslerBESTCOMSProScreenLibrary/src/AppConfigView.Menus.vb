@@ -522,7 +522,7 @@ Partial Public Class AppConfigView
 
                 If blockToShow IsNot Nothing Then
                     ' The config type comes from the clicked column. Columns that are not File,
-                    ' RAM or Flash input fall back to RAM.
+                    ' RAM or Flash input or description fall back to RAM.
                     user_val = portDialog.ShowDialog(Me, _controller.App, blockToShow, GetConfigTypeBasedOnHeaderColumnDisplayText(_currentHitInfo.Column.FieldName), True, True)
 
                     If user_val = Windows.Forms.DialogResult.OK Then
@@ -672,18 +672,18 @@ Partial Public Class AppConfigView
     End Sub
 
     ''' <summary>
-    ''' This maps an IO input column's field name to its ConfigType, for example Flash_Input to
-    ''' Flash. Any other field name, including the description columns, maps to RAM.
+    ''' This maps an IO input or description column's field name to its ConfigType, for example
+    ''' Flash_Input or Flash_User_Description to Flash. Any other field name maps to RAM.
     ''' </summary>
     Private Shared Function GetConfigTypeBasedOnHeaderColumnDisplayText(ByVal columnHeaderText As String) As ConfigType
         Dim origConfig As ConfigType
 
         Select Case columnHeaderText
-            Case AppConfigController.IOColumns.RAM_Input.ToString
+            Case AppConfigController.IOColumns.RAM_Input.ToString, AppConfigController.IOColumns.RAM_User_Description.ToString
                 origConfig = ConfigType.RAM
-            Case AppConfigController.IOColumns.Flash_Input.ToString
+            Case AppConfigController.IOColumns.Flash_Input.ToString, AppConfigController.IOColumns.Flash_User_Description.ToString
                 origConfig = ConfigType.Flash
-            Case AppConfigController.IOColumns.File_Input.ToString
+            Case AppConfigController.IOColumns.File_Input.ToString, AppConfigController.IOColumns.File_User_Description.ToString
                 origConfig = ConfigType.File
             Case Else
                 origConfig = ConfigType.RAM

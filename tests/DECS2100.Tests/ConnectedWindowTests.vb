@@ -298,6 +298,49 @@ Public Class ConnectedWindowTests
         End Using
     End Sub
 
+    ''' <summary>Copy To File chosen on an input's Flash description cell copies its Flash assignment to the File, not its RAM one.</summary>
+    <Fact>
+    Public Sub CopyToFileOnTheFlashDescriptionCopiesTheFlashAssignment()
+        AddHandler Application.Idle, AddressOf AnswerNoToSaving
+        Try
+            Using device As New ConnectedDevice()
+                Dim app As Domain = device.Open(change:=True)
+                Dim setpoint As Basler.BESTCOMSPro.ccTool.App.IBlockIO = app.BlockList.GetBlock("AVR").FindInput("SETPOINT")
+                setpoint.UpdateAssignment(New Basler.BESTCOMSPro.ccTool.App.Assignment("77", setpoint.DataType, Basler.BESTCOMSPro.Utilities.NumberBaseType.Decimal), Basler.BESTCOMSPro.Utilities.ConfigType.Flash)
+                ChooseOnAppConfigCell(app, "SETPOINT", "Flash_User_Description", "mnuCopyToFile")
+                Assert.Equal("77", setpoint.get_Assignment(Basler.BESTCOMSPro.Utilities.ConfigType.File).StringValue)
+            End Using
+        Finally
+            RemoveHandler Application.Idle, AddressOf AnswerNoToSaving
+        End Try
+    End Sub
+
+    ''' <summary>The Application Config View's menu item chosen after a right click in the cell of this AVR port and column.</summary>
+    Private Shared Sub ChooseOnAppConfigCell(ByVal app As Domain, ByVal port As String, ByVal field As String, ByVal item As String)
+        Dim controller As BaseDataController = CType(app.CreateController("AppConfigController"), BaseDataController)
+        controller.Initialize(app, New TreeViewCollection.TreeViewItem With {.ControllerName = "AppConfigController", .ViewName = "AppConfigView", .TreeNodeName = "Application Config View", .ViewNameSuffix = String.Empty, .IsValidScreen = True, .IsScreenReady = True, .ViewType = TreeViewCollection.TreeViewLoadType.Settings})
+        Dim view As Control = controller.View
+        view.Show()
+        Dim blocks As DevExpress.XtraGrid.Views.Grid.GridView = CType(CType(view.Controls.Find("uiData", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim avr As Integer = Enumerable.Range(0, blocks.RowCount).Single(Function(i) CStr(blocks.GetRowCellValue(i, "Block_Name")) = "AVR")
+        blocks.ExpandMasterRow(avr, 0)
+        Application.DoEvents()
+        Dim ports As DevExpress.XtraGrid.Views.Grid.GridView = CType(blocks.GetDetailView(avr, 0), DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim row As Integer = Enumerable.Range(0, ports.RowCount).Single(Function(i) CStr(ports.GetRowCellValue(i, "Input_Output_Name")) = port)
+        Dim surface As DataGridView = CType(GetType(DevExpress.XtraGrid.Views.Base.BaseView).GetField("Surface", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ports), DataGridView)
+        ports.Focus()
+        Dim column As DataGridViewColumn = surface.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) TypeOf c.Tag Is DevExpress.XtraGrid.Columns.GridColumn AndAlso CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = field)
+        Dim cell As Drawing.Rectangle = surface.GetCellDisplayRectangle(column.Index, row, False)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(surface, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + 5, cell.Y + 5, 0)})
+        CType(view.GetType().GetProperty(item, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), ToolStripMenuItem).PerformClick()
+        controller.Destroy()
+    End Sub
+
+    ''' <summary>No to the question whether to save the changed settings, which closing the device's window asks.</summary>
+    Private Shared Sub AnswerNoToSaving(ByVal sender As Object, ByVal e As EventArgs)
+        Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)?.Controls.OfType(Of Button)().Single(Function(b) b.Text = "No").PerformClick()
+    End Sub
+
     ''' <summary>The View Explorer's node on this path of names chosen as the tree reports a click (its click timer's tick).</summary>
     Private Shared Sub ChooseInViewExplorer(ByVal app As Domain, ByVal ParamArray path As String())
         Dim explorer As MainMDITreeView = CType(GetType(MainMDIView).GetProperty("MeteringExplorer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(app.MainView), MainMDITreeView)
