@@ -761,7 +761,7 @@ Partial Public Class AppConfigView
                 _controller.ACTUtils.SetUserDescription(destConfigType, blockName, curPortNumber, curPortType, mView.GetRowCellValue(_currentHitInfo.RowHandle, sourceDescriptionColumn).ToString)
 
                 ' Only the focused row is updated after the description is set.
-                UpdateFocusedDescription(mView, blockName, destConfigType, curPortNumber, curPortType.ToString)
+                UpdateFocusedDescription(mView, blockName, destConfigType, curPortNumber, curPortTypeString)
             Else
                 blockName = mView.GetRowCellValue(_currentHitInfo.RowHandle, AppConfigController.MainColumns.Block_Name.ToString).ToString
 
