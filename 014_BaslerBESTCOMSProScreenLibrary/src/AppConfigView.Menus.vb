@@ -754,8 +754,8 @@ Partial Public Class AppConfigView
                         Exit Sub
                 End Select
 
-                If _currentHitInfo.Column.FieldName = AppConfigController.MainColumns.Flash_User_Description.ToString Then
-                    sourceDescriptionColumn = _currentHitInfo.Column.FieldName
+                If GetConfigTypeBasedOnHeaderColumnDisplayText(_currentHitInfo.Column.FieldName) = ConfigType.Flash Then
+                    sourceDescriptionColumn = AppConfigController.IOColumns.Flash_User_Description.ToString
                 End If
 
                 _controller.ACTUtils.SetUserDescription(destConfigType, blockName, curPortNumber, curPortType, mView.GetRowCellValue(_currentHitInfo.RowHandle, sourceDescriptionColumn).ToString)
@@ -775,8 +775,8 @@ Partial Public Class AppConfigView
                         Exit Sub
                 End Select
 
-                If _currentHitInfo.Column.FieldName = AppConfigController.MainColumns.Flash_User_Description.ToString Then
-                    sourceDescriptionColumn = _currentHitInfo.Column.FieldName
+                If GetConfigTypeBasedOnHeaderColumnDisplayText(_currentHitInfo.Column.FieldName) = ConfigType.Flash Then
+                    sourceDescriptionColumn = AppConfigController.MainColumns.Flash_User_Description.ToString
                 End If
 
                 ' The overload without port arguments sets the description of the block itself.

@@ -333,6 +333,24 @@ Public Class ConnectedWindowTests
         End Try
     End Sub
 
+    ''' <summary>Copy Description To File chosen on an assigned input's Flash input cell copies its Flash description, not its RAM one.</summary>
+    <Fact>
+    Public Sub CopyDescriptionToFileOnTheFlashInputCopiesTheFlashDescription()
+        AddHandler Application.Idle, AddressOf AnswerNoToSaving
+        Try
+            Using device As New ConnectedDevice()
+                Dim app As Domain = device.Open(change:=True)
+                Dim setpoint As Basler.BESTCOMSPro.ccTool.App.IBlockIO = app.BlockList.GetBlock("AVR").FindInput("SETPOINT")
+                setpoint.UpdateAssignment(New Basler.BESTCOMSPro.ccTool.App.Assignment("77", setpoint.DataType, Basler.BESTCOMSPro.Utilities.NumberBaseType.Decimal), Basler.BESTCOMSPro.Utilities.ConfigType.Flash)
+                setpoint.set_UserDescription(Basler.BESTCOMSPro.Utilities.ConfigType.Flash, "Flash text")
+                ChooseOnAppConfigCell(app, "SETPOINT", "Flash_Input", "mnuCopyDescriptionToFile")
+                Assert.Equal("Flash text", setpoint.get_UserDescription(Basler.BESTCOMSPro.Utilities.ConfigType.File))
+            End Using
+        Finally
+            RemoveHandler Application.Idle, AddressOf AnswerNoToSaving
+        End Try
+    End Sub
+
     ''' <summary>The Application Config View's menu item chosen after a right click in the cell of this AVR port and column.</summary>
     Private Shared Sub ChooseOnAppConfigCell(ByVal app As Domain, ByVal port As String, ByVal field As String, ByVal item As String)
         Dim controller As BaseDataController = CType(app.CreateController("AppConfigController"), BaseDataController)
