@@ -209,11 +209,11 @@ Friend Class EthernetHost
         query.Append("CreateDate, LastModified)")
         query.Append(String.Format(" values ({0}, ", HostIndex))
         ' Single quotes are doubled so the text stays inside its SQL literal, e.g. Bay 'A' is
-        ' written as 'Bay ''A'''. The IP and the last entry may be Nothing and are stored as
-        ' empty text, but Description.Replace throws when Description is Nothing.
+        ' written as 'Bay ''A'''. The IP, the description and the last entry may be Nothing and
+        ' are stored as empty text.
         query.Append(String.Format("'{0}', ", If(IPAddressText, String.Empty).Replace("'", "''")))
         query.Append(String.Format("'{0}', ", Protocol))
-        query.Append(String.Format("'{0}', ", Description.Replace("'", "''")))
+        query.Append(String.Format("'{0}', ", If(Description, String.Empty).Replace("'", "''")))
         query.Append(String.Format("'{0}', ", If(LastSelectedModbusEntry, String.Empty).Replace("'", "''")))
         query.Append(String.Format("{0}, GETDATE(), GETDATE())", NumberModBusAddress))
 
@@ -280,7 +280,7 @@ Friend Class EthernetHost
     Protected Friend Overrides Sub UpdateEntry(mainDatabase As AppDatabase)
         Dim cmd As StringBuilder = New StringBuilder()
         cmd.Append("Update EthernetHosts set ")
-        cmd.Append(String.Format("Description = '{0}', ", Description.Replace("'", "''")))
+        cmd.Append(String.Format("Description = '{0}', ", If(Description, String.Empty).Replace("'", "''")))
         cmd.Append(String.Format("IP_Address = '{0}', ", If(IPAddressText, String.Empty).Replace("'", "''")))
         cmd.Append(String.Format("Protocol = '{0}', ", Protocol))
         cmd.Append("LastModified = GETDATE() ,")

@@ -58,4 +58,14 @@ Public Class HostListTests
                      {loadedSerial.ComPort, loadedSerial.BaudRate.ToString(), loadedSerial.DataBits.ToString(), loadedSerial.Parity.ToString(), loadedSerial.StopBits.ToString()})
     End Sub
 
+    ''' <summary>A new Ethernet host whose description was never set is saved and saved again.</summary>
+    <Fact>
+    Public Sub NewHostWithoutDescriptionIsSaved()
+        EmptyHostTables()
+        Dim ethernet As New EthernetHost With {.IPAddressText = "127.0.0.1", .Protocol = EthernetProtocol.TCP}
+        Assert.True(ethernet.Save())
+        ethernet.NumberModBusAddress = 1
+        Assert.True(ethernet.Save())
+    End Sub
+
 End Class
