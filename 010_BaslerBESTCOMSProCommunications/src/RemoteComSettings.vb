@@ -187,7 +187,7 @@ Friend Class RemoteComSettings
 
     Private Sub SaveData()
         Using db As New AppDatabase
-            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemComPort, uiComPort.SelectedItem.ToString)
+            db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemComPort, If(uiComPort.SelectedItem Is Nothing, String.Empty, uiComPort.SelectedItem.ToString))
             db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemBaudRate, uiBaudRate.Text.ToString)
             db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemDataBits, uiDataBits.Text.ToString)
             db.UpdateOrInsertAppSetting(AppSettingsEnum.ModemStopBits, uiStopBits.SelectedItem.ToString)

@@ -107,4 +107,29 @@ Public Class ConnectDialogTests
         End Using
     End Sub
 
+    ''' <summary>OK in the modem port settings on a system with no serial port saves the other settings and does not throw.</summary>
+    <Fact>
+    Public Sub ModemSettingsOkWithNoSerialPortSaves()
+        HostListTests.EmptyHostTables()
+        AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.ModemComPort, "COM3")
+        AppDatabase.UpdateOrInsertAppSettingShared(AppSettingsEnum.ModemBaudRate, "9600")
+        Dim failure As Exception = Nothing
+        Using dlg As New RemoteComSettings()
+            AddHandler dlg.Shown, Sub()
+                                      dlg.uiComPort.Items.Clear()
+                                      dlg.uiBaudRate.SelectedIndex = 1
+                                      Try
+                                          dlg.OK_Button.PerformClick()
+                                      Catch ex As Exception
+                                          failure = ex
+                                          dlg.Cancel_Button.PerformClick()
+                                      End Try
+                                  End Sub
+            dlg.ShowDialog()
+        End Using
+
+        Assert.Null(failure)
+        Assert.Equal("19200", AppDatabase.ReadSettingShared(AppSettingsEnum.ModemBaudRate))
+    End Sub
+
 End Class
