@@ -315,9 +315,11 @@ Public Class ConnectedWindowTests
         End Try
     End Sub
 
-    ''' <summary>Copy Description To File chosen on an assigned input's Flash description cell leaves its Flash description in the File.</summary>
-    <Fact>
-    Public Sub CopyDescriptionToFileOnTheFlashDescriptionCopiesIt()
+    ''' <summary>Copy Description To File chosen on an assigned input's Flash description or Flash input cell copies its Flash description, not its RAM one.</summary>
+    <Theory>
+    <InlineData("Flash_User_Description")>
+    <InlineData("Flash_Input")>
+    Public Sub CopyDescriptionToFileOnAFlashCellCopiesTheFlashDescription(ByVal field As String)
         AddHandler Application.Idle, AddressOf AnswerNoToSaving
         Try
             Using device As New ConnectedDevice()
@@ -325,25 +327,7 @@ Public Class ConnectedWindowTests
                 Dim setpoint As Basler.BESTCOMSPro.ccTool.App.IBlockIO = app.BlockList.GetBlock("AVR").FindInput("SETPOINT")
                 setpoint.UpdateAssignment(New Basler.BESTCOMSPro.ccTool.App.Assignment("77", setpoint.DataType, Basler.BESTCOMSPro.Utilities.NumberBaseType.Decimal), Basler.BESTCOMSPro.Utilities.ConfigType.Flash)
                 setpoint.set_UserDescription(Basler.BESTCOMSPro.Utilities.ConfigType.Flash, "Flash text")
-                ChooseOnAppConfigCell(app, "SETPOINT", "Flash_User_Description", "mnuCopyDescriptionToFile")
-                Assert.Equal("Flash text", setpoint.get_UserDescription(Basler.BESTCOMSPro.Utilities.ConfigType.File))
-            End Using
-        Finally
-            RemoveHandler Application.Idle, AddressOf AnswerNoToSaving
-        End Try
-    End Sub
-
-    ''' <summary>Copy Description To File chosen on an assigned input's Flash input cell copies its Flash description, not its RAM one.</summary>
-    <Fact>
-    Public Sub CopyDescriptionToFileOnTheFlashInputCopiesTheFlashDescription()
-        AddHandler Application.Idle, AddressOf AnswerNoToSaving
-        Try
-            Using device As New ConnectedDevice()
-                Dim app As Domain = device.Open(change:=True)
-                Dim setpoint As Basler.BESTCOMSPro.ccTool.App.IBlockIO = app.BlockList.GetBlock("AVR").FindInput("SETPOINT")
-                setpoint.UpdateAssignment(New Basler.BESTCOMSPro.ccTool.App.Assignment("77", setpoint.DataType, Basler.BESTCOMSPro.Utilities.NumberBaseType.Decimal), Basler.BESTCOMSPro.Utilities.ConfigType.Flash)
-                setpoint.set_UserDescription(Basler.BESTCOMSPro.Utilities.ConfigType.Flash, "Flash text")
-                ChooseOnAppConfigCell(app, "SETPOINT", "Flash_Input", "mnuCopyDescriptionToFile")
+                ChooseOnAppConfigCell(app, "SETPOINT", field, "mnuCopyDescriptionToFile")
                 Assert.Equal("Flash text", setpoint.get_UserDescription(Basler.BESTCOMSPro.Utilities.ConfigType.File))
             End Using
         Finally
